@@ -1,0 +1,7 @@
+namespace Pelviria.Pro.WPF.ViewModels.Finance
+{
+    public interface IAccountIdViewModel
+    {
+        int AccountId { get; }
+    }
+}

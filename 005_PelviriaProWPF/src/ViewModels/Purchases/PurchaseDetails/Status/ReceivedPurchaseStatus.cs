@@ -1,0 +1,21 @@
+using IXTETOR.DAL.Interfaces;
+using Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Receiver;
+
+namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Status
+{
+    /// <summary>
+    /// The final status: accepts any target status with no side effects.
+    /// </summary>
+    public class ReceivedPurchaseStatus : PurchaseStatusBase
+    {
+        public ReceivedPurchaseStatus(PurchaseDetailsProductsViewModel viewModel, IOrderDetailStateDynamic orderDetailStateDynamic, IItemReceiver itemReceiver, IProductsDynamic productsDynamic)
+            : base(viewModel, orderDetailStateDynamic, itemReceiver, productsDynamic)
+        {
+        }
+
+        public override IPurchaseStatus TransitionTo(IPurchaseStatus toStatus)
+        {
+            return toStatus;
+        }
+    }
+}

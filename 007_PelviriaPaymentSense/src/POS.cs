@@ -1,0 +1,16 @@
+using Pelviria.PaymentSense.UI;
+
+namespace Pelviria.PaymentSense
+{
+    public class POS
+    {
+        public CardPaymentChoices GetUserChoice()
+        {
+            var chooser = new CardPaymentMethodChooser();
+            // ShowDialog blocks until the chooser closes, so the choice is read only after the
+            // cashier answers.
+            chooser.ShowDialog();
+            return chooser.CardPaymentChoice;
+        }
+    }
+}

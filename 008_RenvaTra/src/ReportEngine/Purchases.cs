@@ -1,0 +1,216 @@
+using System;
+using System.Linq;
+using System.Linq.Expressions;
+using System.Xml.Linq;
+using IXTETOR.db;
+
+namespace RenvaTra.ReportEngine
+{
+    public class Purchases : Report
+    {
+        readonly Purchase Purchase = new Purchase();
+        readonly PurchaseDetail PurchaseDetail = new PurchaseDetail();
+        private class HeaderLayout
+        {
+            public DateTime StartDate;
+            public DateTime EndDate;
+            public DateTime PrintDate;
+            public string CompanyName;
+        }
+        readonly HeaderLayout Header = new HeaderLayout();
+        private class BodyLayout
+        {
+            public class RowLayout
+            {
+                public string SupplierName;
+                public DateTime DateOrdered;
+                public int PurchaseId;
+                public string PurchaseType;
+                public decimal ExTaxPrice;
+                public decimal TaxAmount;
+                public decimal IncTaxPrice;
+            }
+            public RowLayout Row = new RowLayout();
+        }
+        readonly BodyLayout Body = new BodyLayout();
+        private class SummaryLayout
+        {
+            public class RowLayout
+            {
+                public string PurchaseType;
+                public decimal ExTaxPrice;
+                public decimal TaxAmount;
+                public decimal IncTaxPrice;
+            }
+            public RowLayout Row = new RowLayout();
+            public decimal ExTaxPrice;
+            public decimal TaxAmount;
+            public decimal IncTaxPrice;
+        }
+        readonly SummaryLayout Summary = new SummaryLayout();
+
+        /// <summary>
+        /// The whole report is built and the database is queried inside the constructor. Changing
+        /// the dates afterwards does not rebuild ReportXML.
+        /// </summary>
+        public Purchases(DateTime start_date, DateTime end_date)
+        {
+            ReportType = IXTETOR.Reports.ReportTypeLookup.PURCHASE_REPORT;
+            StartDate = start_date;
+            EndDate = end_date;
+            ReportXML = ReportLoad();
+        }
+
+        private DateTime StartDate { get; set; }
+        private DateTime EndDate { get; set; }
+
+        private XElement ReportData
+        {
+            get
+            {
+                using (var pelviria = new PelviriaEntities())
+                {
+                    // ToList runs the query before any XML is built, because LINQ to Entities
+                    // cannot translate XElement construction. Both date bounds are inclusive, so
+                    // if EndDate carries a time of midnight, orders placed later that day are left
+                    // out.
+                    var purchases = (from pu in pelviria.Purchases
+                                     let purchase_status_cancelled = "Cancelled"
+                                     where pu.DateOrdered >= StartDate
+                                     where pu.DateOrdered <= EndDate
+                                     where pu.PurchaseStatus.Description != purchase_status_cancelled
+                                     select new
+                                     {
+                                         SupplierName = pu.Supplier.Name,
+                                         Purchase = new
+                                         {
+                                             pu.PurchaseId,
+                                             pu.DateOrdered,
+                                             PurchaseType = pu.PurchaseType.Description,
+                                             pu.Tax,
+                                             PurchaseDetails = from pd in pu.PurchaseDetails
+                                                               select new { pd.PriceEach, pd.VatRate, pd.Qty }
+                                         }
+                                     }).ToList();
+                    // ReportBody reads these elements back by the names of the Purchase and
+                    // PurchaseDetail members, so these anonymous property names must stay the same
+                    // as those members or ReportBody will find nothing.
+                    var report_data = from row in purchases
+                                      let pu = row.Purchase
+                                      select new XElement
+                                      (
+                                          Property<BodyLayout.RowLayout>(() => Body.Row),
+                                              new XElement(Property(() => row.Purchase),
+                                                  new XElement(Property(() => row.SupplierName), row.SupplierName),
+                                                  new XElement(Property(() => pu.PurchaseId), pu.PurchaseId),
+                                                  new XElement(Property(() => pu.DateOrdered), pu.DateOrdered),
+                                                  new XElement(Property(() => pu.PurchaseType), pu.PurchaseType),
+                                                  new XElement(Property(() => pu.Tax), pu.Tax),
+                                                  from pd in pu.PurchaseDetails
+                                                  select new XElement
+                                                  (
+                                                      Property<PurchaseDetail>(() => PurchaseDetail),
+                                                          new XElement(Property(() => pd.PriceEach), pd.PriceEach),
+                                                          new XElement(Property(() => pd.VatRate), pd.VatRate),
+                                                          new XElement(Property(() => pd.Qty), pd.Qty)
+                                                  ))
+                                      );
+                    // This wraps the rows in an element named after Report, which is the same
+                    // outer name ReportLoad gives the whole document.
+                    return new XElement(typeof(Report).Name, report_data);
+                }
+            }
+        }
+
+        private XElement ReportHeader()
+        {
+            // The range dates are fixed to dd/MM/yyyy whatever the current culture is. The print
+            // time is local time taken when the report is built, not when it is shown.
+            return new XElement(Property<HeaderLayout>(() => Header),
+                    new XElement(Property<DateTime>(() => Header.StartDate), StartDate.ToString("dd/MM/yyyy")),
+                    new XElement(Property<DateTime>(() => Header.EndDate), EndDate.ToString("dd/MM/yyyy")),
+                    new XElement(Property<DateTime>(() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")),
+                    new XElement(Property<string>(() => Header.CompanyName), IXTETOR.Config.FullCompanyName())
+                );
+        }
+
+        private XElement ReportBody()
+        {
+            // This rebuilds ReportData on every call, which means one database query per call.
+            return new XElement
+            (
+                Property<BodyLayout>(() => Body),
+                    from row in ReportData.Elements(Property<BodyLayout.RowLayout>(() => Body.Row))
+                    let purchase = row.Element(Property<Purchase>(() => Purchase))
+                    let purchase_id = purchase.Element(Property<int>(() => Purchase.PurchaseId))
+                    orderby (int)purchase_id
+                    let date_ordered = purchase.Element(Property<DateTime?>(() => Purchase.DateOrdered))
+                    let purchase_type = purchase.Element(Property<PurchaseType>(() => Purchase.PurchaseType))
+                    let purchase_details = purchase.Elements(Property<PurchaseDetail>(() => PurchaseDetail))
+                    let supplier_name = purchase.Element(Property<string>(() => Body.Row.SupplierName))
+                    let tax = purchase.Element(Property<decimal?>(() => Purchase.Tax))
+                    let ex_tax_price = (from pd in purchase_details
+                                        let unit_price = string.IsNullOrEmpty(pd.Element(Property<decimal?>(() => PurchaseDetail.PriceEach)).Value) ? 0.0m : (decimal?)pd.Element(Property<decimal?>(() => PurchaseDetail.PriceEach))
+                                        let qty = string.IsNullOrEmpty(pd.Element(Property<int?>(() => PurchaseDetail.Qty)).Value) ? 0 : (int?)pd.Element(Property<int?>(() => PurchaseDetail.Qty))
+                                        select IXTETOR.Maths.RoundedExTaxPrice(unit_price, qty)).Sum()
+                    let tax_amount = Report.PurchaseTotalTaxAmount(row.Elements(Property<Purchase>(() => Purchase)))
+                    select new XElement
+                    (
+                        Property<BodyLayout.RowLayout>(() => Body.Row),
+                        new XElement(Property<string>(() => Body.Row.SupplierName), supplier_name),
+                        new XElement(Property<DateTime>(() => Body.Row.DateOrdered), ((DateTime)date_ordered).ToString("dd/MM/yyyy")),
+                        purchase_id,
+                        purchase_type,
+                        new XElement(Property<decimal>(() => Body.Row.ExTaxPrice), ex_tax_price),
+                        new XElement(Property<decimal>(() => Body.Row.TaxAmount), tax_amount),
+                        new XElement(Property<decimal>(() => Body.Row.IncTaxPrice), ex_tax_price + tax_amount)
+                    )
+            );
+        }
+
+        private XElement ReportSummary(XElement report_body)
+        {
+            // Sum over decimal? skips nulls and returns 0 when no row matches. A purchase type
+            // with no purchases therefore still yields zero amounts rather than an empty element.
+            Func<XElement, string, string, decimal?> summarise = (x, s, d) =>            
+                (from r in x.Elements(Property<SummaryLayout.RowLayout>(() => Summary.Row)) where r.Element(Property<string>(() => Summary.Row.PurchaseType)).Value == d select new { Amount = (decimal?)r.Element(s) }).Sum(a => a.Amount);
+            using (var pelviria = new PelviriaEntities())
+            {
+                return new XElement(Property<SummaryLayout>(() => Summary), 
+                    from pt in pelviria.PurchaseTypes.ToList().OrderBy(pt => pt.Description)
+                    select new XElement
+                    (
+                        Property<SummaryLayout.RowLayout>(() => Summary.Row),
+                            new XElement(Property<string>(() => Summary.Row.PurchaseType), pt.Description),
+                            new XElement(Property<decimal>(() => Summary.Row.ExTaxPrice), summarise(report_body, Property<decimal>(() => Summary.Row.ExTaxPrice), pt.Description)),
+                            new XElement(Property<decimal>(() => Summary.Row.TaxAmount), summarise(report_body, Property<decimal>(() => Summary.Row.TaxAmount), pt.Description)),
+                            new XElement(Property<decimal>(() => Summary.Row.IncTaxPrice), summarise(report_body, Property<decimal>(() => Summary.Row.IncTaxPrice), pt.Description))
+                    ), ReportTotal(report_body).Elements());
+            }
+        }
+
+        private XElement ReportTotal(XElement report_body)
+        {
+            Func<XElement, string, decimal?> summarise = (x, s) =>
+                (from r in x.Elements(Property<BodyLayout.RowLayout>(() => Body.Row)) select new { Amount = (decimal?)r.Element(s) }).Sum(a => a.Amount);
+            return new XElement
+                (
+                    Property<SummaryLayout>(() => Summary),
+                        new XElement(Property<decimal>(() => Summary.ExTaxPrice), summarise(report_body, Property<decimal>(() => Summary.ExTaxPrice))),
+                        new XElement(Property<decimal>(() => Summary.TaxAmount), summarise(report_body, Property<decimal>(() => Summary.TaxAmount))),
+                        new XElement(Property<decimal>(() => Summary.IncTaxPrice), summarise(report_body, Property<decimal>(() => Summary.IncTaxPrice)))
+                );
+        }
+
+        private XElement ReportLoad()
+        {   
+            // Order matters here: the summary is computed from the already built body, so the body
+            // must exist first. This runs from the constructor, after StartDate and EndDate are
+            // set.
+            var report_header = ReportHeader();
+            var report_body = ReportBody();
+            var report_summary = ReportSummary(report_body);            
+            return new XElement(typeof(Report).Name, report_header, report_body, report_summary);
+        }
+    }
+}

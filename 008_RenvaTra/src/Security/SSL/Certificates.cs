@@ -1,0 +1,150 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Net;
+using System.Security.Cryptography.X509Certificates;
+using Org.BouncyCastle.Asn1.X509;
+using Org.BouncyCastle.Crypto;
+using Org.BouncyCastle.Crypto.Generators;
+using Org.BouncyCastle.Crypto.Prng;
+using Org.BouncyCastle.Math;
+using Org.BouncyCastle.Pkcs;
+using Org.BouncyCastle.Security;
+using Org.BouncyCastle.X509;
+using X509Certificate = Org.BouncyCastle.X509.X509Certificate;
+
+namespace RenvaTra.Security.SSL
+{
+    public static class Certificates
+    {
+        /// <summary>
+        /// Builds a self-signed certificate and round-trips it through an in-memory PKCS#12 blob so
+        /// the returned X509Certificate2 carries its private key.
+        /// </summary>
+        public static X509Certificate2 GenerateCert(string subjectName)
+        {
+            AsymmetricCipherKeyPair keyPair;
+            X509Certificate certificate = GenerateCertificate(subjectName, out keyPair);           
+
+            Pkcs12Store store = new Pkcs12Store();
+            // The certificate and the key are stored under the same alias, which links the key to
+            // its certificate inside the PKCS#12 store.
+            string friendlyName = certificate.SubjectDN.ToString();    // Name of the cert
+            X509CertificateEntry certificateEntry = new X509CertificateEntry(certificate);
+            store.SetCertificateEntry(friendlyName, certificateEntry);
+            store.SetKeyEntry(friendlyName, new AsymmetricKeyEntry(keyPair.Private), new[] { certificateEntry });
+
+            MemoryStream stream = new MemoryStream();
+            // This password must match the one passed to the X509Certificate2 constructor below,
+            // or the import fails.
+            store.Save(stream, "password".ToCharArray(), new SecureRandom(new CryptoApiRandomGenerator()));
+
+            X509Certificate2 x509 = new X509Certificate2(stream.ToArray(), "password", X509KeyStorageFlags.Exportable | X509KeyStorageFlags.PersistKeySet);
+            return x509;
+        }
+
+        private static X509Certificate GenerateCertificate(string subjectName, out AsymmetricCipherKeyPair kp)
+        {
+            RsaKeyPairGenerator keyPairGenerator = new RsaKeyPairGenerator();
+            // 2048-bit RSA key pair.
+            keyPairGenerator.Init(new KeyGenerationParameters(new SecureRandom(new CryptoApiRandomGenerator()), 2048));
+            kp = keyPairGenerator.GenerateKeyPair();
+
+            X509V3CertificateGenerator gen = new X509V3CertificateGenerator();
+            X509Name name = new X509Name("CN=" + subjectName);
+
+            // A random 120-bit prime is always positive and non-zero, as a certificate serial
+            // number must be.
+            BigInteger serialNumber = BigInteger.ProbablePrime(120, new SecureRandom(new CryptoApiRandomGenerator()));
+            gen.SetSerialNumber(serialNumber);
+
+            gen.SetSubjectDN(name);         // Who is the cert issued to? (who I am giving this to)
+            gen.SetIssuerDN(new X509Name("CN=Pelviria Ltd"));        // Who issued this cert? (who made this)
+
+            // Validity starts a week in the past so that clock differences between machines do not
+            // make the certificate "not yet valid".
+            gen.SetNotAfter(DateTime.Now.AddYears(100));
+            gen.SetNotBefore(DateTime.Now.Subtract(new TimeSpan(7, 0, 0, 0)));
+
+            gen.SetSignatureAlgorithm("SHA1withRSA");
+            gen.SetPublicKey(kp.Public);
+
+            // The key identifier is built from the certificate's own public key, subject name and
+            // serial, because the certificate vouches for itself.
+            gen.AddExtension(X509Extensions.AuthorityKeyIdentifier.Id, false, new AuthorityKeyIdentifier(
+                                                                                  SubjectPublicKeyInfoFactory.CreateSubjectPublicKeyInfo(kp.Public),
+                                                                                  new GeneralNames(new GeneralName(name)),
+                                                                                  serialNumber));
+
+            gen.AddExtension(X509Extensions.ExtendedKeyUsage.Id, false, new ExtendedKeyUsage(new[] { KeyPurposeID.AnyExtendedKeyUsage }));
+
+            // Signing with the subject's own private key makes the certificate self-signed.
+            return gen.Generate(kp.Private);
+        }
+
+        public static void SaveToFile(X509Certificate newCert, AsymmetricCipherKeyPair kp, String FilePath, String CertAlias, String Password)
+        {
+            Pkcs12Store store = new Pkcs12Store();
+            X509CertificateEntry certificateEntry = new X509CertificateEntry(newCert);
+            store.SetCertificateEntry(CertAlias, certificateEntry);
+            store.SetKeyEntry(CertAlias, new AsymmetricKeyEntry(kp.Private), new[] { certificateEntry });
+            using (FileStream fs = File.Create(FilePath))
+                store.Save(fs, Password.ToCharArray(), new SecureRandom(new CryptoApiRandomGenerator()));
+        }
+
+        /// <summary>
+        /// Re-imports the certificate with MachineKeySet so the private key is kept in the machine
+        /// key store rather than the current user's. A null certificate only opens and closes the
+        /// store.
+        /// </summary>
+        public static void SaveCertToStore(X509Certificate2 cert)
+        {
+            X509Store store = new X509Store(StoreName.My, StoreLocation.LocalMachine);
+            store.Open(OpenFlags.ReadWrite);
+            if (cert != null)
+            {
+                cert = new X509Certificate2(cert.Export(X509ContentType.Pfx),
+                            (string)null, X509KeyStorageFlags.MachineKeySet | X509KeyStorageFlags.PersistKeySet);
+                cert.FriendlyName = "RenvaTra Encryption Certificate";
+                store.Add(cert);
+            }
+            store.Close();
+        }
+
+        /// <summary>
+        /// netsh finds the certificate by thumbprint in the machine store, so it must be added
+        /// there before this call. The app id must be a GUID without braces; the braces are added
+        /// here.
+        /// </summary>
+        public static void BindToPort(X509Certificate2 cert, IPAddress ipAddress, int port, string AppId)
+        {
+            Process process = new Process();
+            process.StartInfo.FileName = "netsh.exe";
+            process.StartInfo.Arguments = "http add sslcert ipport=" + ipAddress + ":" + port + " certhash=" + cert.Thumbprint + " appid={" + AppId + "}";
+            process.StartInfo.UseShellExecute = false;
+            process.StartInfo.RedirectStandardOutput = true;
+            process.StartInfo.CreateNoWindow = false;
+            process.Start();
+        }
+
+        public static bool Exists(IPAddress ipAddress, int port)
+        {
+            Process process = new Process()
+            {
+                StartInfo =
+                {
+                    FileName = "netsh.exe",
+                    Arguments = "http show sslcert",
+                    UseShellExecute = false,
+                    RedirectStandardOutput = true
+                }
+            };
+
+            process.Start();
+            string output = process.StandardOutput.ReadToEnd();
+            // Requiring a trailing CR or space-CR stops a partial match, e.g. port 443 matching an
+            // entry for 4430.
+            return output.Contains(ipAddress + ":" + port + "\r") || output.Contains(ipAddress + ":" + port + " \r");
+        }
+    }
+}

@@ -1,0 +1,76 @@
+Imports AquilaControls
+
+Partial Class OptionsForm
+    Inherits Classes.DpiAwareForm
+
+    Friend WithEvents PelviriaHelpButton10 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton11 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton12 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton13 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton14 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton16 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton17 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton18 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton19 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton20 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton21 As PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton22 As PelviriaHelpButton
+    Friend WithEvents tpOther As TabPage
+    Friend WithEvents Category As DataGridViewTextBoxColumn
+    Friend WithEvents DefaultLoyaltyPoints As DataGridViewTextBoxColumn
+    Friend WithEvents SubCategory As DataGridViewCheckBoxColumn
+    Friend WithEvents Description As DataGridViewTextBoxColumn
+    Friend WithEvents TradeMargin As DataGridViewTextBoxColumn
+    Friend WithEvents RetailMargin As DataGridViewTextBoxColumn
+    Friend WithEvents TradeMarkup As DataGridViewTextBoxColumn
+    Friend WithEvents RetailMarkup As DataGridViewTextBoxColumn
+    Friend WithEvents CategoryOptionsId As DataGridViewTextBoxColumn
+    Friend WithEvents IsSubCategory As DataGridViewCheckBoxColumn
+    Friend WithEvents OriginalCategoryId As DataGridViewTextBoxColumn
+    Friend WithEvents ParentCategoryId As DataGridViewTextBoxColumn
+    Friend WithEvents OrderTypeIdDataGridViewTextBoxColumn As DataGridViewTextBoxColumn
+    Friend WithEvents DescriptionDataGridViewTextBoxColumn2 As DataGridViewTextBoxColumn
+    Friend WithEvents StatusIdDataGridViewTextBoxColumn As DataGridViewTextBoxColumn
+    Friend WithEvents OrderStatusDataGridViewTextBoxColumn As DataGridViewTextBoxColumn
+    Friend WithEvents ddlOrderStatusTypes As DataGridViewComboBoxColumn
+    Friend WithEvents dgvOrderStatusSystem As DataGridViewCheckBoxColumn
+    Friend WithEvents dgvOrderStatusDefaultType As DataGridViewCheckBoxColumn
+    Friend WithEvents cbCALDARIAEnableTaskScheduler As CheckBox
+    Friend WithEvents PictureBox11 As PictureBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents txtLoyaltyPointsEarnValue As TextBox
+    Friend WithEvents txtSummaryDefaultMargins As TextBox
+    Friend WithEvents txtSummaryProductInfo As TextBox
+    Friend WithEvents txtSummaryAdvancedProducts As TextBox
+    Friend WithEvents TextBox1 As TextBox
+    Friend WithEvents txtLoyaltyPointsDefaultsTitle As TextBox
+    Friend WithEvents txtProductInfoResizeWide As TextBox
+    Friend WithEvents txtProductInfoResizePad As TextBox
+    Friend WithEvents txtProductInfoResizeBackground As TextBox
+    Friend WithEvents TextBox3 As TextBox
+    Friend WithEvents TextBox4 As TextBox
+    Friend WithEvents TextBox6 As TextBox
+    Friend WithEvents TextBox5 As TextBox
+    Friend WithEvents TextBox7 As TextBox
+    Friend WithEvents TextBox9 As TextBox
+    Friend WithEvents TextBox8 As TextBox
+    Friend WithEvents TextBox10 As TextBox
+    Friend WithEvents TextBox11 As TextBox
+    Friend WithEvents TextBox12 As TextBox
+    Friend WithEvents TextBox13 As TextBox
+    Friend WithEvents TextBox14 As TextBox
+    Friend WithEvents TextBox15 As TextBox
+    Friend WithEvents TextBox16 As TextBox
+    Friend WithEvents TextBox17 As TextBox
+    Friend WithEvents TextBox19 As TextBox
+    Friend WithEvents TextBox18 As TextBox
+    Friend WithEvents TextBox20 As TextBox
+    Friend WithEvents TextBox21 As TextBox
+    Friend WithEvents txtProductInfoResizeHigh As TextBox
+    Friend WithEvents lblLoyaltyPointsRedemptionValue As TextBox
+    Friend WithEvents lblLoyaltyPointsEarnValue As TextBox
+    Friend WithEvents lblLoyaltyPointsExpiryDays As TextBox
+    Friend WithEvents TextBox22 As TextBox
+    Friend WithEvents TextBox23 As TextBox
+    Friend WithEvents TextBox24 As TextBox
+End Class

@@ -1,0 +1,349 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports System.Web
+Imports AquilaCSharpControls
+Imports Pelviria.WinForms
+Imports Telerik.Windows.Documents.Spreadsheet.Formatting
+Imports Pelviria.Funds
+Imports Pelviria.Hmrc
+Imports IXTETOR
+Imports Pelviria.Classes
+Imports System.Management
+Imports AquilaControls
+Imports Pelviria.PelviriaCloudConnector
+Imports Pelviria.PaymentSense.Shared
+Imports Pelviria.User
+Imports IXTETOR.ColumnConfig
+Imports IXTETOR.Config
+Imports IXTETOR.Config.Products
+Imports IXTETOR.RenvaTraConnector
+Imports IXTETOR.RenvaTraConnector.Models
+Imports IXTETOR.Email
+Imports IXTETOR.Installation
+Imports IXTETOR.Orders
+Imports IXTETOR.Products
+Imports IXTETOR.Shared
+Imports IXTETOR.User
+Imports Pelviria.PaymentSense
+Imports Pelviria.WPF.Framework
+
+Imports System.ComponentModel.Composition
+Imports Pelviria.Pro.WPF
+Imports Pelviria.WPF.Framework.Composition
+Imports Pelviria.WPF.Framework.Extensions
+Imports System.Windows.Threading
+Imports IXTETOR.Customers.Commands
+Imports IXTETOR.Customers.DTOs
+Imports IXTETOR.Customers.Events
+Imports IXTETOR.Customers.Extensions
+Imports IXTETOR.Customers.ViewContexts
+Imports IXTETOR.Customers.ViewModels
+Imports IXTETOR.Orders.Enums
+Imports IXTETOR.Products.Helpers
+Imports IXTETOR.Shared.Enums
+Imports IXTETOR.Tax
+Imports Pelviria.Shared.Db
+Imports IXTETOR.Products.ViewModels
+Imports IXTETOR.Products.ViewContext
+Imports Pelviria.Environment
+Imports IXTETOR.Products.Commands
+Imports IXTETOR.Products.Events
+Imports System.ComponentModel.Design.ObjectSelectorEditor
+Imports Pelviria.Shared.Enum
+Imports Pelviria.WPF.Framework.Extensions.Core
+Imports System.ComponentModel.Design
+Imports Pelviria.PhaxioContainer
+Imports IXTETOR.MyCompany
+
+Partial Public Class OrderForm
+    Inherits DpiAwareForm
+    Implements MessageBus.IMessageBusSubscriber
+
+    ''' <summary>
+    ''' Starts every lookup load before InitialiseOrderForm runs, so the background work overlaps
+    ''' form setup. Each Await returns to the UI thread before controls are touched. Only an
+    ''' AmbiguousMatchException is handled here; any other exception is rethrown, which skips the
+    ''' lines after the Try block.
+    ''' </summary>
+    Private Async Sub frmOrder_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Cursor = Cursors.WaitCursor
+        UseWaitCursor = True
+        Owner = gMainForm
+        Try
+            ' The tabs stay disabled until loading ends and are re-enabled only after the Try
+            ' block, so a rethrown exception leaves them disabled.
+            TabControl1.Enabled = False
+
+            PopulateTaxmodes()
+
+            ' Kept in a field because only the edit path waits for it; new orders go ahead while
+            ' it may still be running.
+            _cacheOrderDetailsAsyncTask = CacheOrderDetailsAsync()
+            Dim fetchPresets = CacheOrderValuesAsync()
+            Dim initialOrderValuesTask = CacheInitialOrderValuesAsync()
+            Dim cacheConfigValuesTask = CacheConfigValuesAsync()
+
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
+            InitialiseOrderForm()
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths '
+
+            ' PopulateOrderTypes and PopulatePaymentTerms read the order types, payment terms and
+            ' order config cached by this task, so it must finish first.
+            Await Task.WhenAll(initialOrderValuesTask)
+
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
+            PopulateOrderTypes()
+            PopulatePaymentTerms()
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+
+            Await Task.WhenAll(cacheConfigValuesTask, fetchPresets)
+
+            If Not _isVatRegistered Then
+                lblTaxCalculationMode.Visible = False
+                ddlTaxCalculationMode.Visible = False
+            End If
+
+            If FormCreateReason = Globals.FormCreateReasons.fcrEdit Then
+                ' A new order does not need the tax rates loaded by this task, but an edited order
+                ' does before InitEditOrder runs.
+                Await Task.WhenAll(_cacheOrderDetailsAsyncTask)
+
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
+                InitEditOrder()
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+
+            Else
+                InitNewOrder()
+            End If
+
+            ' Unpaid orders start from an original total of zero.
+            If _order.DbOrder.Paid <> True Then _originalOrderTotal = 0
+
+            ' brand new order
+            If _customerId = -1 Then
+                tpDocuments.Enabled = False
+            End If
+
+            UpdateCommentsCharsLeft()
+
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
+            InitialiseTax()
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+
+            InitialiseStockControl()
+
+            If Statuses.IsActive(cbxStatus.SelectedValue, Nothing) Then
+                dtDateOrdered.Enabled = True
+            End If
+
+            dtInvoiced.Enabled = _order.DbOrder.Invoiced AndAlso cbInvoiced.Enabled
+            dtDatePaid.Enabled = _order.DbOrder.Paid AndAlso cbPaid.Enabled
+
+            ' order update handler
+            RemoveHandler _order.DbOrder.PropertyChanged, AddressOf OrderPropertyChanged
+            ' Removing first means the handler is attached exactly once, even if this code runs
+            ' again on the same order object.
+            AddHandler _order.DbOrder.PropertyChanged, AddressOf OrderPropertyChanged
+
+            If (Config.EPOS.ReceiptPrinterPresent And gReceipt IsNot Nothing) Then
+                ReprintLastReceiptToolStripMenuItem.Enabled = True
+            End If
+
+            If (FormCreateReason = Globals.FormCreateReasons.fcrEdit) Then
+                Select Case _stockControlMode
+                    Case StockControlModes.Full
+                End Select
+            End If
+
+            ' force tabs to re-draw - bug in .Net
+            TabControl1.SelectedTab = tpBilling
+            ' Each tab is selected in turn. The last one selected, Order Details, is the tab the
+            ' user sees.
+            TabControl1.SelectedTab = tpSchedule
+            TabControl1.SelectedTab = tpInternalNotes
+            TabControl1.SelectedTab = tpOrderDetails
+
+            ' accept changes in the order detail
+            If _dtOrderDetails IsNot Nothing Then
+                ' Marks the loaded rows as unchanged so later comparisons only pick up edits made
+                ' after loading. The copy taken next is the baseline for those comparisons.
+                For Each row As DataRow In _dtOrderDetails.Rows
+                    row.AcceptChanges()
+                Next
+
+                _originalOrderDetails = _dtOrderDetails.Copy()
+            End If
+
+            If FormCreateReason = Globals.FormCreateReasons.fcrEdit AndAlso Not _vatWarningPromptAlreadyGiven Then
+                HasTaxChanged()
+            End If
+
+            DoNullSkuCheck()
+
+            InitialiseOrderStatus()
+
+            InitialiseWpfOrderDetails()
+
+            ' The view model exists only after InitialiseWpfOrderDetails, so the caption must be
+            ' set after it.
+            If _orderDetailsProductsView.ViewModel.IsReadOnly Then
+                tpOrderDetails.Text = "Products (read only)"
+            Else
+                tpOrderDetails.Text = "Products"
+            End If
+
+            UpdateTotals()
+
+            ' fix bug with tab not updating on first view #2836
+            dtDatePaid.Enabled = cbPaid.Checked
+
+            ' Cleared after every setup step, so the form opens with no pending changes.
+            OrderHasChanges = False
+
+            ' Set only when the whole setup finished; after the caught price error it stays False.
+            _initialised = True
+        Catch txtException As AmbiguousMatchException
+            MessageBox.Show("One or more of the products on this order does not have a valid price." & vbNewLine & vbNewLine & "Please make sure each product has a valid price value.", "Invalid Product Price", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Catch ex As Exception
+            Throw
+        Finally
+
+            Cursor = Cursors.Default
+
+            UseWaitCursor = False
+
+            ' Setting Hand first means the Arrow assignment is always a change of value, even if
+            ' the host already showed Arrow.
+            OrderDetailsWpfElementHost.Cursor = Cursors.Hand
+
+            OrderDetailsWpfElementHost.Cursor = Cursors.Arrow
+        End Try
+
+        ' Runs after the handled price error too, so the cache never outlives the load.
+        ProductDetailsCache = Nothing
+        TabControl1.Enabled = True
+
+        _formShown = True
+
+    End Sub
+
+    ''' <summary>
+    ''' These run on thread-pool threads and their results are discarded; only the caching they do
+    ''' matters.
+    ''' </summary>
+    Private Async Function CacheConfigValuesAsync() As Task
+        'cache the NominalConfig
+        Await Task.WhenAll(
+                            Task.Run(Sub()
+                                         Config.NominalConfig.CreditCustomerAccountsInTheLedgerAsCustomerTransactions()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         Config.NominalConfig.CreditSupplierAccountsInTheLedgerAsSupplierTransactions()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         Config.NominalConfig.NominalsRequiredByConfig()
+                                     End Sub)
+                            )
+    End Function
+
+    Private Async Function CacheInitialOrderValuesAsync() As Task
+        'cache the OrderStatuses to avoid hits on DB
+        'cache the OrderTypes to avoid hits on DB
+        'cache the Nominals to avoid hits on DB
+        'cache the PaymentTerms to avoid hits on DB
+        Await Task.WhenAll(
+                            Task.Run(Sub()
+                                         IXTETOR.Orders.Types.GetStockOrderTypes()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         IXTETOR.Orders.Types.GetCustomerOrderTypes()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         IXTETOR.Orders.Types.GetSupplierOrderTypes()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         IXTETOR.Orders.PaymentTerms.GetAll()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         Config.Orders.UseCustomerOrderNumbers()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         Config.Orders.UseSupplierOrderNumbers()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         Config.Orders.AllowChangeOfCustomerPaymentTerms()
+                                     End Sub),
+                            Task.Run(Sub()
+                                         Config.Orders.AllowChangeOfSupplierPaymentTerms()
+                                     End Sub)
+                             )
+    End Function
+
+    Private Async Function CacheOrderValuesAsync() As Task
+
+        Dim tasks As New List(Of Task)()
+
+        If FormCreateReason = Globals.FormCreateReasons.fcrEdit Then
+
+            ' The context is created here and used by only one background task. Entity Framework
+            ' contexts do not support concurrent operations, so other tasks must not use it while
+            ' Load runs.
+            _orderContext = ContextWithTracking(Nothing)
+            ' Load OrderPayments data. 
+            tasks.Add(
+                       Task.Run(Sub()
+                                    ' Load fills the context's tracked set with this order's
+                                    ' payments; nothing is returned.
+                                    _orderContext _
+                                    .Set(Of OrderPayments)() _
+                                    .Where(Function(p) p.OrderID.Equals(_orderId)) _
+                                    .Load()
+                                End Sub)
+            )
+
+            ' load the order's credit card settings
+            tasks.Add(
+                       Task.Run(Sub()
+                                    PopulateCreditCardAccounts()
+                                End Sub)
+            )
+        End If
+
+        ' populating the COMPANY_REG value
+        tasks.Add(
+                   Task.Run(Sub()
+                                SetCompanyDetails()
+                            End Sub)
+        )
+
+        'populating the VAT reg no
+        tasks.Add(
+                   Task.Run(Sub()
+                                SetVatRegistrationNo()
+                            End Sub)
+        )
+        tasks.Add(
+                   Task.Run(Sub()
+                                SetEpdqCountries()
+                            End Sub)
+        )
+
+        Await Task.WhenAll(tasks)
+
+    End Function
+
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
+    ''' <summary>
+    ''' GetAllVats runs off the UI thread; the edit path in frmOrder_Shown waits for it before
+    ''' InitEditOrder.
+    ''' </summary>
+    Private Async Function CacheOrderDetailsAsync() As Task
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+        Dim getAllVatsTask = Task.Run(Sub()
+                                          GetAllVats()
+                                      End Sub)
+
+        Await Task.WhenAll(getAllVatsTask)
+    End Function
+
+End Class

@@ -1,0 +1,279 @@
+Namespace POS
+Partial Public Class MainPOSForm
+    Inherits System.Windows.Forms.Form
+
+    Private Async Sub MainPosForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Try
+            Dim oldProgress As Integer
+            Dim showClock As Boolean
+            Dim nLastFloatAmount As Decimal
+
+            Cursor = Windows.Forms.Cursors.WaitCursor
+            'Prepare Database in its own thread
+            Await Task.Run(
+                Sub()
+                    gProgressDb.SetMessage("Setting up database, please wait...")
+
+                    AddHandler gProgressDb.OnProgress, Sub(s, l, t)
+                                                           ' VB's "/" yields a Double, which is rounded when
+                                                           ' stored in the Integer, e.g. l = 3, t = 8 gives
+                                                           ' 37.5, which rounds to 38.
+                                                           Dim progress As Integer = (100 * l / t)
+                                                           ' present (relative) progress if progress has changed
+                                                           If progress = oldProgress Then Return
+                                                           gProgressDb.SetProgress(progress)
+                                                           oldProgress = progress
+                                                       End Sub
+
+                    gProgressDb.SetCloseAfterCount(0)
+                    ' Every background block below pairs Use with Done around its database work.
+                    gProgressDb.Use()
+
+                    AddSystemInfo()
+
+                    AddParameters()
+                    ' Done is called once parameters are loaded, so AddNames and the table sync
+                    ' run after this block releases the progress dialog.
+                    gProgressDb.Done()
+                    AddNames()
+                    blnEventHandlersEnabled = Config.EPOS.MasterPosForm.EventHandlersEnabled
+
+                    ' Now we've got our lookups - instantiate the table
+                    Dim syncDb As New DAL.DbFactory
+                    ' This runs after the lookups are loaded because the table sync relies on
+                    ' them.
+                    syncDb.SyncAllParts(gTable, , Config.EPOS.EditStatus)
+                End Sub)
+
+            ' These tasks start only after database preparation has finished, then run alongside
+            ' each other and the UI setup below.
+            Dim tasks As New List(Of Task)
+
+            tasks.Add(Task.Run(
+                Sub()
+                    gProgressDb.Use()
+                    ' showClock and nLastFloatAmount are set on worker threads and only read after
+                    ' Task.WhenAll.
+                    showClock = Config.EPOS.LEDDateTimeClock
+                    gProgressDb.Done()
+                End Sub))
+
+            tasks.Add(Task.Run(
+                Sub()
+                    gProgressDb.Use()
+                    nLastFloatAmount = GetLastFloatAmount()
+                    gProgressDb.Done()
+                End Sub))
+
+            tasks.Add(Task.Run(
+                Sub()
+                    gProgressDb.Use()
+                    Dim printerName As String
+                    Dim printerExists As Boolean
+
+                    'This is depreciated and will be removed
+                    printerExists = Config.EPOS.ReportPrinterEnabled
+                    If printerExists Then
+                        printerName = Config.EPOS.ReportPrinterName
+                        printer = printerName
+                        ppdSetPrinter(printer)
+                    End If
+
+                    'And this is the brand new way
+                    printerExists = Config.EPOS.ReceiptPrinterEnabled
+                    ' This runs after the report printer setup, so when both are enabled the
+                    ' receipt printer is the one left in printer.
+                    If printerExists Then
+                        printerName = Config.EPOS.ReceiptPrinterName
+                        printer = printerName
+                        ppdSetPrinter(printer)
+                    End If
+
+                    gProgressDb.Done()
+                End Sub))
+
+            tasks.Add(Task.Run(
+                Sub()
+                    gProgressDb.Use()
+
+                    ' Now we've got our lookups. Set up other bits and bobs 
+                    SetupSupport()
+
+                    ' Populate our menuitem.
+                    PopulateEditPartsMenu()
+
+                    ' determine whether photos can be used.
+                    EnablePhotosIfNecessary()
+
+                    gProgressDb.Done()
+                End Sub))
+
+            ' The UI setup from here to Task.WhenAll runs on the UI thread while the tasks are
+            ' still working.
+            ActiveControl = txtSku
+
+            ' Become pretty
+
+            Dim strPath As String = String.Empty
+            Try
+                strPath = Application.StartupPath & "\images\EPOSLogo.jpg"
+                PictureBox1.Load(strPath)
+            Catch ex As Exception
+                ' A missing logo is not fatal, and the message is suppressed while a debugger is
+                ' attached.
+                If Not Debugger.IsAttached Then
+                    MessageBox.Show("Could not load EPOS logo image from " & strPath, "Non Fatal Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
+            End Try
+
+            btnPrint.Enabled = False
+            WireUpButtonPanelScrollHandlers()
+
+            ' Called directly to lay out the button panel once before the first real resize.
+            pnButtons_Resize(Me, Nothing)
+
+            '********************************************** Wait for Tasks
+            Await Task.WhenAll(tasks)
+            '*************************************************
+            lblClock.Visible = showClock
+            WindowState = FormWindowState.Maximized
+
+            If IXTETOR.Config.EPOS.ShowProductButtons Then
+                ChangeClassicPosPanelVisibility(False)
+            End If
+
+            ' The float prompt appears only when the last float amount is zero.
+            If nLastFloatAmount = 0 Then
+                ShowFloat()
+            End If
+
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            ' Runs on success and failure alike, so the wait cursor never stays on.
+            UseWaitCursor = False
+            Cursor = Windows.Forms.Cursors.Default
+        End Try
+    End Sub
+
+    Private Async Sub ZeroButton_Click(sender As Object, e As EventArgs) Handles btnZero.Click
+        ' Clicks are ignored while PanelDragged is set.
+        If Not PanelDragged Then
+
+            CancelWarning()
+
+            OpenTill()
+            Await ZeroTill()
+        End If
+    End Sub
+
+    Private Async Function ZeroTill() As Task
+        Try
+
+            'First check if this user is allowed to access end of day reports.
+            'If not ask them
+            Dim allowed As Boolean = IXTETOR.Users.Permissions.IsGranted(gCurrentUser.PelviriaUserId, "ALLOW_ACCESS_END_OF_DAY_REPORT")
+            If Not allowed Then
+                Dim frm As New frmGetAuthorisedUser With {
+                    .Permission = "ALLOW_ACCESS_END_OF_DAY_REPORT",
+                    .DescriptionOfAction = "access the End of Day (Z) Report"
+                    }
+                Dim dri = frm.ShowDialog()
+                ' Only OK from the authorisation dialog grants access, and any other result leaves
+                ' the reports unrun.
+                allowed = (dri = DialogResult.OK)
+            End If
+            'If finally they are (if this user became authorised) then run the reports
+            If allowed Then
+
+                If IXTETOR.Config.Finance.PaymentSenseEnabled Then
+                    Try
+                        Cursor = Cursors.WaitCursor
+                        Me._cardTerminal = New Pelviria.PaymentSense.Terminal(IXTETOR.Config.Finance.PaymentSenseHostAddress, IXTETOR.Config.Finance.PaymentSenseAPIKey)
+                        AddHandler Me._cardTerminal.OnPrintCardReport, New Pelviria.PaymentSense.Terminal.PrintCardReport(AddressOf Me.PrintCardReport)
+
+                        ' Cashback and the zero-till form both wait for the card report, and any
+                        ' failure leaves through Exit Function before either runs.
+                        Await Me._cardTerminal.GetReport(IXTETOR.Config.Finance.PaymentSenseTerminalId, Pelviria.PaymentSense.Common.Reports.ReportTypes.EndOfDay)
+
+                    Catch ex As Pelviria.PaymentSense.Common.Exceptions.PaymentSenseException
+                        Dim error_ As New Pelviria.PaymentSense.UI.ErrorMessage(ex, IXTETOR.Config.Finance.PaymentSenseTerminalId)
+
+                        error_.ShowDialog()
+
+                        Exit Function
+
+                    Catch ex As Exception
+                        MessageBox.Show(Me, "Could not run Payment Sense End of Day reports." & vbCrLf & vbCrLf & ex.Message, "Could Not Run End of Day Report", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Exit Function
+                    Finally
+                        Cursor = Cursors.Default
+                    End Try
+
+                    ' Get cashback if envelope(s) outstanding:
+                    DoCashBackTransfer()
+                End If
+
+                Dim frmFXD As New frmPOSZeroTill
+                If (frmFXD.ShowDialog = DialogResult.OK) Then
+                    ' The till form closes only when zeroing was confirmed with OK.
+                    Close()
+                End If
+
+            End If
+        Catch ex As Exception
+            MessageBox.Show("Could not zero till." & vbCrLf & vbCrLf & ex.Message, "Zero Till Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Function
+        End Try
+    End Function
+
+
+    Private Async Sub Print(ByVal orderNo As Integer)
+        Try
+            CancelWarning()
+            'First off check if an order is loaded
+            If Not _posOrder.IsOrderLoaded Then
+                'Perhaps they want to reprint the last receipt
+                If gReceipt IsNot Nothing Then
+
+                    ' A reprint is offered only when no order is loaded and a previous receipt
+                    ' exists.
+                    If MessageBox.Show("Would you like to re-print the last receipt?", _
+                                       "Re-print last receipt?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
+
+                        If Not Config.EPOS.ReceiptPrinterPresent Then
+                            MessageBox.Show("Receipt printer not enabled", "Cannot re-print", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Else
+                            gReceipt.Print(Config.EPOS.ReceiptPrinterForcePreview, False)
+                        End If
+                    End If
+                Else
+                    ShowWarning("No order loaded")
+                End If
+                'nope so get out
+                Exit Try
+            End If
+
+            ' The order is saved before the print dialog opens so that it works from the saved
+            ' order.
+            Await Me.SaveOrderAsync()
+
+            Dim frmOrderPrint As New frmPOSPrint With {
+                .OrderNo = orderNo
+            }
+
+            If frmOrderPrint.ShowDialog = DialogResult.OK AndAlso frmOrderPrint.cbPrintTillReceipt.Checked Then
+                PrintReceipt(String.Empty, orderNo)
+            End If
+
+            ' Forms shown with ShowDialog are not disposed on close, so this releases it.
+            frmOrderPrint.Dispose()
+
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+            Exit Try
+        End Try
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,7 @@
+Partial Class dsStockChanges
+
+    Partial Public Class StockChangesDataTable
+
+    End Class
+
+End Class

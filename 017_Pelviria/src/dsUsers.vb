@@ -1,0 +1,4 @@
+Imports System.Xml.Serialization
+
+Partial Class dsUsers
+End Class

@@ -1,0 +1,65 @@
+Partial Class frmOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtTillCurrencySymbol As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents txtPrinterColumns As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents tpCustomers As System.Windows.Forms.TabPage
+    Friend WithEvents PictureBox15 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents txtCustomersURLSuffix As System.Windows.Forms.TextBox
+    Friend WithEvents txtCustomersURLPrefix As System.Windows.Forms.TextBox
+    Friend WithEvents tcCustomers As System.Windows.Forms.TabControl
+    Friend WithEvents tpCustomersPhoneDialing As System.Windows.Forms.TabPage
+    Friend WithEvents tpCustomersAdvanced As System.Windows.Forms.TabPage
+    Friend WithEvents PictureBox16 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents btnCustomerChangeNumber As System.Windows.Forms.Button
+    Friend WithEvents tpProductsAdvanced As System.Windows.Forms.TabPage
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents PictureBox17 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents tpOrdersQuotesAdvanced As System.Windows.Forms.TabPage
+    Friend WithEvents btnOrderQuoteChangeNumber As System.Windows.Forms.Button
+    Friend WithEvents PictureBox18 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents tcPurchases As System.Windows.Forms.TabControl
+    Friend WithEvents tpPurchasesTypes As System.Windows.Forms.TabPage
+    Friend WithEvents tpPurchasesAdvanced As System.Windows.Forms.TabPage
+    Friend WithEvents btnPurchasesChangeNumber As System.Windows.Forms.Button
+    Friend WithEvents PictureBox19 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents tpCustomerTypes As System.Windows.Forms.TabPage
+    Friend WithEvents PictureBox20 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents dgvCustomerTypes As System.Windows.Forms.DataGridView
+    Friend WithEvents ddlDefaultCustomerType As System.Windows.Forms.ComboBox
+    Friend WithEvents CustomerTypeId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CustomerType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents PictureBox21 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents txtSerialNumberColumnName As System.Windows.Forms.TextBox
+    Friend WithEvents lblOrdersSerialNumberCol As System.Windows.Forms.Label
+    Friend WithEvents cbShowSerialNumberColumn As System.Windows.Forms.CheckBox
+    Friend WithEvents tpFinance As System.Windows.Forms.TabPage
+    Friend WithEvents tcFinance As System.Windows.Forms.TabControl
+    Friend WithEvents tpPaymentRouting As System.Windows.Forms.TabPage
+    Friend WithEvents lvPaymentRouting As System.Windows.Forms.ListView
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox22 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents btnAddPaymentRouting As System.Windows.Forms.Button
+    Friend WithEvents btnDeletePaymentRouting As System.Windows.Forms.Button
+    Friend WithEvents btnEditPaymentRouting As System.Windows.Forms.Button
+    Friend WithEvents tpCustomersPostcode As System.Windows.Forms.TabPage
+    Friend WithEvents txtPostcodeLookupPIN As System.Windows.Forms.TextBox
+    Friend WithEvents lblPostcodeUsername As System.Windows.Forms.Label
+    Friend WithEvents cbEnablePostcodeLookups As System.Windows.Forms.CheckBox
+
+End Class

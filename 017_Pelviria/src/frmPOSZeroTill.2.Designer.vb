@@ -1,0 +1,57 @@
+Partial Class frmPOSZeroTill
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents gbCashAdder As System.Windows.Forms.GroupBox
+    Friend WithEvents txtAddReceipt As System.Windows.Forms.TextBox
+    Friend WithEvents txt1p As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents txt2p As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txt5p As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txt10p As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txt20p As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txt50p As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents txt1Pound As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents txt2Pound As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents txt5Pound As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents txt10Pound As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents txt20Pound As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents txt50Pound As System.Windows.Forms.TextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents txtCashTotal As System.Windows.Forms.TextBox
+    Friend WithEvents gbEnterReceipts As System.Windows.Forms.GroupBox
+    Friend WithEvents gbEnterCheques As System.Windows.Forms.GroupBox
+    Friend WithEvents txtAddCheque As System.Windows.Forms.TextBox
+    Friend WithEvents gbEnterCards As System.Windows.Forms.GroupBox
+    Friend WithEvents txtAddCard As System.Windows.Forms.TextBox
+    Friend WithEvents gbEnterOther As System.Windows.Forms.GroupBox
+    Friend WithEvents txtAddOther As System.Windows.Forms.TextBox
+    Friend WithEvents btnSubtractReceipt As System.Windows.Forms.Button
+    Friend WithEvents btnAddReceipt As System.Windows.Forms.Button
+    Friend WithEvents btnSubtractCheque As System.Windows.Forms.Button
+    Friend WithEvents btnAddCheque As System.Windows.Forms.Button
+    Friend WithEvents btnSubtractCard As System.Windows.Forms.Button
+    Friend WithEvents btnAddCard As System.Windows.Forms.Button
+    Friend WithEvents btnSubtractOther As System.Windows.Forms.Button
+    Friend WithEvents btnAddOther As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtReceiptTotal As System.Windows.Forms.TextBox
+    Friend WithEvents txtChequeTotal As System.Windows.Forms.TextBox
+    Friend WithEvents txtCardTotal As System.Windows.Forms.TextBox
+    Friend WithEvents txtOtherTotal As System.Windows.Forms.TextBox
+    Friend WithEvents gbTotal As System.Windows.Forms.GroupBox
+    Friend WithEvents txtTotal As System.Windows.Forms.TextBox
+    Friend WithEvents txtExpectedTotal As System.Windows.Forms.TextBox
+    Friend WithEvents txtDifferenceTotal As System.Windows.Forms.TextBox
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+End Class

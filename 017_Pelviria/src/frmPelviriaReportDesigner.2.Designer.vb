@@ -1,0 +1,54 @@
+Partial Class frmPelviriaReportDesigner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents BringToFrontToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SendToBackToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PageSetupDialog1 As System.Windows.Forms.PageSetupDialog
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents pnReportDesignerContainer As ScrollingPanel
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbInsertText As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbFontLeftJustify As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbFontCentreJustify As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbFontRightJustify As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ddlFonts As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ddlFontSize As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents tbBold As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbItalics As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbUnderline As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbFontColour As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents pnExplorer As System.Windows.Forms.Panel
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents tpFieldExplorer As System.Windows.Forms.TabPage
+    Friend WithEvents tpReportExplorer As System.Windows.Forms.TabPage
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents btnPin As System.Windows.Forms.Button
+    Friend WithEvents lblExplorerTitle As System.Windows.Forms.Label
+    Friend WithEvents pnVerticalExplorer As System.Windows.Forms.Panel
+    Friend WithEvents btnVertical As System.Windows.Forms.Button
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents pnExplorerContainer As System.Windows.Forms.Panel
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents tbSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tvReportExplorer As System.Windows.Forms.TreeView
+    Friend WithEvents ControlNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FrontCentreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RenameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ilReportExplorer As System.Windows.Forms.ImageList
+    Friend WithEvents ilFieldExplorer As System.Windows.Forms.ImageList
+    Friend WithEvents tvFieldExplorer As System.Windows.Forms.TreeView
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbIsBarcode As System.Windows.Forms.ToolStripButton
+    Friend WithEvents lblIsBarcode As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents txtFormatString As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblDefaultPrinter As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ddlPrinter As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents pnMainContainer As System.Windows.Forms.Panel
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+End Class

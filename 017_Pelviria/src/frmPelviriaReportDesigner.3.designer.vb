@@ -1,0 +1,55 @@
+Partial Class frmPelviriaReportDesigner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pnFooter As System.Windows.Forms.Panel
+    Friend WithEvents lblPageSize As System.Windows.Forms.Label
+    Friend WithEvents lblZoom As System.Windows.Forms.Label
+    Friend WithEvents tbZoom As System.Windows.Forms.TrackBar
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents tsFile As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsText As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsMergeFields As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsPrint As System.Windows.Forms.ToolStrip
+    Friend WithEvents tvReportBrowser As System.Windows.Forms.TreeView
+    Friend WithEvents pnReportBrowserContainer As System.Windows.Forms.Panel
+    Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents tbBrowserNewReport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbBrowserDeleteReport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbBrowserRenameReport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbBrowserCopyReport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ilReportBrowser As System.Windows.Forms.ImageList
+    Friend WithEvents tbPageSetup As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbInsertPicture As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbFormatPicker As System.Windows.Forms.ToolStripButton
+    Public WithEvents cmsControls As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmsSections As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MoveUpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MoveDownToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents VisibleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbCanGrow As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbInsertBox As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator21 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbBorders As ToolStripDropDownButton
+    Friend WithEvents ToolStripMenuItem50 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem51 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem52 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem53 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem54 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem55 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem56 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem57 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem58 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem59 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem60 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem61 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem62 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem63 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem64 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem65 As ToolStripMenuItem
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmProductBulkEditor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tpStockLevels As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtReorderAmount As System.Windows.Forms.TextBox
+    Friend WithEvents cbReorderWhenLow As System.Windows.Forms.CheckBox
+    Friend WithEvents lblReorderAmount As System.Windows.Forms.Label
+    Friend WithEvents lblStockLevel As System.Windows.Forms.Label
+    Friend WithEvents lblMinStockLevel As System.Windows.Forms.Label
+    Friend WithEvents txtReorderLevel As System.Windows.Forms.TextBox
+    Friend WithEvents txtStockLevel As System.Windows.Forms.TextBox
+    Friend WithEvents cbDiscontinued As System.Windows.Forms.CheckBox
+    Friend WithEvents txtRetailIncVAT As System.Windows.Forms.TextBox
+    Friend WithEvents txtTradeIncVAT As System.Windows.Forms.TextBox
+    Friend WithEvents lblTradeVAT As System.Windows.Forms.Label
+    Friend WithEvents lblRetailVAT As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents txtSupplierStockNo As System.Windows.Forms.TextBox
+    Friend WithEvents ddlSupplier As System.Windows.Forms.ComboBox
+    Friend WithEvents tpNotes As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnManufacturers As System.Windows.Forms.Button
+    Friend WithEvents cbEnableStockControl As System.Windows.Forms.CheckBox
+    Friend WithEvents cbPublish As System.Windows.Forms.CheckBox
+    Friend WithEvents gbStockControl As System.Windows.Forms.GroupBox
+    Friend WithEvents tpDiscount As System.Windows.Forms.TabPage
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtLoyaltyPoints As System.Windows.Forms.TextBox
+    Friend WithEvents txtShippingWeight As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents ddlLocation As System.Windows.Forms.ComboBox
+    Friend WithEvents cbDiscontinueWhenDepleted As System.Windows.Forms.CheckBox
+    Friend WithEvents btnSuppliers As System.Windows.Forms.Button
+    Friend WithEvents btnPriceChecked As System.Windows.Forms.Button
+    Friend WithEvents pbPriceChangeDateSet As System.Windows.Forms.PictureBox
+    Friend WithEvents pnTopContainer As System.Windows.Forms.Panel
+    Friend WithEvents pnHeaderProductBulkEdit As System.Windows.Forms.Panel
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents pnHeaderCategoryEdit As System.Windows.Forms.Panel
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents btnSupplier As System.Windows.Forms.Button
+    Friend WithEvents btnSubcategory As System.Windows.Forms.Button
+    Friend WithEvents btnCategory As System.Windows.Forms.Button
+    Friend WithEvents btnOurSKU As System.Windows.Forms.Button
+    Friend WithEvents btnManufacturer As System.Windows.Forms.Button
+    Friend WithEvents btnEAN As System.Windows.Forms.Button
+    Friend WithEvents btnShippingWeight As System.Windows.Forms.Button
+End Class

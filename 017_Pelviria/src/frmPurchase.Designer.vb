@@ -1,0 +1,55 @@
+Partial Class frmPurchase
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents DataGridTextBoxColumn1 As System.Windows.Forms.DataGridTextBoxColumn
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbViewSuppliers As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbViewSupplier As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbViewStock As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbAddInternalNote As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbPayMonies As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tssepPaymonies As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsddbPrint As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents cbxPurchaseTypes As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents lblCommentsCharsLeft As System.Windows.Forms.Label
+    Friend WithEvents timCharsLeftWarning As System.Windows.Forms.Timer
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbDeleteItem As System.Windows.Forms.ToolStripButton
+    Friend WithEvents imgTabs As System.Windows.Forms.ImageList
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents tpPurchaseItems As System.Windows.Forms.TabPage
+    Friend WithEvents DataGrid1 As System.Windows.Forms.DataGridView
+    Friend WithEvents tpInternalNotes As System.Windows.Forms.TabPage
+    Friend WithEvents txtInternalNotes As System.Windows.Forms.TextBox
+    Friend WithEvents tpSchedule As System.Windows.Forms.TabPage
+    Friend WithEvents dtDateCreated As AquilaCSharpControls.NullableDateTimePicker
+    Friend WithEvents lblDate As System.Windows.Forms.Label
+    Friend WithEvents tpPayment As System.Windows.Forms.TabPage
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents cbPaid As System.Windows.Forms.CheckBox
+    Friend WithEvents dtDateOrdered As AquilaCSharpControls.NullableDateTimePicker
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents dtDateExpected As AquilaCSharpControls.NullableDateTimePicker
+    Friend WithEvents dtDateRequired As AquilaCSharpControls.NullableDateTimePicker
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents dtDateReceived As AquilaCSharpControls.NullableDateTimePicker
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents lblDatePaid As System.Windows.Forms.Label
+    Friend WithEvents dtDatePaymentDue As AquilaCSharpControls.NullableDateTimePicker
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents txtSupplierRef As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtSupplierInvoiceNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents lblAddItems As System.Windows.Forms.Label
+    Friend WithEvents tpSerialNumbers As System.Windows.Forms.TabPage
+    Friend WithEvents txtSerialNumbers As System.Windows.Forms.TextBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmStockEdit
+     Inherits System.Windows.Forms.Form
+
+End Class

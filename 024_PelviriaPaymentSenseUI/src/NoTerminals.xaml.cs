@@ -1,0 +1,24 @@
+using System.Windows;
+
+namespace Pelviria.PaymentSense.UI
+{
+    /// <summary>
+    /// Interaction logic for NoTerminals.xaml
+    /// </summary>
+    public partial class NoTerminals : Window
+    {
+        public NoTerminals()
+        {
+            InitializeComponent();
+        }
+
+        /// <summary>
+        /// This dialog only informs. OK closes without setting DialogResult, so the caller gets no
+        /// choice back.
+        /// </summary>
+        private void btnOK_Click(object sender, RoutedEventArgs e)
+        {
+            this.Close();
+        }
+    }
+}
