@@ -6,13 +6,13 @@ using System.Net.Http.Headers;
 using System.Text;
 using System.Net.Http;
 using System.Net;
-using Pelviria.PaymentSense.Common.Reports;
-using Pelviria.PaymentSense.Common.Exceptions;
+using static Pelviria.PaymentSense.Common.Reports;
+using static Pelviria.PaymentSense.Common.Exceptions;
 using System.Threading.Tasks;
 using Pelviria.PaymentSense.Common;
 using Pelviria.PaymentSense.API;
 
-namespace Pelviria.PaymentSenseAPI
+namespace Pelviria.PaymentSense.API
 {
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Major Code Smell", "S3240:The simplest possible condition syntax should be used", Justification = "<Pending>")]
     [System.Diagnostics.CodeAnalysis.SuppressMessage("Major Code Smell", "S2589:Boolean expressions should not be gratuitous", Justification = "<Pending>")]
@@ -536,10 +536,10 @@ namespace Pelviria.PaymentSenseAPI
                         case ReportTypes.Banking:
                             reportTypeString = "BANKING";
                             break;
-                        case ReportTypes.ZBalance:
+                        case ReportTypes.ZReport:
                             reportTypeString = "Z_BALANCE";
                             break;
-                        case ReportTypes.XBalance:
+                        case ReportTypes.XReport:
                             reportTypeString = "X_BALANCE";
                             break;
                     }

@@ -1,6 +1,6 @@
 using System;
 using System.Windows;
-using Pelviria.PaymentSense.Common.Exceptions;
+using static Pelviria.PaymentSense.Common.Exceptions;
 
 namespace Pelviria.PaymentSense.UI
 {

@@ -1,4 +1,4 @@
-using Pelviria.PaymentSense.Common.Reports;
+using static Pelviria.PaymentSense.Common.Reports;
 using System.Windows;
 
 namespace Pelviria.PaymentSense.UI

@@ -1,4 +1,4 @@
-using Pelviria.PaymentSense.Common.Exceptions;
+using static Pelviria.PaymentSense.Common.Exceptions;
 using System.Windows;
 
 namespace Pelviria.PaymentSense.UI
