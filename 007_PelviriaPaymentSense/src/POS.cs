@@ -4,7 +4,7 @@ namespace Pelviria.PaymentSense
 {
     public class POS
     {
-        public CardPaymentChoices GetUserChoice()
+        public CardPaymentMethodChooser.CardPaymentChoices GetUserChoice()
         {
             var chooser = new CardPaymentMethodChooser();
             // ShowDialog blocks until the chooser closes, so the choice is read only after the

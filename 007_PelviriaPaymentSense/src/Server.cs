@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.Threading.Tasks;
 using Pelviria.PaymentSense.UI;
-using Pelviria.PaymentSenseAPI;
+using Pelviria.PaymentSense.API;
 
 namespace Pelviria.PaymentSense
 {
@@ -16,7 +16,7 @@ namespace Pelviria.PaymentSense
             try
             {
                 // A new client is built on every call from the current HostAddress and APIKey.
-                var api = new Pelviria.PaymentSenseAPI.Server(HostAddress, APIKey);
+                var api = new Pelviria.PaymentSense.API.Server(HostAddress, APIKey);
 
                 return await api.GetTerminalIds();
             }

@@ -6,12 +6,11 @@ using System.Threading;
 using System.Threading.Tasks;
 using System.Windows;
 using Pelviria.PaymentSense.API;
-using Pelviria.PaymentSense.Common.Exceptions;
-using Pelviria.PaymentSense.Common.Reports;
+using static Pelviria.PaymentSense.Common.Exceptions;
+using static Pelviria.PaymentSense.Common.Reports;
 using Pelviria.PaymentSense.UI;
-using Pelviria.PaymentSenseAPI;
 using IXTETOR.Logging;
-using Classes = Pelviria.PaymentSenseAPI.Server;
+using Classes = Pelviria.PaymentSense.API.Server;
 
 namespace Pelviria.PaymentSense
 {
@@ -46,7 +45,7 @@ namespace Pelviria.PaymentSense
         /// starts.
         /// </summary>
         private ProcessTransaction ProgressWindow;
-        private Server Server;
+        private Classes Server;
 
         #endregion
 
@@ -114,7 +113,7 @@ namespace Pelviria.PaymentSense
         {
             CardPaymentTracer.TraceInformation("Pelviria.PaymentSense.Terminal.Terminal()");
 
-            Server = new Server(this.HostAddress, this.APIKey);
+            Server = new Classes(this.HostAddress, this.APIKey);
             this.CancellationSource = new CancellationTokenSource();
         }
 
