@@ -66,7 +66,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Async Sub EndOfDayReportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EndOfDayReportToolStripMenuItem.Click
-        Await GenerateCardReport(PaymentSense.Common.Reports.ReportTypes.EndOfDayReport)
+        Await GenerateCardReport(PaymentSense.Common.Reports.ReportTypes.EndOfDay)
 
         ' GenerateCardReport catches every exception, so the cash-back transfer still runs when
         ' the end-of-day report fails.
@@ -74,15 +74,15 @@ Partial Public Class frmMain
     End Sub
 
     Private Async Sub BankingReportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BankingReportToolStripMenuItem.Click
-        Await GenerateCardReport(PaymentSense.Common.Reports.ReportTypes.BankingReport)
+        Await GenerateCardReport(PaymentSense.Common.Reports.ReportTypes.Banking)
     End Sub
 
     Private Async Sub ZReportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZReportToolStripMenuItem.Click
-        Await GenerateCardReport(PaymentSense.Common.Reports.ReportTypes.ZReportTill)
+        Await GenerateCardReport(PaymentSense.Common.Reports.ReportTypes.ZReport)
     End Sub
 
     Private Async Sub XReportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles XReportToolStripMenuItem.Click
-        Await GenerateCardReport(PaymentSense.Common.Reports.ReportTypes.XReportTill)
+        Await GenerateCardReport(PaymentSense.Common.Reports.ReportTypes.XReport)
     End Sub
 
     Public Async Function GenerateCardReport(reportType As PaymentSense.Common.Reports.ReportTypes) As Task

@@ -3,6 +3,7 @@ Imports VB = Microsoft.VisualBasic
 Imports System.Data.SqlClient
 Imports IXTETOR
 Imports Pelviria.PaymentSense
+Imports CardPaymentChoices = Pelviria.PaymentSense.UI.CardPaymentMethodChooser.CardPaymentChoices
 Imports System.Threading
 Imports Pelviria.PaymentSense.UI
 ''' <summary>
@@ -1073,14 +1074,14 @@ Public Class frmPayment
             ' The choice screen is called late-bound through CObj.
             selectedCardPaymentMethod = CObj(New POS()).GetUserChoice
 
-            If selectedCardPaymentMethod = CardPaymentChoices.Cancel Then
+            If selectedCardPaymentMethod = CardPaymentChoices.Unknown Then
                 Return False
-            ElseIf selectedCardPaymentMethod = CardPaymentChoices.Manual Then
+            ElseIf selectedCardPaymentMethod = CardPaymentChoices.Other Then
                 Globals.CardPaymentTracer.TraceEvent(TraceEventType.Information, 0, "frmPayment.ProcessCardPayment() - Manual selected as payment method.")
                 ' Clearing the terminal makes the receipt standard and skips the cashback step.
                 Me.CardTerminal = Nothing
                 Return True
-            ElseIf selectedCardPaymentMethod = CardPaymentChoices.PaymentSense Then
+            ElseIf selectedCardPaymentMethod = CardPaymentChoices.PaymentSensePDQ Then
                 Globals.CardPaymentTracer.TraceEvent(TraceEventType.Information, 0, "frmPayment.ProcessCardPayment() - Payment Sense selected as payment method.")
                 Try
                     ' A new terminal is made for each card payment, with the merchant receipt

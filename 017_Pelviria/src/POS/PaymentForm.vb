@@ -1,6 +1,7 @@
 Imports Pelviria.POS
 Imports System.Threading.Tasks
 Imports Pelviria.PaymentSense
+Imports CardPaymentChoices = Pelviria.PaymentSense.UI.CardPaymentMethodChooser.CardPaymentChoices
 Imports Pelviria.Pro.WPF
 Imports Pelviria.Pro.WPF.Classes.Finance.CreditControl
 Imports Pelviria.Pro.WPF.Classes.Orders
@@ -1305,11 +1306,11 @@ Public Class PaymentForm
             Dim paymentSensePos As Object = New Pelviria.PaymentSense.POS()
             Dim choice As CardPaymentChoices = paymentSensePos.GetUserChoice()
 
-            If choice = CardPaymentChoices.Cancel Then
+            If choice = CardPaymentChoices.Unknown Then
                 Return False
             End If
 
-            If choice = CardPaymentChoices.Manual Then
+            If choice = CardPaymentChoices.Other Then
                 CardPaymentTracer.TraceEvent(TraceEventType.Information, 0, "frmPayment.ProcessCardPayment() - Manual selected as payment method.")
 
                 _cardTerminal = Nothing
@@ -1317,7 +1318,7 @@ Public Class PaymentForm
                 Return True
             End If
 
-            If choice = CardPaymentChoices.PaymentSense Then
+            If choice = CardPaymentChoices.PaymentSensePDQ Then
                 CardPaymentTracer.TraceEvent(TraceEventType.Information, 0, "frmPayment.ProcessCardPayment() - Payment Sense selected as payment method.")
 
                 Try
