@@ -22,12 +22,12 @@ namespace Pelviria.Installation
         string NextRegistryKeyNumber();
         List<RegistrationData> GetRegistrations();
         void DeleteRootKey();
-        string GetCompanyNameByPath(string path);
-        string GetCompanyDescriptionByPath(string path);
+        string GetServerCompanyNameByPath(string path);
+        string GetServerCompanyDescriptionByPath(string path);
         string GetServerIdByPath(string path);
-        void SetCompanyNameByPath(string path, string companyName);
-        void SetCompanyDescriptionByPath(string path, string companyDescription);
-        void SetCompanyIdByPath(string path, string id);
+        void SetServerCompanyNameByPath(string path, string companyName);
+        void SetServerCompanyDescriptionByPath(string path, string companyDescription);
+        void SetServerIdByPath(string path, string id);
         void SetKeyValueByPath(string path, string keyName, string value);
         void RegisterUninstaller(string path);
         void DeregisterUninstaller();

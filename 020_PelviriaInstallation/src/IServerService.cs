@@ -13,7 +13,7 @@ namespace Pelviria.Installation
         Task StartServer();
         string ServiceStatus();
         ServiceStartMode ServiceStartType();
-        Task CreateService(string servicePath, ServiceStartMode startMode);
+        Task CreateService(string servicePath, ServiceStartMode startMode = ServiceStartMode.Automatic);
         Task DeleteService();
         /// <summary>
         /// Selects which company's service the other calls act on.

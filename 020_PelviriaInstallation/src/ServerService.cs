@@ -11,7 +11,7 @@ namespace Pelviria.Installation
 {
     public class ServerService : IServerService
     {
-        private readonly ProcessExecutor Process;
+        private readonly Processes.ProcessExecutor Process;
         public string ServiceName { get; set; }
         /// <summary>
         /// Milliseconds; bounds the state wait in WaitForService.
@@ -20,11 +20,11 @@ namespace Pelviria.Installation
 
         public ServerService()
         {
-            Process = new ProcessExecutor((IMessageBus)null);
+            Process = new Processes.ProcessExecutor((IMessageBus)null);
         }
         public ServerService(string companyName, string companyDescription)
         {
-            Process = new ProcessExecutor((IMessageBus)null);
+            Process = new Processes.ProcessExecutor((IMessageBus)null);
             // The service name is built from company name and description, so the same pair always
             // maps to the same service. SetServiceName must build it the same way.
             ServiceName = "Pelviria Server (" + companyName + " - " + companyDescription + ")";
@@ -146,11 +146,11 @@ namespace Pelviria.Installation
             return s.StartType;
         }
 
-        public async Task CreateService(string servicePath, ServiceStartMode startMode)
+        public async Task CreateService(string servicePath, ServiceStartMode startMode = ServiceStartMode.Automatic)
         {
             VerifyServiceNameSet();
 
-            var process = new ProcessExecutor((IMessageBus)null);
+            var process = new Processes.ProcessExecutor((IMessageBus)null);
 
             // Any mode other than Disabled, including Manual, is created as auto-start.
             if (startMode == ServiceStartMode.Disabled)
@@ -169,7 +169,7 @@ namespace Pelviria.Installation
         public async Task DeleteService()
         {
             VerifyServiceNameSet();
-            var process = new ProcessExecutor((IMessageBus)null);
+            var process = new Processes.ProcessExecutor((IMessageBus)null);
             await process.ExecuteCommandLineAsync("sc.exe", "delete " + QuoteArgument(ServiceName));
         }
     }
