@@ -50,13 +50,23 @@ namespace Pelviria.WPF.Framework.ViewModels
         private RelayCommand _cancelCommand;
         protected bool _hasChanges;
 
-        public abstract void LoadDataFromModel();
+        public virtual void LoadDataFromModel()
+        {
+        }
 
-        public abstract Task LoadDataFromModelAsync();
+        public virtual Task LoadDataFromModelAsync()
+        {
+            return Task.CompletedTask;
+        }
 
-        public abstract Task SaveDataToModelAsync();
-        
-        public abstract void SetWindowTitle();
+        public virtual Task SaveDataToModelAsync()
+        {
+            return Task.CompletedTask;
+        }
+
+        public virtual void SetWindowTitle()
+        {
+        }
 
         public bool CanClose { get; set; } = true;
 
