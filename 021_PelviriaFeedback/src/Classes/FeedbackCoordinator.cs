@@ -82,7 +82,7 @@ public class FeedbackCoordinator : IFeedbackCoordinator
         
     private bool RenvaTraIsRunningAsTrial()
     {
-        return _configDynamic.ServerLicenseStatus() != Shared.Feedback.Sources.PelviriaTrial;
+        return _configDynamic.ServerLicenseStatus() != Shared.Feedback.Sources.FullUser;
     }
         
     public void GetRating(Shared.Feedback.Sources source)
