@@ -16,8 +16,9 @@ namespace Pelviria.Hmrc
                 // Error on missing members makes the attempt strict, which is what lets
                 // HandleError tell similar shapes apart.
                 var jsonSerializerSettings = new JsonSerializerSettings {MissingMemberHandling = MissingMemberHandling.Error};
+                // An empty body deserialises to null without throwing; that is no match either.
                 result = JsonConvert.DeserializeObject<T>(obj, jsonSerializerSettings);
-                return true;
+                return result != null;
             }
             catch (Exception)
             {
