@@ -155,7 +155,7 @@ namespace Pelviria.PaymentSense
 
                 // Request sale
                 CardPaymentTracer.TraceInformation("Pelviria.PaymentSense.Terminal.ProcessPayment() - Processing sale.");
-                RequestId = await ProcessSale(terminalId, amount);
+                RequestId = await ProcessSale(TerminalId, amount);
 
                 // Listen for notifications
                 var completed = await WaitForTransactionFinishedOrSignature();
@@ -308,7 +308,7 @@ namespace Pelviria.PaymentSense
                 CardPaymentTracer.TraceInformation("Pelviria.PaymentSense.Terminal.ProcessRefund() - Processing refund.");
                 // This replaces any RequestId left over from an earlier transaction, so a later
                 // cancel targets this refund.
-                this.RequestId = await RequestRefund(terminalId, amount);
+                this.RequestId = await RequestRefund(TerminalId, amount);
 
                 // Listen for notifications
                 var completed = await WaitForTransactionFinishedOrSignature();
