@@ -6,6 +6,7 @@ using System.Windows.Input;
 using BrisaTro.Classes;
 using BrisaTro.ViewModels;
 using BrisaTro.Views;
+using Environment = System.Environment;
 
 namespace BrisaTro
 {

@@ -92,7 +92,7 @@ namespace BrisaTro.Classes
                                 // Prefix match, ignoring case, so both "MACHINE" and
                                 // "machine\INSTANCE" count as local. Any other server name that
                                 // starts with the machine name also matches.
-                                if (sqlDataReader["DBServerName"].ToString().ToLower().StartsWith(Environment.MachineName.ToLower()) == false)
+                                if (sqlDataReader["DBServerName"].ToString().ToLower().StartsWith(System.Environment.MachineName.ToLower()) == false)
                                 {
                                     continue;
                                 }
@@ -134,7 +134,7 @@ namespace BrisaTro.Classes
             }
             catch (SqlException exception)
             {
-                Log.WriteLine($"V3Upgrader.GetV3Servers() - Could not get list of V3 database servers from MetaBase, this  is usually caused by the Pelviria v3 SQL Server service being in a stopped state." + Environment.NewLine + Environment.NewLine + $"Exception: {exception.ToString()}");
+                Log.WriteLine($"V3Upgrader.GetV3Servers() - Could not get list of V3 database servers from MetaBase, this  is usually caused by the Pelviria v3 SQL Server service being in a stopped state." + System.Environment.NewLine + System.Environment.NewLine + $"Exception: {exception.ToString()}");
 
                 return null;
             }
