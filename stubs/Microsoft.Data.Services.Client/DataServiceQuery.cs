@@ -11,6 +11,9 @@ namespace System.Data.Services.Client
     {
         internal DataServiceQuery() { }
 
+        /// <summary>Set for the query CreateQuery makes over a whole entity set.</summary>
+        internal string EntitySetName;
+
         public abstract Expression Expression { get; }
         public abstract IQueryProvider Provider { get; }
         public abstract Type ElementType { get; }
@@ -26,6 +29,11 @@ namespace System.Data.Services.Client
     public class DataServiceQuery<TElement> : DataServiceQuery, IOrderedQueryable<TElement>
     {
         private readonly QueryProvider _provider;
+
+        internal DataServiceQuery(string entitySetName, QueryProvider provider) : this((Expression)null, provider)
+        {
+            EntitySetName = entitySetName;
+        }
 
         internal DataServiceQuery(Expression expression, QueryProvider provider)
         {
