@@ -128,8 +128,12 @@ namespace Pelviria.Installation
             }
         }
 
+        /// <summary>
+        /// Nothing to delete for null, which GetRegistrationByPath gives for a path this view lacks.
+        /// </summary>
         public void DeleteRegistrationData(RegistrationData registrationData)
         {
+            if (registrationData == null) return;
             using (var root = PelviriaRootRegistryKey())
             {
                 foreach (var name in root.GetSubKeyNames())
