@@ -27,19 +27,18 @@ namespace System.Data.Services.Client
 
         public DataServiceContext(Uri serviceRoot) : this(serviceRoot, DataServiceProtocolVersion.V3) { }
 
+        /// <summary>The client speaks OData V3 whichever version is named.</summary>
         public DataServiceContext(Uri serviceRoot, DataServiceProtocolVersion maxProtocolVersion)
         {
             if (serviceRoot == null) throw new ArgumentNullException(nameof(serviceRoot));
             if (!serviceRoot.IsAbsoluteUri) throw new ArgumentException("The service root must be an absolute URI.", nameof(serviceRoot));
             var root = serviceRoot.AbsoluteUri;
             BaseUri = new Uri(root.EndsWith("/") ? root : root + "/");
-            MaxProtocolVersion = maxProtocolVersion;
             Format = new DataServiceClientFormat();
             _provider = new QueryProvider(this);
         }
 
         public Uri BaseUri { get; }
-        public DataServiceProtocolVersion MaxProtocolVersion { get; }
         public DataServiceClientFormat Format { get; }
         public ICredentials Credentials { get; set; }
 

@@ -19,19 +19,17 @@ namespace System.Data.Services.Client
     }
 
     /// <summary>
-    /// The wire format of a context. This client speaks JSON only (light JSON out; light or verbose JSON in).
-    /// LoadServiceModel may hand over a service model; the client reads entity keys and sets from the
-    /// client types' DataServiceKey/EntitySet attributes, so any object (or null) will do.
+    /// The wire format of a context. This client speaks JSON only (V3 light JSON out; light or verbose JSON in),
+    /// so UseJson changes nothing. LoadServiceModel may hand over a service model; the client reads keys, entity
+    /// sets and navigation properties from the client classes' DataServiceKey/EntitySet attributes instead, so
+    /// any object (or null) will do.
     /// </summary>
     public sealed class DataServiceClientFormat
     {
         public Func<object> LoadServiceModel { get; set; }
 
-        internal bool UsesJson { get; private set; }
-
         public void UseJson()
         {
-            UsesJson = true;
         }
     }
 
