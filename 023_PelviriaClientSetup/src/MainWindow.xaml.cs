@@ -3,6 +3,7 @@ using System.Windows;
 using Pelviria.ClientSetup.Classes;
 using System.Windows.Input;
 using Pelviria.ClientSetup.ViewModels;
+using Environment = System.Environment;
 
 namespace Pelviria.ClientSetup
 {

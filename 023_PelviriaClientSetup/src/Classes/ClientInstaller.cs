@@ -4,6 +4,7 @@ using System.Threading.Tasks;
 using Pelviria.Installation;
 using Pelviria.ClientSetup.Properties;
 using Pelviria.Processes;
+using BrisaTro.Classes;
 
 namespace Pelviria.ClientSetup.Classes
 {
@@ -226,7 +227,7 @@ namespace Pelviria.ClientSetup.Classes
                 resourceExtractor.ExtractBinaryResourceToFolder(Resources.Pelviria_WinForms, "Pelviria.WinForms.dll", this.InstallPath);
                 resourceExtractor.ExtractBinaryResourceToFolder(Resources.CommonServiceLocator, "CommonServiceLocator.dll", this.InstallPath);
                 resourceExtractor.ExtractBinaryResourceToFolder(Resources.Unity_Abstractions, "Unity.Abstractions.dll", this.InstallPath);
-                resourceExtractor.ExtractBinaryResourceToFolder(Resources.Unity_Abstractions, "Unity.Configuration.dll", this.InstallPath);
+                resourceExtractor.ExtractBinaryResourceToFolder(Resources.Unity_Configuration, "Unity.Configuration.dll", this.InstallPath);
                 resourceExtractor.ExtractBinaryResourceToFolder(Resources.Unity_Container, "Unity.Container.dll", this.InstallPath);
                 resourceExtractor.ExtractBinaryResourceToFolder(Resources.Unity_Interception_Configuration, "Unity.Interception.Configuration.dll", this.InstallPath);
                 resourceExtractor.ExtractBinaryResourceToFolder(Resources.Unity_Interception, "Unity.Interception.dll", this.InstallPath);
@@ -318,7 +319,7 @@ namespace Pelviria.ClientSetup.Classes
         {
             UpdateStatus?.Invoke("Registering HTML Editor");
 
-            var processExecutor = new ProcessExecutor();
+            var processExecutor = new Pelviria.Processes.ProcessExecutor();
             // The path is wrapped in quotes because InstallPath may contain spaces.
             await processExecutor.ExecuteAsync("regsvr32.exe", @" /s """ + this.InstallPath + @"XStandard.ocx""", false, this.InstallPath);
         }

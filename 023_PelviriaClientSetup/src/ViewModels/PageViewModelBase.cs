@@ -1,4 +1,5 @@
 using Pelviria.ClientSetup.Classes;
+using BrisaTro.Classes;
 using System.ComponentModel;
 using System.Threading.Tasks;
 using System.Windows;

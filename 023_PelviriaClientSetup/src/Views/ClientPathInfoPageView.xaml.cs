@@ -6,9 +6,9 @@ namespace Pelviria.ClientSetup.Views
     /// <summary>
     /// Interaction logic for ClientPathInfoPageView.xaml
     /// </summary>
-    public partial class ServerAndClientInfoPageView : UserControl
+    public partial class ClientPathInfoPageView : UserControl
     {
-        public ServerAndClientInfoPageView()
+        public ClientPathInfoPageView()
         {
             InitializeComponent();
         }
