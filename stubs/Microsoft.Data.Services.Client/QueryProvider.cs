@@ -169,19 +169,18 @@ namespace System.Data.Services.Client
 
         /// <summary>
         /// A projection is run here on entities read with the members it names: $select when it names plain
-        /// properties only, $expand (whole entities) when it reaches through navigation properties.
+        /// properties only, $expand (whole entities) when it reaches through navigation properties, the whole
+        /// entity when it names the entity itself.
         /// </summary>
         private static void Shape(TranslatedQuery query)
         {
             var parameter = query.Projection.Parameters[0];
             var finder = new PathFinder(parameter);
             finder.Visit(query.Projection.Body);
-            if (finder.WholeEntity) return;
             var expand = new List<string>();
             var select = new List<string>();
             foreach (var path in finder.Paths)
             {
-                var type = parameter.Type;
                 var navigation = new List<string>();
                 foreach (var member in path)
                 {
@@ -193,7 +192,7 @@ namespace System.Data.Services.Client
             }
             if (expand.Count > 0)
                 query.Expand = string.Join(",", expand.Distinct());
-            else
+            else if (!finder.WholeEntity)
             {
                 query.Select = string.Join(",", select.Distinct());
                 query.Partial = true;
