@@ -12,7 +12,7 @@ namespace XStandard
 	[TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed | TypeLibTypeFlags.FControl)]
 	[ComSourceInterfaces("XStandard._DXHTMLEditorEvents\0\0")]
 	[ComImport]
-	public class XHTMLEditorClass : _DXHTMLEditor, XHTMLEditor, _DXHTMLEditorEvents_Event
+	public partial class XHTMLEditorClass : _DXHTMLEditor, XHTMLEditor, _DXHTMLEditorEvents_Event
 	{
 		// Methods
 		[DispId(120)]
