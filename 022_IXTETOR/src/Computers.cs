@@ -5,7 +5,6 @@ using System.Linq;
 using System.Data;
 using IXTETOR.db;
 using System.Data.SqlClient;
-using System.Data.Metadata.Edm;
 using Newtonsoft.Json;
 
 

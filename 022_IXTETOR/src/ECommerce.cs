@@ -1,5 +1,4 @@
 using IXTETOR.db;
-using IXTETOR.Extensions;
 using System;
 using System.Net.Http;
 using System.Collections.Generic;

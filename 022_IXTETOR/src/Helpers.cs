@@ -220,7 +220,16 @@ namespace IXTETOR
             return Regex.Replace(text, @"^[^0-9.-]+", "");
         }
 
-        public static string StripPercentChar(this string text)
+        /// <summary>
+        /// Removes control characters other than line breaks and tabs; null stays null.
+        /// </summary>
+        public static string StripControlChars(this string text)
+        {
+            if (text == null) return null;
+            return new string(text.Where(c => !char.IsControl(c) || c == '\r' || c == '\n' || c == '\t').ToArray());
+        }
+
+                public static string StripPercentChar(this string text)
         {
             text = text ?? string.Empty;
             return text.Replace("%", "");
@@ -606,10 +615,7 @@ namespace IXTETOR
             return JsonConvert.SerializeObject(objectToSerialise);
         }
 
-        /// <summary>
-        /// The return type is object even though T is known, so callers must cast.
-        /// </summary>
-        public static object DeserialiseFromJson<T>(string stringToDeSerialise)
+        public static T DeserialiseFromJson<T>(string stringToDeSerialise)
         {
             return Newtonsoft.Json.JsonConvert.DeserializeObject<T>(stringToDeSerialise);
         }

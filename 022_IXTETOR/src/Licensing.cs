@@ -5,7 +5,7 @@ using System.Text.RegularExpressions;
 using IXTETOR.db;
 using System.Data.Services.Client;
 using System.Net.NetworkInformation;
-using Pelviria.Shared.Feedback;
+using static Pelviria.Shared.Feedback;
 using Pelviria.Shared;
 using System.Windows.Forms;
 

@@ -329,7 +329,7 @@ namespace IXTETOR
                 // Money out counts negatively, so refunds give negative tax amounts.
                 decimal paymentValue = p.MoneyIn.GetValueOrDefault() + p.MoneyOut.GetValueOrDefault() * -1.0M;
 
-                if(p.PaymentTypeId.GetValueOrDefault() == (int)db.Enums.PaymentTypes.OlderPayment )
+                if(p.PaymentTypeId.GetValueOrDefault() == (int)Enums.PaymentTypes.OlderPayment )
                 {
                     // Each rate's order tax is scaled by the payment's share of the order total. A
                     // zero total counts as a full payment.
@@ -345,7 +345,7 @@ namespace IXTETOR
                         })
                         .ToList();
                 }
-                if ( p.PaymentTypeId.GetValueOrDefault() == (int)db.Enums.PaymentTypes.Supplier )
+                if ( p.PaymentTypeId.GetValueOrDefault() == (int)Enums.PaymentTypes.Supplier )
                 {
                     decimal purchaseTotal = Purchases.Total(p.OurRef.GetValueOrDefault(-1));
                     decimal ProportionOfTotal = purchaseTotal == 0.0M ? 1.0M : paymentValue / purchaseTotal;

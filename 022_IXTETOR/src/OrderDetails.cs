@@ -1,9 +1,8 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using Config.Finance;
+using static IXTETOR.Config.Finance;
 using IXTETOR.db;
-using IXTETOR.Properties;
 
 namespace IXTETOR
 {

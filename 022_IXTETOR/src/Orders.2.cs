@@ -8,7 +8,6 @@ using System.Security.Cryptography;
 using System.Windows;
 using System.Windows.Forms;
 using System.Windows.Interop;
-using static IXTETOR.StockAdjust;
 using System.Data.SqlClient;
 using Pelviria;
 using static IXTETOR.Orders;

@@ -1,4 +1,4 @@
-using Config.Finance;
+using static IXTETOR.Config.Finance;
 using IXTETOR.db;
 using System;
 using System.Collections.Generic;
@@ -149,7 +149,7 @@ namespace IXTETOR
         /// <param name="orderFixedDiscount">Pass zero. Used to ensure that it is only suitable for single line (as in add product to POS basket).</param>
         /// <param name="orderPercentageDiscount">Pass zero. Used to ensure that it is only suitable for single line (as in add product to POS basket).</param>
         /// <returns></returns>
-        public static decimal TotaliseNetPriceSingleLine(Config.Finance.TaxcalculationModes taxCalculationMode, decimal price, decimal qty, decimal taxRate, int sku, decimal orderFixedDiscount, decimal orderPercentageDiscount)
+        public static decimal TotaliseNetPriceSingleLine(Config.Finance.TaxcalculationModes taxCalculationMode, decimal price, decimal qty, decimal taxRate, int sku, decimal orderFixedDiscount = 0, decimal orderPercentageDiscount = 0)
         {
             // Order-level discounts apply across a whole order, so a single-line total refuses
             // them rather than silently applying them to one line.
@@ -178,7 +178,7 @@ namespace IXTETOR
         /// <param name="taxRate"></param>
         /// <param name="sku"></param>
         /// <returns></returns>
-        public static decimal TotaliseTaxTotalSingleLine(Config.Finance.TaxcalculationModes taxCalculationMode, decimal price, decimal qty, decimal taxRate, int sku, decimal orderFixedDiscount, decimal orderPercentageDiscount)
+        public static decimal TotaliseTaxTotalSingleLine(Config.Finance.TaxcalculationModes taxCalculationMode, decimal price, decimal qty, decimal taxRate, int sku, decimal orderFixedDiscount = 0, decimal orderPercentageDiscount = 0)
         {
             if ((orderFixedDiscount != 0) || (orderPercentageDiscount != 0))
             {
@@ -205,7 +205,7 @@ namespace IXTETOR
         /// <param name="taxRate"></param>
         /// <param name="sku"></param>
         /// <returns></returns>
-        public static decimal TotaliseGrossPriceSingleLine(Config.Finance.TaxcalculationModes taxCalculationMode, decimal price, decimal qty, decimal taxRate, int sku, decimal orderFixedDiscount, decimal orderPercentageDiscount)
+        public static decimal TotaliseGrossPriceSingleLine(Config.Finance.TaxcalculationModes taxCalculationMode, decimal price, decimal qty, decimal taxRate, int sku, decimal orderFixedDiscount = 0, decimal orderPercentageDiscount = 0)
         {
             if ((orderFixedDiscount != 0) || (orderPercentageDiscount != 0))
             {

@@ -313,25 +313,6 @@ namespace IXTETOR
             }
         }
 
-        public class ListView
-        {
-            public int OrderNo { get; set; }
-            public DateTime DatePlaced { get; set; }
-            public DateTime? DateOrdered { get; set; }
-            public string Comments { get; set; }
-            public string Status { get; set; }
-            public bool Invoiced { get; set; }
-            public bool Paid { get; set; }
-            public decimal Net { get; set; }
-            public decimal Vat { get; set; }
-            public decimal Gross { get; set; }
-            public string Sender { get; set; }
-            public string CustomerReference { get; set; }
-            public string Recipient { get; set; }
-            public int? DoNumber { get; set; }
-            public int? InvNumber { get; set; }
-        }
-
         public static List<ListView> List(string searchString, int? statusId, bool? invoiced, bool? paid, int? year, PelviriaEntities ctx = null)
         {
             try
@@ -491,19 +472,6 @@ namespace IXTETOR
             {
                 throw Exceptions.TranslatedException(exc);
             }
-        }
-
-        public class OrderDataSummaryForCustomers
-        {
-            public int OrderNo { get; set; }
-            public string Status { get; set; }
-            public DateTime? DatePlaced { get; set; }
-            public string Comments { get; set; }
-            public bool Invoiced { get; set; }
-            public bool Paid { get; set; }
-            public decimal Net { get; set; }
-            public decimal Vat { get; set; }
-            public decimal Gross { get; set; }
         }
 
         public static List<OrderDataSummaryForCustomers> SummaryList(int customerNo, PelviriaEntities ctx = null)

@@ -145,7 +145,7 @@ namespace IXTETOR
             /// A null fixed or percentage discount counts as zero, so an order without discounts
             /// passes through unchanged.
             /// </summary>
-            public Totaliser(Config.Finance.TaxcalculationModes taxCalculationMode, decimal? orderFixedDiscountGross, decimal? orderPercentageDiscountGross)
+            public Totaliser(Config.Finance.TaxcalculationModes taxCalculationMode, decimal? orderFixedDiscountGross = null, decimal? orderPercentageDiscountGross = null)
             {
                 _orderFixedDiscountGross = orderFixedDiscountGross ?? 0.0m;
                 _orderPercentageDiscountGross = orderPercentageDiscountGross ?? 0.0m;

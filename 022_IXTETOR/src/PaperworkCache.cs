@@ -27,16 +27,16 @@ namespace IXTETOR
 		{
 			switch (reportTypeId)
 			{
-				case Paperwork.ReportTypes.rtOrder:
+				case Paperwork.ReportTypes.Order:
 					OrderCache = new Order(primaryKey, reportId, arg);
 					break;
-				case Paperwork.ReportTypes.rtCustomer:
+				case Paperwork.ReportTypes.Customer:
 					this.CustomerCache = new Customer(primaryKey);
 					break;
-				case Paperwork.ReportTypes.rtProduct:
+				case Paperwork.ReportTypes.Product:
 					this.ProductCache = new Product(primaryKey);
 					break;
-				case Paperwork.ReportTypes.rtPurchase:
+				case Paperwork.ReportTypes.Purchase:
 					this.PurchaseCache = new Purchase(primaryKey);
 					break;
 			}
@@ -73,7 +73,7 @@ namespace IXTETOR
 			/// <summary>
 			/// Converts a looked-up value to the type the template field declares. Unboxing casts
 			/// such as (int?)Ret and (decimal?)Ret only succeed when the boxed type matches
-			/// exactly. A boxed decimal asked for as dtInt throws InvalidCastException, and the
+			/// exactly. A boxed decimal asked for as WholeNumber throws InvalidCastException, and the
 			/// caller then receives the string "Invalid Cast" instead of a number.
 			/// </summary>
 			public static object Cast(Paperwork.DataTypes mergeFieldType, object Ret)
@@ -82,28 +82,28 @@ namespace IXTETOR
 				{
 					switch (mergeFieldType)
 					{
-						case Paperwork.DataTypes.dtUnknown:
+						case Paperwork.DataTypes.Unknown:
 							return Ret ?? 0;
-						case Paperwork.DataTypes.dtInt:
+						case Paperwork.DataTypes.WholeNumber:
 							return ((int?)Ret).GetValueOrDefault();
-						case Paperwork.DataTypes.dtString:
+						case Paperwork.DataTypes.Text:
 							if (Ret == null)
 							{
 								return string.Empty;
 							}
 							return Ret.ToString();
-						case Paperwork.DataTypes.dtDate:
+						case Paperwork.DataTypes.Date:
 							var cast = Ret.ToString();
 							// DateTime.MinValue marks "no date" throughout these caches, so it
 							// prints as an empty string. The comparison is between
 							// culture-formatted strings, so both sides must be formatted under the
 							// same culture. A null Ret throws here and ends up as "Error".
 							return cast == DateTime.MinValue.ToString() ? string.Empty : Ret.ToString();
-						case Paperwork.DataTypes.dtMoney:
+						case Paperwork.DataTypes.Currency:
 							return ((decimal?)Ret).GetValueOrDefault(0.0M);
-						case Paperwork.DataTypes.dtBit:
+						case Paperwork.DataTypes.Bool:
 							return ((bool?)Ret).GetValueOrDefault();
-						case Paperwork.DataTypes.dtFloat:
+						case Paperwork.DataTypes.Decimal:
 							// Unlike the other cases, a non-null value is returned as it is, with
 							// no conversion to double.
 							return Ret ?? 0.0d;

@@ -192,7 +192,7 @@ namespace IXTETOR
 				, DateNext = d.d.d.r.DateNext ?? DateTime.Now,
 					Expires = d.d.d.r.Expires
 				, Interval = d.d.d.r.Interval.GetValueOrDefault(1),
-					DayMonth = d.d.day != null ? d.d.day.DayMonth : string.Empty
+					DayMonth = d.d.d.day != null ? d.d.d.day.DayMonth : string.Empty
 				, WeekDay = d.d.week != null ? d.d.week.WeekDay ?? string.Empty : string.Empty,
 					WeekMonth = d.d.week != null ? d.d.week.WeekMonth ?? string.Empty : string.Empty
 				, Month = d.month != null ? d.month.Month : string.Empty,

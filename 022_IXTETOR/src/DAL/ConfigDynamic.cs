@@ -3,7 +3,7 @@ using System.Data.Services.Client;
 using System.Linq;
 using System.Linq.Expressions;
 using Pelviria.Installation;
-using Pelviria.Shared.Feedback;
+using static Pelviria.Shared.Feedback;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.db;
 

@@ -8,7 +8,7 @@ namespace IXTETOR.DAL
 {
     public class CustomersDynamic : DalBase, ICustomers
     {
-        [Unity.Attributes.InjectionConstructor]
+        [Unity.InjectionConstructor]
         public CustomersDynamic()
             : base()
         { }

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.db;
-using Pelviria.Shared.Logging;
    
  
 namespace IXTETOR.DAL

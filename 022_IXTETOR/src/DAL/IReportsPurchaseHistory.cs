@@ -1,4 +1,4 @@
-using Pelviria.Shared.View;
+using static Pelviria.Shared.View;
 using System;
 using System.Collections.Generic;
 

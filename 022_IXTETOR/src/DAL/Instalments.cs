@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using IXTETOR.db;
 using IXTETOR.DAL.Interfaces;
-using Pelviria.Shared.View;
+using static Pelviria.Shared.View;
 using Newtonsoft.Json;
 
 namespace IXTETOR.DAL 

@@ -3,11 +3,10 @@ using IXTETOR.db;
 using System.Collections.Generic;
 using System.Linq;
 using Pelviria.Shared;
-using Knowledgebase.Articles;
+using static IXTETOR.Knowledgebase.Articles;
 using IXTETOR.DAL;
 using IXTETOR.DAL.Interfaces;
-using Pelviria.Shared.Logging;
-using Unity.Attributes;
+using Unity;
    
  
 namespace IXTETOR.DAL

@@ -5,7 +5,7 @@ using System.Linq;
 using IXTETOR.db;
 
 using IXTETOR.DAL.Interfaces;
-using Pelviria.Shared.View;
+using static Pelviria.Shared.View;
 using Newtonsoft.Json;
 
 namespace IXTETOR.DAL

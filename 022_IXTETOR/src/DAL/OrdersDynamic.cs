@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Linq.Expressions;
-using IXTETOR.classes.Reporting;
 using IXTETOR.db;
 using IXTETOR.Data.Orders;
 using IXTETOR.Data.Users;
@@ -10,8 +9,7 @@ using System.Web;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.classes.Compression;
 using IXTETOR.Data.Users;
-using IXTETOR.classes.Reporting;
-using Config.Finance;
+using static IXTETOR.Config.Finance;
 
 namespace IXTETOR.DAL
 {
@@ -541,8 +539,8 @@ namespace IXTETOR.DAL
                                          Description = od.Product.Description,
                                          // VAT at order raised date for this line
                                          IncVatPriceEach =
-                                         IXTETOR.DAL.Orders.TotaliseGrossPriceSingleLine((TaxcalculationModes)order.TaxCalculationMethod, od.UnitPrice ?? 0, 1, (decimal)(od.TaxRate ?? 0), od.Sku ?? 0),
-                                         IncVatPrice = IXTETOR.DAL.Orders.TotaliseGrossPriceSingleLine((TaxcalculationModes)order.TaxCalculationMethod,
+                                         IXTETOR.Orders.TotaliseGrossPriceSingleLine((TaxcalculationModes)order.TaxCalculationMethod, od.UnitPrice ?? 0, 1, (decimal)(od.TaxRate ?? 0), od.Sku ?? 0),
+                                         IncVatPrice = IXTETOR.Orders.TotaliseGrossPriceSingleLine((TaxcalculationModes)order.TaxCalculationMethod,
                                                                                 Convert.ToDecimal(od.UnitPrice), 
                                                                                 Convert.ToDecimal(od.Qty ?? 0.0f), 
                                                                                 Convert.ToDecimal(od.TaxRate ?? 0.0), 

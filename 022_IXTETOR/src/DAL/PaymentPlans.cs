@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.db;
-using IXTETOR.DAL.Extensions;
 
 namespace IXTETOR.DAL
 {

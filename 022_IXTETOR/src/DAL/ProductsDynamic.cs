@@ -10,8 +10,8 @@ using IXTETOR.classes.Compression;
 
 namespace IXTETOR.DAL
 {
-    using Products.Info.Images;
-    using Products.StockControl;
+    using static Products.Info.Images;
+    using static Products.StockControl;
 
     /// <summary>
     /// Data-access class for products, categories, subcategories, locations, commodity codes,

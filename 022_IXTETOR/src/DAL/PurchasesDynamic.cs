@@ -8,7 +8,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Web;
 using System.Web.Script.Serialization;
-using Pelviria.Shared.Purchases;
+using PurchaseStatus = Pelviria.Shared.Purchases.PurchaseStatus;
 
 namespace IXTETOR.DAL
 {

@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using IXTETOR.db;
-using Pelviria.Shared.View;
+using static Pelviria.Shared.View;
 using Newtonsoft.Json;
 
 namespace IXTETOR.DAL 

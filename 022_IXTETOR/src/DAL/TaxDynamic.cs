@@ -8,7 +8,6 @@ using System.Data;
 using IXTETOR.classes.Compression;
 using IXTETOR.Data;
 using IXTETOR.Data.Finances.VAT;
-using IXTETOR.Shared.Enums;
 using IXTETOR.DAL.Interfaces;
 
 namespace IXTETOR.DAL

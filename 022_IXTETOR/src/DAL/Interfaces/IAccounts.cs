@@ -1,5 +1,5 @@
 using IXTETOR.db;
-using Pelviria.Shared.Feedback;
+using static Pelviria.Shared.Feedback;
 using System.Collections.Generic;
 
 

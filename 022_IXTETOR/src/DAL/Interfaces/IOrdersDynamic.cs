@@ -3,7 +3,7 @@ using IXTETOR.Data.Orders;
 using IXTETOR.db;
 using System;
 using System.Collections.Generic;
-using static IXTETOR.OrdersDynamic;
+using static IXTETOR.DAL.OrdersDynamic;
 
 
 namespace IXTETOR.DAL.Interfaces
@@ -84,6 +84,6 @@ namespace IXTETOR.DAL.Interfaces
 
         void AddInternalNote(int orderNo, string note);
 
-        List<Users.EmailRecipientDto> InternalNoteRecipientList(int orderNo);
+        List<Data.Users.EmailRecipientDto> InternalNoteRecipientList(int orderNo);
     }
 }

@@ -2,7 +2,7 @@ using System.Collections.Generic;
 using IXTETOR.Data;
 using IXTETOR.Data.Products;
 using IXTETOR.db;
-using Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 
 namespace IXTETOR.DAL.Interfaces
 {

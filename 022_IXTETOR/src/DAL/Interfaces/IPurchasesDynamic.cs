@@ -2,7 +2,7 @@ using System.Collections.Generic;
 using IXTETOR.Data.Orders;
 using IXTETOR.Data.Purchases;
 using IXTETOR.db;
-using Pelviria.Shared.Purchases;
+using PurchaseStatus = Pelviria.Shared.Purchases.PurchaseStatus;
 
 namespace IXTETOR.DAL.Interfaces
 {

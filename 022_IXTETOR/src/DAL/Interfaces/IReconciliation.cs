@@ -8,12 +8,12 @@ namespace IXTETOR.DAL.Interfaces
     /// </summary>
     public interface IReconciliation
     {
-        List<Reconciliation> GetReconciliations();
-        int Add(Reconciliation reconciliation);
-        Reconciliation Get(int reconciliationId);
-        void Update(Reconciliation reconciliation);
+        List<db.Reconciliation> GetReconciliations();
+        int Add(db.Reconciliation reconciliation);
+        db.Reconciliation Get(int reconciliationId);
+        void Update(db.Reconciliation reconciliation);
         void Delete(int reconciliationId);
-        int AddOrUpdate(Reconciliation reconciliation);
+        int AddOrUpdate(db.Reconciliation reconciliation);
         /// <summary>
         /// Lets callers find out whether an account already has a reconciliation in progress.
         /// </summary>

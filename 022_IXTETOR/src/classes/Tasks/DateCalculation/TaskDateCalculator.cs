@@ -2,7 +2,7 @@ using IXTETOR.db;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using IXTETOR.Tasks;
+using static IXTETOR.Tasks;
 
 namespace IXTETOR.classes.Tasks.DateCalculation
 {
