@@ -81,7 +81,7 @@ namespace IXTETOR.db
     {
         public int PaymentMethodsId { get; set; }
         public string Description { get; set; }
-        public int PaymentMethodTypeId { get; set; }
+        public int? PaymentMethodTypeId { get; set; }
         public bool? Active { get; set; }
         public PaymentMethodType PaymentMethodType { get; set; }
     }
