@@ -17,9 +17,9 @@ namespace IXTETOR.classes.Tasks.DateCalculation
 
         public static bool IsLastWeekOfMonth(this DateTime value)
         {
-            // Months of 29 days or more end in week 5 and February of 28 days ends in week 4, so,
-            // for example, 29 to 31 March count as the last week but 28 March does not.
-            return value.WeekNumber() == (DateTime.DaysInMonth(value.Year, value.Month) > 28 ? 5 : 4);
+            // The last seven days of the month, so every weekday falls once in it: for example
+            // 25 to 31 March, or 23 to 29 February in a leap year.
+            return value.Day > DateTime.DaysInMonth(value.Year, value.Month) - 7;
         }
 
         public static int WeekNumber(this DateTime value)
