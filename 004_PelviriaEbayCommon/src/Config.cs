@@ -197,7 +197,12 @@ namespace Pelviria.Ebay.Common
             /// Product has the highest value and is the narrowest level, so a new level added after
             /// it needs a value above 3000 to keep the order.
             /// </summary>
-            Product = 3000
+            Product = 3000,
+            /// <summary>
+            /// The channel's default settings: the Global level under the name the channel editor
+            /// uses. Declared after Global so the value still reads (and is sent) as "Global".
+            /// </summary>
+            Default = Global
         }
     }
 
