@@ -22,17 +22,15 @@ public partial class MainWindow : Window
 
     private void listBox_SelectionChanged(object sender, SelectionChangedEventArgs e)
     {
-        // The Uninstall button is bound to UninstallCommand, so this enabled state follows ListBox
-        // selection rather than the item checkboxes.
+        // This enabled state follows ListBox selection rather than the item checkboxes.
         btnUninstall.IsEnabled = listBox.SelectedItems.Count > 0;
     }
 
     private void btnUninstall_Click(object sender, RoutedEventArgs e)
     {
-        // This parameterless view has no installation list, so its Loaded handler would fail on a
-        // null list.
-        UninstallProgressView w = new UninstallProgressView();
-        w.ShowDialog();
-        Close();
+        // The view model confirms, shows the progress view with the checked installations and
+        // closes this window.
+        if (PageViewModel.UninstallCommand.CanExecute(null))
+            PageViewModel.UninstallCommand.Execute(null);
     }
 }

@@ -53,8 +53,9 @@ namespace Pelviria.Uninstaller.Classes
             registrationManager.DeleteRegistrationData(reg);
             await Task.Delay(500);
 
-            // Delete the desktop shortcut
-            File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "Pelviria Pro.lnk"));
+            // Delete the desktop shortcut: BrisaTro names it "Pelviria Pro", the V5 client setup "Pelviria Pro V5"
+            foreach (var shortcut in new[] { "Pelviria Pro.lnk", "Pelviria Pro V5.lnk" })
+                File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), shortcut));
         }
     }
 }

@@ -1,4 +1,5 @@
 using Pelviria.Uninstaller.Classes;
+using Pelviria.WPF.Framework.Commands;
 using System;
 using System.Collections.Generic;
 using System.IO;
