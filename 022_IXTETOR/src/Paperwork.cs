@@ -1,6 +1,8 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
+using System.Xml.Serialization;
 using IXTETOR.db;
 
 namespace IXTETOR
@@ -183,6 +185,168 @@ namespace IXTETOR
             catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
         }
 
+        /// <summary>
+        /// The printer the paperwork prints on unless the user picks another.
+        /// </summary>
+        public static string DefaultPrinter(int reportId, PelviriaEntities ctx = null)
+        {
+            return Report(reportId, ctx)?.DefaultPrinterName;
+        }
+
+        /// <summary>
+        /// Stores a copy of the paperwork, its sections and their elements under a new name.
+        /// </summary>
+        public static Report Copy(int reportId, string newName, PelviriaEntities ctx = null)
+        {
+            var document = PaperworkDocument.Read(reportId, ctx);
+            document.Report.ReportDescription = newName;
+            return document.Store(ctx);
+        }
+
+        /// <summary>
+        /// A paperwork with its sections and their elements, as exported to and imported from XML.
+        /// </summary>
+        public class PaperworkDocument
+        {
+            public Report Report { get; set; }
+            public List<DocumentSection> Sections { get; set; } = new List<DocumentSection>();
+
+            public class DocumentSection
+            {
+                public ReportSection ReportSection { get; set; }
+                public List<ReportElement> Elements { get; set; } = new List<ReportElement>();
+            }
+
+            internal static PaperworkDocument Read(int reportId, PelviriaEntities ctx)
+            {
+                var report = Paperwork.Report(reportId, ctx);
+                if (report == null) { throw new Exceptions.IXTETORDataNotFoundException("Paperwork " + reportId + " does not exist."); }
+                return new PaperworkDocument
+                {
+                    Report = report,
+                    Sections = PaperworkSections(reportId, ctx).Select(s => new DocumentSection { ReportSection = s, Elements = Elements.List(s.ReportSectionId, ctx) }).ToList()
+                };
+            }
+
+            /// <summary>
+            /// Adds the paperwork as a new one: new ids for it, its sections and elements.
+            /// </summary>
+            internal Report Store(PelviriaEntities ctx)
+            {
+                Report.ReportId = 0;
+                Report.ReportType = null;
+                var stored = Add(Report, ctx);
+                foreach (var section in Sections)
+                {
+                    section.ReportSection.ReportSectionId = 0;
+                    section.ReportSection.ReportId = stored.ReportId;
+                    section.ReportSection.Report = null;
+                    var storedSection = Paperwork.Sections.Add(section.ReportSection, ctx);
+                    foreach (var element in section.Elements)
+                    {
+                        element.ReportElementId = 0;
+                        element.ReportSectionId = storedSection.ReportSectionId;
+                        element.ReportSection = null;
+                        Elements.Add(element, ctx);
+                    }
+                }
+                return stored;
+            }
+        }
+
+        public static class Export
+        {
+            public static void ToXML(int reportId, string fileName, PelviriaEntities ctx = null)
+            {
+                var document = PaperworkDocument.Read(reportId, ctx);
+                using (var writer = new StreamWriter(fileName))
+                {
+                    new XmlSerializer(typeof(PaperworkDocument)).Serialize(writer, document);
+                }
+            }
+        }
+
+        public static class Imports
+        {
+            /// <summary>
+            /// Adds the paperwork exported to the file. Null when it was exported by another schema
+            /// version, false when the file is no exported paperwork, true once stored.
+            /// </summary>
+            public static bool? FromXML(string fileName, PelviriaEntities ctx = null)
+            {
+                PaperworkDocument document;
+                try
+                {
+                    using (var reader = new StreamReader(fileName))
+                    {
+                        document = (PaperworkDocument)new XmlSerializer(typeof(PaperworkDocument)).Deserialize(reader);
+                    }
+                }
+                catch (InvalidOperationException)
+                {
+                    return false;
+                }
+                if (document?.Report == null) { return false; }
+                if (document.Report.Version != Config.SchemaVersion) { return null; }
+                document.Store(ctx);
+                return true;
+            }
+        }
+
+        public static class Elements
+        {
+            public static List<ReportElement> List(int reportSectionId, PelviriaEntities ctx = null)
+            {
+                try
+                {
+                    if (ctx == null) { ctx = RenvaTraConnector.ContextNoTracking(); }
+                    return ctx.ReportElements.Where(e => e.ReportSectionId == reportSectionId).OrderBy(e => e.ZOrder).ToList();
+                }
+                catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
+            }
+
+            /// <summary>
+            /// As List, but an empty list where the elements can't be read.
+            /// </summary>
+            public static List<ReportElement> ListSafe(int reportSectionId, PelviriaEntities ctx = null)
+            {
+                try
+                {
+                    return List(reportSectionId, ctx);
+                }
+                catch (Exception)
+                {
+                    return new List<ReportElement>();
+                }
+            }
+
+            public static ReportElement Add(ReportElement element, PelviriaEntities ctx = null)
+            {
+                try
+                {
+                    if (ctx == null) { ctx = RenvaTraConnector.ContextWithTracking(); }
+                    ctx.AddToReportElements(element);
+                    ctx.SaveChanges();
+                    return element;
+                }
+                catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
+            }
+
+            /// <summary>
+            /// Deletes every element of the section.
+            /// </summary>
+            public static void Delete(int reportSectionId, PelviriaEntities ctx = null)
+            {
+                try
+                {
+                    if (ctx == null) { ctx = RenvaTraConnector.ContextWithTracking(); }
+                    foreach (var element in ctx.ReportElements.Where(e => e.ReportSectionId == reportSectionId).ToList()) { ctx.DeleteObject(element); }
+                    ctx.SaveChanges();
+                }
+                catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
+            }
+        }
+
         public static PaperworkCache GetPaperworkCache(int primaryKey, ReportTypes reportType, int reportId, int? arg, PelviriaEntities ctx = null)
         {
             return new PaperworkCache(primaryKey, reportId, arg, reportType);
@@ -234,12 +398,11 @@ namespace IXTETOR
 
         public static class MergeFields
         {
+            /// <summary>
+            /// A merge field dragged into a paperwork layout.
+            /// </summary>
             public class PaperworkMergeField
             {
-                public string FieldName { get; set; }
-                public string Description { get; set; }
-                public int? DataTypeId { get; set; }
-                public object Value { get; set; }
             }
 
             public static List<ReportMergeField> List(ReportTypes reportType, PelviriaEntities ctx = null)
