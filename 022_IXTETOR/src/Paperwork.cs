@@ -139,7 +139,7 @@ namespace IXTETOR
             try
             {
                 if (ctx == null) { ctx = RenvaTraConnector.ContextWithTracking(); }
-                ctx.AddToReports(report);
+                ctx.AddObject("Reports", report);
                 ctx.SaveChanges();
                 return report;
             }
@@ -325,7 +325,7 @@ namespace IXTETOR
                 try
                 {
                     if (ctx == null) { ctx = RenvaTraConnector.ContextWithTracking(); }
-                    ctx.AddToReportElements(element);
+                    ctx.AddObject("ReportElements", element);
                     ctx.SaveChanges();
                     return element;
                 }
@@ -372,7 +372,7 @@ namespace IXTETOR
                 try
                 {
                     if (ctx == null) { ctx = RenvaTraConnector.ContextWithTracking(); }
-                    ctx.AddToReportSections(section);
+                    ctx.AddObject("ReportSections", section);
                     ctx.SaveChanges();
                     return section;
                 }
@@ -521,7 +521,7 @@ namespace IXTETOR
                 try
                 {
                     if (ctx == null) { ctx = RenvaTraConnector.ContextWithTracking(); }
-                    foreach (var menu in menus) { ctx.AddToReportsMenus(new ReportsMenu
+                    foreach (var menu in menus) { ctx.AddObject("ReportsMenus", new ReportsMenu
                     {
                         ReportId = menu.ReportId, MenuId = menu.MenuId, SortOrder = menu.SortOrder, DividerAfter = menu.DividerAfter,
                         DividerBefore = menu.DividerBefore, FlyOutMenu = menu.FlyOutMenu, PrintQty = menu.PrintQty, PromptForQty = menu.PromptForQty,
@@ -564,7 +564,7 @@ namespace IXTETOR
                 try
                 {
                     if (ctx == null) { ctx = RenvaTraConnector.ContextWithTracking(); }
-                    ctx.AddToReportsPOSWhatToPrints(new ReportsPOSWhatToPrint { ReportId = reportId, ComputerName = computerName, DefaultPrinterName = printerName, PrintQty = printQty });
+                    ctx.AddObject("ReportsPOSWhatToPrints", new ReportsPOSWhatToPrint { ReportId = reportId, ComputerName = computerName, DefaultPrinterName = printerName, PrintQty = printQty });
                     ctx.SaveChanges();
                 }
                 catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
