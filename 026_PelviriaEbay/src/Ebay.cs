@@ -3,6 +3,7 @@ using eBay.Service.Core.Soap;
 using eBay.Service.EPS;
 using IXTETOR;
 using IXTETOR.db;
+using Config = IXTETOR.Config;
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
