@@ -9,7 +9,6 @@ using Pelviria.PaymentSense.API;
 using static Pelviria.PaymentSense.Common.Exceptions;
 using static Pelviria.PaymentSense.Common.Reports;
 using Pelviria.PaymentSense.UI;
-using IXTETOR.Logging;
 using Classes = Pelviria.PaymentSense.API.Server;
 
 namespace Pelviria.PaymentSense
