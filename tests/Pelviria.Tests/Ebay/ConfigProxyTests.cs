@@ -20,8 +20,8 @@ namespace Pelviria.Tests.Ebay
     {
         private readonly TcpListener _listener = new TcpListener(IPAddress.Loopback, 0);
         private readonly Func<string, string, (int status, string body)> _answer;
-        private readonly string _oldProxy = Environment.GetEnvironmentVariable("http_proxy");
-        private readonly bool _oldSandbox = IXTETOR.Config.Sandbox;
+        private readonly string _oldProxy = global::System.Environment.GetEnvironmentVariable("http_proxy");
+        private readonly bool _oldSandbox = global::IXTETOR.Config.Sandbox;
 
         public List<(string Method, string Url, string Authorization)> Requests = new List<(string, string, string)>();
 
@@ -29,8 +29,8 @@ namespace Pelviria.Tests.Ebay
         {
             _answer = answer;
             _listener.Start();
-            Environment.SetEnvironmentVariable("http_proxy", $"http://127.0.0.1:{((IPEndPoint)_listener.LocalEndpoint).Port}/");
-            IXTETOR.Config.Sandbox = true;
+            global::System.Environment.SetEnvironmentVariable("http_proxy", $"http://127.0.0.1:{((IPEndPoint)_listener.LocalEndpoint).Port}/");
+            global::IXTETOR.Config.Sandbox = true;
             Task.Run(Serve);
         }
 
@@ -62,8 +62,8 @@ namespace Pelviria.Tests.Ebay
         public void Dispose()
         {
             _listener.Stop();
-            Environment.SetEnvironmentVariable("http_proxy", _oldProxy);
-            IXTETOR.Config.Sandbox = _oldSandbox;
+            global::System.Environment.SetEnvironmentVariable("http_proxy", _oldProxy);
+            global::IXTETOR.Config.Sandbox = _oldSandbox;
         }
     }
 
