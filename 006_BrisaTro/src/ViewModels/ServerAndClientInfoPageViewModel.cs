@@ -301,7 +301,7 @@ namespace BrisaTro.ViewModels
             if (installationName.Length > 80)
             {
                 //combined installation name can't be longer than 80 chars.
-                MessageBox.Show("Invalid Company Name and Company Description.\n\nThe combined length of Company Name and Company Description must not exceed 60 characters.", "Invalid Company Name and Description", MessageBoxButton.OK, MessageBoxImage.Hand);
+                MessageBox.Show("Invalid Company Name and Company Description.\n\nThe combined length of Company Name and Company Description must not exceed 59 characters.", "Invalid Company Name and Description", MessageBoxButton.OK, MessageBoxImage.Hand);
                 return false;
             }
 
