@@ -1,8 +1,5 @@
 using System.Collections.ObjectModel;
 using System.Linq;
-using Pelviria.Ebay.Methods.Types.GetOrders.Interface;
-using Pelviria.Ebay.Shared.Enums;
-using Pelviria.Ebay.Shared.Types;
 using Pelviria.Pro.WPF.Classes.AppConfiguration;
 using Pelviria.Pro.WPF.Classes.Generic;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State.Interfaces;
