@@ -3,6 +3,7 @@ using System.Threading.Tasks;
 using System.Windows;
 using System.Windows.Input;
 using BrisaTro.Classes;
+using Pelviria.WPF.Framework.Commands;
 
 namespace BrisaTro.ViewModels
 {

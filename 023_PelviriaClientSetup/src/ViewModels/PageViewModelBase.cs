@@ -1,5 +1,6 @@
 using Pelviria.ClientSetup.Classes;
 using BrisaTro.Classes;
+using Pelviria.WPF.Framework.Commands;
 using System.ComponentModel;
 using System.Threading.Tasks;
 using System.Windows;
