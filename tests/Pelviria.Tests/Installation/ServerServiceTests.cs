@@ -13,7 +13,7 @@ namespace Pelviria.Tests.Installation
     public class ServerServiceTests : IDisposable
     {
         private readonly string Dir = Path.Combine(Path.GetTempPath(), "fakecmd-" + Guid.NewGuid());
-        private readonly string OldPath = Environment.GetEnvironmentVariable("PATH");
+        private readonly string OldPath = System.Environment.GetEnvironmentVariable("PATH");
 
         public ServerServiceTests()
         {
@@ -21,12 +21,12 @@ namespace Pelviria.Tests.Installation
             var script = Path.Combine(Dir, "cmd.exe");
             File.WriteAllText(script, "#!/bin/sh\nprintf '%s\\n' \"$@\" >> \"$(dirname \"$0\")/log\"\necho >> \"$(dirname \"$0\")/log\"\n");
             System.Diagnostics.Process.Start("chmod", "+x " + script).WaitForExit();
-            Environment.SetEnvironmentVariable("PATH", Dir + ":" + OldPath);
+            System.Environment.SetEnvironmentVariable("PATH", Dir + ":" + OldPath);
         }
 
         public void Dispose()
         {
-            Environment.SetEnvironmentVariable("PATH", OldPath);
+            System.Environment.SetEnvironmentVariable("PATH", OldPath);
             Directory.Delete(Dir, true);
         }
 
