@@ -14,7 +14,7 @@ Partial Class frmManufacturers
     Friend WithEvents btnRename As System.Windows.Forms.Button
     Friend WithEvents btnDelete As System.Windows.Forms.Button
     Friend WithEvents lbManufacturers As System.Windows.Forms.ListBox
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -31,7 +31,7 @@ Partial Class frmManufacturers
         Me.btnAdd = New System.Windows.Forms.Button()
         Me.btnRename = New System.Windows.Forms.Button()
         Me.btnDelete = New System.Windows.Forms.Button()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.GroupBox1.SuspendLayout()
         CType(Me.PelviriaHelpButton1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()

@@ -91,7 +91,7 @@ Public Class frmManufacturers
             RefreshListView()
             ' History and notification happen only after a successful delete. Any exception inside
             ' this Try, including from these calls, shows the same message.
-            ManufacturerEvent(_pelviriaUser.UserId, "Delete", HistoryEventType.Manual, Manufacturer_id, Nothing)
+            ManufacturerEvent(_pelviriaUser.UserId, "Delete", HistoryEventType.htInformation, Manufacturer_id, Nothing)
             _messageBus.PostNotification("ManufacturerDeletedMessage", Manufacturer_id)
         Catch ex As Exception
             MessageBox.Show("Could not delete manufacturer - the manufacturer is assigned to products.")
@@ -178,7 +178,7 @@ Public Class frmManufacturers
         ' Captured before RefreshListView, because rebinding the list can change the selection.
         Dim renamedManufacturerId As Object = lbManufacturers.SelectedValue
         RefreshListView()
-        ManufacturerEvent(_pelviriaUser.UserId, "Rename from (" & currentManufacturerName & ") to (" & newManufacturerName & ")", HistoryEventType.Manual, renamedManufacturerId, Nothing)
+        ManufacturerEvent(_pelviriaUser.UserId, "Rename from (" & currentManufacturerName & ") to (" & newManufacturerName & ")", HistoryEventType.htInformation, renamedManufacturerId, Nothing)
     End Sub
 
     Private Sub frmDeliveryMethods_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed

@@ -305,7 +305,7 @@ Public Class frmOrderStockPicker
         End If
 
         ' Any stock mode other than Auto shows only the plain "Stock" heading.
-        If Config.Products.StockControlMode <> Config.Products.StockControlModes.Auto Then
+        If Config.Products.StockControlMode <> Config.Products.StockControlModes.scmAutomatic Then
             lblAutoStockHeading1.Visible = False
             lblAutoStockHeading2.Visible = False
             lblManualStockHeading.Visible = True
