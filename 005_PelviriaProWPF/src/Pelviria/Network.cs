@@ -6,7 +6,7 @@ using System.Linq;
 using System.Net;
 using System.Net.NetworkInformation;
 using Pelviria.Networking;
-using Pelviria.Networking.Exceptions;
+using static Pelviria.Networking.Exceptions;
 using Pelviria.Processes;
 using ExtensionMethods = Pelviria.Networking.ExtensionMethods;
 

@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.Linq;
 using IXTETOR.DAL;
-using Pelviria.Shared.ListViews;
+using static Pelviria.Shared.ListViews;
 using Telerik.Windows.Controls;
 using Telerik.Windows.Data;
 using Binding = System.Windows.Data.Binding;

@@ -2,7 +2,7 @@ using System;
 using System.Data;
 using System.Windows.Forms;
 using IXTETOR;
-using Pelviria.Shared.General;
+using static Pelviria.Shared.General;
 using Direction = Pelviria.Shared.General.Direction;
 using MessageBox = System.Windows.Forms.MessageBox;
 

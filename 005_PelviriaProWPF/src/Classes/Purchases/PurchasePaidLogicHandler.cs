@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
-using IXTETOR.Config.Finance;
+using static IXTETOR.Config.Finance;
 using IXTETOR.DAL;
 using IXTETOR.db;
-using IXTETOR.Orders;
+using static IXTETOR.Orders;
 
 namespace Pelviria.Pro.WPF.Classes.Purchases
 {

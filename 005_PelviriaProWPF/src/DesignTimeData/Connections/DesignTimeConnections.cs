@@ -1,4 +1,4 @@
-using IXTETOR.Server;
+using static IXTETOR.Server;
 using Pelviria.Pro.WPF.Connections;
 
 namespace Pelviria.Pro.WPF.DesignTimeData.Connections

@@ -6,8 +6,8 @@ using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
 using IXTETOR;
-using IXTETOR.Config.Products;
-using IXTETOR.Orders;
+using static IXTETOR.Config.Products;
+using static IXTETOR.Orders;
 using IXTETOR.db;
 using static IXTETOR.Products;
 

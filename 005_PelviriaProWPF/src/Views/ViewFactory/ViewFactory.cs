@@ -7,8 +7,8 @@ using System.Windows.Interop;
 using Unity;
 using Pelviria.Pro.WPF.Classes.Connections;
 using Pelviria.Pro.WPF.Classes.Customers;
-using Pelviria.Shared.Orders;
-using Pelviria.Shared.Purchases;
+using static Pelviria.Shared.Orders;
+using static Pelviria.Shared.Purchases;
 using Pelviria.MessageBus;
 using Pelviria.Pro.WPF.Classes.Promotions.ProductPromotion;
 using Pelviria.Pro.WPF.Classes.Suppliers;
@@ -191,7 +191,7 @@ using Pelviria.Pro.WPF.ViewModels.Security.Interfaces;
 using IXTETOR.Diagnostics.PerformanceMonitoring;
 using IXTETOR.Emailing;
 using IXTETOR.Invoices.Render;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 using IXTETOR.Products.Reporting.WhoContains;
 
 namespace Pelviria.Pro.WPF.Views.ViewFactory

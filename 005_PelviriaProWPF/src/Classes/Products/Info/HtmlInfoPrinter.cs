@@ -2,7 +2,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
 using System.Windows.Forms;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 
 namespace Pelviria.Pro.WPF.Classes.Products.Info
 {

@@ -1,5 +1,5 @@
 using System.Collections.Generic;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 
 namespace Pelviria.Pro.WPF.Classes.Products.Info
 {

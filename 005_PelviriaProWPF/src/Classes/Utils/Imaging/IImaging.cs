@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
 using System.Drawing;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 using Telerik.Windows.Media.Imaging;
 
 namespace Pelviria.Pro.WPF.Classes.Utils.Imaging

@@ -7,8 +7,8 @@ using System.IO;
 using System.Linq;
 using System.Text.RegularExpressions;
 using System.Windows.Media.Imaging;
-using IXTETOR.Products.Info;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info;
+using static IXTETOR.Products.Info.Images;
 using Telerik.Windows.Media.Imaging;
 using Pelviria.Pro.WPF.Classes.Utils;
 

@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 using IXTETOR.DAL;
-using IXTETOR.DAL.ReportsProductSalesHistory;
+using static IXTETOR.DAL.ReportsProductSalesHistory;
 using Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting;
 
 namespace Pelviria.Pro.WPF.DesignTimeData.Reports.ProductReporting

@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 using IXTETOR.DAL;
-using IXTETOR.DAL.ReportsPurchaseHistory;
+using static IXTETOR.DAL.ReportsPurchaseHistory;
 using Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting;
 
 namespace Pelviria.Pro.WPF.DesignTimeData.Reports.ProductReporting

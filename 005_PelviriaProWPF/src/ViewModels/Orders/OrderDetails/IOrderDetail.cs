@@ -2,7 +2,7 @@ using System;
 using System.ComponentModel;
 using System.Windows.Input;
 using IXTETOR.db;
-using IXTETOR.Products;
+using static IXTETOR.Products;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Validation;

@@ -1,6 +1,6 @@
 using IXTETOR.Data.Orders;
 using IXTETOR.db;
-using IXTETOR.DAL.TaxDynamic;
+using static IXTETOR.DAL.TaxDynamic;
 using Pelviria.Pro.WPF.ViewModels.Orders.Order;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.LineStatus.Interfaces;
 

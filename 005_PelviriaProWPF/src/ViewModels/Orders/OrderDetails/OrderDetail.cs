@@ -4,7 +4,7 @@ using System.ComponentModel.DataAnnotations;
 using System.Runtime.CompilerServices;
 using System.Windows.Input;
 using IXTETOR.db;
-using IXTETOR.Orders;
+using static IXTETOR.Orders;
 using Pelviria.Pro.WPF.Annotations;
 using Pelviria.Pro.WPF.ViewModels.Generic.ConstantTotaliser;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Allocations;
@@ -14,7 +14,7 @@ using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Validation;
 using Pelviria.Pro.WPF.Views.Orders.OrderEditor;
 using Pelviria.Pro.WPF.Views.ViewFactory;
-using Pelviria.Shared.Purchases;
+using static Pelviria.Shared.Purchases;
 using Pelviria.WPF.Framework.Commands;
 using Pelviria.WPF.Framework.Notifications;
 

@@ -1,6 +1,6 @@
 using System;
 using System.Linq;
-using IXTETOR.DAL.TaxDynamic;
+using static IXTETOR.DAL.TaxDynamic;
 using IXTETOR.Data.Orders;
 using Pelviria.Pro.WPF.ViewModels.Orders.Order;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.LineStatus.Interfaces;

@@ -2,7 +2,7 @@ using IXTETOR;
 using IXTETOR.Data.Orders;
 using IXTETOR.DAL;
 using IXTETOR.DAL.Interfaces;
-using IXTETOR.DAL.TaxDynamic;
+using static IXTETOR.DAL.TaxDynamic;
 using IXTETOR.db;
 using Pelviria.Pro.WPF.ViewModels.Generic;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.LineStatus.Interfaces;
@@ -12,7 +12,7 @@ using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine.Interfa
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Validation;
 using Pelviria.Shared.Extensions;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 using Pelviria.WPF.Framework.Notifications;
 using System;
 using System.Collections.Generic;

@@ -5,11 +5,11 @@ using System.Collections.ObjectModel;
 using System.Runtime.CompilerServices;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.db;
-using IXTETOR.Orders;
+using static IXTETOR.Orders;
 using Pelviria.NotificationLogger;
 using Pelviria.Pro.WPF.ViewModels.Orders.Order;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails;
-using IXTETOR.Config.Finance;
+using static IXTETOR.Config.Finance;
 
 
 namespace Pelviria.Pro.WPF.ViewModels.POS.Orders

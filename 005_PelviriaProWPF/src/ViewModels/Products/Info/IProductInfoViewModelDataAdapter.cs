@@ -1,4 +1,4 @@
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 
 namespace Pelviria.Pro.WPF.ViewModels.Products.Info
 {

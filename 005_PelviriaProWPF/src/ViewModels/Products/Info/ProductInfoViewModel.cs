@@ -6,7 +6,7 @@ using System.Threading.Tasks;
 using System.Windows;
 using System.Windows.Input;
 using IXTETOR.db;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 using Pelviria.Pro.WPF.Classes.Products.Info;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Pelviria.User;

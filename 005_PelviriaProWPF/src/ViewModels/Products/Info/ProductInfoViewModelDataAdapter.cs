@@ -2,7 +2,7 @@ using System;
 using System.Collections.ObjectModel;
 using System.Linq;
 using IXTETOR.DAL.Interfaces;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 using Pelviria.Pro.WPF.Classes.Utils.Imaging;
 
 namespace Pelviria.Pro.WPF.ViewModels.Products.Info

@@ -4,7 +4,7 @@ using System.Threading.Tasks;
 using System.Windows.Input;
 using IXTETOR;
 using IXTETOR.db;
-using IXTETOR.Exceptions;
+using static IXTETOR.Exceptions;
 using Pelviria.MessageBus;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Pelviria.WPF.Framework.Commands;

@@ -4,7 +4,7 @@ using System.ComponentModel.DataAnnotations;
 using System.Threading.Tasks;
 using System.Windows.Input;
 using IXTETOR.db;
-using IXTETOR.DAL.TaxDynamic;
+using static IXTETOR.DAL.TaxDynamic;
 using Pelviria.MessageBus;
 using Pelviria.Pro.WPF.ViewModels.Products.Shared;
 using Pelviria.Shared;

@@ -1,7 +1,7 @@
 using System.Collections.ObjectModel;
 using IXTETOR.Data.Orders;
 using IXTETOR.db;
-using IXTETOR.DAL.TaxDynamic;
+using static IXTETOR.DAL.TaxDynamic;
 using System.Windows.Input;
 using Pelviria.WPF.Framework.ViewModels;
 using EventHandler = System.EventHandler;

@@ -1,5 +1,5 @@
 using IXTETOR.Data.Orders;
-using IXTETOR.DAL.TaxDynamic;
+using static IXTETOR.DAL.TaxDynamic;
 using Unity;
 
 namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails

@@ -1,5 +1,5 @@
 using IXTETOR.db;
-using IXTETOR.DAL.TaxDynamic;
+using static IXTETOR.DAL.TaxDynamic;
 using Pelviria.MessageBus;
 using Pelviria.Pro.WPF.EDADAL;
 using Pelviria.Pro.WPF.ViewModels.Generic.ConstantTotaliser;

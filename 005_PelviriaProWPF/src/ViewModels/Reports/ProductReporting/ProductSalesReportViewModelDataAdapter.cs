@@ -3,11 +3,11 @@ using System.Threading;
 using System.Threading.Tasks;
 using Pelviria.Pro.WPF.ViewModels.Debugging;
 using IXTETOR.DAL.Interfaces;
-using IXTETOR.DAL.ListViewsDynamic;
+using static IXTETOR.DAL.ListViewsDynamic;
 using Pelviria.Shared;
 using Pelviria.User;
 using IXTETOR.DAL;
-using IXTETOR.DAL.ReportsProductSalesHistory;
+using static IXTETOR.DAL.ReportsProductSalesHistory;
 
 namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
 {

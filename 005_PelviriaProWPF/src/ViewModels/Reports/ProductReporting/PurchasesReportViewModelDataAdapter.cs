@@ -2,11 +2,11 @@ using System;
 using System.Threading;
 using System.Threading.Tasks;
 using IXTETOR.DAL.Interfaces;
-using IXTETOR.DAL.ListViewsDynamic;
+using static IXTETOR.DAL.ListViewsDynamic;
 using Pelviria.Shared;
 using Pelviria.User;
 using IXTETOR.DAL;
-using IXTETOR.DAL.ReportsPurchaseHistory;
+using static IXTETOR.DAL.ReportsPurchaseHistory;
 
 namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
 {

@@ -4,7 +4,7 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using IXTETOR.DAL;
-using IXTETOR.DAL.ReportsProductSalesHistory;
+using static IXTETOR.DAL.ReportsProductSalesHistory;
 using Pelviria.Pro.WPF.ViewModels.Debugging;
 using Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting;
 using Pelviria.Pro.WPF.Classes.DataGrid;

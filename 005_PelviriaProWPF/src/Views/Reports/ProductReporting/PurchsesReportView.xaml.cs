@@ -4,7 +4,7 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using IXTETOR.DAL;
-using IXTETOR.DAL.ReportsPurchaseHistory;
+using static IXTETOR.DAL.ReportsPurchaseHistory;
 using Pelviria.Pro.WPF.Classes.DataGrid;
 using Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting;
 using Microsoft.Win32;

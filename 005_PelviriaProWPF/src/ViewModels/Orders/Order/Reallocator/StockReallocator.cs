@@ -6,7 +6,7 @@ using Pelviria.Pro.WPF.Classes.Orders.AutoStockControl;
 using Pelviria.Pro.WPF.Classes.Orders.InternalNotes;
 using Pelviria.Pro.WPF.Views.Orders;
 using Pelviria.Pro.WPF.Views.ViewFactory;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 using Pelviria.User;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.Order.Reallocator

@@ -1,5 +1,5 @@
 using IXTETOR.DAL.Interfaces;
-using Pelviria.Shared.Purchases;
+using static Pelviria.Shared.Purchases;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.PurchaseBrowser
 {

@@ -1,6 +1,6 @@
 using System;
 using System.Threading.Tasks;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 using Pelviria.MessageBus;
 using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.Validation;

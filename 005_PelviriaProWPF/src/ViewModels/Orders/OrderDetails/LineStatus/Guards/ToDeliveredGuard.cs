@@ -1,4 +1,4 @@
-using IXTETOR.DAL.ConfigDynamic;
+using static IXTETOR.DAL.ConfigDynamic;
 using IXTETOR.DAL.Interfaces;
 using Pelviria.WPF.Framework.Notifications;
 using Pelviria.Pro.WPF.ViewModels.Orders.Order;

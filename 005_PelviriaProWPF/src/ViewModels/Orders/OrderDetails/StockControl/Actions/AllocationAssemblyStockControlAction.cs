@@ -3,7 +3,7 @@ using System.ComponentModel;
 using System.Linq;
 using Pelviria.Pro.WPF.ViewModels.Debugging;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
 {

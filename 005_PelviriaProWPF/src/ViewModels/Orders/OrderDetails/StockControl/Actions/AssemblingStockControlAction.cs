@@ -7,7 +7,7 @@ using Pelviria.Pro.WPF.ViewModels.Generic;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
 {

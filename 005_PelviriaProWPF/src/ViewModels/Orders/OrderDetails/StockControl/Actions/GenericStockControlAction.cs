@@ -4,7 +4,7 @@ using System.ComponentModel;
 using System.Linq;
 using System.Runtime.CompilerServices;
 using Pelviria.Pro.WPF.ViewModels.Debugging;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
 {

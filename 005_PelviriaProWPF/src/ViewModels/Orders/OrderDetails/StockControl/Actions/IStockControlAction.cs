@@ -1,5 +1,5 @@
 using System.Collections.ObjectModel;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
 {

@@ -1,6 +1,6 @@
 using System;
 using Pelviria.Pro.WPF.ViewModels.Debugging;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
 using System.Linq;

@@ -2,7 +2,7 @@ using System.Collections.ObjectModel;
 using System.ComponentModel;
 using System.Linq;
 using Pelviria.Pro.WPF.ViewModels.Debugging;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
 {

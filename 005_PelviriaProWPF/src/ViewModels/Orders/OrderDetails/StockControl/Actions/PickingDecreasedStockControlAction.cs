@@ -1,5 +1,5 @@
 using Pelviria.Pro.WPF.ViewModels.Debugging;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 using System.Collections.ObjectModel;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions

@@ -8,7 +8,7 @@ using IXTETOR.DAL.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Debugging;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl;
 using Pelviria.Shared.DataLayer;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 using Pelviria.WinForms;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions

@@ -1,6 +1,6 @@
 using Pelviria.Pro.WPF.ViewModels.Debugging;
 using System;
-using Pelviria.Shared.Orders;
+using static Pelviria.Shared.Orders;
 using System.Collections.ObjectModel;
 
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions

@@ -12,7 +12,7 @@ using Pelviria.User;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.Ebay.Offers.Pictures;
 using IXTETOR.PicUp.LightboxImage;
-using IXTETOR.Products.Info.Images;
+using static IXTETOR.Products.Info.Images;
 using IXTETOR.UI.Constants.Ebay;
 using Pelviria.Pro.WPF.Annotations;
 using Pelviria.Pro.WPF.Classes.Utils.Imaging;

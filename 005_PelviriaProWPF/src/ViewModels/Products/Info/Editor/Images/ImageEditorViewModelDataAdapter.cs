@@ -5,7 +5,7 @@ using System.Threading;
 using Pelviria.Pro.WPF.Classes.Utils.Imaging;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.PicUp.LightboxImage;
-using IXTETOR.Products.Info.Images; 
+using static IXTETOR.Products.Info.Images; 
 using Telerik.Windows.Media.Imaging;
 using Color = System.Windows.Media.Color;
 using Image = System.Drawing.Image;
