@@ -9,7 +9,7 @@ using System.Threading.Tasks;
 namespace RenvaTra
 {
     /// <summary>Class to register the server and user Pelviria Cloud E-Mail addresses with the discovery server. If registration is successful then a user will then be able to log to a headless server using their Pelviria Cloud E-Mail address and cloud password</summary>
-    public class CloudDiscoveryServerRegistrar : IDisposable
+    public partial class CloudDiscoveryServerRegistrar : IDisposable
     {
         #region Private Properties
 

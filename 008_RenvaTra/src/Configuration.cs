@@ -468,7 +468,7 @@ namespace RenvaTra
                 DoILSLicenseCheck();
             }
             if (Status == IXTETOR.Server.Statuses.Unknown)
-                Status = IXTETOR.Server.Statuses.ReadyToStart;
+                Status = IXTETOR.Server.Statuses.Healthy;
         }
 
         
@@ -618,7 +618,7 @@ namespace RenvaTra
             if (SystemUserPassword == null)
                 SystemUserPassword = IXTETOR.Users.MakeHash(Guid.NewGuid().ToString());
 
-            IXTETOR.RenvaTraConnector.SetCredentials("system", SystemUserPassword);
+            IXTETOR.RenvaTraConnector.SetCredentials("system", SystemUserPassword, IXTETOR.Licensing.GetServerGuidMiddleCharacters(GUID));
         }
         
         private static void CheckGUID()
@@ -711,7 +711,7 @@ namespace RenvaTra
                     // De-authorises both routes, hides the server and sets the preferred port to
                     // 0, all saved to the database. Setting AuthorisedCloud false also disposes
                     // the cloud registrar.
-                    Status = IXTETOR.Server.Statuses.FailedMoveCheck;
+                    Status = IXTETOR.Server.Statuses.DatabaseMoved;
                     Log.WriteLine("Detected that server has been moved, de-authorising server.");
                     AuthorisedCloud = false;
                     AuthorisedLocal = false;

@@ -1,4 +1,4 @@
-using RenvaTra.Queues.QueueEngine;
+using static RenvaTra.Queues.QueueEngine;
 using System;
 using System.Collections.Generic;
 using System.Data.Entity;

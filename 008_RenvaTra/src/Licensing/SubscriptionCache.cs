@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Xml.Serialization;
-using IXTETOR.Security;
+using static IXTETOR.Security;
 using Microsoft.Win32;
 
 namespace RenvaTra.Licensing

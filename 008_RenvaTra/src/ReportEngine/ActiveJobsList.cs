@@ -3,7 +3,7 @@ using System.Linq;
 using System.Xml.Linq;
 using IXTETOR;
 using IXTETOR.db;
-using IXTETOR.Reports;
+using static IXTETOR.Reports;
 
 namespace RenvaTra.ReportEngine
 {
@@ -63,7 +63,7 @@ namespace RenvaTra.ReportEngine
         {
             return new XElement(Report.PropertyName(() => Header),
                             new XElement(Report.PropertyName(() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy")),
-                            new XElement(Report.PropertyName(() => Header.CompanyName), Config.FullCompanyName())
+                            new XElement(Report.PropertyName(() => Header.CompanyName), IXTETOR.Config.FullCompanyName())
                         );
         }
 

@@ -4,7 +4,7 @@ using System.Linq;
 using System.Xml.Linq;
 using IXTETOR;
 using IXTETOR.db;
-using IXTETOR.Reports;
+using static IXTETOR.Reports;
 using System.Linq.Expressions;
 
 namespace RenvaTra.ReportEngine
@@ -141,7 +141,7 @@ namespace RenvaTra.ReportEngine
         {
             return new XElement(nameof(Header),
                 new XElement(nameof(Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy")),
-                new XElement(nameof(Header.CompanyName), Config.FullCompanyName()));
+                new XElement(nameof(Header.CompanyName), IXTETOR.Config.FullCompanyName()));
         }
 
         /// <summary>

@@ -4,7 +4,6 @@ using System.Linq;
 using System.Web;
 using System.Xml.Linq;
 using IXTETOR;
-using IXTETOR.Common;
 
 namespace RenvaTra.ReportEngine
 {

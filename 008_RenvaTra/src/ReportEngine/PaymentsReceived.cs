@@ -1,11 +1,8 @@
 using System;
 using System.Linq;
 using System.Xml.Linq;
-using IXTETOR.Reports;
-using static IXTETOR.IXTETORStatic;
+using static IXTETOR.Reports;
 using static IXTETOR.Reports.ReportTypeLookup;
-using static IXTETOR.Reports.ReportStatic;
-using static RenvaTra.ReportEngine.ReportEngineStatic;
 
 namespace RenvaTra.ReportEngine
 {

@@ -141,7 +141,7 @@ namespace RenvaTra.ReportEngine
 
       return new XElement(pn(() => Header),
                 new XElement(pn(() => Header.PrintDate), System.DateTime.Now.ToString("dd/MM/yyyy")),
-                new XElement(pn(() => Header.CompanyName), Config.FullCompanyName()));
+                new XElement(pn(() => Header.CompanyName), IXTETOR.Config.FullCompanyName()));
     }
 
     private XElement ReportBody()

@@ -2,7 +2,7 @@ using System;
 using System.Linq;
 using System.Xml.Linq;
 using IXTETOR;
-using IXTETOR.Reports;
+using static IXTETOR.Reports;
 using static System.DateTime;
 using static System.String;
 

@@ -2,11 +2,9 @@ using System;
 using System.Linq;
 using System.Xml.Linq;
 using IXTETOR;
-using RenvaTra.PelviriaSQLDataTableAdapters;
-using IXTETOR.Reports;
+using static IXTETOR.Reports;
 using System.Data;
 using System.Security.Policy;
-using IXTETOR.DataPool;
 
 namespace RenvaTra.ReportEngine
 {
@@ -77,7 +75,7 @@ namespace RenvaTra.ReportEngine
                       new XElement(pn(() => Header.StartDate), StartDate.ToString("dd/MM/yyyy")),
                       new XElement(pn(() => Header.EndDate), EndDate.ToString("dd/MM/yyyy")),
                       new XElement(pn(() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")),
-                      new XElement(pn(() => Header.CompanyName), Config.FullCompanyName()));
+                      new XElement(pn(() => Header.CompanyName), IXTETOR.Config.FullCompanyName()));
         }
 
         XElement ReportSummary(XElement sales, XElement purchases)

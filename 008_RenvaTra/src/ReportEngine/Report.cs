@@ -6,8 +6,6 @@ using System.Xml;
 using System.Xml.Linq;
 using System.Xml.Xsl;
 
-using Pelviria.DataAccess;
-using IXTETOR = Pelviria.DataAccess;
 
 using PdfSharp;
 using TheArtOfDev.HtmlRenderer.PdfSharp;

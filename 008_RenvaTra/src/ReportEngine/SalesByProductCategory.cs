@@ -3,7 +3,7 @@ using System.Linq;
 using System.Xml.Linq;
 using IXTETOR;
 using IXTETOR.db;
-using IXTETOR.Reports;
+using static IXTETOR.Reports;
 
 namespace RenvaTra.ReportEngine
 {
@@ -55,7 +55,7 @@ namespace RenvaTra.ReportEngine
 				new XElement(pn (() => Header.StartDate), StartDate.ToString("dd/MM/yyyy")),
 				new XElement(pn (() => Header.EndDate), EndDate.ToString("dd/MM/yyyy")),
 				new XElement(pn (() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")),
-				new XElement(pn (() => Header.CompanyName), Config.FullCompanyName())
+				new XElement(pn (() => Header.CompanyName), IXTETOR.Config.FullCompanyName())
 			);
 		}
 

@@ -3,7 +3,7 @@ using System.Linq;
 using System.Linq.Expressions;
 using System.Xml.Linq;
 using IXTETOR.db;
-using IXTETOR.Reports;
+using static IXTETOR.Reports;
 
 namespace RenvaTra.ReportEngine
 {

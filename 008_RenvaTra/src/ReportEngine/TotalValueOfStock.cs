@@ -4,8 +4,8 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Linq.Expressions;
 using System.Xml.Linq;
-using IXTETOR.Reports;
-using IXTETOR.Products;
+using static IXTETOR.Reports;
+using static IXTETOR.Products;
 
 namespace RenvaTra.ReportEngine {
     public class TotalValueOfStock : Report {

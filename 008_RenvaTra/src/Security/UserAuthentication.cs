@@ -4,6 +4,7 @@ using System.Linq;
 using System.ServiceModel;
 using System.Text.RegularExpressions;
 using static IXTETOR.Users;
+using db = global::RenvaTra;
 using System.Net.Http;
 using System.Net.Http.Headers;
 

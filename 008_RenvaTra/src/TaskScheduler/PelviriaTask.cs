@@ -13,11 +13,11 @@ namespace RenvaTra.TaskScheduler
         private readonly IXTETOR.db.PelviriaTask Task;
 
         public int Tolerance { get; set; }
-        public PelviriaEntities ctx { get; set; }
+        public IXTETOR.db.PelviriaEntities ctx { get; set; }
 
         public TaskTypeLookup TaskType { get { return (TaskTypeLookup)this.Task.TaskTypeId; } }
 
-        public PelviriaTask(IXTETOR.db.PelviriaTask task, int tolerance, PelviriaEntities ctx)
+        public PelviriaTask(IXTETOR.db.PelviriaTask task, int tolerance, IXTETOR.db.PelviriaEntities ctx)
         {
             this.Tolerance = tolerance;
             this.Task = task;
@@ -101,10 +101,10 @@ namespace RenvaTra.TaskScheduler
             {
                 switch (task.TaskTypeId)
                 {
-                    case (int)TaskTypeLookup.ManualBackup:
+                    case (int)TaskTypeLookup.Backup:
                         break;
 
-                    case (int)TaskTypeLookup.OrderRepeat:
+                    case (int)TaskTypeLookup.RepeatOrders:
                         List<IXTETOR.Orders.Assignments.AssignedUser> assignedUsers = IXTETOR.Orders.Assignments.List(task.OurRef);
                         List<String> orderAddresses = new List<string>();
                         foreach (IXTETOR.Orders.Assignments.AssignedUser user in assignedUsers)
@@ -119,7 +119,7 @@ namespace RenvaTra.TaskScheduler
                             IXTETOR.Email.Queue(Message, "Repeat Pelviria Order (" + task.OurRef + ")", orderAddresses, null);
 
                         break;
-                    case (int)TaskTypeLookup.PurchaseRepeat:
+                    case (int)TaskTypeLookup.RepeatPurchases:
                         List<IXTETOR.Purchases.Assignments.AssignedUser> pAssignedUsers = IXTETOR.Purchases.Assignments.List(task.OurRef);
                         List<String> pAddresses = new List<string>();
                         foreach (IXTETOR.Purchases.Assignments.AssignedUser user in pAssignedUsers)
@@ -150,13 +150,13 @@ namespace RenvaTra.TaskScheduler
                 {
                     switch (TaskType)
                     {
-                        case TaskTypeLookup.ManualBackup:
+                        case TaskTypeLookup.Backup:
                             DoBackup();
                             break;
-                        case TaskTypeLookup.OrderRepeat:
+                        case TaskTypeLookup.RepeatOrders:
                             DoRepeatOrder();
                             break;
-                        case TaskTypeLookup.PurchaseRepeat:
+                        case TaskTypeLookup.RepeatPurchases:
                             DoRepeatPurchase();
                             break;
                     }
@@ -190,12 +190,12 @@ namespace RenvaTra.TaskScheduler
                 Task.Active = false;
                 switch (TaskType)
                 {
-                    case TaskTypeLookup.ManualBackup:
+                    case TaskTypeLookup.Backup:
                         break;
-                    case TaskTypeLookup.OrderRepeat:
+                    case TaskTypeLookup.RepeatOrders:
                         DoEmailNotification(this.Task, "Repeat Pelviria Order (" + Task.OurRef + ") Has Expired");
                         break;
-                    case TaskTypeLookup.PurchaseRepeat:
+                    case TaskTypeLookup.RepeatPurchases:
                         DoEmailNotification(this.Task, "Repeat Pelviria Purchase (" + Task.OurRef + ") Has Expired");
                         break;
                     default:

@@ -25,14 +25,14 @@ namespace RenvaTra.TaskScheduler
         {
             while (true)
             {
-                if (Config.SysSrvTaskSchedulerEnabled && Configuration.AuthorisedLocal)
+                if (IXTETOR.Config.SysSrvTaskSchedulerEnabled && Configuration.AuthorisedLocal)
                 {
                     ProcessTasks(cancellationToken);
                 }
 
                 try
                 {
-                    int delay = Config.SysSrvTaskSchedulerInterval;
+                    int delay = IXTETOR.Config.SysSrvTaskSchedulerInterval;
 
                     Task.Delay(SCHEDULER_POLL_TIME_MS * (delay <= 0 ? 1 : delay), cancellationToken).Wait();
                 }
@@ -45,7 +45,7 @@ namespace RenvaTra.TaskScheduler
 
         private List<PelviriaTask> GetActiveTasks()
         {
-            int tolerance = Config.SysSrvTaskSchedulerTolerance;
+            int tolerance = IXTETOR.Config.SysSrvTaskSchedulerTolerance;
 
             List<PelviriaTask> activeTasks = new List<PelviriaTask>();
 

@@ -1,0 +1,7 @@
+namespace RenvaTra
+{
+    public partial class Backup
+    {
+        public int BackupId { get; set; }
+    }
+}

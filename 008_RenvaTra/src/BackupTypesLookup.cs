@@ -1,0 +1,8 @@
+namespace RenvaTra
+{
+    public partial class BackupTypesLookup
+    {
+        public int BackupTypeId { get; set; }
+        public string BackupType { get; set; }
+    }
+}

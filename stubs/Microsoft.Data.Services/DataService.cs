@@ -1,0 +1,130 @@
+// Stand-in for the WCF Data Services 5.x server (Microsoft.Data.Services), written from its callers:
+// the service base class DataService<T>, its configuration and the request handler contract its host serves.
+using System.Collections.Generic;
+using System.IO;
+using System.ServiceModel;
+using System.ServiceModel.Channels;
+using System.ServiceModel.Web;
+
+namespace System.Data.Services
+{
+    /// <summary>The contract a data service endpoint serves: every request, whatever its URI and method.</summary>
+    [ServiceContract]
+    public interface IRequestHandler
+    {
+        [OperationContract]
+        [WebInvoke(UriTemplate = "*", Method = "*")]
+        Message ProcessRequestForMessage(Stream messageBody);
+    }
+
+    [Flags]
+    public enum EntitySetRights
+    {
+        None = 0,
+        ReadSingle = 1,
+        ReadMultiple = 2,
+        WriteAppend = 4,
+        WriteReplace = 8,
+        WriteDelete = 16,
+        WriteMerge = 32,
+        AllRead = ReadSingle | ReadMultiple,
+        AllWrite = WriteAppend | WriteReplace | WriteDelete | WriteMerge,
+        All = AllRead | AllWrite
+    }
+
+    [Flags]
+    public enum ServiceOperationRights
+    {
+        None = 0,
+        ReadSingle = 1,
+        ReadMultiple = 2,
+        AllRead = ReadSingle | ReadMultiple,
+        All = AllRead,
+        OverrideEntitySetRights = 4
+    }
+
+    public interface IDataServiceConfiguration
+    {
+        int MaxResultsPerCollection { get; set; }
+        void SetEntitySetAccessRule(string name, EntitySetRights rights);
+        void SetServiceOperationAccessRule(string name, ServiceOperationRights rights);
+    }
+
+    /// <summary>Access rules by entity set and service operation name; "*" stands for every name.</summary>
+    public class DataServiceConfiguration : IDataServiceConfiguration
+    {
+        internal readonly Dictionary<string, EntitySetRights> EntitySetRules = new Dictionary<string, EntitySetRights>();
+        internal readonly Dictionary<string, ServiceOperationRights> OperationRules = new Dictionary<string, ServiceOperationRights>();
+
+        public int MaxResultsPerCollection { get; set; } = int.MaxValue;
+
+        public bool UseVerboseErrors { get; set; }
+
+        public void SetEntitySetAccessRule(string name, EntitySetRights rights) => EntitySetRules[name] = rights;
+
+        public void SetServiceOperationAccessRule(string name, ServiceOperationRights rights) => OperationRules[name] = rights;
+
+        internal EntitySetRights RightsOf(string entitySet) =>
+            EntitySetRules.TryGetValue(entitySet, out var r) ? r : EntitySetRules.TryGetValue("*", out r) ? r : EntitySetRights.None;
+
+        internal ServiceOperationRights RightsOfOperation(string operation) =>
+            OperationRules.TryGetValue(operation, out var r) ? r : OperationRules.TryGetValue("*", out r) ? r : ServiceOperationRights.None;
+    }
+
+    /// <summary>An error the service answers with its HTTP status code.</summary>
+    public class DataServiceException : InvalidOperationException
+    {
+        public DataServiceException(int statusCode, string message) : base(message)
+        {
+            StatusCode = statusCode;
+        }
+
+        public int StatusCode { get; }
+    }
+
+    /// <summary>
+    /// A data service over the data source T (an Entity Framework context). The service type may declare
+    /// "public static void InitializeService(DataServiceConfiguration config)" and service operations marked
+    /// [WebGet] or [WebInvoke]; the host calls them by name.
+    /// </summary>
+    public class DataService<T> : IRequestHandler where T : class
+    {
+        protected T CurrentDataSource { get; private set; }
+
+        protected virtual T CreateDataSource() => (T)Activator.CreateInstance(typeof(T));
+
+        Message IRequestHandler.ProcessRequestForMessage(Stream messageBody) =>
+            throw new NotSupportedException("This data service is served by DataServiceHost over HttpListener.");
+
+        /// <summary>Answers one request of the host.</summary>
+        internal void ProcessRequest(Net.HttpListenerContext request)
+        {
+            CurrentDataSource = CreateDataSource();
+            try
+            {
+                new RequestProcessor(GetType(), this, CurrentDataSource, ConfigurationFor(GetType()), request).Process();
+            }
+            finally
+            {
+                (CurrentDataSource as IDisposable)?.Dispose();
+            }
+        }
+
+        private static readonly Dictionary<Type, DataServiceConfiguration> Configurations = new Dictionary<Type, DataServiceConfiguration>();
+
+        private static DataServiceConfiguration ConfigurationFor(Type serviceType)
+        {
+            lock (Configurations)
+            {
+                if (!Configurations.TryGetValue(serviceType, out var config))
+                {
+                    config = new DataServiceConfiguration();
+                    var init = serviceType.GetMethod("InitializeService", Reflection.BindingFlags.Public | Reflection.BindingFlags.Static);
+                    init?.Invoke(null, new object[] { config });
+                    Configurations[serviceType] = config;
+                }
+                return config;
+            }
+        }
+    }
+}

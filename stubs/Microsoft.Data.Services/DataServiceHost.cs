@@ -1,0 +1,129 @@
+// Stand-in for the WCF Data Services 5.x server (Microsoft.Data.Services), written from its callers:
+// DataServiceHost, the host of a DataService<T>. It keeps the WCF host's description, credentials and
+// endpoints, and on Open serves the endpoint's address with HttpListener: HTTPS when the WebHttpBinding asks
+// for transport security, Basic credentials checked by the custom user name validator when it asks for them.
+using System.Collections.Generic;
+using System.IdentityModel.Selectors;
+using System.Net;
+using System.ServiceModel;
+using System.ServiceModel.Description;
+using System.Threading.Tasks;
+
+namespace System.Data.Services
+{
+    public class DataServiceHost
+    {
+        private readonly Type ServiceType;
+        private readonly List<ServiceEndpoint> Endpoints = new List<ServiceEndpoint>();
+        private HttpListener Listener;
+
+        private readonly Uri[] BaseAddresses;
+
+        public DataServiceHost(Type serviceType, Uri[] baseAddresses)
+        {
+            ServiceType = serviceType;
+            BaseAddresses = baseAddresses;
+        }
+
+        public ServiceDescription Description { get; } = new ServiceDescription();
+
+        public ServiceCredentials Credentials { get; } = new ServiceCredentials();
+
+        public ServiceEndpoint AddServiceEndpoint(ServiceEndpoint endpoint)
+        {
+            Endpoints.Add(endpoint);
+            return endpoint;
+        }
+
+        /// <summary>Starts listening on every endpoint address (the base addresses when none was added).</summary>
+        public void Open()
+        {
+            Listener = new HttpListener();
+            bool basic = false;
+            var addresses = new List<Uri>();
+            foreach (var endpoint in Endpoints)
+            {
+                addresses.Add(endpoint.Address.Uri);
+                if (endpoint.Binding is WebHttpBinding web && web.Security.Mode == WebHttpSecurityMode.Transport
+                    && web.Security.Transport.ClientCredentialType == HttpClientCredentialType.Basic)
+                    basic = true;
+            }
+            if (addresses.Count == 0)
+                addresses.AddRange(BaseAddresses);
+            foreach (var address in addresses)
+            {
+                // 0.0.0.0 (IPAddress.Any) means every address of this machine: HttpListener's "+".
+                string host = address.Host == "0.0.0.0" ? "+" : address.Host;
+                string path = address.AbsolutePath.EndsWith("/") ? address.AbsolutePath : address.AbsolutePath + "/";
+                Listener.Prefixes.Add($"{address.Scheme}://{host}:{address.Port}{path}");
+            }
+            Listener.AuthenticationSchemes = basic ? AuthenticationSchemes.Basic : AuthenticationSchemes.Anonymous;
+            Listener.Start();
+            Task.Run(() => Listen());
+        }
+
+        private void Listen()
+        {
+            while (Listener.IsListening)
+            {
+                HttpListenerContext context;
+                try
+                {
+                    context = Listener.GetContext();
+                }
+                catch (Exception)
+                {
+                    return; // closed
+                }
+                Task.Run(() => Serve(context));
+            }
+        }
+
+        private void Serve(HttpListenerContext context)
+        {
+            try
+            {
+                if (Listener.AuthenticationSchemes == AuthenticationSchemes.Basic && !Authenticated(context))
+                {
+                    context.Response.StatusCode = 401;
+                    context.Response.AddHeader("WWW-Authenticate", "Basic realm=\"\"");
+                    context.Response.Close();
+                    return;
+                }
+                var service = Activator.CreateInstance(ServiceType);
+                var process = ServiceType.GetMethod("ProcessRequest", Reflection.BindingFlags.Instance | Reflection.BindingFlags.NonPublic);
+                process.Invoke(service, new object[] { context });
+            }
+            catch (Exception ex)
+            {
+                try
+                {
+                    var inner = ex is Reflection.TargetInvocationException && ex.InnerException != null ? ex.InnerException : ex;
+                    RequestProcessor.WriteError(context.Response, 500, inner.Message);
+                }
+                catch (Exception) { }
+            }
+        }
+
+        /// <summary>Basic credentials are handed to the custom validator, which throws to refuse them.</summary>
+        private bool Authenticated(HttpListenerContext context)
+        {
+            if (!(context.User?.Identity is HttpListenerBasicIdentity identity))
+                return false;
+            UserNamePasswordValidator validator = Credentials.UserNameAuthentication.UserNamePasswordValidationMode == System.ServiceModel.Security.UserNamePasswordValidationMode.Custom
+                ? Credentials.UserNameAuthentication.CustomUserNamePasswordValidator
+                : null;
+            if (validator == null)
+                return true;
+            try
+            {
+                validator.Validate(identity.Name, identity.Password);
+                return true;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+        }
+    }
+}
