@@ -14,7 +14,6 @@ namespace RenvaTra
         {
             config.SetEntitySetAccessRule("*", EntitySetRights.All);
             config.SetServiceOperationAccessRule("*", ServiceOperationRights.All);
-            config.UseVerboseErrors = true;
         }
 
         [WebGet]

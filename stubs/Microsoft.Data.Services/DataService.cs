@@ -43,22 +43,11 @@ namespace System.Data.Services
         OverrideEntitySetRights = 4
     }
 
-    public interface IDataServiceConfiguration
-    {
-        int MaxResultsPerCollection { get; set; }
-        void SetEntitySetAccessRule(string name, EntitySetRights rights);
-        void SetServiceOperationAccessRule(string name, ServiceOperationRights rights);
-    }
-
     /// <summary>Access rules by entity set and service operation name; "*" stands for every name.</summary>
-    public class DataServiceConfiguration : IDataServiceConfiguration
+    public class DataServiceConfiguration
     {
         internal readonly Dictionary<string, EntitySetRights> EntitySetRules = new Dictionary<string, EntitySetRights>();
         internal readonly Dictionary<string, ServiceOperationRights> OperationRules = new Dictionary<string, ServiceOperationRights>();
-
-        public int MaxResultsPerCollection { get; set; } = int.MaxValue;
-
-        public bool UseVerboseErrors { get; set; }
 
         public void SetEntitySetAccessRule(string name, EntitySetRights rights) => EntitySetRules[name] = rights;
 
@@ -72,7 +61,7 @@ namespace System.Data.Services
     }
 
     /// <summary>An error the service answers with its HTTP status code.</summary>
-    public class DataServiceException : InvalidOperationException
+    internal class DataServiceException : InvalidOperationException
     {
         public DataServiceException(int statusCode, string message) : base(message)
         {
@@ -97,12 +86,12 @@ namespace System.Data.Services
             throw new NotSupportedException("This data service is served by DataServiceHost over HttpListener.");
 
         /// <summary>Answers one request of the host.</summary>
-        internal void ProcessRequest(Net.HttpListenerContext request)
+        internal void ProcessRequest(Net.HttpListenerContext request, string basePath)
         {
             CurrentDataSource = CreateDataSource();
             try
             {
-                new RequestProcessor(GetType(), this, CurrentDataSource, ConfigurationFor(GetType()), request).Process();
+                new RequestProcessor(this, CurrentDataSource, ConfigurationFor(GetType()), request, basePath).Process();
             }
             finally
             {

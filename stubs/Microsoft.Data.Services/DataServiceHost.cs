@@ -92,7 +92,7 @@ namespace System.Data.Services
                 }
                 var service = Activator.CreateInstance(ServiceType);
                 var process = ServiceType.GetMethod("ProcessRequest", Reflection.BindingFlags.Instance | Reflection.BindingFlags.NonPublic);
-                process.Invoke(service, new object[] { context });
+                process.Invoke(service, new object[] { context, BasePath(context.Request.Url) });
             }
             catch (Exception ex)
             {
@@ -103,6 +103,19 @@ namespace System.Data.Services
                 }
                 catch (Exception) { }
             }
+        }
+
+        /// <summary>The path of the endpoint address the request came to, e.g. "/" or "/Service/".</summary>
+        private string BasePath(Uri url)
+        {
+            foreach (var prefix in Listener.Prefixes)
+            {
+                int start = prefix.IndexOf('/', prefix.IndexOf("//", StringComparison.Ordinal) + 2);
+                string path = prefix.Substring(start);
+                if (url.AbsolutePath.StartsWith(path, StringComparison.OrdinalIgnoreCase))
+                    return path;
+            }
+            return "/";
         }
 
         /// <summary>Basic credentials are handed to the custom validator, which throws to refuse them.</summary>
