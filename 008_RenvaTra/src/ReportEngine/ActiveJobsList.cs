@@ -36,14 +36,14 @@ namespace RenvaTra.ReportEngine
                     // names, and ReportBody looks them up again by the same names taken from the
                     // Customer and Order entities. Renaming a field in either place breaks the
                     // match silently.
-                    return new XElement(typeof(Report).Name, Orders.Select(row => new XElement(Report.PropertyName(() => Body.Row),
-                                                       new XElement(Report.PropertyName(() => row.OrderNo), row.OrderNo),
-                                                       new XElement(Report.PropertyName(() => row.DatePlaced), row.DatePlaced),
-                                                       new XElement(Report.PropertyName(() => row.Customer.Company), row.Customer.Company),
-                                                       new XElement(Report.PropertyName(() => row.Customer.FirstName), row.Customer.FirstName),
-                                                       new XElement(Report.PropertyName(() => row.Customer.Surname), row.Customer.Surname),
-                                                       new XElement(Report.PropertyName(() => row.OrderStatus), row.OrderStatus),
-                                                       new XElement(Report.PropertyName(() => row.Comments), row.Comments))));
+                    return new XElement(typeof(Report).Name, Orders.Select(row => new XElement(pn(() => Body.Row),
+                                                       new XElement(pn(() => row.OrderNo), row.OrderNo),
+                                                       new XElement(pn(() => row.DatePlaced), row.DatePlaced),
+                                                       new XElement(pn(() => row.Customer.Company), row.Customer.Company),
+                                                       new XElement(pn(() => row.Customer.FirstName), row.Customer.FirstName),
+                                                       new XElement(pn(() => row.Customer.Surname), row.Customer.Surname),
+                                                       new XElement(pn(() => row.OrderStatus), row.OrderStatus),
+                                                       new XElement(pn(() => row.Comments), row.Comments))));
                 }
             }
         }
@@ -61,9 +61,9 @@ namespace RenvaTra.ReportEngine
 
         private XElement ReportHeader()
         {
-            return new XElement(Report.PropertyName(() => Header),
-                            new XElement(Report.PropertyName(() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy")),
-                            new XElement(Report.PropertyName(() => Header.CompanyName), IXTETOR.Config.FullCompanyName())
+            return new XElement(pn(() => Header),
+                            new XElement(pn(() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy")),
+                            new XElement(pn(() => Header.CompanyName), IXTETOR.Config.FullCompanyName())
                         );
         }
 
@@ -87,21 +87,21 @@ namespace RenvaTra.ReportEngine
         {
             // Rows from ReportData are reshaped into the BodyLayout form: one CustomerName
             // replaces the three name parts, and DatePlaced is turned into a dd/MM/yyyy string.
-            return new XElement(Report.PropertyName(() => Body),
-                            from row in ReportData.Elements(Report.PropertyName(() => Body.Row))
-                            let company = row.Element(Report.PropertyName(() => Customer.Company))?.Value ?? string.Empty
-                            let first_name = row.Element(Report.PropertyName(() => Customer.FirstName))?.Value ?? string.Empty
-                            let surname = row.Element(Report.PropertyName(() => Customer.Surname))?.Value ?? string.Empty
+            return new XElement(pn(() => Body),
+                            from row in ReportData.Elements(pn(() => Body.Row))
+                            let company = row.Element(pn(() => Customer.Company))?.Value ?? string.Empty
+                            let first_name = row.Element(pn(() => Customer.FirstName))?.Value ?? string.Empty
+                            let surname = row.Element(pn(() => Customer.Surname))?.Value ?? string.Empty
                             let customer_name = Customers.FormatCustomerName(string.Empty, company, first_name, surname) ?? string.Empty
-                            let order_no = row.Element(Report.PropertyName(() => Order.OrderNo))
-                            let date_placed = row.Element(Report.PropertyName(() => Order.DatePlaced))
-                            let order_status = row.Element(Report.PropertyName(() => Order.OrderStatus))
-                            let comments = row.Element(Report.PropertyName(() => Order.Comments))
+                            let order_no = row.Element(pn(() => Order.OrderNo))
+                            let date_placed = row.Element(pn(() => Order.DatePlaced))
+                            let order_status = row.Element(pn(() => Order.OrderStatus))
+                            let comments = row.Element(pn(() => Order.Comments))
                             orderby (int)order_no
-                            select new XElement(Report.PropertyName(() => Body.Row),
+                            select new XElement(pn(() => Body.Row),
                                               order_no,
-                                              new XElement(Report.PropertyName(() => Body.Row.DatePlaced), ((DateTime)date_placed).ToString("dd/MM/yyyy")),
-                                              new XElement(Report.PropertyName(() => Body.Row.CustomerName), customer_name),
+                                              new XElement(pn(() => Body.Row.DatePlaced), ((DateTime)date_placed).ToString("dd/MM/yyyy")),
+                                              new XElement(pn(() => Body.Row.CustomerName), customer_name),
                                               order_status,
                                               comments
                                         ));

@@ -361,7 +361,7 @@ namespace RenvaTra.ReportEngine
         /// </summary>
         public AgedCreditors()
         {
-            ReportType = ReportTypeLookup.Purchases;
+            ReportType = ReportTypeLookup.AgedCreditors;
             ReportXML = ReportLoad();
         }
     }

@@ -106,7 +106,7 @@ namespace RenvaTra.ReportEngine
         /// </summary>
         public AgedDebtors()
         {
-            ReportType = IXTETOR.Reports.ReportTypeLookup.AgedDebtor;
+            ReportType = IXTETOR.Reports.ReportTypeLookup.AgedDebtors;
             ReportXML = ReportLoad();
         }
 

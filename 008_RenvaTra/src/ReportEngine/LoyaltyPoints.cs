@@ -84,7 +84,7 @@ namespace RenvaTra.ReportEngine
                                                 .Select(customer_group => new {customer_group, customer_no = customer_group.Key})
                                                     .Select(a => new {a, customer_name = IXTETOR.Customers.FormatCustomerName(IXTETOR.Customers.ActiveCustomer(a.customer_no))})
                                                         .Select(a => new {a, group_redeemed = sum_redeemed(a.a.customer_group)*-1M})
-                                                            .Select(a => new {a, group_points = IXTETOR.Discount.LoyaltyPoints.Points(a.a.a.customer_no)})
+                                                            .Select(a => new {a, group_points = IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(a.a.a.customer_no)})
                                                                 .Select(a => new {a, group_value = a.group_points*EarnValue})
                                                                     .Select(a => new XElement(pn<BodyLayout.RowLayout>(()=>Body.Row),
                                                                                               new XElement(pn<string>(()=>Body.Row.CustomerName), a.a.a.a.customer_name),

@@ -90,7 +90,7 @@ namespace RenvaTra.ReportEngine
 
         public PaymentsReceived(DateTime start_date, DateTime end_date)
         {
-            ReportType = RevenueReport;
+            ReportType = ReportTypeLookup.PaymentsReceived;
 
             StartDate = start_date;
 

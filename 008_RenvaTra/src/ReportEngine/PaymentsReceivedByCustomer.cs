@@ -165,7 +165,7 @@ namespace RenvaTra.ReportEngine
         /// </summary>
         public PaymentsReceivedByCustomer(DateTime start_date, DateTime end_date)
         {
-            ReportType = IXTETOR.Reports.ReportTypeLookup.PaymentsReceivedCustomer;
+            ReportType = IXTETOR.Reports.ReportTypeLookup.PaymentsReceivedByCustomer;
             StartDate = start_date;
             EndDate = end_date;
             ReportXML = ReportLoad();

@@ -58,8 +58,8 @@ namespace RenvaTra.ReportEngine
                     var active_allocations =
                         entities
                         .ProductsAllocatedToOrders
-                        .Where(pato => pato.OrderDetails.StatusId != (int)IXTETOR.Config.OrderDetailStatusTypes.Cancelled 
-                            && pato.OrderDetails.Order.OrderStatus.OrderStatusType.OrderStatusTypeId == (int)IXTETOR.Config.OrderStatusTypes.Active)
+                        .Where(pato => pato.OrderDetails.OrderDetailStatus.Description != "Cancelled"
+                            && pato.OrderDetails.Order.OrderStatus.OrderStatusType.OrderStatusTypeId == (int)IXTETOR.Orders.Statuses.StatusTypes.Active)
                         .Select(pato => new { pato.Sku, pato.QtyAllocated }).ToList();
 
                     var query = entities

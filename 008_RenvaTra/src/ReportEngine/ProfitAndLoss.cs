@@ -116,7 +116,7 @@ namespace RenvaTra.ReportEngine
         {
             // The report type is set before ReportLoad runs, so the lookup value is already in
             // place when the XML is built.
-            ReportType = ReportTypeLookup.PurchaseVAT;
+            ReportType = ReportTypeLookup.ProfitAndLoss;
 
             StartDate = start_date;
             EndDate = end_date;

@@ -55,7 +55,7 @@ namespace RenvaTra.ReportEngine
         /// </summary>
         public Purchases(DateTime start_date, DateTime end_date)
         {
-            ReportType = IXTETOR.Reports.ReportTypeLookup.PURCHASE_REPORT;
+            ReportType = IXTETOR.Reports.ReportTypeLookup.Purchases;
             StartDate = start_date;
             EndDate = end_date;
             ReportXML = ReportLoad();
@@ -99,20 +99,20 @@ namespace RenvaTra.ReportEngine
                                       let pu = row.Purchase
                                       select new XElement
                                       (
-                                          Property<BodyLayout.RowLayout>(() => Body.Row),
-                                              new XElement(Property(() => row.Purchase),
-                                                  new XElement(Property(() => row.SupplierName), row.SupplierName),
-                                                  new XElement(Property(() => pu.PurchaseId), pu.PurchaseId),
-                                                  new XElement(Property(() => pu.DateOrdered), pu.DateOrdered),
-                                                  new XElement(Property(() => pu.PurchaseType), pu.PurchaseType),
-                                                  new XElement(Property(() => pu.Tax), pu.Tax),
+                                          pn<BodyLayout.RowLayout>(() => Body.Row),
+                                              new XElement(pn(() => row.Purchase),
+                                                  new XElement(pn(() => row.SupplierName), row.SupplierName),
+                                                  new XElement(pn(() => pu.PurchaseId), pu.PurchaseId),
+                                                  new XElement(pn(() => pu.DateOrdered), pu.DateOrdered),
+                                                  new XElement(pn(() => pu.PurchaseType), pu.PurchaseType),
+                                                  new XElement(pn(() => pu.Tax), pu.Tax),
                                                   from pd in pu.PurchaseDetails
                                                   select new XElement
                                                   (
-                                                      Property<PurchaseDetail>(() => PurchaseDetail),
-                                                          new XElement(Property(() => pd.PriceEach), pd.PriceEach),
-                                                          new XElement(Property(() => pd.VatRate), pd.VatRate),
-                                                          new XElement(Property(() => pd.Qty), pd.Qty)
+                                                      pn<PurchaseDetail>(() => PurchaseDetail),
+                                                          new XElement(pn(() => pd.PriceEach), pd.PriceEach),
+                                                          new XElement(pn(() => pd.VatRate), pd.VatRate),
+                                                          new XElement(pn(() => pd.Qty), pd.Qty)
                                                   ))
                                       );
                     // This wraps the rows in an element named after Report, which is the same
@@ -126,11 +126,11 @@ namespace RenvaTra.ReportEngine
         {
             // The range dates are fixed to dd/MM/yyyy whatever the current culture is. The print
             // time is local time taken when the report is built, not when it is shown.
-            return new XElement(Property<HeaderLayout>(() => Header),
-                    new XElement(Property<DateTime>(() => Header.StartDate), StartDate.ToString("dd/MM/yyyy")),
-                    new XElement(Property<DateTime>(() => Header.EndDate), EndDate.ToString("dd/MM/yyyy")),
-                    new XElement(Property<DateTime>(() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")),
-                    new XElement(Property<string>(() => Header.CompanyName), IXTETOR.Config.FullCompanyName())
+            return new XElement(pn<HeaderLayout>(() => Header),
+                    new XElement(pn<DateTime>(() => Header.StartDate), StartDate.ToString("dd/MM/yyyy")),
+                    new XElement(pn<DateTime>(() => Header.EndDate), EndDate.ToString("dd/MM/yyyy")),
+                    new XElement(pn<DateTime>(() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")),
+                    new XElement(pn<string>(() => Header.CompanyName), IXTETOR.Config.FullCompanyName())
                 );
         }
 
@@ -139,31 +139,31 @@ namespace RenvaTra.ReportEngine
             // This rebuilds ReportData on every call, which means one database query per call.
             return new XElement
             (
-                Property<BodyLayout>(() => Body),
-                    from row in ReportData.Elements(Property<BodyLayout.RowLayout>(() => Body.Row))
-                    let purchase = row.Element(Property<Purchase>(() => Purchase))
-                    let purchase_id = purchase.Element(Property<int>(() => Purchase.PurchaseId))
+                pn<BodyLayout>(() => Body),
+                    from row in ReportData.Elements(pn<BodyLayout.RowLayout>(() => Body.Row))
+                    let purchase = row.Element(pn<Purchase>(() => Purchase))
+                    let purchase_id = purchase.Element(pn<int>(() => Purchase.PurchaseId))
                     orderby (int)purchase_id
-                    let date_ordered = purchase.Element(Property<DateTime?>(() => Purchase.DateOrdered))
-                    let purchase_type = purchase.Element(Property<PurchaseType>(() => Purchase.PurchaseType))
-                    let purchase_details = purchase.Elements(Property<PurchaseDetail>(() => PurchaseDetail))
-                    let supplier_name = purchase.Element(Property<string>(() => Body.Row.SupplierName))
-                    let tax = purchase.Element(Property<decimal?>(() => Purchase.Tax))
+                    let date_ordered = purchase.Element(pn<DateTime?>(() => Purchase.DateOrdered))
+                    let purchase_type = purchase.Element(pn<PurchaseType>(() => Purchase.PurchaseType))
+                    let purchase_details = purchase.Elements(pn<PurchaseDetail>(() => PurchaseDetail))
+                    let supplier_name = purchase.Element(pn<string>(() => Body.Row.SupplierName))
+                    let tax = purchase.Element(pn<decimal?>(() => Purchase.Tax))
                     let ex_tax_price = (from pd in purchase_details
-                                        let unit_price = string.IsNullOrEmpty(pd.Element(Property<decimal?>(() => PurchaseDetail.PriceEach)).Value) ? 0.0m : (decimal?)pd.Element(Property<decimal?>(() => PurchaseDetail.PriceEach))
-                                        let qty = string.IsNullOrEmpty(pd.Element(Property<int?>(() => PurchaseDetail.Qty)).Value) ? 0 : (int?)pd.Element(Property<int?>(() => PurchaseDetail.Qty))
+                                        let unit_price = string.IsNullOrEmpty(pd.Element(pn<decimal?>(() => PurchaseDetail.PriceEach)).Value) ? 0.0m : (decimal?)pd.Element(pn<decimal?>(() => PurchaseDetail.PriceEach))
+                                        let qty = string.IsNullOrEmpty(pd.Element(pn<int?>(() => PurchaseDetail.Qty)).Value) ? 0 : (int?)pd.Element(pn<int?>(() => PurchaseDetail.Qty))
                                         select IXTETOR.Maths.RoundedExTaxPrice(unit_price, qty)).Sum()
-                    let tax_amount = Report.PurchaseTotalTaxAmount(row.Elements(Property<Purchase>(() => Purchase)))
+                    let tax_amount = Report.PurchaseTotalTaxAmount(row.Elements(pn<Purchase>(() => Purchase)))
                     select new XElement
                     (
-                        Property<BodyLayout.RowLayout>(() => Body.Row),
-                        new XElement(Property<string>(() => Body.Row.SupplierName), supplier_name),
-                        new XElement(Property<DateTime>(() => Body.Row.DateOrdered), ((DateTime)date_ordered).ToString("dd/MM/yyyy")),
+                        pn<BodyLayout.RowLayout>(() => Body.Row),
+                        new XElement(pn<string>(() => Body.Row.SupplierName), supplier_name),
+                        new XElement(pn<DateTime>(() => Body.Row.DateOrdered), ((DateTime)date_ordered).ToString("dd/MM/yyyy")),
                         purchase_id,
                         purchase_type,
-                        new XElement(Property<decimal>(() => Body.Row.ExTaxPrice), ex_tax_price),
-                        new XElement(Property<decimal>(() => Body.Row.TaxAmount), tax_amount),
-                        new XElement(Property<decimal>(() => Body.Row.IncTaxPrice), ex_tax_price + tax_amount)
+                        new XElement(pn<decimal>(() => Body.Row.ExTaxPrice), ex_tax_price),
+                        new XElement(pn<decimal>(() => Body.Row.TaxAmount), tax_amount),
+                        new XElement(pn<decimal>(() => Body.Row.IncTaxPrice), ex_tax_price + tax_amount)
                     )
             );
         }
@@ -173,18 +173,18 @@ namespace RenvaTra.ReportEngine
             // Sum over decimal? skips nulls and returns 0 when no row matches. A purchase type
             // with no purchases therefore still yields zero amounts rather than an empty element.
             Func<XElement, string, string, decimal?> summarise = (x, s, d) =>            
-                (from r in x.Elements(Property<SummaryLayout.RowLayout>(() => Summary.Row)) where r.Element(Property<string>(() => Summary.Row.PurchaseType)).Value == d select new { Amount = (decimal?)r.Element(s) }).Sum(a => a.Amount);
+                (from r in x.Elements(pn<SummaryLayout.RowLayout>(() => Summary.Row)) where r.Element(pn<string>(() => Summary.Row.PurchaseType)).Value == d select new { Amount = (decimal?)r.Element(s) }).Sum(a => a.Amount);
             using (var pelviria = new PelviriaEntities())
             {
-                return new XElement(Property<SummaryLayout>(() => Summary), 
+                return new XElement(pn<SummaryLayout>(() => Summary), 
                     from pt in pelviria.PurchaseTypes.ToList().OrderBy(pt => pt.Description)
                     select new XElement
                     (
-                        Property<SummaryLayout.RowLayout>(() => Summary.Row),
-                            new XElement(Property<string>(() => Summary.Row.PurchaseType), pt.Description),
-                            new XElement(Property<decimal>(() => Summary.Row.ExTaxPrice), summarise(report_body, Property<decimal>(() => Summary.Row.ExTaxPrice), pt.Description)),
-                            new XElement(Property<decimal>(() => Summary.Row.TaxAmount), summarise(report_body, Property<decimal>(() => Summary.Row.TaxAmount), pt.Description)),
-                            new XElement(Property<decimal>(() => Summary.Row.IncTaxPrice), summarise(report_body, Property<decimal>(() => Summary.Row.IncTaxPrice), pt.Description))
+                        pn<SummaryLayout.RowLayout>(() => Summary.Row),
+                            new XElement(pn<string>(() => Summary.Row.PurchaseType), pt.Description),
+                            new XElement(pn<decimal>(() => Summary.Row.ExTaxPrice), summarise(report_body, pn<decimal>(() => Summary.Row.ExTaxPrice), pt.Description)),
+                            new XElement(pn<decimal>(() => Summary.Row.TaxAmount), summarise(report_body, pn<decimal>(() => Summary.Row.TaxAmount), pt.Description)),
+                            new XElement(pn<decimal>(() => Summary.Row.IncTaxPrice), summarise(report_body, pn<decimal>(() => Summary.Row.IncTaxPrice), pt.Description))
                     ), ReportTotal(report_body).Elements());
             }
         }
@@ -192,13 +192,13 @@ namespace RenvaTra.ReportEngine
         private XElement ReportTotal(XElement report_body)
         {
             Func<XElement, string, decimal?> summarise = (x, s) =>
-                (from r in x.Elements(Property<BodyLayout.RowLayout>(() => Body.Row)) select new { Amount = (decimal?)r.Element(s) }).Sum(a => a.Amount);
+                (from r in x.Elements(pn<BodyLayout.RowLayout>(() => Body.Row)) select new { Amount = (decimal?)r.Element(s) }).Sum(a => a.Amount);
             return new XElement
                 (
-                    Property<SummaryLayout>(() => Summary),
-                        new XElement(Property<decimal>(() => Summary.ExTaxPrice), summarise(report_body, Property<decimal>(() => Summary.ExTaxPrice))),
-                        new XElement(Property<decimal>(() => Summary.TaxAmount), summarise(report_body, Property<decimal>(() => Summary.TaxAmount))),
-                        new XElement(Property<decimal>(() => Summary.IncTaxPrice), summarise(report_body, Property<decimal>(() => Summary.IncTaxPrice)))
+                    pn<SummaryLayout>(() => Summary),
+                        new XElement(pn<decimal>(() => Summary.ExTaxPrice), summarise(report_body, pn<decimal>(() => Summary.ExTaxPrice))),
+                        new XElement(pn<decimal>(() => Summary.TaxAmount), summarise(report_body, pn<decimal>(() => Summary.TaxAmount))),
+                        new XElement(pn<decimal>(() => Summary.IncTaxPrice), summarise(report_body, pn<decimal>(() => Summary.IncTaxPrice)))
                 );
         }
 

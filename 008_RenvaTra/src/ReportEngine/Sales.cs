@@ -194,7 +194,7 @@ namespace RenvaTra.ReportEngine
 
         public Sales(DateTime start_date, DateTime end_date)
         {
-            ReportType = IXTETOR.Reports.ReportTypeLookup.sales;
+            ReportType = IXTETOR.Reports.ReportTypeLookup.Sales;
             StartDate = start_date;
             EndDate = end_date;
             // The XML is built in the constructor, so StartDate and EndDate must be assigned

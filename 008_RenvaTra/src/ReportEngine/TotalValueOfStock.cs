@@ -51,7 +51,7 @@ namespace RenvaTra.ReportEngine {
 
         private XElement ReportData {
             get {
-                using (var context = new IXTETOR.db.PelviriaEntities()) {
+                using (var context = new PelviriaEntities()) {
 
                     // Only rows with a positive stock level are kept, so every summed row has a
                     // stock level of at least 1.
@@ -125,7 +125,7 @@ namespace RenvaTra.ReportEngine {
 
             // A category with no stocked products still gets a row, because Sum over an empty
             // group gives 0.
-            List<ProductCategory> list = Categories.List(false, null);
+            List<IXTETOR.db.ProductCategory> list = Categories.List(false, null);
             return new XElement(nameof(Body), (
                 from category in (from product_category in list orderby product_category.Description select product_category)
                 let category_group = ReportData.Elements(nameof(Body.Row)).Where(x => (string)x.Element(nameof(Body.Row.ProductCategory)) == category.Description)
