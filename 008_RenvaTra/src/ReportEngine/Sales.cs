@@ -157,6 +157,47 @@ namespace RenvaTra.ReportEngine
             public float? Qty;
         }
 
+        /// <summary>
+        /// One row per order dated in the range: its customer, and the order with its detail lines.
+        /// </summary>
+        XElement ReportData
+        {
+            get
+            {
+                using (var context = new PelviriaEntities())
+                {
+                    var orders = context.Orders
+                        .Where(o => o.DateOrdered >= StartDate && o.DateOrdered <= EndDate)
+                        .Select(o => new
+                        {
+                            o.Customer.Title,
+                            o.Customer.Company,
+                            o.Customer.FirstName,
+                            o.Customer.Surname,
+                            o.OrderNo,
+                            o.DateOrdered,
+                            OrderType = o.OrderType.Description,
+                            Details = o.OrderDetails.Select(od => new { od.UnitPrice, od.TaxRate, od.Qty })
+                        }).ToList();
+
+                    return new XElement(typeof(Report).Name,
+                        from o in orders
+                        select new XElement(pn(() => Body.Row),
+                            new XElement(pn(() => Customer),
+                                new XElement(pn(() => Customer.Title), o.Title),
+                                new XElement(pn(() => Customer.Company), o.Company),
+                                new XElement(pn(() => Customer.FirstName), o.FirstName),
+                                new XElement(pn(() => Customer.Surname), o.Surname)),
+                            new XElement(pn(() => Order),
+                                new XElement(pn(() => Order.OrderNo), o.OrderNo),
+                                new XElement(pn(() => Order.DateOrdered), o.DateOrdered),
+                                new XElement(pn(() => Order.OrderType), o.OrderType),
+                                from od in o.Details
+                                select OrderDetailElement(new OrderDetailValues { UnitPrice = od.UnitPrice, TaxRate = od.TaxRate, Qty = od.Qty }))));
+                }
+            }
+        }
+
         XElement OrderDetailElement(OrderDetailValues od)
         {
             return new XElement(pn(() => OrderDetail),
