@@ -93,6 +93,80 @@ namespace RenvaTra.ReportEngine
 
             );
 
+        /// <summary>
+        /// One row per allocatable product that lines of active orders still need: the product, the
+        /// quantity still needed over all those lines, and one Order element per line.
+        /// </summary>
+        private XElement ReportData
+        {
+            get
+            {
+                using (var context = new PelviriaEntities())
+                {
+                    int active = (int)IXTETOR.Orders.Statuses.StatusTypes.Active;
+                    var lines = context.OrderDetails
+                        .Where(od => od.Sku != null && od.Product.Allocatable == true
+                            && od.OrderDetailStatus.Description != "Cancelled"
+                            && od.Order.OrderStatus.OrderStatusType.OrderStatusTypeId == active)
+                        .Select(od => new
+                        {
+                            Sku = od.Sku.Value,
+                            od.Product.Description,
+                            SupplierName = od.Product.Supplier.Name,
+                            od.Product.SupplierStockCode,
+                            od.Product.ManufacturerStockCode,
+                            od.Product.CostPrice,
+                            StockLevel = od.Product.StockLevel ?? 0,
+                            od.Product.Comments,
+                            od.Order.OrderNo,
+                            od.Order.Customer.Title,
+                            od.Order.Customer.Company,
+                            od.Order.Customer.FirstName,
+                            od.Order.Customer.Surname,
+                            od.Order.DatePlaced,
+                            OrderComments = od.Order.Comments,
+                            QtyRequired = (int)(od.Qty ?? 0),
+                            QtyAllocated = od.ProductsAllocatedToOrders.Sum(a => (int?)a.QtyAllocated) ?? 0,
+                            ProductAllocated = od.Product.ProductsAllocatedToOrders
+                                .Where(a => a.OrderDetails.Order.OrderStatus.OrderStatusType.OrderStatusTypeId == active)
+                                .Sum(a => (int?)a.QtyAllocated) ?? 0
+                        })
+                        .ToList()
+                        .Where(l => l.QtyRequired > l.QtyAllocated)
+                        .ToList();
+
+                    return new XElement(typeof(Report).Name,
+                        from product in lines.GroupBy(l => l.Sku)
+                        let p = product.First()
+                        select new XElement(pn(() => Body.Row),
+                            new XElement(pn(() => Body.Row.SKU), p.Sku),
+                            new XElement(pn(() => Body.Row.ProductDescription), p.Description),
+                            new XElement(pn(() => Body.Row.SupplierName), p.SupplierName),
+                            new XElement(pn(() => Body.Row.SupplierSKU), p.SupplierStockCode),
+                            new XElement(pn(() => Body.Row.ManufacturerSKU), p.ManufacturerStockCode),
+                            new XElement(pn(() => Body.Row.CostPrice), p.CostPrice),
+                            new XElement(pn(() => Body.Row.QtyRequired), product.Sum(l => l.QtyRequired - l.QtyAllocated)),
+                            new XElement(pn(() => Body.Row.StockLevel), p.StockLevel),
+                            new XElement(pn(() => Body.Row.Comments), p.Comments),
+                            from l in product
+                            select new XElement(pn(() => Order),
+                                new XElement(pn(() => Body.Row.Order.OrderNo), l.OrderNo),
+                                new XElement(pn(() => Customer),
+                                    new XElement(pn(() => Customer.Title), l.Title),
+                                    new XElement(pn(() => Customer.Company), l.Company),
+                                    new XElement(pn(() => Customer.FirstName), l.FirstName),
+                                    new XElement(pn(() => Customer.Surname), l.Surname)),
+                                new XElement(pn(() => Body.Row.Order.DatePlaced), l.DatePlaced),
+                                new XElement(pn(() => Body.Row.Order.Comments), l.OrderComments),
+                                new XElement(pn(() => Body.Row.Order.QtyRequired), l.QtyRequired),
+                                new XElement(pn(() => Body.Row.Order.QtyOutstanding), l.QtyRequired - l.QtyAllocated),
+                                new XElement(pn(() => Body.Row.Order.QtyAvailable), l.StockLevel),
+                                new XElement(pn(() => Body.Row.Order.QtyAllocated), l.QtyAllocated),
+                                new XElement(pn(() => Body.Row.Order.QtyFree), l.StockLevel - l.ProductAllocated))));
+                }
+            }
+        }
+
         private XElement ReportBody()
         {
             // Rows are ordered by supplier name only, so products from the same supplier keep the
