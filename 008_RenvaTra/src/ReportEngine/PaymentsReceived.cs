@@ -81,6 +81,8 @@ namespace RenvaTra.ReportEngine
 
         // ------------------- Report Filters --------------------------
 
+        XElement ReportData => PaymentRows(StartDate, EndDate, false);
+
         DateTime StartDate { get; set; }
 
         DateTime EndDate { get; set; }

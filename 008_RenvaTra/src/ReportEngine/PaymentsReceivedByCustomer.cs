@@ -9,6 +9,8 @@ namespace RenvaTra.ReportEngine
 {
     public class PaymentsReceivedByCustomer : Report
     {
+        XElement ReportData => PaymentRows(StartDate, EndDate, false);
+
         private DateTime StartDate { get; set; }
         private DateTime EndDate { get; set; }
 

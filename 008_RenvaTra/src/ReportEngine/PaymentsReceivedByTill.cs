@@ -34,6 +34,8 @@ namespace RenvaTra.ReportEngine
             ReportXML = ReportLoad();
         }
 
+        XElement ReportData => PaymentRows(StartDate, EndDate, true);
+
         DateTime StartDate { get; set; }
         DateTime EndDate { get; set; }
 

@@ -297,6 +297,50 @@ namespace RenvaTra.ReportEngine
                     let itmdip = p.Element("MoneyOut").IsEmpty ? 0.0m : (decimal?)p.Element("MoneyOut")
                     select (recdip ?? 0.0m) + (itmdip * -1 ?? 0.0m)).Sum();
         }
+
+        /// <summary>
+        /// The payments against orders made in the range, as the payment reports read them: one Row per
+        /// payment holding the order's Customer and the Payment (its PaymentType is the payment method's
+        /// type, e.g. Cash or Card). With byTill only payments taken at a till are given, each Row naming
+        /// the till in GroupName: the till whose routing sends that method type to the payment's account.
+        /// </summary>
+        protected static XElement PaymentRows(DateTime start, DateTime end, bool byTill)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var payments = (from p in db.Payments
+                                where p.PaymentDate >= start && p.PaymentDate <= end && p.OurRef != null
+                                join o in db.Orders on p.OurRef equals (int?)o.OrderNo
+                                select new
+                                {
+                                    p.PaymentDate, p.OurRef, p.MoneyIn, p.MoneyOut, p.PaymentAccountId,
+                                    p.PaymentMethod.PaymentMethodTypeId,
+                                    PaymentType = p.PaymentMethod.PaymentMethodType.Description,
+                                    o.Customer.Title, o.Customer.Company, o.Customer.FirstName, o.Customer.Surname
+                                }).ToList();
+                var routings = byTill
+                    ? db.TillPaymentAccountRoutings.Select(r => new { r.DestPaymentAccountId, r.PaymentMethodTypeId, r.Computer.ComputerName }).ToList()
+                    : null;
+
+                return new XElement(typeof(Report).Name,
+                    from p in payments
+                    let till = byTill ? routings.FirstOrDefault(r => r.DestPaymentAccountId == p.PaymentAccountId && r.PaymentMethodTypeId == p.PaymentMethodTypeId) : null
+                    where !byTill || till != null
+                    select new XElement("Row",
+                        byTill ? new XElement("GroupName", till.ComputerName) : null,
+                        new XElement(nameof(Customer),
+                            new XElement(nameof(Customer.Title), p.Title),
+                            new XElement(nameof(Customer.Company), p.Company),
+                            new XElement(nameof(Customer.FirstName), p.FirstName),
+                            new XElement(nameof(Customer.Surname), p.Surname)),
+                        new XElement(nameof(Payment),
+                            new XElement(nameof(Payment.PaymentDate), p.PaymentDate),
+                            new XElement(nameof(Payment.OurRef), p.OurRef),
+                            new XElement(nameof(Payment.MoneyIn), p.MoneyIn),
+                            new XElement(nameof(Payment.MoneyOut), p.MoneyOut),
+                            new XElement(nameof(Payment.PaymentType), p.PaymentType))));
+            }
+        }
         #endregion
     }
 }
