@@ -111,6 +111,57 @@ namespace RenvaTra.ReportEngine
         }
 
         /// <summary>
+        /// One row per customer with invoiced orders not yet paid: the customer and those orders, each
+        /// with its detail lines and the payments made against it.
+        /// </summary>
+        private XElement ReportData
+        {
+            get
+            {
+                using (var context = new PelviriaEntities())
+                {
+                    var orders = context.Orders
+                        .Where(o => o.Invoiced == true && o.Paid != true && o.DateInvoiced != null && o.CustomerId != null)
+                        .Select(o => new
+                        {
+                            o.CustomerId,
+                            o.Customer.Title,
+                            o.Customer.Company,
+                            o.Customer.FirstName,
+                            o.Customer.Surname,
+                            o.Customer.CreditLimit,
+                            o.OrderNo,
+                            o.DateInvoiced,
+                            PaymentDays = (int?)o.PaymentTerm.PaymentDays ?? 0,
+                            Details = o.OrderDetails.Select(od => new { od.UnitPrice, od.TaxRate, od.Qty }),
+                            Payments = context.Payments.Where(p => p.OurRef == o.OrderNo).Select(p => new { p.OurRef, p.MoneyIn, p.MoneyOut })
+                        }).ToList();
+
+                    return new XElement(typeof(Report).Name,
+                        from customer in orders.GroupBy(o => o.CustomerId)
+                        let c = customer.First()
+                        let customer_orders = customer.Select(o => new OrderData
+                        {
+                            OrderId = o.OrderNo,
+                            DateInvoiced = o.DateInvoiced,
+                            PaymentDays = o.PaymentDays,
+                            OrderDetail = o.Details.Select(od => new OrderDetailData { UnitPrice = od.UnitPrice, TaxRate = od.TaxRate, Qty = od.Qty ?? 0 }).ToList(),
+                            Payment = o.Payments.Select(p => new PaymentData { OurRef = p.OurRef, MoneyIn = p.MoneyIn, MoneyOut = p.MoneyOut }).ToList()
+                        }).ToList()
+                        select RowElement(new DebtorRow
+                        {
+                            Row = new DebtorData
+                            {
+                                Customer = new CustomerData { Title = c.Title, Company = c.Company, FirstName = c.FirstName, Surname = c.Surname, CreditLimit = c.CreditLimit },
+                                Orders = customer_orders
+                            },
+                            Orders = customer_orders
+                        }));
+                }
+            }
+        }
+
+        /// <summary>
         /// Builds one input row in the shape ReportBody reads: a Customer element followed by its
         /// Order elements.
         /// </summary>
