@@ -28,6 +28,43 @@ namespace RenvaTra.ReportEngine
             ReportXML  = ReportLoad();
         }
 
+        /// <summary>
+        /// One row per product line of the orders dated in the range, with the product's supplier,
+        /// whether the order used trade margins, and the line's prices and quantity.
+        /// </summary>
+        private XElement ReportData
+        {
+            get
+            {
+                using (var context = new PelviriaEntities())
+                {
+                    var lines = context.OrderDetails
+                        .Where(od => od.Order.DateOrdered >= StartDate && od.Order.DateOrdered <= EndDate && od.Sku != null)
+                        .Select(od => new
+                        {
+                            SupplierName = od.Product.Supplier.Name,
+                            Sku = od.Sku.Value,
+                            od.Product.Description,
+                            od.Order.UseTradeMargins,
+                            od.UnitPrice,
+                            od.BuyPrice,
+                            od.Qty
+                        }).ToList();
+
+                    return new XElement(typeof(Report).Name,
+                        from l in lines
+                        select new XElement(pn(() => Body.Group.Row),
+                            new XElement(pn(() => Supplier), l.SupplierName),
+                            new XElement(pn(() => Body.Group.Row.ProductSKU), l.Sku),
+                            new XElement(pn(() => Body.Group.Row.ProductDescription), l.Description),
+                            new XElement(pn(() => Order.UseTradeMargins), l.UseTradeMargins),
+                            new XElement(pn(() => OrderDetail.UnitPrice), l.UnitPrice ?? 0),
+                            new XElement(pn(() => OrderDetail.BuyPrice), l.BuyPrice ?? 0),
+                            new XElement(pn(() => OrderDetail.Qty), (int)(l.Qty ?? 0))));
+                }
+            }
+        }
+
         private class HeaderLayout
         {
             public DateTime StartDate;
