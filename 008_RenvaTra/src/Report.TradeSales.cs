@@ -87,6 +87,45 @@ namespace RenvaTra
                 new XElement(pn(() => Header.PrintDate), DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")),
                 new XElement(pn(() => Header.CompanyName), IXTETOR.Config.FullCompanyName())
             });
+            /// <summary>
+            /// One row per trade order (an order using trade margins) dated in the range: its customer,
+            /// and the order with its detail lines.
+            /// </summary>
+            XElement ReportData
+            {
+                get
+                {
+                    using (var context = new PelviriaEntities())
+                    {
+                        var orders = context.Orders
+                            .Where(o => o.UseTradeMargins == true && o.DateOrdered >= StartDate && o.DateOrdered <= EndDate)
+                            .Select(o => new
+                            {
+                                o.Customer.Title,
+                                o.Customer.Company,
+                                o.Customer.FirstName,
+                                o.Customer.Surname,
+                                Details = o.OrderDetails.Select(od => new { od.UnitPrice, od.TaxRate, od.Qty })
+                            }).ToList();
+
+                        return new XElement(typeof(Report).Name,
+                            from o in orders
+                            select new XElement(pn(() => Body.Row),
+                                new XElement(pn(() => Customer),
+                                    new XElement(pn(() => Customer.Title), o.Title),
+                                    new XElement(pn(() => Customer.Company), o.Company),
+                                    new XElement(pn(() => Customer.FirstName), o.FirstName),
+                                    new XElement(pn(() => Customer.Surname), o.Surname)),
+                                new XElement(pn(() => Order),
+                                    from od in o.Details
+                                    select new XElement(pn(() => OrderDetail),
+                                        new XElement(pn(() => OrderDetail.UnitPrice), od.UnitPrice),
+                                        new XElement(pn(() => OrderDetail.TaxRate), od.TaxRate),
+                                        new XElement(pn(() => OrderDetail.Qty), od.Qty)))));
+                    }
+                }
+            }
+
             XElement ReportBody() {
                 // A missing Order element or an order with no lines gives 0, so every row still
                 // gets a numeric price.
