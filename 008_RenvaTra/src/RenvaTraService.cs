@@ -8,7 +8,7 @@ namespace RenvaTra
     /// The OData service the clients talk to: the entity sets of PelviriaEntities and the service operations
     /// below, served by Program's DataServiceHost to users that Security.UserAuthentication admits.
     /// </summary>
-    public class RenvaTraService : DataService<PelviriaEntities>
+    public partial class RenvaTraService : DataService<PelviriaEntities>
     {
         public static void InitializeService(DataServiceConfiguration config)
         {
