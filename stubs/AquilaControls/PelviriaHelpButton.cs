@@ -1,5 +1,5 @@
-// Stand-in for AquilaControls.PelviriaHelpButton (AquilaControls.dll, the maker's control library, not in the first
-// commit): a small picture that opens its help page in the browser when clicked.
+// The maker's AquilaControls library (AquilaControls.PelviriaHelpButton), not in the first commit; written from its
+// callers: a small picture that opens its help page in the browser when clicked.
 using System;
 using System.Diagnostics;
 using System.Windows.Forms;
