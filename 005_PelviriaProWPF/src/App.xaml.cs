@@ -3,7 +3,6 @@
 using System.Resources;
 using System.Windows;
 using System.Windows.Threading;
-using Pelviria.Pro.WPF.Logging;
 using Unity;
 using System.Threading;
 

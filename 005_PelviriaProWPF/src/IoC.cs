@@ -78,7 +78,6 @@ using Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails;
 using Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Receiver;
 using Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Status;
 using Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting;
-using Pelviria.Pro.WPF.ViewModels.Reports.Viewer;
 using Pelviria.Pro.WPF.ViewModels.Suppliers;
 using Pelviria.Pro.WPF.Views.Orders.OrderEditor;
 using Pelviria.Pro.WPF.Views.ViewFactory;

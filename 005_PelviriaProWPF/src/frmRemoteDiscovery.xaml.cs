@@ -8,8 +8,6 @@ using System.Windows.Controls;
 using System.Windows.Input;
 using System.Windows.Navigation;
 using System.Windows.Threading;
-using Pelviria.CloudDiscoveryService;
-using Pelviria.CloudDiscoveryServerProxy;
 using IXTETOR;
 using Pelviria.Pro.WPF.Security;
 

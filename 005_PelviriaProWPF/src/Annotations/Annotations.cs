@@ -44,4 +44,20 @@ namespace Pelviria.Pro.WPF.Annotations
         /// </summary>
         UpdatedContent = ModifyExistingContent | 4
     }
+
+    /// <summary>
+    /// Marks the method that raises PropertyChanged for the property whose name it is given.
+    /// </summary>
+    [AttributeUsage(AttributeTargets.Method)]
+    public sealed class NotifyPropertyChangedInvocatorAttribute : Attribute
+    {
+    }
+
+    /// <summary>
+    /// Marks a method that stops the program when its condition fails.
+    /// </summary>
+    [AttributeUsage(AttributeTargets.Method)]
+    public sealed class AssertionMethodAttribute : Attribute
+    {
+    }
 }

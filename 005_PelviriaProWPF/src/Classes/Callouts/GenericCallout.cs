@@ -2,7 +2,6 @@ using System.Reflection;
 using System.Windows;
 using System.Windows.Media;
 using System.Windows.Media.Animation;
-using Pelviria.Pro.WPF.ViewModel;
 using Telerik.Windows.Controls;
 using Unity;
 

@@ -1,7 +1,6 @@
 using IXTETOR;
 using IXTETOR.db;
 using IXTETOR.DAL.Interfaces;
-using Pelviria.Shared.Statuses.Statuses;
 using System;
 
 namespace Pelviria.Pro.WPF.Classes.Finance

@@ -1,4 +1,3 @@
-using Pelviria.Pro.WPF.Views.Suppliers;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Unity;
 

@@ -1,5 +1,4 @@
 using System.Windows;
-using Pelviria.Pro.WPF.ViewModels.SalesOrder;
 
 namespace Pelviria.Pro.WPF.Dialogues.OrdersAndQuotes
 {

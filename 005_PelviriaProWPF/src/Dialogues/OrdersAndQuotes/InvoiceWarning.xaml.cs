@@ -1,6 +1,5 @@
 using System.Windows;
 using System.Windows.Controls;
-using Pelviria.Pro.WPF.ViewModels.SalesOrder;
 
 namespace Pelviria.Pro.WPF.Dialogues.OrdersAndQuotes
 {

@@ -10,8 +10,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Data;
 using Pelviria.Pro.WPF.Annotations;
-using Pelviria.Pro.WPF.ECommerce;
-using Pelviria.Pro.WPF.ViewModels.ECommerce.eBay;
 using Pelviria.Ebay;
 using Pelviria.Ebay.Common;
 using static Pelviria.Ebay.Common.Config;
@@ -22,6 +20,7 @@ using ConfigProperties = Pelviria.Ebay.Common.Config;
 using MessageBox = System.Windows.Forms.MessageBox;
 using MessageBoxButtons = System.Windows.Forms.MessageBoxButtons;
 using MessageBoxIcon = System.Windows.Forms.MessageBoxIcon;
+using Pelviria.Pro.WPF.ECommerce;
 
 namespace Pelviria.Pro.WPF.ViewModels.ECommerce
 {

@@ -5,13 +5,12 @@ using System.Runtime.CompilerServices;
 using System.Threading.Tasks;
 using IXTETOR;
 using Pelviria.Pro.WPF.Annotations;
-using Pelviria.Pro.WPF.ECommerce;
-using Pelviria.Shared.Misc.Notifications.Encapsulators;
 using Pelviria.WebServices.Ebay.Config.Proxy;
 using System.Windows.Media;
 using System.ComponentModel;
 
 using System.Web;
+using Pelviria.Pro.WPF.ECommerce;
 
 namespace Pelviria.Pro.WPF.ViewModels.ECommerce
 {

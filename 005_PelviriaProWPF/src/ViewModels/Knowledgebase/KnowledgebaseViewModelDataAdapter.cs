@@ -10,6 +10,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Knowledgebase
     /// </summary>
     public class KnowledgebaseViewModelDataAdapter : IKnowledgebaseViewModelDataAdapter<KnowledgebaseViewModel>
     {
+        public void LoadDataFromModel(KnowledgebaseViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+
         private const string NoArticlesFound =
             "<b><span style='font-family: Arial, Helvetica, sans-serif; color:#666;'>No articles found</span></b>";
 

@@ -61,7 +61,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
             // the actual DataTable   and update them on the grid at the same time
             foreach (DataRow dr in ProductsDataTable.Rows)
                 if (dr.RowState != DataRowState.Deleted)
-                    if ((int)dr["StatusId"] != (int)OrderDetailStatus.Delivered
+                    if ((int)dr["StatusId"] != (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered
                         && (int)dr["StatusId"] != 7)
                     {
                         // The original status is recorded before it is overwritten, so a back-out
@@ -69,9 +69,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
                         OrderDetailStatusChangeTracker.AddOrderDetailStatusChange((int)dr["OrderDetailsId"],
                             (int)dr["StatusId"]);
 
-                        dr["StatusId"] = (int)OrderDetailStatus.Delivered;
+                        dr["StatusId"] = (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered;
 
-                        IXTETOR.Orders.OrderDetails.UpdateStatus((int)dr["OrderDetailsId"], (int)OrderDetailStatus.Delivered);
+                        IXTETOR.Orders.OrderDetails.UpdateStatus((int)dr["OrderDetailsId"], (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered);
 
                         #region Adjust Stock Level
 
@@ -144,7 +144,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
         public bool AnyProductsHaveBeenDelivered()
         {
             return ProductsDataGridView.Rows.Cast<DataGridViewRow>()
-                               .Any(row => (int)row.Cells["StatusId"].Value == (int)OrderDetailStatus.Delivered);
+                               .Any(row => (int)row.Cells["StatusId"].Value == (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered);
         }
 
         /// <summary>
@@ -155,7 +155,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
             foreach (DataGridViewRow Row in ProductsDataGridView.Rows)
                 switch ((int)Row.Cells["StatusId"].Value)
                 {
-                    case (int)OrderDetailStatus.Delivered:
+                    case (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered:
                         break; //These are ok
                     case 7:
                         break; //These are ok
@@ -382,7 +382,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
                 DataGridViewComboBoxEditingControl control = (DataGridViewComboBoxEditingControl)ProductsDataGridView.EditingControl;
 
                 //check if manual status update or normal
-                const int deliveredStatusId = (int)OrderDetailStatus.Delivered;
+                const int deliveredStatusId = (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered;
                 int statusIdAsInteger = 0;
 
                 //if integer then its manual
@@ -394,7 +394,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
                 return (status.StatusId == deliveredStatusId);
             }
             else
-                return (int)Row.Cells["StatusId"].Value == (int)OrderDetailStatus.Delivered;
+                return (int)Row.Cells["StatusId"].Value == (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered;
         }
 
         /// <summary>

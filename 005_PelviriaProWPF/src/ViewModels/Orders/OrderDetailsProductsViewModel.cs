@@ -4,7 +4,6 @@ using System.Data;
 using System.Windows.Forms;
 using IXTETOR;
 using IXTETOR.db;
-using IXTETOR.Messaging.Logic;
 using static IXTETOR.Config.Products;
 using static IXTETOR.Orders.OrderDetails;
 using static IXTETOR.Products;

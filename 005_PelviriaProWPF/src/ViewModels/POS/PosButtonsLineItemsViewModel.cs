@@ -1,7 +1,6 @@
 using System.Collections.ObjectModel;
 using System.Threading.Tasks;
 using IXTETOR.db;
-using Pelviria.NotificationLogger;
 using Pelviria.WPF.Framework.Validation;
 using Pelviria.WPF.Framework.ViewModels;
 using Order = IXTETOR.db.Order;

@@ -1,7 +1,6 @@
 using System.Collections.ObjectModel;
 using System.Threading.Tasks;
 using System.Windows.Input;
-using Pelviria.NotificationLogger;
 using Pelviria.WPF.Framework.Commands;
 using Pelviria.WPF.Framework.Validation;
 using Pelviria.WPF.Framework.ViewModels;

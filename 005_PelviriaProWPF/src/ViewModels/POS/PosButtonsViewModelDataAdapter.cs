@@ -1,5 +1,4 @@
 using IXTETOR.DAL.Interfaces;
-using Pelviria.NotificationLogger;
 using System.Collections.ObjectModel;
 using System.Threading;
 using static Pelviria.Pro.WPF.ViewModels.POS.PosButtonsViewModel;

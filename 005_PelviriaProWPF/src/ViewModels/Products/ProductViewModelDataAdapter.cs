@@ -7,6 +7,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Products
 {
     public class ProductViewModelDataAdapter : IProductsViewModelDataAdapter<ProductViewModel>
     {
+        public void LoadDataFromModel(ProductViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        // No lookup lists to load.
+        public void LoadLookupData(ProductViewModel viewModel)
+        {
+        }
+        public void LoadRecordData(ProductViewModel viewModel) => LoadDataFromModel(viewModel);
+
         private readonly IProductsDynamic _productsDynamic;
 
         public ProductViewModelDataAdapter(IProductsDynamic productsDynamic)

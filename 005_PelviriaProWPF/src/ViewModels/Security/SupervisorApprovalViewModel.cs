@@ -1,7 +1,6 @@
 using IXTETOR;
 using IXTETOR.DAL;
 using IXTETOR.DAL.Interfaces;
-using Pelviria.Pro.WPF.Views.Security;
 using Pelviria.WPF.Framework.Notifications;
 
 namespace Pelviria.Pro.WPF.ViewModels.Security

@@ -8,7 +8,6 @@ using System.Windows.Navigation;
 using IXTETOR;
 using IXTETOR.db;
 using IXTETOR.Web;
-using Pelviria.CloudDiscoveryService;
 using Unity;
 
 namespace Pelviria.Pro.WPF.Views.Connections

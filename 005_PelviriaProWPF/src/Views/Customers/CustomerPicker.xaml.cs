@@ -1,5 +1,4 @@
 using Pelviria.Pro.WPF.Classes;
-using Pelviria.Pro.WPF.ViewModels.Customers;
 using System;
 using System.Windows;
 using System.Windows.Controls;

@@ -10,22 +10,17 @@ using IXTETOR;
 using IXTETOR.db;
 using static IXTETOR.ECommerce;
 using static IXTETOR.Security;
-using IXTETOR.Shared;
-using IXTETOR.Shared.enums;
 using IXTETOR.Web;
 using Pelviria.Ebay;
-using Pelviria.Pro.WPF.ECommerce;
-using Pelviria.Pro.WPF.Licensing;
 using Pelviria.Pro.WPF.ViewModels.ECommerce;
 using Pelviria.Shared;
-using Pelviria.Shared.enums;
 using Pelviria.Shared.Licensing;
-using Pelviria.Shared.Licensing.SubscriptionTypes;
 using Pelviria.WebServices.Ebay.Config.Proxy;
 using Unity;
 using Pelviria.Ebay.Common;
 using Config = Pelviria.WebServices.Ebay.Config.Proxy.Config;
 using EbayConfig = Pelviria.Ebay.Common.Config;
+using Pelviria.Pro.WPF.ECommerce;
 
 namespace Pelviria.Pro.WPF.Views.Ecommerce
 {

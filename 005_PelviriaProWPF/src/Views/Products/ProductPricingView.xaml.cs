@@ -1,7 +1,6 @@
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
-using Pelviria.Pro.WPF.Helpers;
 using Pelviria.Pro.WPF.ViewModels.Products.Pricing;
 using Pelviria.Shared;
 

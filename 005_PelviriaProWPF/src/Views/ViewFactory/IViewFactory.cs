@@ -3,9 +3,7 @@ using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Orders.Order;
 using Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails;
 using Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting;
-using Pelviria.Pro.WPF.Views.About;
 using Pelviria.Pro.WPF.Views.Connections;
-using Pelviria.Pro.WPF.Views.Customers.Details;
 using Pelviria.Pro.WPF.Views.Debugging;
 using Pelviria.Pro.WPF.Views.Finance.Accounts;
 using Pelviria.Pro.WPF.Views.Finance.PaymentPlans;
@@ -16,7 +14,6 @@ using Pelviria.Pro.WPF.Views.Generic;
 using Pelviria.Pro.WPF.Views.Knowledgebase;
 using Pelviria.Pro.WPF.Views.Orders;
 using Pelviria.Pro.WPF.Views.Orders.OrderEditor;
-using Pelviria.Pro.WPF.Views.Orders.OrderEditor.AutoStockControl;
 using Pelviria.Pro.WPF.Views.Orders.OrderEditor.PurchaseBrowser;
 using Pelviria.Pro.WPF.Views.Orders.OrderEditor.StockControl;
 using Pelviria.Pro.WPF.Views.Orders.OrderEditor.StateQtyReducer;
@@ -32,30 +29,19 @@ using Pelviria.Pro.WPF.Views.Generic.QtyPrompter;
 using Pelviria.Pro.WPF.Views.Purchases.PurchaseEditor;
 using Pelviria.Pro.WPF.Views.Reports.ProductReporting;
 using Pelviria.Pro.WPF.Views.Reports.Viewer;
-using Pelviria.Pro.WPF.Views.Security;
-using Pelviria.Pro.WPF.Views.Suppliers;
 using IXTETOR.db;
 using static IXTETOR.Products.Info.Images;
 using System.Collections.Generic;
 using System.Windows.Forms;
 using Pelviria.Pro.WPF.Views.Generic.ConstantTotaliser;
-using Pelviria.Pro.WPF.Views.Products.Profiling;
 using System.Windows;
 using Pelviria.Pro.WPF.ViewModels.Generic.ConstantTotaliser;
-using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StateTransitionAnalysisViewModel;
-using Pelviria.Pro.WPF.Views.Orders.OrderEditor.StateTransitionAnalysis;
-using Pelviria.Pro.WPF.Views.Products.Pricing;
-using Pelviria.Pro.WPF.Views.Products.ProductProfilingAudit;
-using Pelviria.Pro.WPF.Views.Products.Profiling.VatTracking;
 using Pelviria.WPF.Framework.Views;
 using mshtml;
-using Pelviria.Pro.WPF.Views.Products.SagePastransactions;
 using Pelviria.Pro.WPF.Views.Purchases.Receiver;
 using IXTETOR.Data.Orders;
-using Pelviria.WinForms.Customers;
 using Pelviria.WinForms.Products;
 using Pelviria.WinForms;
-using Pelviria.WinForms.Purchases;
 using static Pelviria.Shared.Orders;
 using static Pelviria.Shared.Purchases;
 using static Pelviria.Shared.View;
@@ -213,7 +199,7 @@ namespace Pelviria.Pro.WPF.Views.ViewFactory
 
         StateQtyReducerView CreateStateQtyReducerView(string description, int currentQty, int targetQty, IStateQtyCollection stateQtyCollection);
 
-        OrderDetailPurchasesView CreateOrderDetailPurchasesView(int orderDetailsId, PurchaseStatus purchaseStatus, int winFormOwnerHandle);
+        OrderDetailPurchasesView CreateOrderDetailPurchasesView(int orderDetailsId, Pelviria.Shared.Purchases.PurchaseStatus purchaseStatus, int winFormOwnerHandle);
 
         OrderPickerByAssemblyVersionView CreateOrderPickerByAssemblyVersionView(int assemblyId, int winFormOwnerHandle = 0);
 

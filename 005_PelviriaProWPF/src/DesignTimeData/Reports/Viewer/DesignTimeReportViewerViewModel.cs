@@ -1,4 +1,3 @@
-using Pelviria.Pro.WPF.ViewModels.Reports.Viewer;
 
 namespace Pelviria.Pro.WPF.DesignTimeData.Reports.Viewer
 {

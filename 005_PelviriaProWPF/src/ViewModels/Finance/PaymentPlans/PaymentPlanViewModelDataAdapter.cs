@@ -1,7 +1,6 @@
 #region
 
 using Pelviria.Pro.WPF.Classes;
-using Pelviria.Shared.Helpers;
 using IXTETOR.DAL;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.db;
@@ -17,6 +16,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
     /// </summary>
     public class PaymentPlanViewModelDataAdapter : IPaymentPlanViewModelDataAdapter<PaymentPlanViewModel>
     {
+        public void LoadDataFromModel(PaymentPlanViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+
         private readonly IPaymentPlans _paymentPlansModel;
         private readonly IInstalments _instalmentsModel;
 

@@ -17,6 +17,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
     /// </summary>
     public class ReconciliationNewEditViewModelDataAdapter : IReconciliationNewEditViewModelDataAdapter<ReconciliationNewEditViewModel>
     {
+        public void LoadDataFromModel(ReconciliationNewEditViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+
         private readonly IXTETOR.DAL.Interfaces.IReconciliation _reconciliationModel;
         private readonly IAccounts _accountsModel;
         private readonly IPayments _paymentsModel;

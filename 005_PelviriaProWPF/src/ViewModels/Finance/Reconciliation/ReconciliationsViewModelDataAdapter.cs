@@ -7,7 +7,6 @@ using IXTETOR.DAL.Interfaces;
 using IXTETOR.db;
 using Pelviria.Pro.WPF.Classes.Finance;
 using Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation.Interfaces;
-using Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation.Messaging;
 using Pelviria.Pro.WPF.Views.Finance;
 using Pelviria.WPF.Framework.Commands;
 using Pelviria.WPF.Framework.ViewModels;

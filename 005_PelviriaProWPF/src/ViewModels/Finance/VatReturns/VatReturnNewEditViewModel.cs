@@ -6,7 +6,6 @@ using System.ComponentModel.DataAnnotations;
 using System.Diagnostics;
 using System.Threading.Tasks;
 using System.Windows.Input;
-using Pelviria.DataAccess.Exceptions;
 using Pelviria.Hmrc;
 using Pelviria.MessageBus;
 using Pelviria.Pro.WPF.Classes.Export.CSV.Interfaces;

@@ -2,8 +2,6 @@ using System.Collections.Generic;
 using System.Diagnostics;
 using System.Threading;
 using System.Threading.Tasks;
-using Pelviria.DataAccess;
-using Pelviria.DataAccess.Db;
 using Pelviria.Hmrc;
 using Pelviria.Hmrc.SecurityHeaders;
 using Pelviria.Pro.WPF.ViewModels.Finance.VatReturns.Interfaces;

@@ -2,8 +2,6 @@ using System.Collections.ObjectModel;
 using System.Linq;
 using System.Threading.Tasks;
 using System.Windows.Input;
-using Pelviria.DataAccess;
-using Pelviria.DataAccess.Db;
 using Pelviria.MessageBus;
 using Pelviria.Pro.WPF.Classes.Finance;
 using Pelviria.Pro.WPF.Views.ViewFactory;

@@ -1,8 +1,6 @@
 using System.Collections.ObjectModel;
 using System.Linq;
 using System.Threading;
-using Pelviria.DataAccess;
-using Pelviria.DataAccess.Db;
 using Pelviria.Pro.WPF.ViewModels.Finance.VatReturns.Interfaces;
 using IXTETOR.DAL.Interfaces;
 

@@ -1,7 +1,6 @@
 using System.Threading;
 using System.Threading.Tasks;
 using System.Windows.Input;
-using Pelviria.DataAccess;
 using Pelviria.Hmrc;
 using Pelviria.WPF.Framework.Commands;
 using Pelviria.WPF.Framework.Notifications;

@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Threading.Tasks;
 using Pelviria.MessageBus;
-using Pelviria.Pro.WPF.ViewModels.Generic.FilterCombo;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Pelviria.WPF.Framework.Commands;
 using Pelviria.WPF.Framework.Notifications;

@@ -324,13 +324,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
 
         public void ShowOpenPurchases()
         {
-            var view = _viewFactory.CreateOrderDetailPurchasesView(Id, PurchaseStatus.OPEN, WinFormOwnerHandle);
+            var view = _viewFactory.CreateOrderDetailPurchasesView(Id, Pelviria.Shared.Purchases.PurchaseStatus.InProgress, WinFormOwnerHandle);
             view.Show();
         }
 
         public void ShowOnOrderPurchases()
         {
-            var view = _viewFactory.CreateOrderDetailPurchasesView(Id, PurchaseStatus.ON_ORDER, WinFormOwnerHandle);
+            var view = _viewFactory.CreateOrderDetailPurchasesView(Id, Pelviria.Shared.Purchases.PurchaseStatus.OnOrder, WinFormOwnerHandle);
             view.Show();
         }
         

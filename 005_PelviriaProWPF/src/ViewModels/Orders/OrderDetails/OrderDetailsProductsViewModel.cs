@@ -17,11 +17,9 @@ using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Differ;
 using Pelviria.Pro.WPF.Views.Products.ProductPickerLite;
 using Pelviria.Pro.WPF.ViewModels.Generic;
-using Pelviria.Pro.WPF.Views.Products.ProductEditor;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using static Pelviria.Shared.Orders;
 using Pelviria.WPF.Framework;
-using Pelviria.WPF.Framework.Messaging;
 using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.Validation;
 

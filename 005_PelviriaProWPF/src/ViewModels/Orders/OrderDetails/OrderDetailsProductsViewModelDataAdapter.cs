@@ -8,10 +8,8 @@ using Pelviria.Pro.WPF.ViewModels.Generic;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.LineStatus.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine;
-using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Validation;
-using Pelviria.Shared.Extensions;
 using static Pelviria.Shared.Orders;
 using Pelviria.WPF.Framework.Notifications;
 using System;
@@ -28,6 +26,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
     /// </summary>
     public class OrderDetailsProductsViewModelDataAdapter : IOrderDetailsProductsViewModelDataAdapter<OrderDetailsProductsViewModel>
     {
+        public void LoadDataFromModel(OrderDetailsProductsViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        public void LoadRecordData(OrderDetailsProductsViewModel viewModel) => LoadDataFromModel(viewModel);
+
         public OrderDetailsProductsViewModelDataAdapter( IOrdersDynamic ordersDynamic,
                                                         ITaxDynamic taxDynamic,
                                                         IProductsDynamic productsDynamic,

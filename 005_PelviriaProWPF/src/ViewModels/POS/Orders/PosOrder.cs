@@ -6,7 +6,6 @@ using System.Runtime.CompilerServices;
 using IXTETOR.DAL.Interfaces;
 using IXTETOR.db;
 using static IXTETOR.Orders;
-using Pelviria.NotificationLogger;
 using Pelviria.Pro.WPF.ViewModels.Orders.Order;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails;
 using static IXTETOR.Config.Finance;

@@ -1,6 +1,5 @@
 using System.Collections.ObjectModel;
 using System.Threading.Tasks;
-using Pelviria.NotificationLogger;
 using Pelviria.WPF.Framework.Validation;
 using Pelviria.WPF.Framework.ViewModels;
 

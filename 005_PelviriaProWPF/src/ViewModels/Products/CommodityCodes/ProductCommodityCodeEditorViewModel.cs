@@ -3,7 +3,6 @@ using System.ComponentModel.DataAnnotations;
 using System.Threading.Tasks;
 using Pelviria.MessageBus;
 using Pelviria.Pro.WPF.Views.ViewFactory;
-using Pelviria.WPF.Framework.Attributes;
 using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.Validation;
 using Pelviria.WPF.Framework.ViewModels;

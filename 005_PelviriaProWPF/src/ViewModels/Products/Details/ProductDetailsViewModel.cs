@@ -8,7 +8,6 @@ using Pelviria.MessageBus;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Pelviria.User;
 using Pelviria.WinForms;
-using Pelviria.WPF.Framework.Attributes;
 using Pelviria.WPF.Framework.Commands;
 using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.Validation;

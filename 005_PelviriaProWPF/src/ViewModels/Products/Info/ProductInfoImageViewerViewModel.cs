@@ -1,6 +1,5 @@
 using System.IO;
 using System.Windows.Media.Imaging;
-using Pelviria.WPF.Framework.Imaging;
 using Pelviria.WPF.Framework.Validation;
 using Pelviria.WPF.Framework.ViewModels;
 using Telerik.Windows.Media.Imaging;

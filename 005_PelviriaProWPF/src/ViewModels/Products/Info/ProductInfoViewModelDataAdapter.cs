@@ -13,6 +13,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info
     /// </summary>
     public class ProductInfoViewModelDataAdapter : IProductInfoViewModelDataAdapter<ProductInfoViewModel>
     {
+        public void LoadDataFromModel(ProductInfoViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        // No lookup lists to load.
+        public void LoadLookupData(ProductInfoViewModel viewModel)
+        {
+        }
+        public void LoadRecordData(ProductInfoViewModel viewModel) => LoadDataFromModel(viewModel);
+
         private readonly IProductsDynamic _productsDynamic;
         private readonly IImaging _imaging;
         private readonly IConfigDynamic _configDynamic;

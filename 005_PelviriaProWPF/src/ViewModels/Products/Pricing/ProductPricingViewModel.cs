@@ -103,7 +103,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Pricing
             PriceHasChanges = true;
         }
         
-        public class AssemblyVersionWithDefault : Assembly
+        public class AssemblyVersionWithDefault : IXTETOR.db.Assembly
         {
             public bool IsDefault { get; set; }
         }

@@ -4,7 +4,6 @@ using System.Runtime.CompilerServices;
 using System.Windows.Input;
 using IXTETOR.db;
 using Pelviria.Pro.WPF.Annotations;
-using Pelviria.Pro.WPF.Properties;
 using Pelviria.Pro.WPF.Views.Orders.OrderEditor;
 using Pelviria.WPF.Framework.Commands;
 

@@ -1,7 +1,6 @@
 using IXTETOR.db;
 using static IXTETOR.DAL.TaxDynamic;
 using Pelviria.MessageBus;
-using Pelviria.Pro.WPF.EDADAL;
 using Pelviria.Pro.WPF.ViewModels.Generic.ConstantTotaliser;
 using Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Receiver;
 using Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Status;
@@ -73,7 +72,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails
             _viewModelDataAdapter.LoadLookupData(this);
 
             // A purchase with no status is treated as awaiting authorisation.
-            StatusStateMachine = purchaseStatusStateMachineFactory.GetPurchaseStatusStateMachine(this, Purchase.PurchaseStatusId ?? (int)PurchaseStatus.PurchaseStatuses.AWAITINGAUTHORISATION);
+            StatusStateMachine = purchaseStatusStateMachineFactory.GetPurchaseStatusStateMachine(this, Purchase.PurchaseStatusId ?? (int)Pelviria.Shared.Purchases.PurchaseStatus.InProgress);
             LoadDataFromModel();
             
             // Raised once after loading so listeners can compute the initial totals.
@@ -338,7 +337,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails
         /// Authorised and received purchases are read-only; all other statuses, including none, are
         /// editable.
         /// </summary>
-        public bool IsReadOnly => Purchase.PurchaseStatusId == (int)PurchaseStatus.PurchaseStatuses.AUTHORISED || Purchase.PurchaseStatusId == (int)PurchaseStatus.PurchaseStatuses.RECEIVED;
+        public bool IsReadOnly => Purchase.PurchaseStatusId == (int)Pelviria.Shared.Purchases.PurchaseStatus.OnOrder || Purchase.PurchaseStatusId == (int)Pelviria.Shared.Purchases.PurchaseStatus.Received;
 
         #endregion
 

@@ -17,6 +17,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails
         IPurchaseDetailsProductsViewModelDataAdapter<PurchaseDetailsProductsViewModel>
 
     {
+        public void LoadDataFromModel(PurchaseDetailsProductsViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        public void LoadRecordData(PurchaseDetailsProductsViewModel viewModel) => LoadDataFromModel(viewModel);
+
         private readonly IPurchasesDynamic _purchasesDynamic;
         private readonly ITaxDynamic _taxDynamic;
         private readonly IProductsDynamic _productsDynamic;

@@ -1,12 +1,11 @@
 namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
 {
     using Pro.WPF.ViewModels.Debugging;
-    using Pro.WPF.ViewModels.Reports.History;
     using Pro.WPF.Views.ViewFactory;
     using Pelviria.WPF.Framework.Commands;
     using Pelviria.WPF.Framework.ViewModels;
     using Shared;
-    using Shared.View;
+    using static Shared.View;
     using Classes.Execution;
     using System;
     using System.Collections.Generic;

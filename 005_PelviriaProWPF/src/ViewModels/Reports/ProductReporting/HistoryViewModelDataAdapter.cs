@@ -4,7 +4,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
     using IXTETOR.DAL;
     using IXTETOR.DAL.Interfaces;
     using Shared;
-    using Shared.View;
+    using static Shared.View;
     using System;
     using System.Threading;
     using System.Threading.Tasks;
@@ -16,6 +16,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
     /// </summary>
     public class HistoryViewModelDataAdapter : IReportViewModelDataAdapter<ProductSalesReportViewModel>
     {
+        public void LoadDataFromModel(ProductSalesReportViewModel viewModel) => LoadDataFromModel(viewModel, System.Threading.CancellationToken.None);
+        public void LoadRecordData(ProductSalesReportViewModel viewModel) => LoadDataFromModel(viewModel);
+        // Nothing is edited here, so there is nothing to save.
+        public void SaveDataToModel(ProductSalesReportViewModel viewModel)
+        {
+        }
+
         private readonly IPelviriaUser _pelviriaUser;
         private readonly IListViewsDynamic _listViewsDynamic;
         private readonly IReportsProductSalesHistory _productSalesHistory;

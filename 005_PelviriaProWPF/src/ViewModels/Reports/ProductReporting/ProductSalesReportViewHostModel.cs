@@ -1,7 +1,7 @@
 namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
 {
     using Shared;
-    using Shared.View;
+    using static Shared.View;
     using Pelviria.WPF.Framework.Commands;
 
     /// <summary>

@@ -16,6 +16,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
     /// </summary>
     public class ProductSalesReportViewModelDataAdapter : IReportViewModelDataAdapter<ProductSalesReportViewModel>
     {
+        public void LoadDataFromModel(ProductSalesReportViewModel viewModel) => LoadDataFromModel(viewModel, System.Threading.CancellationToken.None);
+        public void LoadRecordData(ProductSalesReportViewModel viewModel) => LoadDataFromModel(viewModel);
+        // Nothing is edited here, so there is nothing to save.
+        public void SaveDataToModel(ProductSalesReportViewModel viewModel)
+        {
+        }
+
         private readonly IPelviriaUser _pelviriaUser;
         private readonly IListViewsDynamic _listViewsDynamic;
         private readonly IReportsProductSalesHistory _productSalesHistory;

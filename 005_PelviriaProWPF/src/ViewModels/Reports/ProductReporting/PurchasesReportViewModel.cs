@@ -4,9 +4,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
     using Pro.WPF.Views.ViewFactory;
     using Pelviria.WPF.Framework.Commands;
     using Pelviria.WPF.Framework.ViewModels;
-    using IXTETOR.DAL.ReportsPurchaseHistory;
+    using static IXTETOR.DAL.ReportsPurchaseHistory;
     using Shared;
-    using Shared.View;
+    using static Shared.View;
     using Classes.Execution;
     using System;
     using System.Collections.Generic;

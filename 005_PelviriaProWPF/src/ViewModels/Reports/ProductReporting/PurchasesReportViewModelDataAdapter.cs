@@ -15,6 +15,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
     /// </summary>
     public class PurchasesReportViewModelDataAdapter : IReportViewModelDataAdapter<PurchasesReportViewModel>
     {
+        public void LoadDataFromModel(PurchasesReportViewModel viewModel) => LoadDataFromModel(viewModel, System.Threading.CancellationToken.None);
+        public void LoadRecordData(PurchasesReportViewModel viewModel) => LoadDataFromModel(viewModel);
+        // Nothing is edited here, so there is nothing to save.
+        public void SaveDataToModel(PurchasesReportViewModel viewModel)
+        {
+        }
+
         private readonly IPelviriaUser _pelviriaUser;
         private readonly IListViewsDynamic _listViewsDynamic;
         private readonly IReportsPurchaseHistory _purchasesHistory;

@@ -2,7 +2,6 @@ using System;
 using System.Globalization;
 using System.Linq;
 using System.Windows;
-using Pelviria.Pro.WPF.Themes;
 using Pelviria.Pro.WPF.ViewModels.Products.Info.Editor;
 using Pelviria.Pro.WPF.Views.TelerikCustom;
 using Telerik.Windows.Controls;

@@ -7,8 +7,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Forms.Integration;
 using System.Windows.Media;
-using Pelviria.Pro.WPF.ViewModels.Reports.Viewer;
-using Pelviria.Pro.WPF.Views.Base;
 using Pelviria.User;
 using Telerik.Windows.Controls.RichTextBoxUI.Dialogs;
 using Telerik.Windows.Documents.FormatProviders;

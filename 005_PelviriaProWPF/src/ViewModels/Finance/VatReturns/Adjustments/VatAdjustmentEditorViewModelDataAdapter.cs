@@ -9,6 +9,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.VatReturns.Adjustments
 {
     public class VatAdjustmentEditorViewModelDataAdapter : IVatAdjustmentEditorViewModelDataAdapter<VatAdjustmentEditorViewModel>
     {
+        public void LoadDataFromModel(VatAdjustmentEditorViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        public void LoadRecordData(VatAdjustmentEditorViewModel viewModel) => LoadDataFromModel(viewModel);
+
         #region Private Fields
 
         private readonly ITaxDynamic _taxModel;

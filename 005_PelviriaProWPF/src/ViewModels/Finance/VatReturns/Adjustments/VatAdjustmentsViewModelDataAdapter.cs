@@ -6,6 +6,17 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.VatReturns.Adjustments
 {
     public class VatAdjustmentsViewModelDataAdapter : IVatAdjustmentsViewModelDataAdapter<VatAdjustmentsViewModel>
     {
+        public void LoadDataFromModel(VatAdjustmentsViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        // No lookup lists to load.
+        public void LoadLookupData(VatAdjustmentsViewModel viewModel)
+        {
+        }
+        public void LoadRecordData(VatAdjustmentsViewModel viewModel) => LoadDataFromModel(viewModel);
+        // Nothing is edited here, so there is nothing to save.
+        public void SaveDataToModel(VatAdjustmentsViewModel viewModel)
+        {
+        }
+
         #region Private Fields
 
         private readonly ITaxDynamic _taxModel;

@@ -10,6 +10,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.Order.Reallocator
     /// </summary>
     public class StockReallocatorViewModelDataAdapter : IStockReallocatorViewModelDataAdapter<StockReallocatorViewModel>
     {
+        public void LoadDataFromModel(StockReallocatorViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        // No lookup lists to load.
+        public void LoadLookupData(StockReallocatorViewModel viewModel)
+        {
+        }
+        public void LoadRecordData(StockReallocatorViewModel viewModel) => LoadDataFromModel(viewModel);
+
         private readonly IOrdersDynamic _ordersDynamic;
 
         public StockReallocatorViewModelDataAdapter(IOrdersDynamic ordersDynamic)

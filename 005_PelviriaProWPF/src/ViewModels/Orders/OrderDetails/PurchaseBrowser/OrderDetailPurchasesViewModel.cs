@@ -6,7 +6,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.PurchaseBrowser
     using IXTETOR.Data.Orders;
     using Pelviria.MessageBus;
     using Pelviria.Pro.WPF.Views.ViewFactory;
-    using Pelviria.Shared.Purchases;
+    using static Pelviria.Shared.Purchases;
     using Pelviria.WPF.Framework.Commands;
     using Pelviria.WPF.Framework.Notifications;
     using Pelviria.WPF.Framework.Validation;

@@ -5,6 +5,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.PurchaseBrowser
 {
     public class OrderDetailPurchasesViewModelDataAdapter : IOrderDetailPurchasesViewModelDataAdapter<OrderDetailPurchasesViewModel>
     {
+        public void LoadDataFromModel(OrderDetailPurchasesViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        // No lookup lists to load.
+        public void LoadLookupData(OrderDetailPurchasesViewModel viewModel)
+        {
+        }
+        public void LoadRecordData(OrderDetailPurchasesViewModel viewModel) => LoadDataFromModel(viewModel);
+
         private readonly IPurchasesDynamic _purchasesDynamic;
 
         public OrderDetailPurchasesViewModelDataAdapter(IPurchasesDynamic purchasesDynamic)

@@ -91,5 +91,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl
 
     public partial class AutoStockControlViewModelDataAdapter : IAutoStockControlViewModelDataAdapter<AutoStockControlViewModel> 
     {
+        // The changes come with the view model; there is nothing further to load.
+        public void LoadDataFromModel(AutoStockControlViewModel viewModel)
+        {
+        }
     }
 }

@@ -4,6 +4,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info.Editor
 {
     public class HtmlEditorViewModelDataAdapter : IHtmlEditorViewModelDataAdapter<HtmlEditorViewModel>
     {
+        public void LoadDataFromModel(HtmlEditorViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        // No lookup lists to load.
+        public void LoadLookupData(HtmlEditorViewModel viewModel)
+        {
+        }
+        public void LoadRecordData(HtmlEditorViewModel viewModel) => LoadDataFromModel(viewModel);
+
         private readonly IProductInfoHtmlBuilder _htmlBuilder;
         private readonly IConfigDynamic _configDynamic;
 

@@ -5,6 +5,17 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info.Editor
 {
     public class ProductInfoEditorViewModelDataAdapter : IProductInfoEditorViewModelDataAdapter<ProductInfoEditorViewModel>
     {
+        // No lookup lists to load.
+        public void LoadLookupData(ProductInfoEditorViewModel viewModel)
+        {
+        }
+        // The images and HTML come from the caller through the overload that takes them.
+        public void LoadDataFromModel(ProductInfoEditorViewModel viewModel)
+        {
+        }
+        public void LoadDataFromModel(ProductInfoEditorViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        public void LoadRecordData(ProductInfoEditorViewModel viewModel) => LoadDataFromModel(viewModel);
+
         /// <summary>
         /// A null picture list gives an empty editor list; each picture is copied field by field.
         /// </summary>

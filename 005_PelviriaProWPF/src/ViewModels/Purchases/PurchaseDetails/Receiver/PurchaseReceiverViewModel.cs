@@ -12,7 +12,6 @@ using System.Windows.Resources;
 using Pelviria.Processes;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Pelviria.WPF.Framework.Commands;
-using Pelviria.WPF.Framework.Enums;
 using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.ViewModels;
 using Pelviria.MessageBus;

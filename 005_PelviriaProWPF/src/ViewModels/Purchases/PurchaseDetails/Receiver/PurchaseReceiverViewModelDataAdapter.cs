@@ -9,6 +9,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Receiver
 {
     public class PurchaseReceiverViewModelDataAdapter : IPurchaseReceiverViewModelDataAdapter<PurchaseReceiverViewModel>
     {
+        public void LoadDataFromModel(PurchaseReceiverViewModel viewModel, System.Threading.CancellationToken cancellationToken) => LoadDataFromModel(viewModel);
+        // No lookup lists to load.
+        public void LoadLookupData(PurchaseReceiverViewModel viewModel)
+        {
+        }
+        public void LoadRecordData(PurchaseReceiverViewModel viewModel) => LoadDataFromModel(viewModel);
+
         private readonly IProductsDynamic _productsDynamic;
         private readonly IItemReceiver _itemReceiver;
 

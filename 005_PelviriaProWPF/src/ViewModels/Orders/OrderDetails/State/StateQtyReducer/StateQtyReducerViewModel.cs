@@ -5,13 +5,9 @@ using System.Threading.Tasks;
 using System.Windows.Input;
 using System.Windows.Media;
 using Pelviria.MessageBus;
-using Pelviria.Pro.WPF.Classes.AppConfiguration;
-using Pelviria.Pro.WPF.Classes.Header;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State.Interfaces;
 using Pelviria.Pro.WPF.Views.ViewFactory;
-using Pelviria.Pro.WPF.Entities.Feedback.Contracts;
 using Pelviria.WPF.Framework.Commands;
-using Pelviria.WPF.Framework.Dialogues;
 using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.Validation;
 

@@ -1,6 +1,5 @@
 using System.Collections.ObjectModel;
 using System.Linq;
-using Pelviria.Pro.WPF.Classes.AppConfiguration;
 using Pelviria.Pro.WPF.Classes.Generic;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine;

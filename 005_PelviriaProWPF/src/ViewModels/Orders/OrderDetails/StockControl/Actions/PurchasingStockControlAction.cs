@@ -7,7 +7,6 @@ using IXTETOR;
 using IXTETOR.DAL.Interfaces;
 using Pelviria.Pro.WPF.ViewModels.Debugging;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl;
-using Pelviria.Shared.DataLayer;
 using static Pelviria.Shared.Orders;
 using Pelviria.WinForms;
 

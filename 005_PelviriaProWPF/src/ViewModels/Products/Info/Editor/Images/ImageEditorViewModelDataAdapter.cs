@@ -4,7 +4,6 @@ using System.Linq;
 using System.Threading;
 using Pelviria.Pro.WPF.Classes.Utils.Imaging;
 using IXTETOR.DAL.Interfaces;
-using IXTETOR.PicUp.LightboxImage;
 using static IXTETOR.Products.Info.Images; 
 using Telerik.Windows.Media.Imaging;
 using Color = System.Windows.Media.Color;

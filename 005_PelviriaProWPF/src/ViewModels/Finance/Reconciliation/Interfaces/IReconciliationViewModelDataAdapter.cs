@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
+{
+    public interface IReconciliationViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

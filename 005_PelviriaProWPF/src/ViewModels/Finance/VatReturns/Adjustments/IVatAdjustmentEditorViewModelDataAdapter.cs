@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Finance.VatReturns.Adjustments
+{
+    public interface IVatAdjustmentEditorViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Generic.ConstantTotaliser
+{
+    public interface IConstantTotalEditorViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

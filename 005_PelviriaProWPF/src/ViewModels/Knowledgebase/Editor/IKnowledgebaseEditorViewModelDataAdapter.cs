@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Knowledgebase.Editor
+{
+    public interface IKnowledgebaseEditorViewModelDataAdapter<in T>
+    {
+    }
+}

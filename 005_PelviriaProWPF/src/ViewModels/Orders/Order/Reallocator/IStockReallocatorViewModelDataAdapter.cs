@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Orders.Order.Reallocator
+{
+    public interface IStockReallocatorViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

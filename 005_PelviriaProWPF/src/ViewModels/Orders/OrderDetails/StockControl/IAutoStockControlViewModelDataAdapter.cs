@@ -1,0 +1,7 @@
+namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl
+{
+    public interface IAutoStockControlViewModelDataAdapter<in T>
+    {
+        void LoadDataFromModel(T viewModel);
+    }
+}

@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderPicker
+{
+    public interface IOrderPickerByAssemblyVersionViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.POS
+{
+    public interface IPosButtonsLineItemsViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

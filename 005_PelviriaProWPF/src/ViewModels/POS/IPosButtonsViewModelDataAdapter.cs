@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.POS
+{
+    public interface IPosButtonsViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

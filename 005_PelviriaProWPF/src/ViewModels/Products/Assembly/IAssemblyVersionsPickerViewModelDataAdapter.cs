@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
+{
+    public interface IAssemblyVersionsPickerViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

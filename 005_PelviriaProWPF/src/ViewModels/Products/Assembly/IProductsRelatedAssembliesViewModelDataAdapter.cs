@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
+{
+    public interface IProductsRelatedAssembliesViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

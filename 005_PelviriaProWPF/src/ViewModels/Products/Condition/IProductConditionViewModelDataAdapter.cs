@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Products.Condition
+{
+    public interface IProductConditionViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Products.Info.CSSEditor
+{
+    public interface ICssEditorViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Products.ProductPickerLite
+{
+    public interface IProductPickerLiteViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Products.Shipping
+{
+    public interface IProductShippingViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Products.StockLevels
+{
+    public interface IProductStockLevelsViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}
