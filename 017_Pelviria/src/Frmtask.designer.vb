@@ -24,7 +24,7 @@ Partial Class frmTask
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTask))
         Me.pnTask = New System.Windows.Forms.Panel()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.lblExDate = New System.Windows.Forms.Label()
         Me.btnExDate = New System.Windows.Forms.Button()
         Me.txtComment = New System.Windows.Forms.TextBox()
@@ -1146,6 +1146,6 @@ Partial Class frmTask
     Friend WithEvents nudInterval As System.Windows.Forms.NumericUpDown
     Friend WithEvents lblExDate As System.Windows.Forms.Label
     Friend WithEvents btnExDate As System.Windows.Forms.Button
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 
 End Class

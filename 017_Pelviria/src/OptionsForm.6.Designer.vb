@@ -54,12 +54,12 @@ Partial Class OptionsForm
     Friend WithEvents Label125 As System.Windows.Forms.Label
     Friend WithEvents btnPoleSendWelcomeMessage As System.Windows.Forms.Button
     Friend WithEvents btnPoleSendInitCommand As System.Windows.Forms.Button
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton4 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton5 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton6 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton2 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton3 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton7 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton8 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton4 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton5 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton6 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton2 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton3 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton7 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton8 As AquilaControls.PelviriaHelpButton
 End Class

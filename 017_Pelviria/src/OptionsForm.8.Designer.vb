@@ -7,7 +7,7 @@ Partial Class OptionsForm
     Friend WithEvents TextBox28 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox29 As System.Windows.Forms.TextBox
     Friend WithEvents tpPaymentSense As System.Windows.Forms.TabPage
-    Friend WithEvents PelviriaHelpButton9 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton9 As AquilaControls.PelviriaHelpButton
     Friend WithEvents pnFinancePaymentSenseControls As System.Windows.Forms.Panel
     Friend WithEvents txtFinancePaymentSenseAPIKey As System.Windows.Forms.TextBox
     Friend WithEvents txtFinancePaymentSenseHostAddress As System.Windows.Forms.TextBox
@@ -28,7 +28,7 @@ Partial Class OptionsForm
     Friend WithEvents TextBox30 As System.Windows.Forms.TextBox
     Friend WithEvents tpCreditControl As System.Windows.Forms.TabPage
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
-    Friend WithEvents PelviriaHelpButton23 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton23 As AquilaControls.PelviriaHelpButton
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents pnCreditControl As System.Windows.Forms.Panel
@@ -59,6 +59,6 @@ Partial Class OptionsForm
     Friend WithEvents cbProductsCostPriceAffectsSellPrice As System.Windows.Forms.CheckBox
     Friend WithEvents PictureBox29 As System.Windows.Forms.PictureBox
     Friend WithEvents Label20 As System.Windows.Forms.Label
-    Friend WithEvents PelviriaHelpButton24 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton24 As AquilaControls.PelviriaHelpButton
     Friend WithEvents TextBox32 As System.Windows.Forms.TextBox
 End Class

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Data.Entity
 Imports System.Drawing.Printing
 Imports System.Web.Services.Description
-Imports RendaroCSharpControls
+Imports AquilaCSharpControls
 Imports Pelviria.PaymentSense.Repositories
 Imports Pelviria.PaymentSense.Types
 Imports Pelviria.PaymentSense.UI.Presenters

@@ -35,7 +35,6 @@ Partial Public Class OrderForm
 #End Region
 #Region "Properties"
 
-    Public Property OrderNo As Integer
 
 #End Region
 #Region "Form Events"

@@ -123,7 +123,6 @@ Partial Public Class OrderForm
     Private _allocationsChanged As Boolean = False
     Private _stockLevelChanges As ArrayList = New ArrayList
     Dim _originalCustomerId As Integer = -999
-    Dim RaiseNewOrderCustomerNo As Integer = 0
     Private PaymentPlanCreated As Boolean = False
     Private PaymentPlanIdCommitted As Boolean = False
     Private PaymentPlanIdToBeDeleted As Integer = 0

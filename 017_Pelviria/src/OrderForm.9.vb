@@ -435,9 +435,6 @@ Partial Public Class OrderForm
 
 #End Region
 
-    Public Property PaymentPlanCreated As Boolean
-    Public Property PaymentPlanIdCommitted As Boolean
-    Public Property PaymentPlanIdToBeDeleted As Integer
 
     Private Sub PaymentPlansButton_Click(sender As Object, e As EventArgs) Handles PaymentPlansButton.Click
         DoPaymentPlans()

@@ -10,11 +10,11 @@ Partial Class OrderForm
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents imgTabs As System.Windows.Forms.ImageList
     Friend WithEvents cbTradeSale As System.Windows.Forms.CheckBox
-    Friend WithEvents dtDateOrdered As RendaroCSharpControls.NullableDateTimePicker
+    Friend WithEvents dtDateOrdered As AquilaCSharpControls.NullableDateTimePicker
     Friend WithEvents lblDateOrdered As System.Windows.Forms.Label
-    Friend WithEvents dtDateRaised As RendaroCSharpControls.NullableDateTimePicker
+    Friend WithEvents dtDateRaised As AquilaCSharpControls.NullableDateTimePicker
     Friend WithEvents Label12 As System.Windows.Forms.Label
-    Friend WithEvents dtDatePaid As RendaroCSharpControls.NullableDateTimePicker
+    Friend WithEvents dtDatePaid As AquilaCSharpControls.NullableDateTimePicker
     Friend WithEvents tsbProductSearch As System.Windows.Forms.ToolStripButton
     Friend WithEvents imgHardHat As System.Windows.Forms.PictureBox
     Friend WithEvents tpDocuments As System.Windows.Forms.TabPage

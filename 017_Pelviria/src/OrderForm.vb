@@ -64,7 +64,7 @@ Partial Public Class OrderForm
     Friend WithEvents PrintO3SanitisedQuoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents cbSelectAllAssignedUsers As System.Windows.Forms.CheckBox
-    Friend WithEvents dtInvoiced As RendaroCSharpControls.NullableDateTimePicker
+    Friend WithEvents dtInvoiced As AquilaCSharpControls.NullableDateTimePicker
     Friend WithEvents tpBilling As System.Windows.Forms.TabPage
     Friend WithEvents tsbPaymentPlan As ToolStripButton
     Friend WithEvents PaymentPlansButton As Button

@@ -11,8 +11,6 @@ Partial Public Class PurchaseForm
     Inherits Classes.DpiAwareForm
     Implements IMessageBusSubscriber
 
-    Public Property Reason As FormCreateReasons
-    Public Property PurchaseNo As Integer
 
     ''' <summary>
     ''' Choosing a supplier also copies that supplier's payment terms onto the purchase, replacing

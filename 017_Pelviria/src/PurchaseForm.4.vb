@@ -594,11 +594,8 @@ Partial Public Class PurchaseForm
 
 #Region "Payment Plans"
 
-    Public Property PaymentPlanCreated As Boolean
 
-    Public Property PaymentPlanIdCommitted As Boolean
 
-    Public Property PaymentPlanIdToBeDeleted As Integer
 
     Private Sub DeletePaymentPlanIfPendingDeletion()
         If PaymentPlanIdToBeDeleted <> 0 AndAlso Not PaymentPlanIdCommitted Then

@@ -41,15 +41,15 @@ Partial Public Class PurchaseForm
     Private WithEvents tpPayment As System.Windows.Forms.TabPage
     Private WithEvents Label3 As System.Windows.Forms.Label
     Private WithEvents cbPaid As System.Windows.Forms.CheckBox
-    Private WithEvents dtDateOrdered As RendaroCSharpControls.NullableDateTimePicker
+    Private WithEvents dtDateOrdered As AquilaCSharpControls.NullableDateTimePicker
     Private WithEvents Label4 As System.Windows.Forms.Label
-    Private WithEvents dtDateExpected As RendaroCSharpControls.NullableDateTimePicker
-    Private WithEvents dtDateRequired As RendaroCSharpControls.NullableDateTimePicker
+    Private WithEvents dtDateExpected As AquilaCSharpControls.NullableDateTimePicker
+    Private WithEvents dtDateRequired As AquilaCSharpControls.NullableDateTimePicker
     Private WithEvents Label10 As System.Windows.Forms.Label
     Private WithEvents Label5 As System.Windows.Forms.Label
-    Private WithEvents dtDateReceived As RendaroCSharpControls.NullableDateTimePicker
+    Private WithEvents dtDateReceived As AquilaCSharpControls.NullableDateTimePicker
     Private WithEvents Label12 As System.Windows.Forms.Label
-    Private WithEvents dtDatePaymentDue As RendaroCSharpControls.NullableDateTimePicker
+    Private WithEvents dtDatePaymentDue As AquilaCSharpControls.NullableDateTimePicker
     Private WithEvents Label13 As System.Windows.Forms.Label
     Private WithEvents txtSupplierRef As System.Windows.Forms.TextBox
     Private WithEvents Label9 As System.Windows.Forms.Label
@@ -60,7 +60,7 @@ Partial Public Class PurchaseForm
     Private WithEvents Panel3 As System.Windows.Forms.Panel
     Private WithEvents Label14 As System.Windows.Forms.Label
     Private WithEvents cbxPaymentTerms As System.Windows.Forms.ComboBox
-    Private WithEvents dtSupplierInvoiceDate As RendaroCSharpControls.NullableDateTimePicker
+    Private WithEvents dtSupplierInvoiceDate As AquilaCSharpControls.NullableDateTimePicker
     Private WithEvents lblInvoiceDate As System.Windows.Forms.Label
     Private WithEvents tpNotesToSupplier As System.Windows.Forms.TabPage
     Private WithEvents txtNotesToSupplier As System.Windows.Forms.TextBox
@@ -71,7 +71,7 @@ Partial Public Class PurchaseForm
     Private WithEvents Label18 As System.Windows.Forms.Label
     Private WithEvents lvAssignUsers As System.Windows.Forms.ListView
     Private WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
-    Private WithEvents dtDatePaid As RendaroCSharpControls.NullableDateTimePicker
+    Private WithEvents dtDatePaid As AquilaCSharpControls.NullableDateTimePicker
     Private WithEvents tpDocuments As System.Windows.Forms.TabPage
     Private WithEvents PurchaseDetailsIdD As System.Windows.Forms.DataGridViewTextBoxColumn
     Private WithEvents PurchaseId As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -106,7 +106,7 @@ Partial Public Class PurchaseForm
     Private WithEvents Label19 As System.Windows.Forms.Label
     Private WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Private WithEvents Label20 As System.Windows.Forms.Label
-    Private WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Private WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Private WithEvents Label21 As System.Windows.Forms.Label
     Private WithEvents btnCancel As System.Windows.Forms.Button
     Private WithEvents btnOk As System.Windows.Forms.Button

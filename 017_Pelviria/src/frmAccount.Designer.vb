@@ -31,7 +31,7 @@ Partial Class frmAccount
         Me.btnOK = New System.Windows.Forms.Button()
         Me.btnCancel = New System.Windows.Forms.Button()
         Me.ddlAccountType = New System.Windows.Forms.ComboBox()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         CType(Me.PelviriaHelpButton1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -154,5 +154,5 @@ Partial Class frmAccount
     Friend WithEvents txtOpeningBalance As TextBox
     Friend WithEvents btnOK As Button
     Friend WithEvents btnCancel As Button
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 End Class

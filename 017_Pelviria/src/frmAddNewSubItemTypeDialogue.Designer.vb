@@ -41,7 +41,7 @@ Partial Class frmAddNewSubItemTypeDialogue
         Me.txtTradeMarkup = New System.Windows.Forms.TextBox()
         Me.txtRetailMarkup = New System.Windows.Forms.TextBox()
         Me.lblCategoryName = New System.Windows.Forms.Label()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel1.SuspendLayout()
         CType(Me.PictureBox10, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -289,6 +289,6 @@ Partial Class frmAddNewSubItemTypeDialogue
     Friend WithEvents txtTradeMarkup As System.Windows.Forms.TextBox
     Friend WithEvents txtRetailMarkup As System.Windows.Forms.TextBox
     Friend WithEvents lblCategoryName As System.Windows.Forms.Label
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 
 End Class

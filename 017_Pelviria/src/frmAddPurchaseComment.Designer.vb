@@ -35,7 +35,7 @@ Partial Class frmAddPurchaseComment
         Me.Label3 = New System.Windows.Forms.Label()
         Me.cbSelectAllEmail = New System.Windows.Forms.CheckBox()
         Me.lblNoEmailNotice = New System.Windows.Forms.Label()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.Panel1.SuspendLayout()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PelviriaHelpButton1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -238,5 +238,5 @@ Partial Class frmAddPurchaseComment
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents cbSelectAllEmail As System.Windows.Forms.CheckBox
     Friend WithEvents lblNoEmailNotice As System.Windows.Forms.Label
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 End Class

@@ -27,7 +27,7 @@ Partial Class frmBulkInvoicing
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.cbAutoInvoiced = New System.Windows.Forms.CheckBox()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripLabel1 = New System.Windows.Forms.ToolStripLabel()
@@ -413,7 +413,7 @@ Partial Class frmBulkInvoicing
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents cbAutoInvoiced As System.Windows.Forms.CheckBox
     Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Friend WithEvents dgvBulkInvoicing As System.Windows.Forms.DataGridView
     Private WithEvents ShapeContainer1 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
     Private WithEvents LineShape2 As Microsoft.VisualBasic.PowerPacks.LineShape

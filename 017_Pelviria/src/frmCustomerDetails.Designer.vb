@@ -131,7 +131,7 @@ Partial Class frmCustomerDetails
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.TabControl1.SuspendLayout()
         Me.tpCustomerDetails.SuspendLayout()
         Me.tpDeliveryDetails.SuspendLayout()
@@ -1364,6 +1364,6 @@ Partial Class frmCustomerDetails
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents btnCopyToDelivery As System.Windows.Forms.Button
     Friend WithEvents tpHistory As TabPage
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Friend WithEvents txtNotes As TextBox
 End Class

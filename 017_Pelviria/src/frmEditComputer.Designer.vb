@@ -61,7 +61,7 @@ Partial Class frmEditComputer
         Me.lblTillAccountSuffix = New System.Windows.Forms.Label
         Me.ddlTillAccount = New System.Windows.Forms.ComboBox
         Me.Panel1 = New System.Windows.Forms.Panel
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton
         Me.pnAddTill.SuspendLayout()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnAddComputer.SuspendLayout()
@@ -518,5 +518,5 @@ Partial Class frmEditComputer
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents ddlTillAccount As System.Windows.Forms.ComboBox
     Friend WithEvents lblTillAccountSuffix As System.Windows.Forms.Label
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 End Class

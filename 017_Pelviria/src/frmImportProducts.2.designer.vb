@@ -26,7 +26,7 @@ Partial Class frmImportProducts
     Friend WithEvents cbAutoImportSupplier As System.Windows.Forms.CheckBox
     Friend WithEvents txtCostPrice As System.Windows.Forms.TextBox
     Friend WithEvents cbAllowZeroPrice As System.Windows.Forms.CheckBox
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Friend WithEvents Id As DataGridViewTextBoxColumn
     Friend WithEvents ImportedColumnName As DataGridViewTextBoxColumn
     Friend WithEvents cbDefaultCostPrice As CheckBox

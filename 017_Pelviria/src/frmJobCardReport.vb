@@ -1,6 +1,6 @@
 Public Class frmJobCardReport
 
-    Private Order As RendaroBusinessLogicV3.Order
+    Private Order As AquilaBusinessLogicV3.Order
     ''' <summary>
     ''' Zero means not set. Load throws if the caller shows the form without assigning a number.
     ''' </summary>

@@ -68,7 +68,7 @@ Partial Class frmMakePaymentForPurchase
         Me.Label8 = New System.Windows.Forms.Label()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.PictureBox2 = New System.Windows.Forms.PictureBox()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.grpPayTypes.SuspendLayout()
         Me.Panel1.SuspendLayout()
         Me.pnQuickPayment.SuspendLayout()
@@ -635,5 +635,5 @@ Partial Class frmMakePaymentForPurchase
     Friend WithEvents txtCard As System.Windows.Forms.TextBox
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents txtCash As System.Windows.Forms.TextBox
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 End Class

@@ -30,7 +30,7 @@ Partial Class frmManufacturers
         Me.btnAdd = New System.Windows.Forms.Button()
         Me.btnRename = New System.Windows.Forms.Button()
         Me.btnDelete = New System.Windows.Forms.Button()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.GroupBox1.SuspendLayout
         CType(Me.PelviriaHelpButton1,System.ComponentModel.ISupportInitialize).BeginInit
         Me.SuspendLayout
@@ -130,5 +130,5 @@ Partial Class frmManufacturers
         Me.ResumeLayout(false)
 
 End Sub
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 End Class

@@ -1,6 +1,6 @@
 Public Class frmO3InvoicePrint
 
-    Private Order As RendaroBusinessLogicV3.Order
+    Private Order As AquilaBusinessLogicV3.Order
 
     ''' <summary>
     ''' Always prints one copy and closes, so the viewer is never left open for this form.

@@ -8,27 +8,27 @@ Partial Class frmOptions
     Friend WithEvents Label125 As System.Windows.Forms.Label
     Friend WithEvents btnPoleSendWelcomeMessage As System.Windows.Forms.Button
     Friend WithEvents btnPoleSendInitCommand As System.Windows.Forms.Button
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton4 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton5 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton6 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton2 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton3 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton7 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton8 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton10 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton11 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton12 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton13 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton14 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton15 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton16 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton17 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton18 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton19 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton20 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton21 As RendaroControls.PelviriaHelpButton
-    Friend WithEvents PelviriaHelpButton22 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton4 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton5 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton6 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton2 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton3 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton7 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton8 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton10 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton11 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton12 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton13 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton14 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton15 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton16 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton17 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton18 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton19 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton20 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton21 As AquilaControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton22 As AquilaControls.PelviriaHelpButton
     Friend WithEvents tpOther As System.Windows.Forms.TabPage
     Friend WithEvents Category As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DefaultLoyaltyPoints As System.Windows.Forms.DataGridViewTextBoxColumn

@@ -100,7 +100,7 @@ Partial Public Class frmOptions
     Friend WithEvents TextBox28 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox29 As System.Windows.Forms.TextBox
     Friend WithEvents tpPaymentSense As System.Windows.Forms.TabPage
-    Friend WithEvents PelviriaHelpButton9 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton9 As AquilaControls.PelviriaHelpButton
     Friend WithEvents pnFinancePaymentSenseControls As Panel
     Friend WithEvents txtFinancePaymentSenseAPIKey As TextBox
     Friend WithEvents txtFinancePaymentSenseHostAddress As TextBox

@@ -7,7 +7,7 @@ Imports IXTETOR.Customers.Relationships
 Imports IXTETOR.Orders
 Imports IXTETOR.Signature
 Imports Pelviria.Pro.WPF.EntitySelectors
-Imports RendaroControls
+Imports AquilaControls
 Imports Pelviria.Constants.Events.Orders.OrderDetail.Product.Events
 Imports Pelviria.Pro.WPF.ViewModels
 Imports IXTETOR.db

@@ -810,7 +810,7 @@ Public Class frmOrders
     Private Sub tsbHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles tsbHelp.Click
 
-        RendaroControls.PelviriaHelpButton.LaunchHelp("https://www.vendor.example/Help/orders_and_quotes")
+        AquilaControls.PelviriaHelpButton.LaunchHelp("https://www.vendor.example/Help/orders_and_quotes")
 
     End Sub
 

@@ -22,7 +22,7 @@ Public Class frmOrdersTest
         lvwColumnSorter.ColumnTypes.Add("String")
         lvwColumnSorter.ColumnTypes.Add("String")
 
-        Orders = New RendaroBusinessLogicV3.Orders
+        Orders = New AquilaBusinessLogicV3.Orders
 
         'Add any initialization after the InitializeComponent() call
 
@@ -32,7 +32,7 @@ Public Class frmOrdersTest
 
     Private lvwColumnSorter As ListViewColumnSorter
 
-    Private Orders As RendaroBusinessLogicV3.Orders
+    Private Orders As AquilaBusinessLogicV3.Orders
 
     ''' <summary>
     ''' A filter of "%" means no restriction. The combo handlers set it when their box is empty.
@@ -49,7 +49,7 @@ Public Class frmOrdersTest
         cbxStatus.SelectedText = "In Progress"
         PopulateListView()
 
-        Dim Orders As New RendaroBusinessLogicV3.Orders
+        Dim Orders As New AquilaBusinessLogicV3.Orders
         ' The counted orders replace the designer's 10000 rows, so the list asks only for that
         ' many indexes.
         ListView1.VirtualListSize = Orders.GetOrderCount
@@ -171,14 +171,14 @@ Public Class frmOrdersTest
 
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
 
-        Dim ord As RendaroBusinessLogicV3.Order
+        Dim ord As AquilaBusinessLogicV3.Order
 
         If ListView1.SelectedItems.Count = 0 Then
             MessageBox.Show("No order selected", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
-        ord = New RendaroBusinessLogicV3.Order
+        ord = New AquilaBusinessLogicV3.Order
         ' The copy starts from the order number stored in the selected row's Tag.
         ord.CopyOrder(CInt(ListView1.SelectedItems(0).Tag), False)
 

@@ -1,5 +1,5 @@
 Imports IXTETOR.Paperwork
-Imports RendaroControls
+Imports AquilaControls
 
 Partial Public Class frmPelviriaReportDesigner
     Inherits System.Windows.Forms.Form

@@ -28,7 +28,7 @@ Partial Class frmProductBulkEditor
     Friend WithEvents btnAutoDiscontinue As System.Windows.Forms.Button
     Friend WithEvents btnNotes As System.Windows.Forms.Button
     Friend WithEvents btnLoyaltyPoints As System.Windows.Forms.Button
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Friend WithEvents tpCondition As System.Windows.Forms.TabPage
     Friend WithEvents txtProductConditionNotes As System.Windows.Forms.TextBox
     Friend WithEvents lblConditionNotes As System.Windows.Forms.Label

@@ -141,7 +141,7 @@ Partial Class frmProductBulkEditor
         Me.Label27 = New System.Windows.Forms.Label()
         Me.pnTopContainer = New System.Windows.Forms.Panel()
         Me.pnHeaderProductBulkEdit = New System.Windows.Forms.Panel()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.PictureBox4 = New System.Windows.Forms.PictureBox()
         Me.PictureBox3 = New System.Windows.Forms.PictureBox()
         Me.PictureBox2 = New System.Windows.Forms.PictureBox()

@@ -58,7 +58,7 @@ Partial Class frmPurchase
     Friend WithEvents txtComments As System.Windows.Forms.TextBox
     Friend WithEvents txtVAT As System.Windows.Forms.TextBox
     Friend WithEvents cbxPaymentTerms As System.Windows.Forms.ComboBox
-    Friend WithEvents dtSupplierInvoiceDate As RendaroCSharpControls.NullableDateTimePicker
+    Friend WithEvents dtSupplierInvoiceDate As AquilaCSharpControls.NullableDateTimePicker
     Friend WithEvents Label16 As System.Windows.Forms.Label
     Friend WithEvents tpNotesToSupplier As System.Windows.Forms.TabPage
     Friend WithEvents txtNotesToSupplier As System.Windows.Forms.TextBox
@@ -69,7 +69,7 @@ Partial Class frmPurchase
     Friend WithEvents Label18 As System.Windows.Forms.Label
     Friend WithEvents lvAssignUsers As System.Windows.Forms.ListView
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents dtDatePaid As RendaroCSharpControls.NullableDateTimePicker
+    Friend WithEvents dtDatePaid As AquilaCSharpControls.NullableDateTimePicker
     Friend WithEvents tpDocuments As TabPage
     Friend WithEvents pnTaskScheduler As Panel
     Public Property reason As Globals.FormCreateReasons
@@ -107,7 +107,7 @@ Partial Class frmPurchase
     Friend WithEvents Label19 As Label
     Friend WithEvents PictureBox1 As PictureBox
     Friend WithEvents Label20 As Label
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Friend WithEvents Label21 As Label
     Public Property RaiseNewPurchaseSupplierId As Integer = 0
     Public Property VatAmount As Decimal = 0D

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports IXTETOR
-Imports RendaroControls
-Imports RendaroCSharpControls
+Imports AquilaControls
+Imports AquilaCSharpControls
 Imports IXTETOR.Paperwork.Menus
 
 Partial Public Class frmPurchase

@@ -1,5 +1,5 @@
 Imports Pelviria.Classes.Listname
-Imports RendaroControls
+Imports AquilaControls
 Imports Pelviria.db
 Imports Pelviria.Pro.WPF.ViewModels.Debugging
 Imports Pelviria.WPF.Framework.Views

@@ -20,13 +20,13 @@ Partial Class frmSanitizedQuoteReport
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents DsOrder1 As RendaroBusinessLogicV3.dsOrder
-    Friend WithEvents DsOrderElements1 As RendaroBusinessLogicV3.dsOrderElements
+    Friend WithEvents DsOrder1 As AquilaBusinessLogicV3.dsOrder
+    Friend WithEvents DsOrderElements1 As AquilaBusinessLogicV3.dsOrderElements
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSanitizedQuoteReport))
-        Me.DsOrder1 = New RendaroBusinessLogicV3.dsOrder()
-        Me.DsOrderElements1 = New RendaroBusinessLogicV3.dsOrderElements()
+        Me.DsOrder1 = New AquilaBusinessLogicV3.dsOrder()
+        Me.DsOrderElements1 = New AquilaBusinessLogicV3.dsOrderElements()
         Me.CrystalReportViewer1 = New CrystalDecisions.Windows.Forms.CrystalReportViewer()
         CType(Me.DsOrder1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DsOrderElements1, System.ComponentModel.ISupportInitialize).BeginInit()

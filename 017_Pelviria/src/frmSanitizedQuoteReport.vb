@@ -1,4 +1,4 @@
-Imports RendaroBusinessLogicV3
+Imports AquilaBusinessLogicV3
 
 ''' <summary>
 ''' Preview of one order as a quote or estimate. OrderNo, and IsEstimate where wanted, must be set

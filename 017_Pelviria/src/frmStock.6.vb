@@ -551,7 +551,7 @@ Partial Public Class frmStock
     End Sub
 
     Private Sub tsbHelp_Click(sender As System.Object, e As System.EventArgs) Handles tsbHelp.Click
-        RendaroControls.PelviriaHelpButton.LaunchHelp("https://www.vendor.example/Help/products")
+        AquilaControls.PelviriaHelpButton.LaunchHelp("https://www.vendor.example/Help/products")
     End Sub
 
     '------------------------------------------------------------------

@@ -110,7 +110,7 @@ Partial Class frmStockEdit
     Friend WithEvents btnPriceChecked As System.Windows.Forms.Button
     Friend WithEvents pbPriceChangeDateSet As System.Windows.Forms.PictureBox
     Friend WithEvents tpHistory As System.Windows.Forms.TabPage
-    Friend WithEvents PelviriaHelpButton3 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton3 As AquilaControls.PelviriaHelpButton
     Friend WithEvents pnInfo As System.Windows.Forms.Panel
     Friend WithEvents txtTags As System.Windows.Forms.TextBox
     Friend WithEvents lblInfoTags As System.Windows.Forms.Label
@@ -146,23 +146,13 @@ Partial Class frmStockEdit
     Private CtxProductInfo As IXTETOR.db.PelviriaEntities = Nothing
     Private ProductInfo As IXTETOR.db.ProductInfo = Nothing
     Private _UpdateProductInfoDeferred As Boolean = False
-    Private _SKU As Integer = 0
-    Private _DataChanged As Boolean = False
-    Private _FormShowReason As Globals.FormCreateReasons = Globals.FormCreateReasons.fcrUnknown
     Private _initalised As Boolean = False
-    Private _Publish As Boolean = False
     Private _ItemType As Integer = 0
     Private _SubItemType As Integer = 0
     Private _StockAllocated As Integer = 0
     Private _TaxArray As List(Of IXTETOR.db.TaxRate) = IXTETOR.Tax.List(Nothing)
     Private _TaxDefaultRate As Decimal = CDec(IXTETOR.Tax.Default(Nothing))
     Private _HasLoyaltyPointsChanged As Boolean = False
-    Private _CostPrice As Decimal = 0D
-    Private _RetailPriceExVAT As Decimal = 0D
-    Private _TradePriceExVAT As Decimal = 0D
-    Private _ApplyChangesToThisOrderOnly As Boolean = False
-    Private _CreateReadOnly As Boolean = False
-    Private _PriceHasChanged As Boolean = False
     Private _TradePrice As Decimal = 0D
     Private _TradeMargin As Double = 0
     Private _TradeIncVAT As Decimal = 0D

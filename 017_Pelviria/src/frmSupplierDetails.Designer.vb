@@ -20,7 +20,7 @@ Partial Class frmSupplierDetails
     Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
     Friend WithEvents btnPostcode As System.Windows.Forms.Button
     Friend WithEvents tpHistory As System.Windows.Forms.TabPage
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Friend WithEvents btnTelMain As System.Windows.Forms.Button
     Friend WithEvents btnTelContact As System.Windows.Forms.Button
     Friend WithEvents ProductHistoryElementHost As System.Windows.Forms.Integration.ElementHost
@@ -88,7 +88,7 @@ Partial Class frmSupplierDetails
         Me.tpPurchaseHistory = New System.Windows.Forms.TabPage()
         Me.PurchaseHistoryElementHost = New System.Windows.Forms.Integration.ElementHost()
         Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.TabControl1.SuspendLayout()
         Me.tpSupplier.SuspendLayout()
         Me.tpContact.SuspendLayout()

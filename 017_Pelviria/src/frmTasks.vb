@@ -594,7 +594,7 @@ Public Class frmTasks
     End Sub
 
     Private Sub tsbHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbHelp.Click
-        RendaroControls.PelviriaHelpButton.LaunchHelp("https://www.help-site.example/Help/scheduling_viewing_and_editing_scheduled_tasks")
+        AquilaControls.PelviriaHelpButton.LaunchHelp("https://www.help-site.example/Help/scheduling_viewing_and_editing_scheduled_tasks")
     End Sub
     Private Shared IsAtMonthBoundary As Boolean
 

@@ -51,7 +51,7 @@ Partial Class frmToolsOptionsPOSAdvancedPrint
         Me.DataColumn4 = New System.Data.DataColumn()
         Me.DataColumn5 = New System.Data.DataColumn()
         Me.Label3 = New System.Windows.Forms.Label()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.Panel1.SuspendLayout()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -346,5 +346,5 @@ Partial Class frmToolsOptionsPOSAdvancedPrint
     Friend WithEvents DefaultPrinterNameDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewComboBoxColumn
     Friend WithEvents PrintQtyDataGridViewTextBoxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Label3 As Label
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 End Class

@@ -32,13 +32,13 @@ Partial Class frmWebInfoEditor
     Friend WithEvents tsbLoadImageFromfile As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsbImageSizingOptions As System.Windows.Forms.ToolStripButton
     Friend WithEvents WebBrowser1 As System.Windows.Forms.WebBrowser
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmWebInfoEditor))
         Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.btnCancel = New System.Windows.Forms.Button()
         Me.btnPreview = New System.Windows.Forms.Button()
         Me.btnOk = New System.Windows.Forms.Button()

@@ -6,7 +6,7 @@ Imports Pelviria.WPF.Framework.Views
 Imports Pelviria.Pro.WPF.ViewModels.Debugging
 Imports Pelviria.Pro.WPF.Classes.Orders
 Imports Pelviria.Pro.WPF.Classes.Purchases
-Imports RendaroControls
+Imports AquilaControls
 Imports Unity
 
 Namespace Accounts

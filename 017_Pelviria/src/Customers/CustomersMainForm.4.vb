@@ -13,7 +13,7 @@ Imports IXTETOR.db
 Imports IXTETOR.Users
 Imports IXTETOR.Suppliers
 Imports IXTETOR.Config
-Imports RendaroControls
+Imports AquilaControls
 Imports Pelviria.Pro.WPF.Documents
 Imports Unity
 

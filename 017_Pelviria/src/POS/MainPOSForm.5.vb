@@ -1,6 +1,6 @@
 Imports System.Drawing.Printing
 Imports System.Runtime.InteropServices
-Imports RendaroControls
+Imports AquilaControls
 Imports Pelviria.DataAccess
 Imports Pelviria.DataAccess.Customers
 Imports Pelviria.DataAccess.Staff

@@ -47,7 +47,7 @@ Partial Class UserDetailsForm
         Me.txtPassword = New System.Windows.Forms.TextBox()
         Me.cbReceiveAllEmail = New System.Windows.Forms.CheckBox()
         Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.tcMain = New System.Windows.Forms.TabControl()
         Me.tpPelviriaLogin = New System.Windows.Forms.TabPage()
         Me.tpPermissions = New System.Windows.Forms.TabPage()
@@ -427,7 +427,7 @@ Partial Class UserDetailsForm
     Friend WithEvents ErrorProvider1 As ErrorProvider
     Friend WithEvents cbShowColumnPermissions As CheckBox
     Friend WithEvents btnResetColumns As Button
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Friend WithEvents tcMain As TabControl
     Friend WithEvents tpPelviriaLogin As TabPage
     Friend WithEvents tpPermissions As TabPage

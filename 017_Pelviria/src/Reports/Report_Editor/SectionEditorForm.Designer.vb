@@ -36,7 +36,7 @@ Partial Class SectionEditorForm
         Me.btnDown = New System.Windows.Forms.Button()
         Me.cbSectionVisible = New System.Windows.Forms.CheckBox()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.PelviriaHelpButton1 = New RendaroControls.PelviriaHelpButton()
+        Me.PelviriaHelpButton1 = New AquilaControls.PelviriaHelpButton()
         Me.HideFormulaButton = New System.Windows.Forms.Button()
         Me.HideFormulaButtonImages = New System.Windows.Forms.ImageList(Me.components)
         CType(Me.PelviriaHelpButton1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -211,7 +211,7 @@ Partial Class SectionEditorForm
     Friend WithEvents btnDown As System.Windows.Forms.Button
     Friend WithEvents cbSectionVisible As System.Windows.Forms.CheckBox
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents PelviriaHelpButton1 As RendaroControls.PelviriaHelpButton
+    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
     Friend WithEvents HideFormulaButton As System.Windows.Forms.Button
     Friend WithEvents HideFormulaButtonImages As System.Windows.Forms.ImageList
 End Class
