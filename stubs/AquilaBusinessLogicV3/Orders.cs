@@ -69,11 +69,9 @@ namespace AquilaBusinessLogicV3
         /// </summary>
         public int CopyOrder(int orderNo, bool keepStatus)
         {
-            var order = new DataTable();
-            Fill(order, "SELECT * FROM ORDERS WHERE ORDER_NO = @OrderNo", "@OrderNo", orderNo);
+            var order = FillWithKey("SELECT * FROM ORDERS WHERE ORDER_NO = @OrderNo", orderNo);
             if (order.Rows.Count == 0) throw new ArgumentException("Order " + orderNo + " does not exist");
-            var lines = new DataTable();
-            Fill(lines, "SELECT * FROM ORDER_ELEMENTS WHERE ORDER_NO = @OrderNo", "@OrderNo", orderNo);
+            var lines = FillWithKey("SELECT * FROM ORDER_ELEMENTS WHERE ORDER_NO = @OrderNo", orderNo);
 
             using (var tx = Connection.BeginTransaction())
             {
@@ -83,26 +81,36 @@ namespace AquilaBusinessLogicV3
                 row["PAID"] = 0;
                 if (order.Columns.Contains("STOCK_TAKEN")) row["STOCK_TAKEN"] = 0;
                 if (!keepStatus) row["ORDER_STATUS"] = "In Progress";
-                int newOrderNo = Convert.ToInt32(Insert("ORDERS", row, "ORDER_NO", tx));
+                int newOrderNo = Convert.ToInt32(Insert("ORDERS", row, tx));
                 foreach (DataRow line in lines.Rows)
                 {
                     line["ORDER_NO"] = newOrderNo;
-                    Insert("ORDER_ELEMENTS", line, lines.PrimaryKey.Length == 1 ? lines.PrimaryKey[0].ColumnName : "ELEMENT_ID", tx);
+                    Insert("ORDER_ELEMENTS", line, tx);
                 }
                 tx.Commit();
                 return newOrderNo;
             }
         }
 
-        /// <summary>Inserts a copy of a row (all columns but its generated key) and returns the new key.</summary>
-        private object Insert(string table, DataRow row, string keyColumn, SqlTransaction tx)
+        /// <summary>The rows with their schema, so the generated (identity) columns are known.</summary>
+        private DataTable FillWithKey(string sql, int orderNo)
+        {
+            var table = new DataTable();
+            using (var cmd = Command(sql, "@OrderNo", orderNo))
+            using (var adapter = new SqlDataAdapter(cmd) { MissingSchemaAction = MissingSchemaAction.AddWithKey })
+                adapter.Fill(table);
+            return table;
+        }
+
+        /// <summary>Inserts a copy of a row (all columns but the generated ones) and returns the new identity.</summary>
+        private object Insert(string table, DataRow row, SqlTransaction tx)
         {
             var cmd = Command(string.Empty);
             cmd.Transaction = tx;
             var columns = new System.Collections.Generic.List<string>();
             foreach (DataColumn column in row.Table.Columns)
             {
-                if (string.Equals(column.ColumnName, keyColumn, StringComparison.OrdinalIgnoreCase)) continue;
+                if (column.AutoIncrement || column.ReadOnly) continue;
                 var name = "@p" + columns.Count;
                 columns.Add("[" + column.ColumnName + "]");
                 cmd.Parameters.AddWithValue(name, row[column]);
