@@ -50,7 +50,7 @@ namespace AquilaBusinessLogicV3
         public bool FtpUsePasvMode => GetBool("FTP_USE_PASV_MODE");
 
         /// <summary>The Value of the Config row with this Mnemonic; empty when there is none.</summary>
-        public string Get(string mnemonic)
+        private string Get(string mnemonic)
         {
             using (var conn = new SqlConnection(PelviriaConnectionString))
             using (var cmd = new SqlCommand("SELECT Value FROM Config WHERE Mnemonic = @Mnemonic", conn))
