@@ -1,5 +1,6 @@
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Unity;
+using Pelviria.Pro.WPF.Views.Suppliers;
 
 namespace Pelviria.Pro.WPF.Classes.Suppliers
 {

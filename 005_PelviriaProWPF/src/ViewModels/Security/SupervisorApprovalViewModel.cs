@@ -2,6 +2,7 @@ using IXTETOR;
 using IXTETOR.DAL;
 using IXTETOR.DAL.Interfaces;
 using Pelviria.WPF.Framework.Notifications;
+using Pelviria.Pro.WPF.Views.Security;
 
 namespace Pelviria.Pro.WPF.ViewModels.Security
 {

@@ -50,6 +50,9 @@ using Pelviria.Pro.WPF.ViewModels.Products.Assembly;
 using Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans;
 using Pelviria.Pro.WPF.ViewModels.Finance.VatReturns;
 using Pelviria.Pro.WPF.ViewModels.Finance.VatReturns.Adjustments;
+using Pelviria.Pro.WPF.Views.About;
+using Pelviria.Pro.WPF.Views.Security;
+using Pelviria.Pro.WPF.Views.Suppliers;
 
 namespace Pelviria.Pro.WPF.Views.ViewFactory
 {

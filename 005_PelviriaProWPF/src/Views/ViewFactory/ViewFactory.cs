@@ -119,6 +119,9 @@ using Pelviria.Pro.WPF.Classes;
 using IXTETOR.Data;
 using Pelviria.Pro.WPF.Views.Products.ProductPickerLite;
 using static IXTETOR.Products.Info.Images;
+using Pelviria.Pro.WPF.Views.About;
+using Pelviria.Pro.WPF.Views.Security;
+using Pelviria.Pro.WPF.Views.Suppliers;
 
 namespace Pelviria.Pro.WPF.Views.ViewFactory
 {
