@@ -128,7 +128,8 @@ namespace Telerik.Windows.Controls
     {
         public static readonly DependencyProperty ValueProperty = DependencyProperty.Register(nameof(Value),
             typeof(double?), typeof(RadNumericUpDown),
-            new FrameworkPropertyMetadata(null, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, null, CoerceValue));
+            new FrameworkPropertyMetadata(null, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault,
+                (d, e) => ((RadNumericUpDown)d).ValueChanged?.Invoke(d, new RoutedPropertyChangedEventArgs<double?>((double?)e.OldValue, (double?)e.NewValue)), CoerceValue));
 
         public static readonly DependencyProperty MinimumProperty = DependencyProperty.Register(nameof(Minimum),
             typeof(double), typeof(RadNumericUpDown), new PropertyMetadata(double.MinValue));
@@ -159,6 +160,8 @@ namespace Telerik.Windows.Controls
             TemplateProperty.OverrideMetadata(typeof(RadNumericUpDown),
                 new FrameworkPropertyMetadata(new ControlTemplate(typeof(RadNumericUpDown)) { VisualTree = grid }));
         }
+
+        public event RoutedPropertyChangedEventHandler<double?> ValueChanged;
 
         public double? Value
         {
