@@ -78,7 +78,7 @@ Public Module Globals
     Public TrialNotice As frmTrial
     Public ReportDesignerForm As frmPelviriaReportDesigner
     Public LoadWait As frmLoadWait
-    Public BulkInvoicingForm As Pelviria.Accounts.BulkInvoicingForm
+    Public BulkInvoicingForm As frmBulkInvoicing
     Public BulkStatementsForm As Pelviria.Accounts.BulkStatementsForm
     Public BackupRestoreDatabase As frmBackupDatabase
 #End Region

@@ -13,7 +13,7 @@ Module Main
     ''' Windows Forms and WPF both need this UI thread to be single-threaded apartment.
     ''' </summary>
     <STAThread()>
-    Sub gs()
+    Sub Main()
 
         Application.EnableVisualStyles()
         ' Must run before any window is created, or it throws InvalidOperationException.

@@ -315,7 +315,7 @@ Public Class frmBulkInvoicing
                 End If
             Next
 
-            Dim frm = New frmOrder
+            Dim frm = New OrderForm
             frm.OrderNo = dgvBulkInvoicing.SelectedRows(0).Cells("OrderNo").Value
             frm.FormCreateReason = FormCreateReasons.fcrEdit
             frm.TopLevel = True

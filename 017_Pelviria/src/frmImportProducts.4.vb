@@ -10,7 +10,6 @@ Imports Pelviria.WPF.Framework.Validators
 Partial Public Class frmImportProducts
     Inherits System.Windows.Forms.Form
 
-    Private Property RowValidationResult As RowValidationResults
 
     ''' <summary>
     ''' A blank entry with id 0 is put first so the list can start with no saved setting chosen;

@@ -346,7 +346,7 @@ Partial Public Class frmMain
         If (BulkInvoicingForm Is Nothing OrElse BulkInvoicingForm.IsDisposed) Then
 
 
-            BulkInvoicingForm = New BulkInvoicingForm With {
+            BulkInvoicingForm = New frmBulkInvoicing With {
                 .Owner = Me
             }
 

@@ -380,7 +380,7 @@ Partial Public Class frmMain
         Handles BulkInvoicingToolStripMenuItem1.Click
         ' Same single-instance rule as bulk statements.
         If BulkInvoicingForm Is Nothing OrElse BulkInvoicingForm.IsDisposed Then
-            BulkInvoicingForm = New Accounts.BulkInvoicingForm
+            BulkInvoicingForm = New frmBulkInvoicing
             BulkInvoicingForm.Owner = Me
         End If
         BulkInvoicingForm.Show()

@@ -4,7 +4,6 @@ Imports IXTETOR.db
 Partial Public Class frmPOSZeroTill
     Inherits System.Windows.Forms.Form
 
-    Public Property _TotalCheque As Decimal
 
     Private Class PaymentInfo
         Public PaymentId As Int32

@@ -35,14 +35,6 @@ Partial Public Class frmPelviriaReportDesigner
     _ReportType = ReportTypeId
   End Sub
 
-  Public ReadOnly Property SelectedControls As List(Of PelviriaReportControlBase)
-    Get
-      ' The list is created on first use, so callers never get Nothing.
-      If _selectedControls Is Nothing Then _selectedControls = New List(Of PelviriaReportControlBase)
-      Return _selectedControls
-    End Get
-  End Property
-
   ''' <summary>
   ''' When a control is clicked by a user this method is called. It is responsible for deciding how to handle the event.
   ''' In multi-select (shift key pressed) mode we need to check if another control is already selected before adding

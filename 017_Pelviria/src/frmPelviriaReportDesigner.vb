@@ -81,6 +81,8 @@ Partial Public Class frmPelviriaReportDesigner
     Private _selectedControls As List(Of PelviriaReportControlBase)
     Public Property SelectedControls() As List(Of PelviriaReportControlBase)
         Get
+            ' The list is created on first use, so callers never get Nothing.
+            If _selectedControls Is Nothing Then _selectedControls = New List(Of PelviriaReportControlBase)
             Return _selectedControls
         End Get
         Set(ByVal value As List(Of PelviriaReportControlBase))

@@ -273,7 +273,7 @@ Partial Public Class frmStockEdit
                         Product.PriceChangeDate = Now
 
                         'Should we prompt the user to update this PO only?
-                        If TypeOf Creator Is frmOrder Or TypeOf Creator Is frmPurchase Then
+                        If TypeOf Creator Is OrderForm Or TypeOf Creator Is PurchaseForm Then
                             Dim PriceChangeMessage As New frmProductPriceChangePrompt
                             PriceChangeMessage.ShowDialog()
                             ' When the user keeps the price for this order only, the product
