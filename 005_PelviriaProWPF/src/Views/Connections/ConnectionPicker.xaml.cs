@@ -22,7 +22,7 @@ namespace Pelviria.Pro.WPF.Views.Connections
         /// This overload leaves Conns null, so Window_Loaded throws unless Conns is assigned before
         /// the window is shown.
         /// </summary>
-        public ConnectionPicker(Security.User user)
+        public ConnectionPicker(Pelviria.Pro.WPF.Security.User user)
         {
             InitializeComponent();
             User = user;
@@ -32,7 +32,7 @@ namespace Pelviria.Pro.WPF.Views.Connections
         /// DataContext is set before InitializeComponent so the ListBox's ItemsSource binding
         /// resolves against Conns as soon as the markup loads.
         /// </summary>
-        public ConnectionPicker(Security.User user, Pelviria.Pro.WPF.Connections.Connections Conns)
+        public ConnectionPicker(Pelviria.Pro.WPF.Security.User user, Pelviria.Pro.WPF.Connections.Connections Conns)
         {
             this.Conns = Conns;
             DataContext = Conns;
@@ -43,7 +43,7 @@ namespace Pelviria.Pro.WPF.Views.Connections
         public Pelviria.Pro.WPF.Connections.Connections Conns { get; set; }
         public Connection SelectedConnection { get; set; }
 
-        public Security.User User { get; set; }
+        public Pelviria.Pro.WPF.Security.User User { get; set; }
 
         /// <summary>
         /// Preselects the default connection when one exists; otherwise nothing is selected and OK

@@ -42,7 +42,7 @@ namespace Pelviria.Pro.WPF.Views.Connections
 
         private string OriginalDescription { get; set; }
 
-        public Security.User User { get; set; }
+        public Pelviria.Pro.WPF.Security.User User { get; set; }
 
         /// <summary>
         /// Restore goes straight to the authorise page; Copy first asks for a new name and

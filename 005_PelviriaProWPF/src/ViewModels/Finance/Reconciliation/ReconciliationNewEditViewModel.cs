@@ -9,7 +9,7 @@ using Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation.Interfaces;
 using Pelviria.WPF.Framework;
 using Pelviria.WPF.Framework.ViewModels;
 using IXTETOR.DAL;
-using Pelviria.Pro.WPF.Views.ReconciliationView;
+using Pelviria.Pro.WPF.Views.Finance.Reconciliation;
 using IXTETOR.DAL.Interfaces;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Pelviria.WPF.Framework.Notifications;

@@ -1,5 +1,4 @@
 using System.Windows;
-using Pelviria.Pro.WPF.Views.ReconciliationView;
 
 namespace Pelviria.Pro.WPF.Views.Finance.Reconciliation
 {

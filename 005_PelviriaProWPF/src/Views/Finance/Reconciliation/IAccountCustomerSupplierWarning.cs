@@ -1,4 +1,4 @@
-namespace Pelviria.Pro.WPF.Views.ReconciliationView
+namespace Pelviria.Pro.WPF.Views.Finance.Reconciliation
 {
     /// <summary>
     /// The warning shown when interest or fees are entered on an account with no customer or supplier set.
