@@ -7,16 +7,8 @@ Imports System.Data.Odbc
 Imports Pelviria.Classes
 Imports Pelviria.Installation
 Imports Pelviria.MessageBus
-Imports Pelviria.Properties
-Imports Pelviria.Shared.Constants
-Imports Pelviria.Urls
-Imports Pelviria.User.Data.Tables
 Imports IXTETOR.db
 Imports Pelviria.My.Resources
-Imports Pelviria.Shared.Estimate
-Imports Pelviria.Shared.Launcher
-Imports Pelviria.Shared.Product
-Imports Pelviria.Shared.PurchasePayment
 Imports System.Runtime.CompilerServices
 
 Partial Public Class frmMain

@@ -1,16 +1,10 @@
 Imports System.Reflection
 Imports System.Xml.Serialization
 Imports IXTETOR
-Imports IXTETOR.Environment
 Imports IXTETOR.db
 Imports AquilaControls
-Imports IXTETOR.Pumps
 Imports Pelviria.Classes
-Imports IXTETOR.BaseObjects
-Imports IXTETOR.Samples
 Imports IXTETOR.ECommerce
-Imports IXTETOR.Pajamas40
-Imports Pelviria.Shared.WebServices
 Imports System.Drawing.Imaging
 Imports Pelviria.Shared
 Imports Pelviria.Pro.WPF
@@ -19,8 +13,6 @@ Imports System.Text.RegularExpressions
 Imports Pelviria.Environment
 Imports System.Data.Entity.Core.EntityClient
 Imports System.ComponentModel
-Imports Pelviria.Pro.WPF.Classes.Auth
-Imports Pelviria.Pro.WPF.Utility
 Imports System.Linq.Expressions
 Imports IXTETOR.Paperwork
 Imports IXTETOR.Finance

@@ -1,18 +1,7 @@
 Imports System.Data.SqlClient
 Imports System.Drawing.Printing
-Imports Aquila
-Imports Aquila.DocumentManagement
-Imports Aquila.Email
-Imports Pelviria.Barcode
-Imports Pelviria.Devices.POS.Extensions
 Imports Pelviria.DocumentManagement
-Imports Pelviria.Feedback.Enumerations
-Imports Pelviria.Printing
 Imports Microsoft.Reporting.WinForms
-Imports Telerik.Windows.Documents.UI.TextAlignment
-Imports Pelviria.Telephony.IXTETOR
-Imports IXTETOR.Payments.Safe.Devices
-Imports Pelviria.DataAccess
 
 Partial Public Class OptionsForm
     Inherits Classes.DpiAwareForm

@@ -1,10 +1,7 @@
-Imports Pelviria.DataAccess
 Imports Pelviria.Shared
 Imports Pelviria.User
 Imports System.Threading.Tasks
 Imports System.Drawing.Printing
-Imports Telerik.Windows.Documents.Spreadsheet.Expressions.Functions
-Imports Pelviria.PaymentSense.Common.GetCardReaders.Responses
 Imports Pelviria.Environment
 Imports System.Drawing.Drawing2D
 

@@ -1,13 +1,8 @@
 Imports Pelviria.Classes
-Imports Pelviria.IXTETOR
-Imports Pelviria.IXTETOR.Util
-Imports Pelviria.DataAccess
-Imports Pelviria.ExtensionMethods
 Imports Pelviria.Feedback
 Imports Pelviria.Hmrc
 Imports Pelviria.User
 Imports Pelviria.WinForms
-Imports Pelviria.WinForms.Mvp.ManageComputers
 
 Partial Public Class OptionsForm
     Inherits DpiAwareForm

@@ -1,9 +1,4 @@
 Imports IXTETOR.db
-Imports IXTETOR.so
-Imports IXTETOR.User
-Imports Pelviria.Shared.Services.Accounting
-Imports Pelviria.Shared.Services.Application
-Imports Pelviria.Shared.Services.Mailing
 Imports TradeTheme = IXTETOR.db.TradeTheme
 
 ''' <summary>

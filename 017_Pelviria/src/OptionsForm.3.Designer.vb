@@ -4,7 +4,7 @@ Partial Class OptionsForm
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnApply As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents tcMain As Pelviria.VertTabControl
+    Friend WithEvents tcMain As AquilaControls.VertTabControl
     Friend WithEvents tpEPOS As System.Windows.Forms.TabPage
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox

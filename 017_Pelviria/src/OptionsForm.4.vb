@@ -1,12 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO.Ports
-Imports Pelviria.Properties.Resources
-Imports Pelviria.DataAccess
-Imports Pelviria.View
 Imports System.Drawing.Printing
-Imports Pelviria.CsvHelperEx
-Imports Pelviria.EASQuery
-Imports Pelviria.Script.KeyboardSynonymService
 Imports Pelviria.Classes
 Imports System.Windows.Controls
 Imports System.Net.Mail

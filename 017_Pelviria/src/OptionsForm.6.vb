@@ -1,16 +1,9 @@
-Imports CostCodeGen
-Imports Pelviria.Constants
-Imports Pelviria.DataAccess
-Imports Pelviria.DataAccess.IXTETOR.db
-Imports Pelviria.DataAccess.IXTETOR
-Imports Pelviria.IO
 Imports Pelviria.My.Resources
 Imports System.Data.Entity
 Imports System.Drawing.Printing
 Imports System.Math
 Imports System.Security
 Imports Pelviria.Classes
-Imports Pelviria.Services.Common.Sales
 Imports Pelviria.Shared
 Imports Pelviria.WPF.Framework
 

@@ -3,8 +3,6 @@ Imports IXTETOR.Config.Products
 Imports IXTETOR.Customers
 Imports IXTETOR.db
 Imports IXTETOR.Orders
-Imports IXTETOR.Shared
-Imports IXTETOR.User
 
 Partial Public Class OptionsForm
     Inherits Classes.DpiAwareForm

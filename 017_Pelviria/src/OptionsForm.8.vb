@@ -3,9 +3,6 @@ Imports System.Data.Entity
 Imports System.Drawing.Printing
 Imports System.Web.Services.Description
 Imports AquilaCSharpControls
-Imports Pelviria.PaymentSense.Repositories
-Imports Pelviria.PaymentSense.Types
-Imports Pelviria.PaymentSense.UI.Presenters
 
 Partial Public Class OptionsForm
     Inherits Pelviria.Classes.DpiAwareForm

@@ -1,4 +1,3 @@
-Imports AquilaCSharpControls.MySqlHelper
 Imports Pelviria.Classes
 Imports Pelviria.Pro.WPF.IoC
 Imports Pelviria.Pro.WPF.ViewModels.Debugging

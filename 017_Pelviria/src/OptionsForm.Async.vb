@@ -1,4 +1,3 @@
-Imports IXTETOR = Pelviria.DataAccess
 
 Partial Public Class OptionsForm
 	Inherits Pelviria.Classes.DpiAwareForm

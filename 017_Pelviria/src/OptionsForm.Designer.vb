@@ -74,7 +74,7 @@ Partial Class OptionsForm
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog()
         Me.ColorDialog1 = New System.Windows.Forms.ColorDialog()
-        Me.tcMain = New Pelviria.VertTabControl()
+        Me.tcMain = New AquilaControls.VertTabControl()
         Me.tpCustomers = New System.Windows.Forms.TabPage()
         Me.tcCustomers = New System.Windows.Forms.TabControl()
         Me.tpCustomersPhoneDialing = New System.Windows.Forms.TabPage()

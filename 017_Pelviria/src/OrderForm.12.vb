@@ -1,17 +1,10 @@
 Imports System.ComponentModel
-Imports Pelviria.IXTETOR
-Imports Pelviria.IXTETOR.db
-Imports Pelviria.Enums
 Imports Pelviria.Hmrc
 Imports Pelviria.MessageBus
 Imports Pelviria.Pro.WPF
-Imports Pelviria.Pro.WPF.DHL.Interop
-Imports Pelviria.Pro.WPF.Tasks.Models
 Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Differ
 Imports Pelviria.Pro.WPF.Views.ViewFactory
 Imports Pelviria.Shared.Orders
-Imports Pelviria.Shared.Orders.Mapping.DbToUi
-Imports Pelviria.Shared.Tasks
 Imports Unity
 
 Partial Public Class OrderForm

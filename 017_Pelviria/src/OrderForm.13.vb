@@ -1,16 +1,11 @@
 Option Explicit On
 Imports Pelviria.Shared.Orders
 Imports System.Drawing.Printing
-Imports Pelviria.Shared.Items
 Imports Pelviria.User
 Imports Pelviria.Classes
 Imports Pelviria.MessageBus
-Imports Pelviria.Orders
 Imports AquilaControls
-Imports AquilaControls.Classes
 Imports Pelviria.Shared
-Imports Pelviria.Shared.Business
-Imports Pelviria.Shared.Items.StatusTypes
 
 Partial Public Class OrderForm
     Inherits DpiAwareForm

@@ -4,24 +4,13 @@ Imports System.Data.SqlClient
 Imports System.Threading
 Imports System.IO.Ports
 
-Imports Pelviria.DataAccess
-Imports Pelviria.Extensions
-Imports Pelviria.iDAL
 Imports Pelviria.Shared
 Imports Pelviria.Classes
-Imports Pelviria.Exceptions
-Imports Pelviria.Reporting.PrinterWorker
-Imports Pelviria.Reporting.OrderDocument
 Imports Pelviria.PaymentSense.Common
-Imports Pelviria.PaymentSense.BusinessLogic
-Imports Pelviria.PrinterWorker
 
 Imports Pelviria.MessageBus
-Imports Pelviria.UIEvents.Common
 
-Imports Pelviria.Windows.Forms.Gui
 
-Imports Pelviria.Windows.Forms.DAL
 
 Partial Public Class OrderForm
     Inherits DpiAwareForm

@@ -1,48 +1,29 @@
 #Region " Imports "
 
-Imports IXTETOR.BusinessLogic.Products
-Imports IXTETOR.BusinessLogic.Products.DbProductSalesDetails
-Imports IXTETOR.BusinessLogic.Orders
-Imports IXTETOR.Currency.Structures
-Imports IXTETOR.Currency
 Imports IXTETOR.db
 Imports IXTETOR.DAL.Interfaces
-Imports IXTETOR.SystemConfiguration.Settings
 Imports IXTETOR.Users
 Imports IXTETOR.Customers
 Imports IXTETOR.Paperwork
 Imports IXTETOR.StockControl
-Imports IXTETOR.BusinessLogic.OrderSettings
 Imports Pelviria.Classes
-Imports Pelviria.Controls
 Imports IXTETOR.Config
 Imports IXTETOR.Config.Products
 
-Imports Pelviria.Shared.Extensions.System.Windows.Forms
-Imports IXTETOR.BusinessLogic
-Imports IXTETOR.BusinessLogic.Tax
-Imports IXTETOR.BusinessLogic.StockControl
-Imports IXTETOR.BusinessLogic.OrderSettings.OrderLines
 Imports Pelviria.Pro.WPF
 Imports Pelviria.MessageBus
 Imports IXTETOR
-Imports IXTETOR.Paperwork.Models
 Imports System.Runtime.CompilerServices
 Imports IXTETOR.DAL
-Imports IXTETOR.BusinessLogic.Orders.OrderExtensions
-Imports IXTETOR.Paperwork.Interfaces
 Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine
 Imports Pelviria.PaymentSense.UI
 Imports Pelviria.Pro.WPF.Classes.Orders
 Imports Pelviria.Pro.WPF.Classes.PaperWork
 Imports Pelviria.Pro.WPF.Classes.Products
-Imports Pelviria.Pro.WPF.Forms
 Imports Pelviria.Pro.WPF.ViewModels
 Imports Pelviria.Pro.WPF.Views
-Imports Pelviria.Pro.WPF.Views.Orders.OrderDetails
 Imports Pelviria.Pro.WPF.Views.ViewFactory
 Imports Pelviria.WPF.Framework.Views
-Imports IXTETOR.DbEnumsConstants
 Imports Unity
 Imports VATRate = IXTETOR.BusinessLogic.Tax.VATRate
 

@@ -1,11 +1,5 @@
-Imports IXTETOR.OrderProduction
-Imports Pelviria.Methods
-Imports Pelviria.UITypeConverter
 Imports IXTETOR.db
-Imports IXTETOR.DataSources
 Imports IXTETOR.Methods
-Imports Pelviria.Pro.WPF.ViewModels.ProductsTransactions
-Imports IXTETOR.Orders.Products
 Imports Pelviria.Pro.WPF.Dialogues
 Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine
 

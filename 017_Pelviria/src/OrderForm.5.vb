@@ -1,14 +1,8 @@
 Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
-Imports Pelviria.DataAccess
 Imports Pelviria.Shared
 Imports Pelviria.MessageBus
-Imports Pelviria.Shared.MessageBus.InterProcessCommunication
-Imports Pelviria.MessageBus.Projects.Pelviria.InterProcessCommunication
-Imports Pelviria.MessageBus.Projects.WebExpert.Messages
-Imports Pelviria.MessageBus.Projects.WebExpert.Messages.PayOnCredit
 Imports System.ComponentModel
 Imports Pelviria.Environment
-Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Calculations
 Imports Pelviria.Ebay.Common
 Imports Pelviria.PaymentSense.Common
 

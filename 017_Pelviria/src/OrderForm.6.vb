@@ -3,9 +3,7 @@ Imports IXTETOR
 Imports IXTETOR.Config.Products
 Imports IXTETOR.Orders
 Imports IXTETOR.Orders.OrderDetails
-Imports Pelviria.Collections
 Imports Pelviria.Pro.WPF.Views.Orders.OrderEditor
-Imports Pelviria.Integration.ADO.Collections
 Imports Pelviria.MessageBus
 Imports Pelviria.Classes
 

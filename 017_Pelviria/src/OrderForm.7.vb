@@ -1,10 +1,7 @@
 Imports AquilaControls
-Imports Pelviria.DataAccess
 Imports Pelviria.Classes
 Imports System.Data.SqlClient
-Imports Pelviria.WinForms.Classes
 Imports Pelviria.WinForms
-Imports Pelviria.Classes.BLL
 Imports Pelviria.Pro.WPF.ViewModels.Products
 Imports Pelviria.Pro.WPF.ViewModels.Orders
 Imports Pelviria.Pro.WPF.Views.Orders

@@ -2,24 +2,19 @@ Imports AquilaControls
 Imports System.Windows.Forms
 Imports System.IO
 Imports Pelviria.Classes
-Imports IXTETOR.Extensions
 Imports Pelviria.Pro.WPF.Views.Orders.OrderEditor
 Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
 Imports Pelviria.WPF.Framework.Interfaces
-Imports Pelviria.WinForms.Extensions
 Imports IXTETOR.DAL
 Imports Pelviria.Pro.WPF
 Imports Pelviria.Pro.WPF.Classes.Orders
 Imports Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
 Imports Pelviria.Pro.WPF.Views
-Imports Pelviria.Pro.WPF.Views.Delivery.Allocation
 Imports Pelviria.Pro.WPF.Views.Finance.PaymentPlans
 Imports Pelviria.Pro.WPF.Views.ViewFactory
 Imports IXTETOR.DAL.Interfaces
 Imports IXTETOR.Helpers
 Imports IXTETOR.Payments
-Imports IXTETOR.Settings
-Imports IXTETOR.Totals
 Imports Unity
 
 Partial Public Class OrderForm

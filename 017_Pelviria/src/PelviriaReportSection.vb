@@ -1,6 +1,4 @@
 Imports System.IO
-Imports AquilaLibrary
-Imports Pelviria.Shared.models
 
 Public Class PelviriaReportSection
     Private PaperworkMergeField As New IXTETOR.Paperwork.MergeFields.PaperworkMergeField

@@ -4,8 +4,6 @@ Imports System.Drawing
 Imports System.Data.OleDb
 Imports IXTETOR
 Imports IXTETOR.db
-Imports IXTETOR.util
-Imports IXTETOR.db.DatabaseTransaction
 Imports IXTETOR.Paperwork
 
 Public Class PrintReportElement

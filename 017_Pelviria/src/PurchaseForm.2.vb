@@ -2,9 +2,7 @@ Imports IXTETOR.db
 Imports IXTETOR.Payments
 Imports Unity
 Imports Pelviria.MessageBus
-Imports Pelviria.Payments.Payment
 Imports Pelviria.Pro.WPF.Controls
-Imports Pelviria.Pro.WPF.Views.Purchases.PurchaseDetails
 Imports Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Status
 Imports Pelviria.[Shared]
 Imports Pelviria.User

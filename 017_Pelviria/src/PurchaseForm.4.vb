@@ -1,9 +1,5 @@
-Imports Pelviria.DAL.Interfaces
-Imports Pelviria.DataAccess
-Imports Pelviria.Shared.Payments
 Imports WindowsFormsIntegration
 Imports Pelviria.Pro.WPF
-Imports Pelviria.Shared.Tax
 Imports Pelviria.MessageBus
 Imports Pelviria.Pro.WPF.Views
 Imports Unity

@@ -3,13 +3,8 @@ Imports IXTETOR
 Imports System.ComponentModel
 Imports IXTETOR.ENUMS
 Imports IXTETOR.Config
-Imports IXTETOR.Settings
 Imports IXTETOR.db
-Imports IXTETOR.db.Defaults
-Imports IXTETOR.Fees
 Imports IXTETOR.Suppliers
-Imports IXTETOR.SystemTypes
-Imports IXTETOR.Taxation
 Imports Pelviria.Classes
 Imports Unity
 

@@ -1,6 +1,5 @@
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Tab
 Imports Pelviria.Classes
-Imports Pelviria.IXTETOR.DataAccess.View
 Imports Pelviria.MessageBus
 Imports Pelviria.Pro.WPF
 Imports Pelviria.Pro.WPF.Classes.Purchases

@@ -1,7 +1,4 @@
 Imports IXTETOR.Exceptions
-Imports IXTETOR.POCOs
-Imports IXTETOR.ORM.Interfaces
-Imports Pelviria.Constants
 Imports Pelviria.WPF.Framework.Interfaces
 Imports System.Threading
 

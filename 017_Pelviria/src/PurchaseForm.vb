@@ -2,7 +2,6 @@ Imports System.Data.Entity
 Imports System.Threading.Tasks
 Imports IXTETOR.DAL.Interfaces
 Imports Pelviria.Pro.WPF.Views.Purchases
-Imports IXTETOR.DTO
 Imports IXTETOR.db
 Imports IXTETOR.Paperwork.Menus
 Imports IXTETOR.Payments

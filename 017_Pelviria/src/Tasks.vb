@@ -1,5 +1,4 @@
 Option Explicit On
-Imports Pelviria.DataAccess
 
 Friend Class Tasks
 

@@ -1,6 +1,5 @@
 Option Explicit On
 Option Strict On
-Imports Pelviria.DataAccess
 
 Public Class VersionChecker
 

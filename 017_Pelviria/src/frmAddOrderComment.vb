@@ -1,5 +1,3 @@
-Imports Pelviria.IXTETOR.db
-Imports Pelviria.IXTETOR
 
 Public Class frmAddOrderComment
 

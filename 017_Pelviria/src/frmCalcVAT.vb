@@ -2,7 +2,6 @@ Option Strict On
 Option Explicit On
 
 Imports IXTETOR
-Imports IXTETOR.db.Manager
 
 Public Class frmCalcVAT
 

@@ -5,7 +5,6 @@ Imports System.Text
 Imports System.IO
 Imports System.Linq
 Imports System.Collections.Generic
-Imports IXTETOR.Globals
 Imports IXTETOR.Helpers
 
 ''' <summary>

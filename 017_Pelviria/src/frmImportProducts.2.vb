@@ -1,12 +1,7 @@
 Imports System.Net.Mail
 Imports IXTETOR.db
-Imports IXTETOR.commonV2
 Imports System.Data.Entity
 Imports IXTETOR.Products
-Imports IXTETOR.Common
-Imports Pelviria.Common
-Imports IXTETOR.MISC
-Imports OfficeOpenXml
 
 Partial Public Class frmImportProducts
     Inherits System.Windows.Forms.Form

@@ -2,10 +2,7 @@ Imports IXTETOR.Products.Import
 Imports IXTETOR.Products
 Imports IXTETOR.db
 Imports IXTETOR.Products.Import.ProductImportDataTable
-Imports IXTETOR.User.IO
 Imports Pelviria.Pro.WPF.ViewModels.Importer.Products
-Imports Pelviria.Pro.WPF.ViewModels.Products.Import
-Imports Pelviria.WPF.Framework.Validators
 
 Partial Public Class frmImportProducts
     Inherits System.Windows.Forms.Form

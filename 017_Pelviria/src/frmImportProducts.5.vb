@@ -9,10 +9,8 @@ Imports System.Threading.Thread
 Imports IXTETOR.Products.Categories.Subcategories
 Imports IXTETOR.Products.Import
 Imports IXTETOR.db
-Imports Pelviria.Feedback.E_ERoG
 Imports Pelviria.MessageBus
 Imports IXTETOR.Products.Categories
-Imports IXTETOR.Products.Import.Error
 Imports IXTETOR.Tax
 
 #End Region

@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports Pelviria.Tools
-Imports EOS.Utilities
 
 Partial Public Class frmImportProducts
     Inherits System.Windows.Forms.Form

@@ -1,24 +1,13 @@
 Imports IXTETOR
 Imports IXTETOR.Products.Import
-Imports CsvHelper
-Imports CsvHelper.Configuration
 Imports IXTETOR.db
 Imports System.Globalization
 Imports IXTETOR.Products
 Imports IXTETOR.Suppliers
 Imports IXTETOR.Finance
-Imports IXTETOR.Taxes
-Imports MoreLinq
 Imports IXTETOR.Manufacturers
 Imports IXTETOR.Customers
-Imports IXTETOR.Channels
-Imports CsvHelper.TypeConversion
-Imports IXTETOR.DHL.DHLExpress
-Imports IXTETOR.MessageBus
-Imports IXTETOR.USC
 Imports System.Text.RegularExpressions
-Imports Pelviria.Models
-Imports IXTETOR.Shared
 
 Partial Public Class frmImportProducts
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,3 @@
-Imports Pelviria.IXTETOR.db
 
 Partial Public Class frmImportProducts
     Inherits System.Windows.Forms.Form

@@ -3,8 +3,6 @@ Imports IXTETOR.db
 Imports IXTETOR
 Imports Pelviria.My.Resources
 Imports IXTETOR.Products
-Imports IXTETOR.ProductsX
-Imports Pelviria.wf
 
 Partial Public Class frmImportProducts
     Inherits System.Windows.Forms.Form

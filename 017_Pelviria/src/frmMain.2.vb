@@ -10,7 +10,6 @@ Imports Pelviria.Pro.WPF.Views.Connections
 Imports Pelviria.Pro.WPF
 Imports Pelviria.Pro.WPF.Connections
 Imports Pelviria.Pro.WPF.Classes.TelerikCustom
-Imports Pelviria.Pro.WPF.Classes.DataAccess.Businesses
 Imports Pelviria.Environment
 Imports Pelviria.WPF.Framework.Views
 Imports Pelviria.Classes

@@ -3,24 +3,13 @@ Imports System.IO
 Imports IXTETOR
 Imports Pelviria.Classes
 Imports Pelviria.Customers
-Imports Pelviria.Customers.Communications
-Imports Pelviria.Customers.Communications.Emailing
-Imports Pelviria.db
 Imports Pelviria.Feedback.Classes
 Imports Pelviria.Installation
 Imports Pelviria.MessageBus
-Imports Pelviria.Orders
 Imports Pelviria.POS
 Imports Pelviria.Pro.WPF
-Imports Pelviria.Pro.WPF.Customers
 Imports Pelviria.Pro.WPF.ECommerce
-Imports Pelviria.Pro.WPF.Orders
-Imports Pelviria.Pro.WPF.Suppliers
-Imports Pelviria.Pro.WPF.ViewModeling
 Imports Pelviria.Pro.WPF.Views
-Imports Pelviria.Pro.WPF.Visitors
-Imports Pelviria.Products
-Imports Pelviria.Shared.ViewModeling
 Imports Pelviria.Tools
 Imports Unity
 

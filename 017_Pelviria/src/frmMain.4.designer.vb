@@ -28,13 +28,13 @@ Partial Class frmMain
     Friend WithEvents ZReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents XReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StatusBar1 As System.Windows.Forms.StatusBar
-    Friend WithEvents btnPurchases As AquilaButton
+    Friend WithEvents btnPurchases As AquilaControls.Utilities.UserInterface.Controls.Buttons.AquilaButton
     Friend WithEvents sbpUsername As System.Windows.Forms.StatusBarPanel
-    Friend WithEvents btnCustomers As AquilaButton
-    Friend WithEvents btnStock As AquilaButton
-    Friend WithEvents btnOrders As AquilaButton
+    Friend WithEvents btnCustomers As AquilaControls.Utilities.UserInterface.Controls.Buttons.AquilaButton
+    Friend WithEvents btnStock As AquilaControls.Utilities.UserInterface.Controls.Buttons.AquilaButton
+    Friend WithEvents btnOrders As AquilaControls.Utilities.UserInterface.Controls.Buttons.AquilaButton
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents btnAccounts As AquilaButton
+    Friend WithEvents btnAccounts As AquilaControls.Utilities.UserInterface.Controls.Buttons.AquilaButton
     Friend WithEvents Timer1 As System.Timers.Timer
 
 End Class

@@ -1,8 +1,6 @@
 Option Strict On
 Option Explicit On
 
-Imports Pelviria.DataAccess.LocalDB
-Imports Pelviria.DataAccess.AccessHandlers
 Imports Application = System.Windows.Forms.Application
 Imports MessageBox = System.Windows.Forms.MessageBox
 Imports PaymentSense = Pelviria.PaymentSense

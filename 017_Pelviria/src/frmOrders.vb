@@ -1,7 +1,5 @@
-Imports DataAccess
 Imports Pelviria.Classes
 Imports Pelviria.Shared
-Imports Pelviria.WinForms.Extensions
 Imports Pelviria.WPF.Framework.Views
 Imports Pelviria.Pro.WPF.Views.ViewFactory
 Imports Pelviria.Shared.View

@@ -1,7 +1,5 @@
 Imports IXTETOR
 Imports IXTETOR.db
-Imports IXTETOR.Extensions
-Imports Pelviria.Extensions.Common.CommonExtensions
 
 Public Class frmPOSEnterFloat
 

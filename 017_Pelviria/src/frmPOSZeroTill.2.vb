@@ -1,9 +1,4 @@
 Imports IXTETOR.Payments
-Imports Pelviria.BO.ShopCentre
-Imports Pelviria.Logic.Repositories
-Imports Pelviria.BO
-Imports Pelviria.Logic.Parsers
-Imports Pelviria.BO.Pos
 
 Partial Public Class frmPOSZeroTill
     Inherits System.Windows.Forms.Form

@@ -1,27 +1,16 @@
-Imports Pelviria.IXTETOR
-Imports Pelviria.IXTETOR.Helpers
 Imports Pelviria.Pro.WPF
-Imports Pelviria.PaymentSense.Common.Browser
 Imports Pelviria.WPF.Framework
-Imports Pelviria.PaymentSense.UI.WPF.ManualPayment
 Imports Pelviria.Hmrc
-Imports Pelviria.PaymentSense.Entities
 Imports Pelviria.PaymentSense
-Imports Pelviria.PaymentSense.UI.WinForms.ManualPayment
 Imports Pelviria.Installation
 Imports Pelviria.MessageBus
 Imports Pelviria.Shared
-Imports Pelviria.PaymentSense.UI.WinForms
 Imports Pelviria.Environment
 Imports Pelviria.Ebay.Common
 Imports Pelviria.Feedback
 Imports Microsoft.Reporting.WinForms
 Imports Pelviria.WinForms
-Imports Pelviria.UI.WinForms.Deprecated
-Imports Pelviria.CloudDiscoveryServerProxy
-Imports Telerik.Windows.Documents.Core
 Imports Pelviria.PaymentSense.Common
-Imports Telerik.Windows.Documents.Fixed.Model.ColorSpaces
 
 Partial Public Class frmPOSZeroTill
     Inherits Form

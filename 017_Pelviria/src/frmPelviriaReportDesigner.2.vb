@@ -5,11 +5,9 @@ Imports IXTETOR
 Imports IXTETOR.db
 Imports IXTETOR.finance
 Imports IXTETOR.Paperwork
-Imports IXTETOR.Paperwork.classes.report
 Imports Jint.Native
 Imports Microsoft.Reporting.WinForms
 
-Imports IXTETOR.Paperwork.classes.report.blocks
 
 Partial Public Class frmPelviriaReportDesigner
     Inherits System.Windows.Forms.Form

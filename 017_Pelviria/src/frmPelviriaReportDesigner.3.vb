@@ -1,7 +1,5 @@
 Imports System.Drawing.Printing
 Imports Pelviria.Pro.WPF
-Imports Pelviria.ReportDesigner.Utilities
-Imports Pelviria.ReportDesigner.Utilities.Preferences
 Imports IXTETOR
 Imports IXTETOR.db
 Imports System.Xml

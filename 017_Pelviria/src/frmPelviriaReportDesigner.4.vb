@@ -2,9 +2,7 @@ Imports IXTETOR.db
 Imports System.Drawing.Printing
 Imports System.Windows.Forms
 Imports System.Drawing
-Imports IXTETOR.Functions
 Imports IXTETOR
-Imports IXTETOR.Utilities
 
 Partial Public Class frmPelviriaReportDesigner
 	Inherits System.Windows.Forms.Form

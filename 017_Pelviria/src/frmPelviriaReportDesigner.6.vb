@@ -3,7 +3,6 @@ Imports System.Windows.Forms
 Imports System.Drawing.Drawing2D
 Imports System.Drawing
 Imports IXTETOR.Paperwork
-Imports Telerik.Windows.Documents.Core
 
 Partial Public Class frmPelviriaReportDesigner
     Inherits System.Windows.Forms.Form

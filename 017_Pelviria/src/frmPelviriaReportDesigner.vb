@@ -1,33 +1,10 @@
-Imports Pelviria.Shared.Html.Executables
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
 Imports IXTETOR.Helpers
 Imports IXTETOR.db
-Imports IXTETOR.Shared.Events
-Imports IXTETOR.SystemCore
-Imports IXTETOR.Superview
 Imports IXTETOR.Paperwork
-Imports IXTETOR.db.Reporting
-Imports IXTETOR.User
-Imports IXTETOR.Security.Models
-Imports IXTETOR.Security.Logic
-Imports IXTETOR.Products.Models
-Imports IXTETOR.Shared
-Imports IXTETOR.CreditCardTransactions.Models
-Imports IXTETOR.Shared.Formatters
-Imports IXTETOR.Shared.Globalization.Logic
-Imports IXTETOR.Shared.Globalization.Models
-Imports IXTETOR.Apps
-Imports IXTETOR.Finance.Ledger.Logic
-Imports IXTETOR.Finance.Ledger.Models
-Imports IXTETOR.Finance.Invoices.Models
 Imports PelviriaReportControlTextBox = IXTETOR.Superview.PelviriaReportControlTextBox
-Imports IXTETOR.Superview.ReportSectionManager
-Imports IXTETOR.Shared.Html
-Imports IXTETOR.Shared.Html.Models
-Imports IXTETOR.Shared.Html.Logic
 Imports Jint
-Imports IXTETOR.Shared.Security
 
 Partial Public Class frmPelviriaReportDesigner
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,3 @@
-Imports AquilaBusinessLogicV3.BusinessLogic
-Imports AquilaBusinessLogicV3.Utils
 Imports AquilaBusinessLogicV3
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared

@@ -1,10 +1,7 @@
-Imports CloudDiscoveryServerProxy.Extensions
 Imports IXTETOR
 Imports IXTETOR.db
 Imports Pelviria.Environment
 Imports Pelviria.Shared
-Imports Pelviria.Shared.ViewModels
-Imports Pelviria.WinForms.ScreenElements.CommonInput
 
 Partial Public Class frmProductBulkEditor
     Inherits System.Windows.Forms.Form
@@ -30,7 +27,7 @@ Partial Public Class frmProductBulkEditor
     ''' These two run as field initialisers, so the tax list and default rate are read once when the
     ''' form is created; changes made while it is open are not picked up.
     ''' </summary>
-    Private _TaxArray As IList(Of kvp) = IXTETOR.Tax.List(Nothing)
+    Private _TaxArray As IList(Of IXTETOR.db.TaxRate) = IXTETOR.Tax.List(Nothing)
     Private _TaxDefaultRate As Decimal = IXTETOR.Tax.Default(Nothing)
     Private _HasLoyaltyPointsChanged As Boolean = False
 
@@ -42,7 +39,7 @@ Partial Public Class frmProductBulkEditor
     Private _CreateReadOnly As Boolean = False
 
     Private _PriceHasChanged As Boolean = False
-    Private _Creator As IXTETOR.User = Nothing
+    Private _Creator As Object = Nothing
     ''' <summary>
     ''' Prices are Decimal but margins are Double, so any margin calculation converts between the
     ''' two types.

@@ -1,10 +1,5 @@
-Imports IXTETOR.Products.Manufacturers
-Imports IXTETOR.Settings.VATRates
 Imports IXTETOR.Products.Categories
-Imports IXTETOR.Stock.Locations
-Imports IXTETOR.Domain.Model.Entities.Tags
 Imports IXTETOR.db
-Imports IXTETOR.db.Manager
 Imports System.Data.SqlTypes
 
 Partial Public Class frmProductBulkEditor

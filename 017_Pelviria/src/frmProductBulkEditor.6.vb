@@ -4,21 +4,14 @@ Imports IXTETOR
 Imports IXTETOR.db
 Imports IXTETOR.Products
 Imports IXTETOR.Products.Categories
-Imports IXTETOR.Products.ImprovedListing
 Imports IXTETOR.Suppliers
 Imports IXTETOR.Users
 Imports IXTETOR.Manufacturers
 Imports System.Linq.Expressions
-Imports Pelviria.framework
 Imports Pelviria.My.Resources
 Imports System.Runtime.CompilerServices
 Imports System.ComponentModel
-Imports IXTETOR.ImageLink.db
-Imports IXTETOR.ProductImages.DataAccess
-Imports IXTETOR.Tags
-Imports IXTETOR.Warehouse
 Imports IXTETOR.Tax
-Imports IXTETOR.ProductCondition
 
 #End Region
 

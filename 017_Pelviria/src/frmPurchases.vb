@@ -1,9 +1,6 @@
-Imports Pelviria.Classes.Listname
 Imports AquilaControls
-Imports Pelviria.db
 Imports Pelviria.Pro.WPF.ViewModels.Debugging
 Imports Pelviria.WPF.Framework.Views
-Imports Pelviria.Purchases
 Imports Pelviria.Shared
 
 ''' <summary>

@@ -1,9 +1,6 @@
 Imports System.IO
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
-Imports AquilaBusinessLogicV3.Utils
-Imports AquilaBusinessLogicV3.Extensions
-Imports AquilaBusinessLogicV3.Relay
 Imports AquilaBusinessLogicV3
 Partial Public Class frmQuoteReport
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,5 @@
 Imports IXTETOR.db
 Imports IXTETOR.Config.ListViews
-Imports IXTETOR.Shared
-Imports Pelviria.Shared.Menus
 Imports System.Data.SqlClient
 Imports IXTETOR.Products
 Imports Unity

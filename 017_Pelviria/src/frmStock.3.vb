@@ -3,26 +3,12 @@ Imports System.Data.Entity
 Imports System.Data.Entity.Core.Objects
 Imports System.Drawing.Printing
 Imports AquilaControls
-Imports AquilaCSharpControls.controls
-Imports IXTETOR.apiCode
 Imports IXTETOR.Classes
-Imports IXTETOR.common
-Imports IXTETOR.common.Extensions
 Imports IXTETOR.Config
-Imports IXTETOR.DataBase
-Imports IXTETOR.DataBase.DataAccessObjects
 Imports IXTETOR.db
-Imports IXTETOR.Documents
 Imports IXTETOR.Email
 Imports IXTETOR.Orders
-Imports IXTETOR.People.Managers
-Imports IXTETOR.PrestaShop
 Imports IXTETOR.Products
-Imports IXTETOR.Routines
-Imports IXTETOR.Service
-Imports IXTETOR.Support
-Imports Pelviria.DataAccess
-Imports PrestaShop
 Imports eam = IXTETOR.Email.EmailMgr
 Imports pcn = IXTETOR.Config.ProductCondition
 Imports dgs = IXTETOR.Config.DelimGridSettings

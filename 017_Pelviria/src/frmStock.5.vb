@@ -1,14 +1,7 @@
 Imports IXTETOR.Config.ListViews
 Imports IXTETOR
 Imports IXTETOR.db
-Imports IXTETOR.Website
-Imports IXTETOR.Ebay
-Imports IXTETOR.Products.Products
-Imports IXTETOR.Classes.Printing
 Imports IXTETOR.Security
-Imports IXTETOR.Products.Inventory
-Imports IXTETOR.Security.Permissions
-Imports IXTETOR.Shared.Utility.Utility
 
 Partial Public Class frmStock
     Inherits Classes.DpiAwareForm

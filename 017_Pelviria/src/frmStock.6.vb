@@ -2,21 +2,12 @@ Imports System.Reflection
 Imports System.Security
 Imports IXTETOR.db
 Imports IXTETOR.DAL.Interfaces
-Imports Pelviria.PelviriaReportSource
-Imports Pelviria.PelviriaReportSource.Renderer
 Imports Pelviria.Pro.WPF
-Imports Pelviria.Pro.WPF.Interfaces
-Imports Pelviria.Pro.WPF.Sales.Stock
-Imports Pelviria.Pro.WPF.Tasks
 Imports Pelviria.Pro.WPF.ViewModels
 Imports Pelviria.Pro.WPF.ViewModels.Debugging
 Imports Pelviria.Pro.WPF.Views.ViewFactory
-Imports Pelviria.Reporting
 Imports Pelviria.Shared
 Imports Pelviria.Shared.View
-Imports ePOSSandbox
-Imports EDL.Shared
-Imports Telerik.Windows.Documents.Flow.FormatProviders.Html
 Imports Unity
 
 Partial Public Class frmStock

@@ -1,16 +1,12 @@
 Option Explicit On
 
 Imports System.ComponentModel
-Imports Pelviria.MainApp
 Imports IXTETOR.Enums
 Imports IXTETOR.Config
 Imports IXTETOR.Products
-Imports Pelviria.Alerts
 Imports System.Threading.Tasks
 Imports Pelviria.Classes
-Imports IXTETOR.Documents
 Imports IXTETOR.Email
-Imports Pelviria.Shared.Interfaces
 Imports Pelviria.MessageBus
 Imports IXTETOR.db
 Imports IXTETOR.Orders
@@ -262,7 +258,7 @@ Partial Public Class frmStock
         End Sub
     End Class
 
-    Public Class listview_NoFlicker : Inherits ListView
+    Public Class listview_NoFlicker : Inherits System.Windows.Forms.ListView
         Public Sub New()
             MyBase.New()
 

@@ -1,9 +1,6 @@
 Imports Pelviria.Classes
 Imports Pelviria.MessageBus
-Imports Pelviria.Messages
 Imports IXTETOR.db
-Imports IXTETOR.db.PelviriaDb
-Imports IXTETOR.Settings
 Imports System.Windows.Forms.Form
 Imports IXTETOR.Paperwork
 Imports System.Management
@@ -11,16 +8,10 @@ Imports System.Drawing.Printing
 Imports IXTETOR.Classes
 Imports IXTETOR.Products
 Imports System.Data.SqlClient
-Imports IXTETOR.Form
-Imports Pelviria.UIHelpers
 Imports System.Xml.Serialization
 Imports IXTETOR.Config.ListViews
-Imports IXTETOR.utils
 Imports Pelviria.Pro.WPF.Views.Reports.ProductReporting
-Imports Pelviria.Pro.WPF.Views.Reports.ProductReporting.VM.CategoryPresenters
-Imports Pelviria.Pro.WPF.Views.Reports.ProductReporting.VM
 Imports Pelviria.Pro.WPF.Views.Reports
-Imports Pelviria.Pro.WPF.Views.Controls
 Imports IXTETOR.Config.Products
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>

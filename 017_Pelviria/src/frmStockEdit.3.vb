@@ -1,11 +1,5 @@
 Option Explicit On
 Imports IXTETOR.Accounts
-Imports IXTETOR.BusinessLogic
-Imports IXTETOR.Common
-Imports IXTETOR.Administration
-Imports IXTETOR.PurchaseOrdering
-Imports IXTETOR.Integrations.Discogs
-Imports IXTETOR.Tills.Configuration
 Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
 Imports System.Windows.Forms

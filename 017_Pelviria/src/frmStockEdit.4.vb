@@ -4,7 +4,6 @@ Imports System.Data.Entity.Infrastructure
 Imports System.Data.SqlClient
 Imports System.Globalization
 Imports IXTETOR.db
-Imports IXTETOR.Utilities
 
 Partial Public Class frmStockEdit
     Inherits System.Windows.Forms.Form

@@ -1,8 +1,6 @@
 Imports IXTETOR
-Imports IXTETOR.Search
 Imports System.Data.Entity
 Imports IXTETOR.db
-Imports IXTETOR.db.Enums
 
 Partial Public Class frmStockEdit
 

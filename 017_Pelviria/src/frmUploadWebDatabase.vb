@@ -1,7 +1,6 @@
 Option Strict On
 Option Explicit On 
 
-Imports Indy.Sockets
 
 ''' <summary>
 ''' Copies the local web stock database and uploads it by FTP, then swaps it in on the server for

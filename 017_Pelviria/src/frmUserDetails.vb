@@ -3,7 +3,6 @@ Imports IXTETOR.Users
 Imports IXTETOR.Users.Permissions
 Imports IXTETOR.db
 Imports IXTETOR.Config
-Imports Pelviria.CloudDiscoveryServerProxy
 
 ''' <summary>
 ''' Add/edit dialog for one login. Set FormCreateReason, and UserId when editing, before the form

@@ -58,7 +58,7 @@ Public Class BulkStatementsForm
   ''' The main datasource
   ''' </summary>
   ''' <remarks> </remarks>
-  Private _bulkStatements As New List(Of Customers.BulkStatements.ListView)
+  Private _bulkStatements As New List(Of IXTETOR.Customers.BulkStatements.ListView)
 
   ''' <summary>
   ''' These base widths must match the widths given to the three checkbox columns in InitColumns.
@@ -130,7 +130,7 @@ Public Class BulkStatementsForm
   Private Sub PopulateBulkStatements()
     '-- Add all the all customer statements to the bulk statements list
     _bulkStatements = Nothing
-    _bulkStatements = Customers.BulkStatements.List()
+    _bulkStatements = IXTETOR.Customers.BulkStatements.List()
   End Sub
 
   Protected WithEvents DataThread As BackgroundWorker = Nothing

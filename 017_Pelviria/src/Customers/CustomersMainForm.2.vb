@@ -1,8 +1,5 @@
-Imports IXTETOR.db.Enums
 Imports IXTETOR.db
-Imports Pelviria.Paperwork
 Imports System.ComponentModel
-Imports Pelviria.Customers.OrderHistory
 Imports IXTETOR.Paperwork
 Imports Pelviria.Classes
 Imports System.Windows.Forms

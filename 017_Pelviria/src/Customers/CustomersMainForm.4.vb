@@ -1,20 +1,14 @@
 Imports IXTETOR
 Imports System.ComponentModel
 Imports Pelviria.Classes
-Imports Pelviria.Exceptions
-Imports Pelviria.DAO
 Imports IXTETOR.Customers
 Imports IXTETOR.Customers.Types
 Imports IXTETOR.Orders
-Imports IXTETOR.Gas
-Imports IXTETOR.Units
-Imports IXTETOR.Electric
 Imports IXTETOR.db
 Imports IXTETOR.Users
 Imports IXTETOR.Suppliers
 Imports IXTETOR.Config
 Imports AquilaControls
-Imports Pelviria.Pro.WPF.Documents
 Imports Unity
 
 Namespace Customers

@@ -188,7 +188,7 @@ Partial Public Class CustomersMainForm
     End Sub
 
     Public Class listview_NoFlicker
-        Inherits ListView
+        Inherits System.Windows.Forms.ListView
 
         Public Sub New()
             Me.DoubleBuffered = True

@@ -1,9 +1,7 @@
 Imports System.ComponentModel
 Imports System.Data.SqlClient
 Imports IXTETOR.Classes
-Imports IXTETOR.Extensions
 Imports Pelviria.Pro.WPF.Views.Reports.ProductReporting
-Imports IXTETOR.UI.WinForms
 Imports System.Windows.Forms.Integration
 Imports IXTETOR.Customers.Types
 

@@ -9,7 +9,6 @@ Partial Public Class MainPOSForm
     ''' <summary>
     ''' Starts as Nothing, so any code that reads it before it is assigned must allow for Nothing.
     ''' </summary>
-    Private Property _posOrder as IPosOrder = Nothing
 
     Public Property PanelDragged As Boolean = False
 

@@ -1,11 +1,8 @@
 Imports System.ComponentModel
 Imports IXTETOR.Config.Products
 Imports IXTETOR.Helpers
-Imports Pelviria.DataAccess.DTO.Sales
 Imports Pelviria.Environment
 Imports Pelviria.Pro.WPF
-Imports Pelviria.Pro.WPF.Constants
-Imports Pelviria.Pro.WPF.Models.POS.Touch
 Imports Pelviria.Pro.WPF.ViewModels.Orders
 Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
 Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine

@@ -1,23 +1,14 @@
 Imports System.Drawing.Printing
 Imports System.Runtime.InteropServices
 Imports AquilaControls
-Imports Pelviria.DataAccess
-Imports Pelviria.DataAccess.Customers
-Imports Pelviria.DataAccess.Staff
 Imports Pelviria.HMRC
 Imports Pelviria.PaymentSense.Common
-Imports Pelviria.PointOfSale
 Imports Pelviria.Pro.WPF
 Imports Pelviria.WinForms
 Imports Microsoft.ReportingServices.RdlExpressions.ExpressionHostObjectModel
-Imports Pelviria.ViewModels.Interfaces
 Imports Pelviria.Pro.WPF.ViewModels.Debugging
-Imports Pelviria.Pro.WPF.ViewModels.Customers
-Imports Pelviria.Pro.WPF.ViewModels.Orders.Order.Halt
 Imports System.ComponentModel
-Imports Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Discounts
 Imports Pelviria.Pro.WPF.Views.Orders
-Imports Pelviria.Pro.WPF.Views.Receipts
 Imports Unity
 
 Namespace POS

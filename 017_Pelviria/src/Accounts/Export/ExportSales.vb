@@ -1,7 +1,6 @@
 Imports System.Text
 Imports System.IO
 Imports Pelviria.MessageBus
-Imports IXTETOR.ExtensionMethods
 Imports Unity
 
 

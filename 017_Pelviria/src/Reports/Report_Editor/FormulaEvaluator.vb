@@ -1,5 +1,4 @@
 Imports Jint
-Imports Pelviria.WinForms.Classes
 Imports IXTETOR.Paperwork
 
 Namespace Reports.Report_Editor
