@@ -15,6 +15,7 @@ namespace Telerik.Windows.Controls
     public enum GridViewLengthUnitType { Auto, Pixel, SizeToCells, SizeToHeader, Star }
 
     /// <summary>A column width: pixels, a star share or auto; DisplayValue is the width the column has on screen.</summary>
+    [System.ComponentModel.TypeConverter(typeof(GridViewLengthConverter))]
     public struct GridViewLength
     {
         public GridViewLength(double value) : this(value, GridViewLengthUnitType.Pixel)
@@ -44,6 +45,30 @@ namespace Telerik.Windows.Controls
             UnitType == GridViewLengthUnitType.Pixel ? new GridLength(Value)
             : UnitType == GridViewLengthUnitType.Star ? new GridLength(Value, GridUnitType.Star)
             : GridLength.Auto;
+    }
+
+    /// <summary>Reads widths as XAML writes them: "Auto", "*", "2*" or a number of pixels.</summary>
+    public class GridViewLengthConverter : System.ComponentModel.TypeConverter
+    {
+        public override bool CanConvertFrom(System.ComponentModel.ITypeDescriptorContext context, Type sourceType) =>
+            sourceType == typeof(string) || sourceType == typeof(double) || sourceType == typeof(int) || base.CanConvertFrom(context, sourceType);
+
+        public override object ConvertFrom(System.ComponentModel.ITypeDescriptorContext context, CultureInfo culture, object value)
+        {
+            switch (value)
+            {
+                case double number: return new GridViewLength(number);
+                case int whole: return new GridViewLength(whole);
+                case string text:
+                    text = text.Trim();
+                    if (string.Equals(text, "Auto", StringComparison.OrdinalIgnoreCase))
+                        return new GridViewLength(1, GridViewLengthUnitType.Auto);
+                    if (text.EndsWith("*"))
+                        return new GridViewLength(text.Length == 1 ? 1 : double.Parse(text.TrimEnd('*'), CultureInfo.InvariantCulture), GridViewLengthUnitType.Star);
+                    return new GridViewLength(double.Parse(text, CultureInfo.InvariantCulture));
+                default: return base.ConvertFrom(context, culture, value);
+            }
+        }
     }
 
     [Flags]
