@@ -26,7 +26,10 @@ namespace Pelviria.Shared
             Suppliers = 8,
             Orders = 9,
             Purchases = 10,
-            PurchaseDetails = 11
+            PurchaseDetails = 11,
+            Product, Customer, Supplier, Order, Salesperson, ProductPurchases, ProductRelatedDocuments, ProductRelatedDocumentsPurchases,
+            ProductView, CustomerView, SupplierView, OrderView, PurchaseView, CustomerForm, CustomerMainWindow,
+            BrandsListView, CategoriesListView, ManufacturersListView, ProductStockLevelsListView, SalesServicesListView, StockAatPurchasePriceListView
         }
     }
 }
