@@ -88,6 +88,7 @@ using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.Validation;
 using Unity;
 using Unity.Lifetime;
+using Pelviria.Pro.WPF.ViewModels.Reports.Viewer;
 
 namespace Pelviria.Pro.WPF
 {

@@ -638,7 +638,7 @@ namespace Pelviria.Pro.WPF.Connections
       }
       catch (Exception)
       {
-        MessageBox.Show("Could not update Public IP address and Port with Pelviria Discovery Server." + Environment.NewLine + Environment.NewLine +
+        MessageBox.Show("Could not update Public IP address and Port with Pelviria Discovery Server." + System.Environment.NewLine + System.Environment.NewLine +
                         "This is not a permanent failure, the server IP and Port data will be automatically synced with the Pelviria Discovery Server the next time the Pelviria Server updates its registration. This may take up to an hour to occur."
           , "Could not update Discovery Server", MessageBoxButton.OK, MessageBoxImage.Warning);
       }

@@ -28,7 +28,7 @@ namespace Pelviria.Pro.WPF.Debugging
 
         public override void WriteLine(string message)
         {
-            WriteToFile(RemoveStandardPrefix(message) + Environment.NewLine);
+            WriteToFile(RemoveStandardPrefix(message) + System.Environment.NewLine);
         }
 
         private void WriteToFile(string message)

@@ -88,23 +88,23 @@ namespace Pelviria.Pro.WPF.Classes.Finance
             {
                 // HmrcException is caught before the general Exception so that HMRC's own error
                 // codes are shown to the user.
-                _userNotification.PresentErrorMessageToUser("Could Not Get VAT Obligations", "Could not Get VAT Obligations from HMRC." + Environment.NewLine + Environment.NewLine + BuildHmrcExceptionMessage(e));
+                _userNotification.PresentErrorMessageToUser("Could Not Get VAT Obligations", "Could not Get VAT Obligations from HMRC." + System.Environment.NewLine + System.Environment.NewLine + BuildHmrcExceptionMessage(e));
             }
             catch (System.Web.HttpException e)
             {
                 // An HTTP failure here usually means the stored token no longer works, so the
                 // message suggests re-authorising.
                 _userNotification.PresentErrorMessageToUser("Could Not Get VAT Obligations", "Could not Get VAT Obligations from HMRC." + 
-                                                                                             Environment.NewLine + Environment.NewLine +
+                                                                                             System.Environment.NewLine + System.Environment.NewLine +
                                                                                              "You may need to re-authorise Pelviria Pro to access your HMRC account." +
-                                                                                             Environment.NewLine + Environment.NewLine +
+                                                                                             System.Environment.NewLine + System.Environment.NewLine +
                                                                                              "See https://www.vendor.example/Help/vat-settings." +
-                                                                                             Environment.NewLine + Environment.NewLine +
+                                                                                             System.Environment.NewLine + System.Environment.NewLine +
                                                                                              BuildHttpExceptionMessage(e));
             }
             catch (Exception e)
             {
-                _userNotification.PresentErrorMessageToUser("Could Not Get VAT Obligations", "Could not Get VAT Obligations from HMRC." + Environment.NewLine + Environment.NewLine + BuildExceptionMessage(e));
+                _userNotification.PresentErrorMessageToUser("Could Not Get VAT Obligations", "Could not Get VAT Obligations from HMRC." + System.Environment.NewLine + System.Environment.NewLine + BuildExceptionMessage(e));
             }
         }
 
@@ -116,11 +116,11 @@ namespace Pelviria.Pro.WPF.Classes.Finance
             // and code are shown.
             if (e.Errors.Errors?.Count > 0)
             {
-                errorsLines += Environment.NewLine + Environment.NewLine + "Additional information: ";
+                errorsLines += System.Environment.NewLine + System.Environment.NewLine + "Additional information: ";
 
                 foreach (var error in e.Errors.Errors)
                 {
-                    errorsLines += error.Message + " (" + error.Code + ")" + Environment.NewLine;
+                    errorsLines += error.Message + " (" + error.Code + ")" + System.Environment.NewLine;
                 }
             }
             

@@ -64,7 +64,7 @@ public partial class ChainLinkButton : UserControl
       
       // Turns a literal backslash-n, as written in XAML attribute text, into a real line break. A
       // null value throws here.
-      _toolTipWhenChecked = value.Replace("\\n", Environment.NewLine);
+      _toolTipWhenChecked = value.Replace("\\n", System.Environment.NewLine);
       UdateToolTip();
     }
   }
@@ -78,7 +78,7 @@ public partial class ChainLinkButton : UserControl
       if (ToolTipWhenUnChecked == value)
         return;
 
-      _toolTipWhenUnChecked = value.Replace("\\n", Environment.NewLine);
+      _toolTipWhenUnChecked = value.Replace("\\n", System.Environment.NewLine);
       UdateToolTip();
     }
   }

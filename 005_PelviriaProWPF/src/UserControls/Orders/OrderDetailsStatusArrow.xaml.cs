@@ -76,7 +76,7 @@ public partial class OrderDetailsStatusArrow : UserControl
 
   private void UserControl_Loaded(object sender, RoutedEventArgs e)
   {
-    this.ToolTip = $"Click to move quantity...{Environment.NewLine}{Environment.NewLine}Ctrl + Click to move partial quantity.";
+    this.ToolTip = $"Click to move quantity...{System.Environment.NewLine}{System.Environment.NewLine}Ctrl + Click to move partial quantity.";
   }
 
   private void UserControl_Unloaded(object sender, RoutedEventArgs e)

@@ -31,7 +31,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Debugging
             // again.
             Tracer.EnableDebugTracing();
 
-            var publicFolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData);
+            var publicFolder = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData);
             var tracingPath = $@"{publicFolder}\Pelviria Pro V5\Tracing";
             _debugLogFullPath = $@"{tracingPath}\{_debugLogFileName}";
             _errorLogFullPath = $@"{tracingPath}\{_errorLogFileName}";

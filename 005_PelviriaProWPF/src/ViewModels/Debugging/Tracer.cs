@@ -22,7 +22,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Debugging
 
         private static void ConfigureDebugLogTraceSource()
         {
-            var publicFolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData);
+            var publicFolder = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData);
             var tracingPath = Path.Combine(publicFolder, "Pelviria Pro V5", "Tracing");
             Directory.CreateDirectory(tracingPath); // CreateDirectory is a no-op if directory already exists
 

@@ -122,6 +122,7 @@ using static IXTETOR.Products.Info.Images;
 using Pelviria.Pro.WPF.Views.About;
 using Pelviria.Pro.WPF.Views.Security;
 using Pelviria.Pro.WPF.Views.Suppliers;
+using Pelviria.Pro.WPF.ViewModels.Reports.Viewer;
 
 namespace Pelviria.Pro.WPF.Views.ViewFactory
 {

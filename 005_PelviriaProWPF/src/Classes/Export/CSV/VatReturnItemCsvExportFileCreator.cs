@@ -15,7 +15,7 @@ namespace Pelviria.Pro.WPF.Classes.Export.CSV
         public string CreateCsvFromData(IEnumerable<VatReturnItem> exportData)
         {
             //header
-            var csv = "Date,Our Ref,Type,Sub Type,Comments,Net,VAT,Reconciled,VAT Box No." + Environment.NewLine;
+            var csv = "Date,Our Ref,Type,Sub Type,Comments,Net,VAT,Reconciled,VAT Box No." + System.Environment.NewLine;
 
             var vatReturnItems = exportData.ToList();
 
@@ -39,7 +39,7 @@ namespace Pelviria.Pro.WPF.Classes.Export.CSV
                 // earlier rows also get no line break.
                 if (v != vatReturnItems.LastOrDefault())
                 {
-                    csv += Environment.NewLine;
+                    csv += System.Environment.NewLine;
                 }
             }
 
@@ -53,7 +53,7 @@ namespace Pelviria.Pro.WPF.Classes.Export.CSV
         /// </summary>
         private string StripInvalidChars(string line)
         {
-            return line.Replace(",", "").Replace(Environment.NewLine, ".").Replace("\r", "")
+            return line.Replace(",", "").Replace(System.Environment.NewLine, ".").Replace("\r", "")
                 .Replace("\t", " ").Replace("\n", ".");
         }
     }

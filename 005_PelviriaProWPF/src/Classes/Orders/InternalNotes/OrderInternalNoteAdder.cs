@@ -41,7 +41,7 @@ namespace Pelviria.Pro.WPF.Classes.Orders.InternalNotes
         /// </summary>
         private string MakeFooter(string loggedInUsername, List<EmailRecipientDto> recipientList)
         {
-            var result = Environment.NewLine + Environment.NewLine;
+            var result = System.Environment.NewLine + System.Environment.NewLine;
 
             result += " - Comment by " + loggedInUsername + " on " + DateTime.Now.ToLongDateString() + " at " + DateTime.Now.ToShortTimeString() + ".";
             
@@ -66,8 +66,8 @@ namespace Pelviria.Pro.WPF.Classes.Orders.InternalNotes
                 result += "   No email recipients were selected to receive a copy of this note.";
             }
 
-            result += Environment.NewLine;
-            result += "______________________________" + Environment.NewLine;
+            result += System.Environment.NewLine;
+            result += "______________________________" + System.Environment.NewLine;
 
             return result;
         }

@@ -1,3 +1,4 @@
+using Pelviria.Pro.WPF.ViewModels.Reports.Viewer;
 
 namespace Pelviria.Pro.WPF.DesignTimeData.Reports.Viewer
 {

@@ -318,7 +318,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
             {
                 UserNotification.PresentErrorMessageToUser(
                     "Cannot Delete Final Instalment",
-                    $"This instalment has been invoiced.{Environment.NewLine}{Environment.NewLine}" +
+                    $"This instalment has been invoiced.{System.Environment.NewLine}{System.Environment.NewLine}" +
                     $"Cannot delete instalments that have been invoiced."
                 );
 
@@ -329,7 +329,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
             {
                 UserNotification.PresentErrorMessageToUser(
                     "Cannot Delete Final Instalment",
-                    $"This instalment has been paid.{Environment.NewLine}{Environment.NewLine}" +
+                    $"This instalment has been paid.{System.Environment.NewLine}{System.Environment.NewLine}" +
                     $"Cannot delete instalments that have been paid."
                 );
 
@@ -342,7 +342,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
             {
                 UserNotification.PresentErrorMessageToUser(
                     "Cannot Delete Final Instalment",
-                    $"This instalments is part of a VAT return.{Environment.NewLine}{Environment.NewLine}" +
+                    $"This instalments is part of a VAT return.{System.Environment.NewLine}{System.Environment.NewLine}" +
                     $"Cannot delete instalments that are part of a VAT return."
                 );
 
@@ -378,7 +378,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                 UserNotification.PresentErrorMessageToUser(
                     "Cannot Delete Payment Plan",
                     $"This payment plan has instalments that have been invoiced." +
-                    $"{Environment.NewLine}{Environment.NewLine}Cannot delete payment plans that contain invoiced instalments."
+                    $"{System.Environment.NewLine}{System.Environment.NewLine}Cannot delete payment plans that contain invoiced instalments."
                 );
 
                 return;
@@ -389,7 +389,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                 UserNotification.PresentErrorMessageToUser(
                     "Cannot Delete Payment Plan",
                     $"This payment plan has instalments that have been marked as paid." +
-                    $"{Environment.NewLine}{Environment.NewLine}" +
+                    $"{System.Environment.NewLine}{System.Environment.NewLine}" +
                     $"Cannot delete payment plans that contain instalments that have been paid."
                 );
 
@@ -401,7 +401,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                 UserNotification.PresentErrorMessageToUser(
                     "Cannot Delete Payment Plan",
                     $"This payment plan has instalments that are part of a VAT return." +
-                    $"{Environment.NewLine}{Environment.NewLine}" +
+                    $"{System.Environment.NewLine}{System.Environment.NewLine}" +
                     $"Cannot delete payment plans that contain instalments that are part of a VAT return."
                 );
 
@@ -411,7 +411,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
             var confirmed = UserNotification.AskUserConfirmation(
                 "Delete Payment Plan",
                 "Are you sure you want to delete this payment plan?" +
-                $"{Environment.NewLine}{Environment.NewLine}" +
+                $"{System.Environment.NewLine}{System.Environment.NewLine}" +
                 $"WARNING: This will delete the whole payment plan and all the instalments it contains!"
             );
 
@@ -555,7 +555,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                 UserNotification.PresentErrorMessageToUser(
                     "Difference Error",
                     "The instalments amounts do not add up to the totals of the order." +
-                    $"{Environment.NewLine}{Environment.NewLine}" +
+                    $"{System.Environment.NewLine}{System.Environment.NewLine}" +
                     $"Ensure that the Net, Vat and Gross amounts of the instalments all add up to the Net, Vat and Gross Totals of the order."
                 );
 
@@ -573,7 +573,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                !UserNotification.AskUserConfirmation(
                    "Confirm Cancel",
                    "You have unsaved changes." +
-                   $"{Environment.NewLine}{Environment.NewLine}" +
+                   $"{System.Environment.NewLine}{System.Environment.NewLine}" +
                    "Are you sure you want to cancel any changes you made to this payment plan?"))
             {
                 return false;

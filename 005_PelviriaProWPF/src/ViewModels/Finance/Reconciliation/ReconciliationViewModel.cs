@@ -699,8 +699,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
             if (Difference != 0.00m)
             {
                 var result = UserNotification.AskUserConfirmation("Reconciliation Difference",
-                    "There is still a difference between the amount you have reconciled and the amount on the statement." + Environment.NewLine + Environment.NewLine +
-                    "Are you sure you want to complete this reconciliation?" + Environment.NewLine + Environment.NewLine +
+                    "There is still a difference between the amount you have reconciled and the amount on the statement." + System.Environment.NewLine + System.Environment.NewLine +
+                    "Are you sure you want to complete this reconciliation?" + System.Environment.NewLine + System.Environment.NewLine +
                     "Once you complete a reconciliation it will become read only and can no longer be edited.");
 
                 if (!result) return;
@@ -709,7 +709,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
             else
             {
                 var result = UserNotification.AskUserConfirmation("Complete Reconciliation?",
-                    "Are you sure you want to complete this reconciliation?" + Environment.NewLine + Environment.NewLine +
+                    "Are you sure you want to complete this reconciliation?" + System.Environment.NewLine + System.Environment.NewLine +
                     "Once you complete a reconciliation it will become read only and can no longer be edited.");
 
                 if (!result) return;
@@ -747,7 +747,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
             if (PaymentsIncomingViewModel.IsChanged || PaymentsOutgoingViewModel.IsChanged)
             {
                 var result = UserNotification.AskUserConfirmation("Cancel Reconciliation",
-                    "You have unsaved changes." + Environment.NewLine + Environment.NewLine +
+                    "You have unsaved changes." + System.Environment.NewLine + System.Environment.NewLine +
                     "Are you sure you want to cancel this reconciliation?");
 
                 if (!result) return false;

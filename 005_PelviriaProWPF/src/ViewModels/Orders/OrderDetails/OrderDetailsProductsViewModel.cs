@@ -313,8 +313,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
                 {
                     UserNotification.PresentInformationMessageToUser(
                         "Cannot Add Products",
-                        "You cannot add products to a completed order." + Environment.NewLine +
-                        Environment.NewLine +
+                        "You cannot add products to a completed order." + System.Environment.NewLine +
+                        System.Environment.NewLine +
                         "If you need to add products to this order, change the order to an active status such as 'In Progress' and then add the products.");
                     return null;
                 }
@@ -323,8 +323,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
                 {
                     UserNotification.PresentInformationMessageToUser(
                         "Cannot Add Products",
-                        "You cannot add products to an order that is cancelled or on hold." + Environment.NewLine +
-                        Environment.NewLine +
+                        "You cannot add products to an order that is cancelled or on hold." + System.Environment.NewLine +
+                        System.Environment.NewLine +
                         "If you need to add products to this order, change the order to an active status such as 'In Progress' and then add the products.");
                     return null;
                 }
@@ -384,7 +384,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
             // Multiple products found
             var ppl = _viewFactory.CreateProductPickerLiteView(
                 "Multiple products were found that match the specified SKU." +
-                Environment.NewLine + Environment.NewLine +
+                System.Environment.NewLine + System.Environment.NewLine +
                 "Please select a product from the list below:", productsWithMatchingSku);
 
             var ok = ppl.ShowDialog();

@@ -174,7 +174,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails
 
             try
             {
-                if (!products.Any()) throw new ValidationException($"The specified Supplier SKU '{supplierSku}' could not be found for this supplier.{Environment.NewLine}{Environment.NewLine}The Supplier SKU must be for a product that exists in Pelviria, and that is sold by the supplier on this purchase.");
+                if (!products.Any()) throw new ValidationException($"The specified Supplier SKU '{supplierSku}' could not be found for this supplier.{System.Environment.NewLine}{System.Environment.NewLine}The Supplier SKU must be for a product that exists in Pelviria, and that is sold by the supplier on this purchase.");
 
                 var product = products.FirstOrDefault();
                 // With more than one match, the user must pick one; cancelling the picker aborts
@@ -190,7 +190,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails
                     else
                     {
                         throw new ValidationException(
-                            $"Multiple products were found that match the supplier Sku, but none was selected.{Environment.NewLine}{Environment.NewLine}You will need to select which product you want to assign to this purchase.");
+                            $"Multiple products were found that match the supplier Sku, but none was selected.{System.Environment.NewLine}{System.Environment.NewLine}You will need to select which product you want to assign to this purchase.");
                     }
                 }
 

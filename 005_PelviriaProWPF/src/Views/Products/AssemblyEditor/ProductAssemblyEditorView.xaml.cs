@@ -231,7 +231,7 @@ namespace Pelviria.Pro.WPF.Views.Products.AssemblyEditor
 
             RadGridView.ResetTheme();
 
-            MessageBox.Show("You cannot edit a sub assembly from here." + Environment.NewLine + Environment.NewLine +
+            MessageBox.Show("You cannot edit a sub assembly from here." + System.Environment.NewLine + System.Environment.NewLine +
                                 "Instead you will need to edit the parent assembly that contains this item.",
                 "Cannot Edit Sub Assembly",
                 MessageBoxButton.OK, MessageBoxImage.Information);

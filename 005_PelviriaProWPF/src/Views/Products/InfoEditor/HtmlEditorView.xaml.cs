@@ -17,6 +17,7 @@ using Telerik.Windows.Documents.Proofing;
 using Telerik.Windows.Documents.RichTextBoxCommands;
 using Telerik.Windows.Documents.UI.Extensibility;
 using Telerik.Windows.Documents.UI.Layers;
+using Pelviria.Pro.WPF.Themes;
 
 namespace Pelviria.Pro.WPF.Views.Products.InfoEditor;
 

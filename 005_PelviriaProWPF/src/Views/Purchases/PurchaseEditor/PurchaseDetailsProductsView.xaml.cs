@@ -252,8 +252,8 @@ namespace Pelviria.Pro.WPF.Views.Purchases.PurchaseEditor
                     }
                     catch (InvalidOperationException)
                     {
-                        errorMessage += "The specified SKU is for an assembly." + Environment.NewLine + Environment.NewLine +
-                                        "You cannot add an assembly to a purchase." + Environment.NewLine + Environment.NewLine +
+                        errorMessage += "The specified SKU is for an assembly." + System.Environment.NewLine + System.Environment.NewLine +
+                                        "You cannot add an assembly to a purchase." + System.Environment.NewLine + System.Environment.NewLine +
                                         "Press [Esc] to cancel your changes.";
                         isValidEntry = false;
                         break;
@@ -261,8 +261,8 @@ namespace Pelviria.Pro.WPF.Views.Purchases.PurchaseEditor
 
                     if (!isValidEntry)
                     {
-                        errorMessage += "The specified SKU could not be found." + Environment.NewLine + Environment.NewLine +
-                                        "The SKU must be for a product that exists in Pelviria." + Environment.NewLine + Environment.NewLine +
+                        errorMessage += "The specified SKU could not be found." + System.Environment.NewLine + System.Environment.NewLine +
+                                        "The SKU must be for a product that exists in Pelviria." + System.Environment.NewLine + System.Environment.NewLine +
                                         "Press [Esc] to cancel your changes.";
                     }
 
@@ -299,7 +299,7 @@ namespace Pelviria.Pro.WPF.Views.Purchases.PurchaseEditor
                         }
                         catch (Exception ex)
                         {
-                            errorMessage += ex.Message + Environment.NewLine + Environment.NewLine +
+                            errorMessage += ex.Message + System.Environment.NewLine + System.Environment.NewLine +
                                             "Press [Esc] to cancel your changes.";
                             isValidEntry = false;
                         }
@@ -315,7 +315,7 @@ namespace Pelviria.Pro.WPF.Views.Purchases.PurchaseEditor
                     }
                     catch (Exception ex)
                     {
-                        errorMessage += ex.Message + Environment.NewLine + Environment.NewLine +
+                        errorMessage += ex.Message + System.Environment.NewLine + System.Environment.NewLine +
                                         "Press [Esc] to cancel your changes.";
                         isValidEntry = false;
                     }

@@ -21,6 +21,7 @@ using Telerik.Windows.Documents.Model.Styles;
 using Telerik.Windows.Documents.Proofing;
 using Telerik.Windows.Documents.UI.Extensibility;
 using Telerik.Windows.Documents.UI.Layers;
+using Pelviria.Pro.WPF.ViewModels.Reports.Viewer;
 
 #endregion
 

@@ -81,7 +81,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.Order.Reallocator
                 // The note is added after the save, so it is only written for orders whose save
                 // finished without throwing.
                 var internalNote = $"Qty {reallocatorOrderItem.QtyToDeallocate} of SKU: {_sku} was de-allocated from order {reallocatorOrderItem.OrderNo} "
-                                   + $"by {_pelviriaUser.UserName}." + Environment.NewLine + Environment.NewLine
+                                   + $"by {_pelviriaUser.UserName}." + System.Environment.NewLine + System.Environment.NewLine
                                    + "It is recommended to review the order to ensure that the de-allocated items are being re-ordered.";
 
                 _internalNoteAdder.AddInternalNote(internalNote,

@@ -49,7 +49,7 @@ public class OrderDetailAssemblingStatus : OrderDetailStatusBase
     /// </summary>
     private bool CanTransitionToAssembling()
     {
-        UserNotification.PresentErrorMessageToUser("Cannot Change Status", "You cannot set the status directly to 'Assembling'." + Environment.NewLine + Environment.NewLine + "To move items into 'Assembling' you will need to click the blue workflow arrows below.");
+        UserNotification.PresentErrorMessageToUser("Cannot Change Status", "You cannot set the status directly to 'Assembling'." + System.Environment.NewLine + System.Environment.NewLine + "To move items into 'Assembling' you will need to click the blue workflow arrows below.");
         return false;
     }
 }

@@ -74,7 +74,7 @@ public class OrderDetailPickingStatus : OrderDetailStatusBase
         // Any quantity still assembling or waiting for parts blocks the move.
         if (assemblingCount + waitingForPartsCount > 0)
         {
-            UserNotification.PresentErrorMessageToUser("Cannot Pick All Items", "You cannot set the status to 'Picking' if items are 'Waiting for Parts' or are 'Assembling'." + Environment.NewLine + Environment.NewLine + "To move items from 'Assembling' to 'Picking' click the blue arrow between 'Assembling' and 'Picking' below.");
+            UserNotification.PresentErrorMessageToUser("Cannot Pick All Items", "You cannot set the status to 'Picking' if items are 'Waiting for Parts' or are 'Assembling'." + System.Environment.NewLine + System.Environment.NewLine + "To move items from 'Assembling' to 'Picking' click the blue arrow between 'Assembling' and 'Picking' below.");
             return true;
         }
 

@@ -105,11 +105,11 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.LineStatus
         {
             if (UserNotification.AskUserConfirmation("Return Items to Stock",
                     "Would you like to add the returned items back into stock?"
-                    + Environment.NewLine
-                    + Environment.NewLine
+                    + System.Environment.NewLine
+                    + System.Environment.NewLine
                     + "If the items are going straight back into stock to be re-sold choose [Yes]."
-                    + Environment.NewLine
-                    + Environment.NewLine
+                    + System.Environment.NewLine
+                    + System.Environment.NewLine
                     + "If the items are faulty and will not be going back into stock choose [No]."))
 
                 OrderDetail.ReturnedItemsGoBackIntoStock = true;
@@ -135,8 +135,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.LineStatus
             {
                 UserNotification.PresentInformationMessageToUser("Cannot Return Items",
                     "You cannot return an item that has been saved to the order."
-                    + Environment.NewLine
-                    + Environment.NewLine
+                    + System.Environment.NewLine
+                    + System.Environment.NewLine
                     + "You can only set an item to returned if it has been newly added to the order and you haven't clicked [OK] or [Apply] to save it.");
                 return true;
             }

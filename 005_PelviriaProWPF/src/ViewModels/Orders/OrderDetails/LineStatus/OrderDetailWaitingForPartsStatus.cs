@@ -48,7 +48,7 @@ public class OrderDetailWaitingForPartsStatus : OrderDetailStatusBase
     /// </summary>
     private bool CanTransitionToWaitingForParts()
     {
-        UserNotification.PresentErrorMessageToUser("Cannot Change Status", "You cannot set the status directly to 'Waiting for Parts'." + Environment.NewLine + Environment.NewLine + "Items are automatically moved forward to 'Waiting for Parts' by the automatic stock control system." + Environment.NewLine + Environment.NewLine + "To move items back to 'Waiting for Parts' you will need to double click the Qty box that you wish to move qty from and select the desired quantity to be moved to 'Waiting for Parts'.");
+        UserNotification.PresentErrorMessageToUser("Cannot Change Status", "You cannot set the status directly to 'Waiting for Parts'." + System.Environment.NewLine + System.Environment.NewLine + "Items are automatically moved forward to 'Waiting for Parts' by the automatic stock control system." + System.Environment.NewLine + System.Environment.NewLine + "To move items back to 'Waiting for Parts' you will need to double click the Qty box that you wish to move qty from and select the desired quantity to be moved to 'Waiting for Parts'.");
         return false;
     }
     

@@ -45,7 +45,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Validation
             {
                 _userNotification.PresentErrorMessageToUser("Cannot Reduce Qty",
                                                             "You cannot reduce the quantity of an item that has been delivered or returned." +
-                                                            Environment.NewLine + Environment.NewLine +
+                                                            System.Environment.NewLine + System.Environment.NewLine +
                                                             "You will need to move the delivered or returned quantity to a different state before you can reduce the quantity of the product.");
                 return false;
             }

@@ -60,7 +60,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info.CSSEditor
         {
             if (HasChanges)
             {
-                if (!UserNotification.AskUserConfirmation("Discard Changes", "The CSS has been edited." + Environment.NewLine + Environment.NewLine + "Are you sure you want to cancel?"))
+                if (!UserNotification.AskUserConfirmation("Discard Changes", "The CSS has been edited." + System.Environment.NewLine + System.Environment.NewLine + "Are you sure you want to cancel?"))
                 {
                     return false;
                 }

@@ -175,7 +175,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info.Editor.Images
 
         public bool UserWantsToDiscardChanges()
         {
-            return UserNotification.AskUserConfirmation("Unsaved Changes", "The image in the editor has unsaved changes." + Environment.NewLine + Environment.NewLine + "Are you sure you want to discard these changes?");
+            return UserNotification.AskUserConfirmation("Unsaved Changes", "The image in the editor has unsaved changes." + System.Environment.NewLine + System.Environment.NewLine + "Are you sure you want to discard these changes?");
         }
         #endregion
 

@@ -1,0 +1,6 @@
+namespace Pelviria.Pro.WPF.ViewModels.Reports.Viewer
+{
+    public interface IReportViewerViewModelDataAdapter<in T> : IViewModelDataAdapter<T>
+    {
+    }
+}
