@@ -18,8 +18,6 @@ using Telerik.Windows.Data;
 
 namespace Telerik.Windows.Controls
 {
-    public enum SelectionMode { Single, Multiple, Extended }
-
     public partial class GridViewDataControl : MultiSelector
     {
         public static readonly DependencyProperty RowDetailsTemplateProperty = Register(nameof(RowDetailsTemplate), (DataTemplate)null);
@@ -72,7 +70,10 @@ namespace Telerik.Windows.Controls
         {
             Columns.CollectionChanged += OnColumnsChanged;
             FilterDescriptors.CollectionChanged += (s, e) =>
-                Items.Filter = FilterDescriptors.Count == 0 ? null : new Predicate<object>(FilterDescriptors.Matches);
+            {
+                if (Items.CanFilter)
+                    Items.Filter = FilterDescriptors.Count == 0 ? null : new Predicate<object>(FilterDescriptors.Matches);
+            };
             DockPanel.SetDock(_header, Dock.Top);
             DockPanel.SetDock(_footer, Dock.Bottom);
             Loaded += (s, e) =>

@@ -182,6 +182,18 @@ namespace Telerik.Windows.Controls
     /// <summary>A captioned section of tool buttons.</summary>
     public class ImageToolsSection : HeaderedItemsControl
     {
+        static ImageToolsSection()
+        {
+            var panel = new FrameworkElementFactory(typeof(StackPanel));
+            var header = new FrameworkElementFactory(typeof(ContentPresenter));
+            header.SetValue(ContentPresenter.ContentSourceProperty, "Header");
+            header.SetValue(MarginProperty, new Thickness(2, 4, 2, 2));
+            panel.AppendChild(header);
+            panel.AppendChild(new FrameworkElementFactory(typeof(ItemsPresenter)));
+            TemplateProperty.OverrideMetadata(typeof(ImageToolsSection),
+                new FrameworkPropertyMetadata(new ControlTemplate(typeof(ImageToolsSection)) { VisualTree = panel }));
+        }
+
         protected override bool IsItemItsOwnContainerOverride(object item) => item is UIElement;
     }
 
