@@ -140,8 +140,11 @@ namespace Telerik.Windows.Documents.FormatProviders.Rtf
         public override RadDocument Import(string input)
         {
             // Drops groups that hold no body text (font and colour tables etc.), control words and braces.
-            var text = System.Text.RegularExpressions.Regex.Replace(input ?? string.Empty, @"\{\\(fonttbl|colortbl|stylesheet|info|\*)[^{}]*(\{[^{}]*\}[^{}]*)*\}", string.Empty);
-            text = System.Text.RegularExpressions.Regex.Replace(text, @"\\(par|row)\b ?", "\n");
+            // Line breaks in RTF source mean nothing; \par, \row and \cell mark the text's own breaks.
+            var text = (input ?? string.Empty).Replace("\r", string.Empty).Replace("\n", string.Empty);
+            text = System.Text.RegularExpressions.Regex.Replace(text, @"\{\\(fonttbl|colortbl|stylesheet|info|\*)[^{}]*(\{[^{}]*\}[^{}]*)*\}", string.Empty);
+            text = System.Text.RegularExpressions.Regex.Replace(text, @"\\cell\b ?\\row\b ?", "\n");
+            text = System.Text.RegularExpressions.Regex.Replace(text, @"\\(par|row|line)\b ?", "\n");
             text = System.Text.RegularExpressions.Regex.Replace(text, @"\\cell\b ?", "\t");
             text = System.Text.RegularExpressions.Regex.Replace(text, @"\\'([0-9a-fA-F]{2})", m => ((char)Convert.ToInt32(m.Groups[1].Value, 16)).ToString());
             text = System.Text.RegularExpressions.Regex.Replace(text, @"\\u(-?\d+)\??", m => ((char)(short)int.Parse(m.Groups[1].Value, CultureInfo.InvariantCulture)).ToString());
