@@ -19,7 +19,8 @@ namespace Pelviria.Shared
             Ok = 1, // Saved clicked
             Cancel = 2, // Cancelled clicked
             Close = 3, // Closed clicked
-            Apply = 4 // Applied clicked
+            Apply = 4, // Applied clicked
+            StockControlUpdated = 5 // Saved by stock control
         }
 
         /// <summary>
@@ -115,7 +116,10 @@ namespace Pelviria.Shared
             Picking = 6,
             Kitted = 7,
             NonAllocatable = 8,
-            Returned = 9
+            Returned = 9,
+            QtyChange = 10,
+            OnOrderIncreased = 11,
+            AboveAllocation = 12
         }
 
         /// <summary>
@@ -162,7 +166,9 @@ namespace Pelviria.Shared
             /// </summary>
             Normal = 1,
             Warning = 2,
-            Error = 3
+            Error = 3,
+            Mandatory = 4,
+            Info = 5
         }
     }
 }
