@@ -21,11 +21,6 @@ namespace Telerik.Windows.Media.Imaging
                 Bitmap.Freeze();
         }
 
-        public RadBitmap(int width, int height)
-            : this(BitmapSource.Create(width, height, 96, 96, PixelFormats.Pbgra32, null, new byte[width * height * 4], width * 4))
-        {
-        }
-
         public BitmapSource Bitmap { get; }
         public int Width => Bitmap.PixelWidth;
         public int Height => Bitmap.PixelHeight;
@@ -78,9 +73,6 @@ namespace Telerik.Windows.Media.Imaging.FormatProviders
         public abstract IEnumerable<string> SupportedExtensions { get; }
 
         protected abstract BitmapEncoder CreateEncoder();
-
-        public RadBitmap Import(Stream stream) =>
-            new RadBitmap(BitmapDecoder.Create(stream, BitmapCreateOptions.PreservePixelFormat, BitmapCacheOption.OnLoad).Frames[0]);
 
         public void Export(RadBitmap image, Stream stream)
         {

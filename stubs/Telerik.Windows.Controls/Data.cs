@@ -152,8 +152,4 @@ namespace Telerik.Windows.Data
         public override object Calculate(IEnumerable values) => values.Cast<object>().FirstOrDefault();
     }
 
-    public class CountFunction : AggregateFunction
-    {
-        public override object Calculate(IEnumerable values) => values.Cast<object>().Count();
-    }
 }

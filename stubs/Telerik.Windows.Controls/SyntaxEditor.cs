@@ -65,10 +65,6 @@ namespace Telerik.Windows.SyntaxEditor.Core.Text
 
         public event EventHandler<TextContentChangedEventArgs> TextContentChanged;
 
-        public void Insert(int position, string text) => Replace(position, 0, text);
-
-        public void Delete(int position, int length) => Replace(position, length, string.Empty);
-
         public void Replace(int position, int length, string text)
         {
             var before = CurrentSnapshot;
@@ -184,8 +180,6 @@ namespace Telerik.Windows.Controls.SyntaxEditor.Taggers
             if (!_taggers.Contains(tagger))
                 _taggers.Add(tagger);
         }
-
-        public void UnregisterTagger<T>(ITagger<T> tagger) where T : ITag => _taggers.Remove(tagger);
 
         public IEnumerable<ITagger<T>> GetTaggers<T>() where T : ITag => _taggers.OfType<ITagger<T>>();
     }

@@ -72,8 +72,6 @@ namespace Telerik.Windows.Documents.Proofing
 
         public bool ContainsWord(string word) => _words.Contains(word);
 
-        public void AddWord(string word) => _words.Add(word);
-
         public void Load(Stream stream)
         {
             using (var reader = new StreamReader(stream, Encoding.UTF8, true, 4096, true))

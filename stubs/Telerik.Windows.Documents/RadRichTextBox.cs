@@ -123,8 +123,6 @@ namespace Telerik.Windows.Controls
 
         public void UpdateFooter(Model.Section section, HeaderFooterType type, Footer footer) => section.Footers[type] = footer;
 
-        public void UpdateHeader(Model.Section section, HeaderFooterType type, Header header) => section.Headers[type] = header;
-
         /// <summary>Shows every field as its code or its result and redraws.</summary>
         public void UpdateAllFields(FieldDisplayMode displayMode)
         {
