@@ -39,7 +39,7 @@ Public Class frmSuppliers
     ''' this nested type by its full name.
     ''' </summary>
     Public Class listview_NoFlicker
-        Inherits ListView
+        Inherits System.Windows.Forms.ListView
 
         Public Sub New()
             Me.DoubleBuffered = True

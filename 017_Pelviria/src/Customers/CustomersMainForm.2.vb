@@ -134,7 +134,7 @@ Partial Public Class CustomersMainForm
         End If
     End Sub
 
-    Private Sub SetListViewHeight(ByVal listView As ListView, ByVal height As Integer)
+    Private Sub SetListViewHeight(ByVal listView As System.Windows.Forms.ListView, ByVal height As Integer)
         Dim ImgList As New ImageList()
         ' ListView row height follows the small image height, so a 1-pixel-wide image list of the
         ' wanted height sets the row height.
