@@ -413,7 +413,7 @@ namespace Pelviria.Pro.WPF.Connections
     {
       switch (_status)
       {
-        case Statuses.RUNNING:
+        case Statuses.Healthy:
           if (AuthorisedLocal && AuthorisedCloud)
             StatusDescription = $"STATUS: Online for both local and remote Pelviria client connections on server: {CurrentServerName}";
           else if (AuthorisedLocal)
@@ -423,13 +423,13 @@ namespace Pelviria.Pro.WPF.Connections
           else
             StatusDescription = $"STATUS: Not authorised for local or remote Pelviria client connections on server: {CurrentServerName}";
           break;
-        case Statuses.DEACTIVATED_SERVER_MOVE:
+        case Statuses.DatabaseMoved:
           StatusDescription = "STATUS: Pelviria Server deactivated because a server move has been detected. You will need to edit this connection before it can be made active again.";
           break;
-        case Statuses.DEACTIVATED_INCORRECT_EDITION:
+        case Statuses.LicenseInvalid:
           StatusDescription = "STATUS: Pelviria Server deactivated because of a licensing problem.";
           break;
-        case Statuses.UNKNOWN:
+        case Statuses.Unknown:
           StatusDescription = "STATUS: Pelviria Server deactivated due to an unknown error.";
           break;
       }
@@ -595,37 +595,37 @@ namespace Pelviria.Pro.WPF.Connections
     {
       if(PropertyHasChanged("CompanyName"))
       {
-        Config.Server.UpdateCompanyName(CompanyName, ctx);
+        IXTETOR.Config.Server.UpdateCompanyName(CompanyName, ctx);
       }
 
       if (PropertyHasChanged("CompanyDescription"))
       {
-        Config.Server.UpdateCompanyDescription(CompanyDescription, ctx);
+        IXTETOR.Config.Server.UpdateCompanyDescription(CompanyDescription, ctx);
       }
 
       if (PropertyHasChanged("AuthorisedLocal"))
       {
-        Config.Server.UpdateAuthorisedLocal(AuthorisedLocal, ctx);
+        IXTETOR.Config.Server.UpdateAuthorisedLocal(AuthorisedLocal, ctx);
       }
 
       if (PropertyHasChanged("AuthorisedCloud"))
       {
-        Config.Server.UpdateAuthorisedCloud(AuthorisedCloud, ctx);
+        IXTETOR.Config.Server.UpdateAuthorisedCloud(AuthorisedCloud, ctx);
       }
 
       if (PropertyHasChanged("Hidden"))
       {
-        Config.Server.UpdateHidden(Hidden, ctx);
+        IXTETOR.Config.Server.UpdateHidden(Hidden, ctx);
       }
 
       if (PropertyHasChanged("PublicIp"))
       {
-        Config.Server.UpdatePublicIP(PublicIp.ToString(), ctx);
+        IXTETOR.Config.Server.UpdatePublicIP(PublicIp.ToString(), ctx);
       }
 
       if (PropertyHasChanged("PublicPort"))
       {
-        Config.Server.UpdatePublicPort(PublicPort.GetValueOrDefault(), ctx);
+        IXTETOR.Config.Server.UpdatePublicPort(PublicPort.GetValueOrDefault(), ctx);
       }
 
       try

@@ -15,14 +15,14 @@ namespace Pelviria.Pro.WPF.DesignTimeData.Connections
             {
                 CompanyName = "First Company Name",
                 CompanyDescription = "The First Company",
-                Status = Statuses.Available
+                Status = Statuses.Healthy
             });
 
             Add(new Connection()
             {
                 CompanyName = "Second Company Name",
                 CompanyDescription = "The Second Company",
-                Status = Statuses.Available
+                Status = Statuses.Healthy
             });
         }
     }

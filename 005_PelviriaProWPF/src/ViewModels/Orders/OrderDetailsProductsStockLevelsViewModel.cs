@@ -52,7 +52,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
         public bool DeliverAllProducts(ref ArrayList stockLevelChanges)
         {
             // If stock control mode is auto, check we have enough allocated to cover the delivery
-            if (StockControlMode == StockControlModes.Auto)
+            if (StockControlMode == StockControlModes.scmAutomatic)
                 foreach (DataRow dr in ProductsDataTable.Rows)
                     if (ProductRequiresAllocation(dr))
                         return false;

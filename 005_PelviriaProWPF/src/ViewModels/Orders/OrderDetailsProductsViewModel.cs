@@ -66,7 +66,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
         {
 
             //  Check mode:
-            if (StockControlMode == StockControlModes.Manual)
+            if (StockControlMode == StockControlModes.scmManual)
             {
                 foreach (DataRow ProductRow in ProductsDataTable.Rows)
                 { 
@@ -84,7 +84,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
                 {
                     ProductRow["StatusId"] = 5; // Delivered
 
-                    Products.UpdateStockLevel((int)ProductRow["StockCode"], (int)ProductRow["Quantity"] * -1, updateOpener: true);                    
+                    IXTETOR.Products.UpdateStockLevel((int)ProductRow["StockCode"], (int)ProductRow["Quantity"] * -1, updateOpener: true);                    
                     UpdateAllocation(GetDataGridViewRowByDataTableRow(ProductRow));
                     stockLevelChanges.Add(new StockLevelChange((int)ProductRow["StockCode"], (int)ProductRow["Quantity"] * -1));
                 }

@@ -52,7 +52,7 @@ namespace Pelviria.Pro.WPF.Views.Connections
             }
             catch (Exception)
             {
-                var view = new DiscoveryErrorView();
+                var view = new frmRemoteDiscoveryErrorDialogue();
                 view.ShowDialog();
             }
             finally

@@ -59,16 +59,16 @@ namespace Pelviria.Pro.WPF.Classes.Finance.CreditControl
                 // An action value outside these four cases leaves the flags as they were.
                 switch (GetAction())
                 {
-                    case CreditControl.Actions.Allow:
+                    case CreditControl.Actions.NoWarningAllowAllPayments:
                         SetPropertiesNoWarningAllowAllPayments();
                         break;
-                    case CreditControl.Actions.Warn:
+                    case CreditControl.Actions.WarnAllowAllPaymentOptions:
                         SetPropertiesHasWarningAllowAllPayments();
                         break;
-                    case CreditControl.Actions.Stop:
+                    case CreditControl.Actions.WarnPreventOnAccountPayment:
                         SetPropertiesHasWarningPreventOnAccountPayment();
                         break;
-                    case CreditControl.Actions.Block:
+                    case CreditControl.Actions.WarnPreventAllPaymentOptions:
                         SetPropertiesHasWarningPreventAllPaymentOptions();
                         break;
                 }

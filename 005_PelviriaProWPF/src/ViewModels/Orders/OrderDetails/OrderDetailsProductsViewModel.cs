@@ -586,14 +586,14 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
             // Unlike the override, this skips the rollback for complete orders and for any reason
             // other than a normal save, and only a normal save clears the recorded stock changes
             // afterwards.
-            if (!Order.StatusContext.IsActive() && reason == DataSaveReason.NormalSave && !Order.StatusContext.IsComplete())
+            if (!Order.StatusContext.IsActive() && reason == DataSaveReason.Ok && !Order.StatusContext.IsComplete())
             {
                 StockController.RollBackStockLevelChanges(OrderDetails);
                 StockController.DeleteAllAllocations(OrderDetails);
             }
 
             await Task.Run(() => _viewModelDataAdapter.SaveDataToModel(this));
-            if (reason == DataSaveReason.NormalSave)
+            if (reason == DataSaveReason.Ok)
                 StockController.ClearStockLevelChanges();
         }
 

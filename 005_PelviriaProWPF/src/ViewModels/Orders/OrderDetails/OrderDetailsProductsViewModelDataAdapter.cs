@@ -376,28 +376,28 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
             // stock control mode.
             if (product.StockLevel.GetValueOrDefault() == 0)
             {
-                return (int) OrderDetailStatusEnum.Purchasing;
+                return (int) Pelviria.Shared.Orders.OrderDetailStatus.Purchasing;
             }
 
-            if( viewModel.StockControlMode != StockControlModes.OnOffAllocation )
+            if( viewModel.StockControlMode != StockControlModes.SemiAutomatic )
             {
-                return ( int ) OrderDetailStatusEnum.Picking;
+                return ( int ) Pelviria.Shared.Orders.OrderDetailStatus.Picking;
             }
 
             // This is true only when Allocatable is false. A null value skips this check.
             if( ( !product.Allocatable ) ?? false )
             {
-                return ( int ) OrderDetailStatusEnum.Picking;
+                return ( int ) Pelviria.Shared.Orders.OrderDetailStatus.Picking;
             }
 
             int freeStockLevel = _productsDynamic.FreeStockLevel( product.SKU, 0 );
 
             if( freeStockLevel > 0 )
             {
-                return ( int ) OrderDetailStatusEnum.Picking;
+                return ( int ) Pelviria.Shared.Orders.OrderDetailStatus.Picking;
             }
 
-            return ( int ) OrderDetailStatusEnum.Purchasing;
+            return ( int ) Pelviria.Shared.Orders.OrderDetailStatus.Purchasing;
         }
 
         public void SaveDataToModel( OrderDetailsProductsViewModel viewModel )
@@ -520,7 +520,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
                 {
                     // Only Kitted deltas are reset here. Other states keep their QtyDelta after a
                     // save.
-                    if (state.TypeId == (int) OrderDetailStatusEnum.Kitted)
+                    if (state.TypeId == (int) Pelviria.Shared.Orders.OrderDetailStates.Kitted)
                         state.QtyDelta = 0;
                 }
             }

@@ -32,9 +32,9 @@ namespace Pelviria.Pro.WPF.ViewModels.POS.Orders
       {
          if (_productDeliverer.AllProductsDeliverableOrReturned(viewModel) && !leaveInProgress)
             // Set order status to Completed if all is deliverable or returned
-            order.StatusId = (int)SystemDataOrderStatus.Completed;
+            order.StatusId = (int)Pelviria.Shared.Orders.OrderStatusesSystemReserved.Complete;
          else // Otherwise set order status to In Progress
-            order.StatusId = (int)SystemDataOrderStatus.InProgress;
+            order.StatusId = (int)Pelviria.Shared.Orders.OrderStatusesSystemReserved.InProgress;
 
          // Deliver all deliverable products
          _productDeliverer.DeliverAllDeliverableProducts(viewModel);

@@ -1,7 +1,8 @@
+using Pelviria.WPF.Framework.Validation;
+
 namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
 {
-    public interface IAssemblyVersionDeletionGuard
+    public interface IAssemblyVersionDeletionGuard : IGuard<ProductAssemblyEditorViewModel>
     {
-        bool AllConditionsMet(ProductAssemblyEditorViewModel viewmodel);
     }
 }

@@ -8,6 +8,7 @@ using Pelviria.Pro.WPF.Views.ViewFactory;
 using Pelviria.WPF.Framework.Commands;
 using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.Validation;
+using Pelviria.Pro.WPF.Messages;
 
 namespace Pelviria.Pro.WPF.ViewModels.Finance.VatReturns.Adjustments
 {

@@ -74,7 +74,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.Order.Reallocator
             foreach (var reallocatorOrderItem in orderItemsWithQtyToBeAllocated)
             {
                 var orderDetailsViewModel = _viewFactory.CreateOrderDetailsProductsViewModel(_orderLoader.Load(reallocatorOrderItem.OrderNo),
-                    StockControlModes.Auto, 0);
+                    StockControlModes.Automatic, 0);
 
                 await orderDetailsViewModel.SaveDataToModelAsync(DataSaveReason.StockControlUpdated);
 

@@ -228,8 +228,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State
             var (decreasing, backwards) = tuple;
             // Delivered to Returned goes through the status context's TransitionTo, offering the
             // full delivered quantity.
-            var from = StatusContext.GetStatusById((int)EStatusTypes.Delivered);
-            var to = StatusContext.GetStatusById((int)EStatusTypes.Returned);
+            var from = StatusContext.GetStatusById((int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered);
+            var to = StatusContext.GetStatusById((int)Pelviria.Shared.Orders.OrderDetailStatus.Returned);
             var result = from.TransitionTo(to, QtyDelivered.Qty);
             // Getting the source status back means no transition happened, and then no event is
             // raised.

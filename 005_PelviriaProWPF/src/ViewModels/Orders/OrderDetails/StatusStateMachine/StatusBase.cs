@@ -85,12 +85,12 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine
 
         protected bool IsManualStockControl()
         {
-            return ConfigDynamic.StockControlMode == IXTETOR.DAL.ConfigDynamic.StockControlModes.ManualStockControl;
+            return ConfigDynamic.StockControlMode == IXTETOR.DAL.ConfigDynamic.StockControlModes.Manual;
         }
 
         protected bool IsAutomaticStockControl()
         {
-            return ConfigDynamic.StockControlMode == IXTETOR.DAL.ConfigDynamic.StockControlModes.AutomaticStockControl;
+            return ConfigDynamic.StockControlMode == IXTETOR.DAL.ConfigDynamic.StockControlModes.Automatic;
         }
 
         /// <summary>

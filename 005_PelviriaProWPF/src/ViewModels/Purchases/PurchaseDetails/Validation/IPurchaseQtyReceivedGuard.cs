@@ -1,9 +1,9 @@
 using Pelviria.Pro.WPF.ViewModels.Generic.ConstantTotaliser;
+using Pelviria.WPF.Framework.Validation;
 
 namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Validation
 {
-    public interface IPurchaseQtyReceivedGuard
+    public interface IPurchaseQtyReceivedGuard : IGuard<ConstantTotalEditorViewModel>
     {
-        bool AllConditionsMet(ConstantTotalEditorViewModel viewModel);
     }
 }

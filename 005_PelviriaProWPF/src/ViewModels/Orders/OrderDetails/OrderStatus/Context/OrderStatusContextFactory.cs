@@ -38,20 +38,20 @@ public class OrderStatusContextFactory : IOrderStatusContextFactory
             // context.
             switch (dbOrderStatuse.OrderStatusTypeId)
             {
-                case (int)OrderStatusEnum.Active:
+                case (int)Pelviria.Shared.Orders.OrderStatusTypes.Active:
                     // Every status gets the same sort order of 10.
                     statuses.Add(new OrderActiveStatus(dbOrderStatuse.OrderStatusId, dbOrderStatuse.Description,
                         10, dbOrderStatuse.OrderStatusTypeId, null, userNotification, configDynamic, ordersDynamic, user, customerDynamic));
                     break;
-                case (int)OrderStatusEnum.Inactive:
+                case (int)Pelviria.Shared.Orders.OrderStatusTypes.Inactive:
                     statuses.Add(new OrderInactiveStatus(dbOrderStatuse.OrderStatusId, dbOrderStatuse.Description,
                         10, dbOrderStatuse.OrderStatusTypeId, null, userNotification, configDynamic, ordersDynamic, purchasesDynamic, user, customerDynamic));
                     break;
-                case (int)OrderStatusEnum.Quote:
+                case (int)Pelviria.Shared.Orders.OrderStatusTypes.Quote:
                     statuses.Add(new OrderQuoteStatus(dbOrderStatuse.OrderStatusId, dbOrderStatuse.Description,
                         10, dbOrderStatuse.OrderStatusTypeId, null, userNotification, configDynamic, ordersDynamic, user, customerDynamic));
                     break;
-                case (int)OrderStatusEnum.Complete:
+                case (int)Pelviria.Shared.Orders.OrderStatusTypes.Complete:
                     statuses.Add(new OrderCompleteStatus(dbOrderStatuse.OrderStatusId, dbOrderStatuse.Description,
                         10, dbOrderStatuse.OrderStatusTypeId, null, userNotification, configDynamic, ordersDynamic, user, customerDynamic, stockControlProductDeliverer));
                     break;

@@ -75,7 +75,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
      
         public NonAllocatableComponentStockControlAction()
         {
-            Category = StockControlCategory.NonAllocatableComponent;
+            Category = StockControlCategory.NonAllocatable;
             Priority = 4500;
             HasChanges = false;
             IsTopDownProcess = true;

@@ -19,6 +19,7 @@ using Pelviria.WPF.Framework.Notifications;
 using Pelviria.WPF.Framework.Validation;
 using Pelviria.WPF.Framework.ViewModels;
 using Telerik.Windows.Media.Imaging;
+using Pelviria.Pro.WPF.Messages;
 
 namespace Pelviria.Pro.WPF.ViewModels.Products.Info.Editor.Images
 {
