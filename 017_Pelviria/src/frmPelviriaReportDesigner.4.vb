@@ -9,7 +9,7 @@ Partial Public Class frmPelviriaReportDesigner
 
 #Region " Report File Menu "
 
-	Private Sub CreateNewReport(ByVal NewReportName As String, ByVal NewPageWidth As Double, ByVal NewPageHeight As Double, ByVal ReportType As ReportTypes)
+	Private Sub CreateNewReport(ByVal NewReportName As String, ByVal NewPageWidth As Double, ByVal NewPageHeight As Double, ByVal ReportType As Paperwork.ReportTypes)
 		Try
 
 			' check changes
