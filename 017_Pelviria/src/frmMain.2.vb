@@ -195,7 +195,7 @@ Partial Public Class frmMain
     End Function
 
     Private Function GetConnection() As Connection
-        Dim conns As New Connections
+        Dim conns As New Pro.WPF.Connections.Connections
 
         ' Discovery is given the same collection, so both counts are read again afterwards. Or
         ' evaluates both sides.
@@ -264,7 +264,7 @@ When you click OK the Pelviria Connection Manager will be launched to help you c
     End Function
 
 
-    Private Function DoServerConnectivityTests(ByVal ChosenConnection As Connection, ByVal Conns As Connections)
+    Private Function DoServerConnectivityTests(ByVal ChosenConnection As Connection, ByVal Conns As Pro.WPF.Connections.Connections)
         Try
             ' The Finally below restores the cursor even if a test throws.
             Cursor = Cursors.WaitCursor

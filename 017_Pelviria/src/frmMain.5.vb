@@ -112,7 +112,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub PopulateRenvaTraMenu()
-        Dim allConnections = New Connections
+        Dim allConnections = New Pro.WPF.Connections.Connections
 
         ' Cleared first so repeated calls after the connection manager closes do not add duplicate
         ' entries.
