@@ -473,7 +473,7 @@ Public Class frmTask
     ''' </summary>
     Private Function IsDateMissed(ByVal d As DateTime) As Boolean
 
-        If d < DateAdd(DateInterval.Minute, Config.SysSrvTaskSchedulerTolerance * -1, DateTime.Now) Then
+        If d < DateAdd(DateInterval.Minute, Global.IXTETOR.Config.SysSrvTaskSchedulerTolerance * -1, DateTime.Now) Then
             Return True
         End If
         Return False

@@ -116,7 +116,7 @@ Partial Public Class OrderForm
             ' again on the same order object.
             AddHandler _order.DbOrder.PropertyChanged, AddressOf OrderPropertyChanged
 
-            If (Config.EPOS.ReceiptPrinterPresent And gReceipt IsNot Nothing) Then
+            If (Global.IXTETOR.Config.EPOS.ReceiptPrinterPresent And gReceipt IsNot Nothing) Then
                 ReprintLastReceiptToolStripMenuItem.Enabled = True
             End If
 

@@ -85,7 +85,7 @@ Partial Public Class OrderForm
         ' Refreshes each line's rate from its own TaxId, so rate and id stay in step.
         For Each dtOrderDetailRow As DataRow In _dtOrderDetails.Rows
 
-            dtOrderDetailRow("TaxRate") = Tax.Rate(CInt(dtOrderDetailRow("TaxId")), Nothing).Rate
+            dtOrderDetailRow("TaxRate") = Global.IXTETOR.Tax.Rate(CInt(dtOrderDetailRow("TaxId")), Nothing).Rate
 
         Next
     End Sub
@@ -95,8 +95,8 @@ Partial Public Class OrderForm
     ''' recalculated once, after all rows are committed.
     ''' </summary>
     Private Sub UpdateOrderElementsToDefaultTaxCode()
-        Dim defaultTaxRate As Decimal = CType(Tax.DefaultRate(Nothing), Decimal)
-        Dim defaultTaxRateId As Integer = Tax.[Default](Nothing)
+        Dim defaultTaxRate As Decimal = CType(Global.IXTETOR.Tax.DefaultRate(Nothing), Decimal)
+        Dim defaultTaxRateId As Integer = Global.IXTETOR.Tax.[Default](Nothing)
 
         For Each dtOrderDetailRow As DataRow In _dtOrderDetails.Rows
             dtOrderDetailRow("TaxRate") = defaultTaxRate

@@ -161,13 +161,13 @@ Public Class PrintReportElement
 							OwningSection.Page.Report.PageCountElements.Add(Me)
 							Result = "1"
 						Case "General.CurrencySymbol"
-							Result = Config.Finance.RegionCurrencySymbol
+							Result = Global.IXTETOR.Config.Finance.RegionCurrencySymbol
 						Case "General.CurrencyISOCode"
-							Result = Config.Finance.RegionISO4217Code
+							Result = Global.IXTETOR.Config.Finance.RegionISO4217Code
 						Case "General.TaxName"
-							Result = Config.Finance.RegionCurrencyTaxName
+							Result = Global.IXTETOR.Config.Finance.RegionCurrencyTaxName
 						Case "General.VatRegistered"
-							Result = Config.Finance.IsVATRegistered
+							Result = Global.IXTETOR.Config.Finance.IsVATRegistered
 					End Select
 				Else
 					Select Case CInt(Info("ReportTypeId"))

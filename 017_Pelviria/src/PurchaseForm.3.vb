@@ -59,7 +59,7 @@ Partial Public Class PurchaseForm
             HandleDocumentManagementChanges = True
 
             ' Document Management
-            If Config.DocumentManagementEnabled Then
+            If Global.IXTETOR.Config.DocumentManagementEnabled Then
 
                 ' if there is no order then there cannot be a folder for it!
                 If Reason = FormCreateReasons.fcrNew Then Return True
@@ -448,7 +448,7 @@ Partial Public Class PurchaseForm
             ' In VB, comparing with String.Empty above also matches Nothing, so only a supplier
             ' with an address gets here. Without a company name, the subject uses the COMPANY_NAME
             ' placeholder.
-            Process.Start("mailto:" & _supplier.ContactEmail & "?subject=Re: Order from " & IIf(Config.CompanyName = String.Empty, "COMPANY_NAME", Config.CompanyName) & " - our order number " & PurchaseNo)
+            Process.Start("mailto:" & _supplier.ContactEmail & "?subject=Re: Order from " & IIf(Global.IXTETOR.Config.CompanyName = String.Empty, "COMPANY_NAME", Global.IXTETOR.Config.CompanyName) & " - our order number " & PurchaseNo)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -672,12 +672,12 @@ Partial Public Class PurchaseForm
 
     Private Function IsPurchaseStatusInactive() As Boolean
         ' Whether the current Purchase status is considered Inactive
-        Return cbxStatus.SelectedValue = Config.SysDbPurchaseStatusCanceled
+        Return cbxStatus.SelectedValue = Global.IXTETOR.Config.SysDbPurchaseStatusCanceled
     End Function
 
     Private Function IsPurchaseStatusReceived() As Boolean
         ' Whether the current Purchase status is considered Received
-        Return cbxStatus.SelectedValue = Config.SysDbPurchaseStatusReceived
+        Return cbxStatus.SelectedValue = Global.IXTETOR.Config.SysDbPurchaseStatusReceived
     End Function
 
     Private Sub tsbDeleteProduct_Click(sender As Object, e As EventArgs) Handles tsbDeleteItem.Click

@@ -47,7 +47,7 @@ Partial Public Class PurchaseForm
         ' 0 is passed when the purchase has no plan yet.
         Dim paymentPlanView = viewFactory.CreatePaymentPlanView(If(_purchase.PaymentPlanId, 0), PurchaseNo, _purchaseNetTotal,
                                                                 _purchaseTaxTotal, _purchaseGrossTotal,
-                                                                Config.Finance.IsVATRegistered, 0)
+                                                                Global.IXTETOR.Config.Finance.IsVATRegistered, 0)
 
         Dim result = paymentPlanView.ShowDialog()
         ' ShowDialog returns a nullable Boolean. Nothing, meaning the dialog closed without a

@@ -26,7 +26,7 @@ Public Class frmEditTill
     Private Sub InitialiseAccounts()
 
         ' Payment Accounts
-        TillAccounts = Payments.Accounts.List(True)
+        TillAccounts = Global.IXTETOR.Payments.Accounts.List(True)
         ' Each combo gets its own copy of the list, because combos bound to the same list object
         ' share one position in the form's BindingContext, so picking an account in one would
         ' change all the others.
@@ -59,7 +59,7 @@ Public Class frmEditTill
         Dim NoDestination As New db.PaymentAccount
 
         NoDestination.PaymentAccountId = 0
-        NoDestination.Description = Config.EPOS.NextTillAccountName
+        NoDestination.Description = Global.IXTETOR.Config.EPOS.NextTillAccountName
         NoDestination.Active = True
 
         ' The Id 0 placeholder is inserted only after the copies above are made, so it appears in
@@ -83,10 +83,10 @@ Public Class frmEditTill
             InitialiseAccounts()
 
             ddlCashAccount.SelectedValue = IXTETOR.Config.EPOS.DefaultDestinationAccountCash
-            ddlChequeAccount.SelectedValue = Config.EPOS.DefaultDestinationAccountCheque
-            ddlCardAccount.SelectedValue = Config.EPOS.DefaultDestinationAccountCard
-            ddlOtherAccount.SelectedValue = Config.EPOS.DefaultDestinationAccountOther
-            ddlFloatAccount.SelectedValue = Config.EPOS.DefaultSourceAccountFloat
+            ddlChequeAccount.SelectedValue = Global.IXTETOR.Config.EPOS.DefaultDestinationAccountCheque
+            ddlCardAccount.SelectedValue = Global.IXTETOR.Config.EPOS.DefaultDestinationAccountCard
+            ddlOtherAccount.SelectedValue = Global.IXTETOR.Config.EPOS.DefaultDestinationAccountOther
+            ddlFloatAccount.SelectedValue = Global.IXTETOR.Config.EPOS.DefaultSourceAccountFloat
 
             ' An Id above 0 means a computer record already exists for this machine name, so it is
             ' upgraded rather than created.
@@ -170,7 +170,7 @@ Public Class frmEditTill
 
                 Finance.Accounts.Routing.Delete(_ComputerId)
 
-                Dim Computer As db.Computer = Computers.Computer(_ComputerId, ctx)
+                Dim Computer As db.Computer = Global.IXTETOR.Computers.Computer(_ComputerId, ctx)
                 Computer.IsTill = True
                 Computer.TillLastCashedUpDate = Now
                 ' SelectedValue is Nothing when the typed name matches no entry, and 0 when the
@@ -183,7 +183,7 @@ Public Class frmEditTill
                 End If
 
                 Computer.TillFloatAccountId = ddlFloatAccount.SelectedValue
-                Computers.Update(Computer, ctx)
+                Global.IXTETOR.Computers.Update(Computer, ctx)
 
             End If
 
@@ -228,7 +228,7 @@ Public Class frmEditTill
             Computer.TillLastCashedUpDate = Now
             ' The Id returned here becomes _ComputerId and is used as the routing rows'
             ' TillComputerId.
-            Return Computers.Add(Computer)
+            Return Global.IXTETOR.Computers.Add(Computer)
         Catch ex As Exception
             Throw
         End Try
@@ -238,12 +238,12 @@ Public Class frmEditTill
         Try
             Dim PaymentAccount As New db.PaymentAccount
             PaymentAccount.Description = ddlTillAccount.Text
-            PaymentAccount.AccountType = Config.Finance.TillAccountTypeId
+            PaymentAccount.AccountType = Global.IXTETOR.Config.Finance.TillAccountTypeId
             PaymentAccount.OpeningBalance = 0
             PaymentAccount.Active = True
             ' Only the new account's Id is returned. It is stored as the computer's
             ' TillDestinationAccountId.
-            Return Payments.Accounts.Add(PaymentAccount).PaymentAccountId
+            Return Global.IXTETOR.Payments.Accounts.Add(PaymentAccount).PaymentAccountId
         Catch ex As Exception
             Throw ex
         End Try

@@ -408,7 +408,7 @@ Public Class frmExportAllTransactions
 
         ' The "{0}" placeholders in the designer texts take the region's tax name. This runs once
         ' per load, so each placeholder is replaced only once.
-        Dim regionCurrencyTaxName As String = Config.Finance.RegionCurrencyTaxName
+        Dim regionCurrencyTaxName As String = Global.IXTETOR.Config.Finance.RegionCurrencyTaxName
 
         tsbShowVatBreakdown.ToolTipText = String.Format(tsbShowVatBreakdown.ToolTipText, regionCurrencyTaxName)
         DataGridView1.Columns("VatTotalDataGridViewTextBoxColumn").HeaderText = String.Format(DataGridView1.Columns("VatTotalDataGridViewTextBoxColumn").HeaderText, regionCurrencyTaxName)

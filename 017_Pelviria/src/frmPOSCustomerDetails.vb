@@ -134,8 +134,8 @@ Public Class frmPOSCustomerDetails
                                                  .CreditLimit = 0,
                                                  .DefaultPaymentTerms = Terms.Default(Nothing).PaymentTermsId,
                                                  .TradeAccount = False,
-                                                 .CustomerRelationshipId = Config.Customers.DefaultRelationship,
-                                                 .CustomerTypeId = Config.Customers.DefaultType}
+                                                 .CustomerRelationshipId = Global.IXTETOR.Config.Customers.DefaultRelationship,
+                                                 .CustomerTypeId = Global.IXTETOR.Config.Customers.DefaultType}
         Else
             Text = "View / Edit Customer"
             '-------------------------------------------------------
@@ -158,11 +158,11 @@ Public Class frmPOSCustomerDetails
         AddHandler Customer.PropertyChanged, AddressOf CustomerPropertyChanged
 
         '- HARD CODED : If Loyalty Scheme Is Enabled Then Get The Loyalty Points For The Customer -'
-        If Config.DiscountLoyaltyPointsEnabled Then
+        If Global.IXTETOR.Config.DiscountLoyaltyPointsEnabled Then
             '- Get The Points The Customer Has -'
             If _CustomerNo > 0 Then
                 Dim iCustomerNo As Integer = IXTETOR.Customers.CustomerNo(_CustomerNo, Nothing)
-                Dim dConversionPointAmount As Decimal = Config.DiscountLoyaltyPointsEarnValue
+                Dim dConversionPointAmount As Decimal = Global.IXTETOR.Config.DiscountLoyaltyPointsEarnValue
                 Dim dLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(iCustomerNo, Nothing)
                 txtLoyaltyPoints.Text = dLoyaltyPoints
                 ' The shown value is points times the earn value. For example, 250 points at an
@@ -190,7 +190,7 @@ Public Class frmPOSCustomerDetails
         '--------------------------
         txtTitle.Focus()
 
-        If Config.Customers.PostcodeLookupEnabled = True Then
+        If Global.IXTETOR.Config.Customers.PostcodeLookupEnabled = True Then
             btnPostcode.Enabled = True
             btnDelPostcode.Enabled = True
         Else
@@ -211,7 +211,7 @@ Public Class frmPOSCustomerDetails
 
         ' *** Debounces the loyalty form changing - ONLY SAVE onCHANGE *** '
         Dim bLoyaltyHasChanged As Boolean = False
-        If Config.DiscountLoyaltyPointsEnabled Then
+        If Global.IXTETOR.Config.DiscountLoyaltyPointsEnabled Then
             If _Reason = FormShowReasons.rsnEdit Then
                 '- The Loyalty Points Have Been Modified -'
                 If IsNumeric(txtLoyaltyPoints.Text) Then
@@ -244,7 +244,7 @@ Public Class frmPOSCustomerDetails
 #Region " >>> Add Customer - Loyalty Scheme Hard Code <<< "
                 '- HARD CODED : Check If The Loyalty System Is On (No Form Changes) -'
                 '- If Enabled Then Add The Loyalty Card To The Customer Record -'
-                If Config.DiscountLoyaltyPointsEnabled Then
+                If Global.IXTETOR.Config.DiscountLoyaltyPointsEnabled Then
                     '- No Need To Check As We Do The Check In The btnAddLoyaltyCard_Click() Handler -'
                     If _LoyaltyCardNo IsNot Nothing And _LoyaltyCardNo <> String.Empty Then
                         ' The card was held since Add Card because the customer had no number
@@ -266,7 +266,7 @@ Public Class frmPOSCustomerDetails
 
                 '- HARD CODED : Check If The Loyalty System Is On (No Form Changes) -'
                 '- If Enabled Then Update The Customer Loyalty Card Details -'
-                If Config.DiscountLoyaltyPointsEnabled Then
+                If Global.IXTETOR.Config.DiscountLoyaltyPointsEnabled Then
                     '- Retrieve The New Points Value If Different To What Was In DB  -'
                     '- If Different Then We Need To Reconcile The Change With The DB -'
                     If IsNumeric(txtLoyaltyPoints.Text) Then
@@ -439,7 +439,7 @@ Public Class frmPOSCustomerDetails
 
         Try
             '- If Loyalty Scheme Is Enabled Then Add The Card To The Customer (If Required) -'
-            If Config.DiscountLoyaltyPointsEnabled = True Then
+            If Global.IXTETOR.Config.DiscountLoyaltyPointsEnabled = True Then
                 Dim frm As New frmDiscountLoyaltyPointsAddCustomerCard
 
                 ' Cancelling the card dialog changes nothing.

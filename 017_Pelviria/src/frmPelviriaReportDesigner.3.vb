@@ -341,7 +341,7 @@ Partial Public Class frmPelviriaReportDesigner
         Paperwork.Delete(ReportId)
       End If
 
-      Dim oReport As New Report With {.ReportId = ReportId, .DefaultPrinterName = ddlPrinter.Text, .PageHeight = PageHeight_mm, .PageWidth = PageWidth_mm, .ReportDescription = Name, .ReportTypeId = CInt(ReportType), .LeftMargin = LeftMargin, .RightMargin = RightMargin, .TopMargin = TopMargin, .BottomMargin = BottomMargin, .Landscape = IsLandscape, .Version = Config.SchemaVersion, .IsInvoice = IsInvoice, .RenderDetailsHierarchy = RenderHierarchies}
+      Dim oReport As New Report With {.ReportId = ReportId, .DefaultPrinterName = ddlPrinter.Text, .PageHeight = PageHeight_mm, .PageWidth = PageWidth_mm, .ReportDescription = Name, .ReportTypeId = CInt(ReportType), .LeftMargin = LeftMargin, .RightMargin = RightMargin, .TopMargin = TopMargin, .BottomMargin = BottomMargin, .Landscape = IsLandscape, .Version = Global.IXTETOR.Config.SchemaVersion, .IsInvoice = IsInvoice, .RenderDetailsHierarchy = RenderHierarchies}
       ' ReportId is taken from the report that Add returns. The menus, permission, config key and
       ' sections below then all use the id the report was stored under.
       oReport = Paperwork.Add(oReport)
@@ -366,7 +366,7 @@ Partial Public Class frmPelviriaReportDesigner
       ' The current user's permission cache is reloaded so the new grant can take effect for them.
       Users.Permissions.LoadUserPermissionsCacheAsync(Globals.gCurrentUser.PelviriaUserId)
 
-      Config.SetConfigValue("REPORT_" & oReport.ReportId & "_DEFAULT_PRINTER_NAME", ddlPrinter.Text, True)
+      Global.IXTETOR.Config.SetConfigValue("REPORT_" & oReport.ReportId & "_DEFAULT_PRINTER_NAME", ddlPrinter.Text, True)
 
       ' A zero ReportId on the section manager means its sections were never tied to a stored
       ' report. Save is then called with True instead of False.
@@ -462,7 +462,7 @@ Partial Public Class frmPelviriaReportDesigner
 
       Try
         Dim configKey = "REPORT_" & ReportId & "_DEFAULT_PRINTER_NAME"
-        PrinterName = Config.GetConfigValue(configKey)
+        PrinterName = Global.IXTETOR.Config.GetConfigValue(configKey)
       Catch ex As Exception
 
       End Try

@@ -28,7 +28,7 @@ Partial Public Class frmProductBulkEditor
     Private Sub PopulateCategoryDropDownList()
 
         ' Populate the category dropdown list with the appropriate data from the DB..
-        Categories = List(False)
+        Categories = Global.IXTETOR.Products.Categories.List(False)
 
         ' Were any categories returned?
         If Categories.Count > 0 Then

@@ -69,7 +69,7 @@ Partial Public Class frmStock
             ' EndIndex is inclusive, so a request for rows 20 to 39 passes 20 and 40. Rows are
             ' taken in the current sort order, and the nth row returned is stored as row
             ' StartIndex + n.
-            stockData = VirtualListViewData(e.StartIndex, e.EndIndex + 1, filter, typeFilter, subTypeFilter, _
+            stockData = Global.IXTETOR.Products.VirtualListViewData(e.StartIndex, e.EndIndex + 1, filter, typeFilter, subTypeFilter, _
                                                                   _ViewDiscontinued, showInStockOnly, _
                                                                   SortColumn, SortDirection, Nothing)
 

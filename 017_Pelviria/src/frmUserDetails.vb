@@ -257,14 +257,14 @@ Public Class frmUserDetails
                     End Try
 
                     ' Create User...
-                    UserId = Add(txtUsername.Text.TrimStart.TrimEnd, txtPassword.Text, txtEmail.Text, cbReceiveAllEmail.Checked, cbAllowCloudAccess.Checked, txtCloudEmailAddress.Text)
+                    UserId = Global.IXTETOR.Users.Add(txtUsername.Text.TrimStart.TrimEnd, txtPassword.Text, txtEmail.Text, cbReceiveAllEmail.Checked, cbAllowCloudAccess.Checked, txtCloudEmailAddress.Text)
                     ' A new user has no stored permissions, so an empty snapshot makes every
                     ' ticked item a Grant.
                     UsersPermissions = New List(Of Integer)
                     UpdateUsersPermissions()
 
                     ' Log the user creation...
-                    History.SecurityEvent(gCurrentUser.PelviriaUserId, "User (" & txtUsername.Text.TrimStart.TrimEnd & ") Added")
+                    Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "User (" & txtUsername.Text.TrimStart.TrimEnd & ") Added")
 
                     ' Populate the users default column permissions...
                     DefaultColumnPermissions(UserId, True)
@@ -295,7 +295,7 @@ Public Class frmUserDetails
         ' since the last load or reset are not carried over when the list is rebuilt.
         lvPermissions.Items.Clear()
 
-        For Each Permission In PermissionsList
+        For Each Permission As Global.IXTETOR.Users.Permissions.PermissionWithCategoryName In PermissionsList
             ' Does the user wish to see the column permissions?...
             If cbShowColumnPermissions.Checked = False Then
                 ' If user wishes to hide column permissions then skip column permissions...
@@ -349,7 +349,7 @@ Public Class frmUserDetails
                 ' Revoke...
                 Revoke(_UserId, _PermissionId)
                 ' Log the revoke...
-                History.SecurityEvent(gCurrentUser.PelviriaUserId, "Permission Revoked (" & lvItem.Text & ")", History.HistoryEventType.Security, _PermissionId)
+                Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "Permission Revoked (" & lvItem.Text & ")", Global.IXTETOR.History.HistoryEventType.Security, _PermissionId)
             End If
 
             ' Has the permission been granted
@@ -358,7 +358,7 @@ Public Class frmUserDetails
                 ' Grant...
                 Grant(_UserId, _PermissionId)
                 ' Log the grant...
-                History.SecurityEvent(gCurrentUser.PelviriaUserId, "Permission Granted (" & lvItem.Text & ")", History.HistoryEventType.Security, _PermissionId)
+                Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "Permission Granted (" & lvItem.Text & ")", Global.IXTETOR.History.HistoryEventType.Security, _PermissionId)
             End If
 
         Next
@@ -438,7 +438,7 @@ Public Class frmUserDetails
             If MessageBox.Show("Are you sure you want to reset the permissions for this user?", "Reset Permissions", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then Exit Sub
 
             ' Revoke all of the users permissions...
-            For Each Permission In PermissionsList
+            For Each Permission As Global.IXTETOR.Users.Permissions.PermissionWithCategoryName In PermissionsList
 
                 ' Never remove a administrators ability to manage users or access the pelviria configuration UI
                 If Me.txtUsername.Text.ToLower = "administrator" Then

@@ -61,7 +61,7 @@ Public Class frmVATChangeGrossOrMargin
     End Sub
 
     Private Sub frmVATChangeGrossOrMargin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim taxName = Config.Finance.RegionCurrencyTaxName
+        Dim taxName = Global.IXTETOR.Config.Finance.RegionCurrencyTaxName
         ' Fills the {0} placeholder set in the designer text; rbChangeMargin has none.
         Me.Text = String.Format(Me.Text, taxName)
         Me.Label1.Text = String.Format(Me.Label1.Text, taxName)

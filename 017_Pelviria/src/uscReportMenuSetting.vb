@@ -136,7 +136,7 @@ Public Class uscReportMenuSetting
         Dim form As New frmReportFormulaEditor
 
         form.Formula = Me.Formula
-        form.ReportType = Report(ReportId, Nothing).ReportTypeId
+        form.ReportType = Global.IXTETOR.Paperwork.Report(ReportId, Nothing).ReportTypeId
 
         If form.ShowDialog = DialogResult.OK Then
             ' The edited formula is held in memory until Save; Cancel leaves it unchanged.

@@ -163,7 +163,7 @@ Public Class CashbookForm : Inherits Pelviria.Classes.DpiAwareForm
             ' both.
             ddlType.Items.Add("")
             ddlType.Items.Add("SALES ")
-            For Each Type As db.OrderType In Orders.Types.List(Nothing)
+            For Each Type As db.OrderType In Global.IXTETOR.Orders.Types.List(Nothing)
                 ddlType.Items.Add("   " & Type.Description)
             Next
             ddlType.Items.Add("")
@@ -1249,7 +1249,7 @@ SkipFormatting:
                             Dim moneyOut As Decimal = 0D
                             Decimal.TryParse(CStr(row.Cells("MoneyIn").Value), moneyIn)
                             Decimal.TryParse(CStr(row.Cells("MoneyOut").Value), moneyOut)
-                            Dim customerNumber As Integer = Orders.CustomerNo(ourRef, Nothing)
+                            Dim customerNumber As Integer = Global.IXTETOR.Orders.CustomerNo(ourRef, Nothing)
                             Dim pointsPerPound As Decimal = Config.DiscountLoyaltyPointsPerPoundValue
                             ' Example: MoneyIn 50.00, MoneyOut 0 and 2 points per pound deduct 100
                             ' points. Points are deducted now, at confirmation, before
@@ -1327,9 +1327,9 @@ SkipFormatting:
 
             If Not mDeletedRowIsTransfer Then
                 If mDeletedRowIsSale Then
-                    Dim order As db.Order = Orders.Order(mDeletedRowOurRef.Value, Nothing)
+                    Dim order As db.Order = Global.IXTETOR.Orders.Order(mDeletedRowOurRef.Value, Nothing)
                     IoC.Container.Resolve(Of IOrderPaidLogicHandler)().DoPaidLogic(order)
-                    Orders.Update(order, Nothing)
+                    Global.IXTETOR.Orders.Update(order, Nothing)
                 Else
                     IoC.Container.Resolve(Of IPurchasePaidLogicHandler)().DoPaidLogic(mDeletedRowOurRef.Value)
                 End If

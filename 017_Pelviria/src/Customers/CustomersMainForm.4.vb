@@ -97,7 +97,7 @@ Partial Public Class CustomersMainForm
                 'Get this customers order history
 
                 Dim orders = IXTETOR.Orders.SummaryList(_customerNo.Value, Nothing)
-                For Each order In orders
+                For Each order As Global.IXTETOR.Orders.OrderDataSummaryForCustomers In orders
 
                     lviA = New ListViewItem
 
@@ -419,7 +419,7 @@ Partial Public Class CustomersMainForm
         Dim selected As String = ddlCustomerType.SelectedItem
         Dim selectedItemRetained As Boolean = False
         'populate
-        _customerTypes = Types.List(Nothing)
+        _customerTypes = Global.IXTETOR.Customers.Types.List(Nothing)
 
         ddlCustomerType.Items.Clear()
         ddlCustomerType.Items.Add("")
