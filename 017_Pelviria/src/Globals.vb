@@ -100,6 +100,9 @@ Public Module Globals
     Public Const ACCOUNTS_PURCHASE_TRANSACTION_TYPE As Integer = 2
     Public Const ACCOUNTS_TRANSFER_TRANSACTION_TYPE As Integer = 3
 
+    ' Two line breaks: a blank line between paragraphs of a message.
+    Public Const vbNewLine2 As String = vbCrLf & vbCrLf
+
     Public Const ACCOUNTS_PAYMENT_METHOD_CASH As Integer = 1
     Public Const ACCOUNTS_PAYMENT_METHOD_CHEQUE As Integer = 2
     Public Const ACCOUNTS_PAYMENT_METHOD_BANK_TRANSFER As Integer = 3

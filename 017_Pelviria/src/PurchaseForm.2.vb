@@ -209,7 +209,7 @@ Partial Public Class PurchaseForm
 				Return
 			End If
 
-            _paymentsReceived = PaymentsReceivedList(PurchaseNo, PaymentType.PurchasePayment)
+            _paymentsReceived = PaymentsReceivedList(PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
 
             dgvPayments.DataBindings.Clear()
 			' Stops the grid adding a column for every property of PaymentsReceivedListView.

@@ -256,10 +256,10 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.Solid
-                xcontrol.TopBorderStyle = Paperwork.BorderStyles.Solid
-                xcontrol.RightBorderStyle = Paperwork.BorderStyles.Solid
-                xcontrol.BottomBorderStyle = Paperwork.BorderStyles.Solid
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
+                xcontrol.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
+                xcontrol.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
                 ' The style is assigned first, so the helper never changes it here. It only
                 ' supplies a thickness and colour when they are missing.
                 SetMinimumBorderAll(xcontrol)
@@ -277,10 +277,10 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.Dotted
-                xcontrol.TopBorderStyle = Paperwork.BorderStyles.Dotted
-                xcontrol.RightBorderStyle = Paperwork.BorderStyles.Dotted
-                xcontrol.BottomBorderStyle = Paperwork.BorderStyles.Dotted
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.Dotted
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.Dotted
+                xcontrol.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Dotted
+                xcontrol.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Dotted
                 SetMinimumBorderAll(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -296,10 +296,10 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.Dashed
-                xcontrol.TopBorderStyle = Paperwork.BorderStyles.Dashed
-                xcontrol.RightBorderStyle = Paperwork.BorderStyles.Dashed
-                xcontrol.BottomBorderStyle = Paperwork.BorderStyles.Dashed
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.Dashed
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.Dashed
+                xcontrol.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Dashed
+                xcontrol.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Dashed
                 SetMinimumBorderAll(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -315,10 +315,10 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.DashDot
-                xcontrol.TopBorderStyle = Paperwork.BorderStyles.DashDot
-                xcontrol.RightBorderStyle = Paperwork.BorderStyles.DashDot
-                xcontrol.BottomBorderStyle = Paperwork.BorderStyles.DashDot
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.DashDot
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.DashDot
+                xcontrol.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.DashDot
+                xcontrol.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.DashDot
                 SetMinimumBorderAll(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -334,10 +334,10 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.DoubleLine
-                xcontrol.TopBorderStyle = Paperwork.BorderStyles.DoubleLine
-                xcontrol.RightBorderStyle = Paperwork.BorderStyles.DoubleLine
-                xcontrol.BottomBorderStyle = Paperwork.BorderStyles.DoubleLine
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
+                xcontrol.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
+                xcontrol.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
                 SetMinimumBorderAll(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -417,7 +417,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.Solid
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
                 SetMinimumBorderLeft(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -433,7 +433,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.Dotted
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.Dotted
                 SetMinimumBorderLeft(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -449,7 +449,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.Dashed
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.Dashed
                 SetMinimumBorderLeft(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -465,7 +465,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.DashDot
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.DashDot
                 SetMinimumBorderLeft(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -481,7 +481,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = Paperwork.BorderStyles.DoubleLine
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
                 SetMinimumBorderLeft(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -523,7 +523,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.TopBorderStyle = Paperwork.BorderStyles.Solid
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
                 SetMinimumBorderTop(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -539,7 +539,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.TopBorderStyle = Paperwork.BorderStyles.Dotted
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.Dotted
                 SetMinimumBorderTop(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -555,7 +555,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.TopBorderStyle = Paperwork.BorderStyles.Dashed
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.Dashed
                 SetMinimumBorderTop(xcontrol)
                 xcontrol.Invalidate()
             Next

@@ -28,7 +28,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.TopBorderStyle = Paperwork.BorderStyles.DashDot
+                c.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.DashDot
 
                 SetMinimumBorderTop(c)
 
@@ -54,7 +54,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.TopBorderStyle = Paperwork.BorderStyles.Double
+                c.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.Double
 
                 SetMinimumBorderTop(c)
 
@@ -77,7 +77,7 @@ Partial Public Class frmPelviriaReportDesigner
     ''' Black. Values that are already set are left alone.
     ''' </summary>
     Private Sub SetMinimumBorderRight(s As PelviriaReportControlBase)
-        If s.RightBorderStyle = Paperwork.BorderStyles.None Then s.RightBorderStyle = Paperwork.BorderStyles.Solid
+        If s.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.None Then s.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
         If s.RightBorderThickness = 0 Then s.RightBorderThickness = 1
         If s.RightBorderColour.ToArgb = 0 Then s.RightBorderColour = Color.Black
     End Sub
@@ -92,7 +92,7 @@ Partial Public Class frmPelviriaReportDesigner
 
                 ' Turning a side off does not call SetMinimumBorderRight, so its thickness and
                 ' colour are kept and come back if a style is chosen again.
-                c.RightBorderStyle = Paperwork.BorderStyles.None
+                c.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.None
 
                 c.Invalidate()
 
@@ -113,7 +113,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.RightBorderStyle = Paperwork.BorderStyles.Solid
+                c.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
 
                 ' The style is already non-None here, so this call only fills in a missing
                 ' thickness or colour.
@@ -138,7 +138,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.RightBorderStyle = Paperwork.BorderStyles.Dotted
+                c.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Dotted
 
                 SetMinimumBorderRight(c)
 
@@ -161,7 +161,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.RightBorderStyle = Paperwork.BorderStyles.Dashed
+                c.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Dashed
 
                 SetMinimumBorderRight(c)
 
@@ -184,7 +184,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.RightBorderStyle = Paperwork.BorderStyles.DashDot
+                c.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.DashDot
 
                 SetMinimumBorderRight(c)
 
@@ -207,7 +207,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.RightBorderStyle = Paperwork.BorderStyles.Double
+                c.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Double
 
                 SetMinimumBorderRight(c)
 
@@ -222,7 +222,7 @@ Partial Public Class frmPelviriaReportDesigner
 
     End Sub
     Private Sub SetMinimumBorderBottom(s As PelviriaReportControlBase)
-        If s.BottomBorderStyle = Paperwork.BorderStyles.None Then s.BottomBorderStyle = Paperwork.BorderStyles.Solid
+        If s.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.None Then s.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
         If s.BottomBorderThickness = 0 Then s.BottomBorderThickness = 1
         If s.BottomBorderColour.ToArgb = 0 Then s.BottomBorderColour = Color.Black
     End Sub
@@ -236,7 +236,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.BottomBorderStyle = Paperwork.BorderStyles.None
+                c.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.None
 
                 c.Invalidate()
 
@@ -258,7 +258,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.BottomBorderStyle = Paperwork.BorderStyles.Solid
+                c.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Solid
 
                 SetMinimumBorderBottom(c)
 
@@ -282,7 +282,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.BottomBorderStyle = Paperwork.BorderStyles.Dotted
+                c.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Dotted
 
                 SetMinimumBorderBottom(c)
 
@@ -306,7 +306,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.BottomBorderStyle = Paperwork.BorderStyles.Dashed
+                c.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Dashed
 
                 SetMinimumBorderBottom(c)
 
@@ -330,7 +330,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.BottomBorderStyle = Paperwork.BorderStyles.DashDot
+                c.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.DashDot
 
                 SetMinimumBorderBottom(c)
 
@@ -355,7 +355,7 @@ Partial Public Class frmPelviriaReportDesigner
 
             For Each c In SelectedControls
 
-                c.BottomBorderStyle = Paperwork.BorderStyles.Double
+                c.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Double
 
                 SetMinimumBorderBottom(c)
 

@@ -51,5 +51,10 @@ Partial Public Class MainPOSForm
         MyBase.Dispose(disposing)
     End Sub
 
+    ''' <summary>Tells the till operator why an action failed; the sale stays open.</summary>
+    Private Sub ShowWarning(ByVal message As String)
+        MessageBox.Show(message, "Point of Sale", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+    End Sub
+
 End Class
 End Namespace
