@@ -256,7 +256,7 @@ Partial Public Class OrderForm
                         IXTETOR.History.JobAssignmentEvent(
                             gCurrentUser.PelviriaUserId,
                             gCurrentUser.PelviriaUsername & " assigned job to " & userItem.Text,
-                            IXTETOR.History.HistoryEventType.Job_assigment,
+                            Global.IXTETOR.History.HistoryEventType.htInformation,
                             OrderNo,
                             Nothing)
                     End If
@@ -272,7 +272,7 @@ Partial Public Class OrderForm
                         IXTETOR.History.JobAssignmentEvent(
                             gCurrentUser.PelviriaUserId,
                             gCurrentUser.PelviriaUsername & " unassigned " & userItem.Text & " from job",
-                            IXTETOR.History.HistoryEventType.Job_assigment,
+                            Global.IXTETOR.History.HistoryEventType.htInformation,
                             OrderNo,
                             Nothing)
                     End If

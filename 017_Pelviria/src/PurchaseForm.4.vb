@@ -103,7 +103,7 @@ Partial Public Class PurchaseForm
                     IXTETOR.Purchases.Assignments.Assign(PurchaseNo, CInt(user.Tag), Nothing)
                     If Not _originalPurchaseAssignments.Contains(user.Tag) Then
                         _originalPurchaseAssignments.Add(user.Tag) 'So that subsequent calls to this method do not add duplicate events to the history
-                        IXTETOR.History.JobAssignmentEvent(Globals.gCurrentUser.PelviriaUserId, Globals.gCurrentUser.PelviriaUsername + " assigned purchase to " + user.Text, IXTETOR.History.HistoryEventType.JobUserAssignment, Me.PurchaseNo, Nothing)
+                        IXTETOR.History.JobAssignmentEvent(Globals.gCurrentUser.PelviriaUserId, Globals.gCurrentUser.PelviriaUsername + " assigned purchase to " + user.Text, Global.IXTETOR.History.HistoryEventType.htInformation, Me.PurchaseNo, Nothing)
                     End If
                 Else 'Should not be assigned, but might be in the DB from before. If not in the database already, don't bother trying to delete it.
                     If IXTETOR.Purchases.Assignments.IsAssigned(PurchaseNo, CInt(user.Tag), Nothing) Then
@@ -113,7 +113,7 @@ Partial Public Class PurchaseForm
                     ' logs a fresh assignment event.
                     If _originalPurchaseAssignments.Contains(user.Tag) Then
                         _originalPurchaseAssignments.Remove(user.Tag)
-                        IXTETOR.History.JobAssignmentEvent(Globals.gCurrentUser.PelviriaUserId, Globals.gCurrentUser.PelviriaUsername + " unassigned " + user.Text + " from purchase", IXTETOR.History.HistoryEventType.JobUserAssignment, Me.PurchaseNo, Nothing)
+                        IXTETOR.History.JobAssignmentEvent(Globals.gCurrentUser.PelviriaUserId, Globals.gCurrentUser.PelviriaUsername + " unassigned " + user.Text + " from purchase", Global.IXTETOR.History.HistoryEventType.htInformation, Me.PurchaseNo, Nothing)
                     End If
                 End If
             Next

@@ -55,7 +55,7 @@ Public Class frmBackupDatabase
             IXTETOR.History.BackupEvent(
                    Globals.gCurrentUser.PelviriaUserId, "Backup Successful, Pelviria Database " &
                    "(Server: '" & EuphoriaServerName & "' Company: '" & CompanyName & "') ",
-                   IXTETOR.History.HistoryEventType.Backup)
+                   Global.IXTETOR.History.HistoryEventType.htInformation)
 
             lblStatus.Text = "Pelviria databases successfully backed up."
 
@@ -80,7 +80,7 @@ Public Class frmBackupDatabase
             IXTETOR.History.BackupEvent(
                  Globals.gCurrentUser.PelviriaUserId, "Backup Failed, Pelviria Database " &
                  "(Server: '" & EuphoriaServerName & "' Company: '" & CompanyName & "') ",
-                 IXTETOR.History.HistoryEventType.Backup)
+                 Global.IXTETOR.History.HistoryEventType.htInformation)
             MessageBox.Show("There was an error whilst attempting to backup your Pelviria database. Pelviria has not been backed up.", "Backup Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 

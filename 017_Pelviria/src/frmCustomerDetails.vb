@@ -491,7 +491,7 @@ Public Class frmCustomerDetails
                 End If
 
                 ' Logged after the save and the loyalty adjustment, on the active branch only.
-                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Customer Edited (backend)", IXTETOR.History.HistoryEventType.Info, Customer.CustomerId)
+                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Customer Edited (backend)", Global.IXTETOR.History.HistoryEventType.htInformation, Customer.CustomerId)
 
                 Try
                     ' An exception anywhere below, such as a null CreditLimit making .Value throw,
@@ -505,12 +505,12 @@ Public Class frmCustomerDetails
                     If Not _OriginalCreditLimit = _newCreditLimit Then
                         ' Amounts are written with two decimals, e.g. 500 and 1250.5 give "Credit
                         ' limit changed from 500.00 to 1250.50".
-                        IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Credit limit changed from " & Format(_OriginalCreditLimit, "0.00") & " to " & Format(_newCreditLimit, "0.00"), IXTETOR.History.HistoryEventType.Info, Customer.CustomerId)
+                        IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Credit limit changed from " & Format(_OriginalCreditLimit, "0.00") & " to " & Format(_newCreditLimit, "0.00"), Global.IXTETOR.History.HistoryEventType.htInformation, Customer.CustomerId)
                     End If
 
                     Dim IsTradeAccount = CBool(Customer.TradeAccount)
                     If Not _OriginalTradeAccountStatus = IsTradeAccount Then
-                        IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Trade account changed from " & CStr(_OriginalTradeAccountStatus) & " to " & CStr(IsTradeAccount), IXTETOR.History.HistoryEventType.Info, Customer.CustomerId)
+                        IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Trade account changed from " & CStr(_OriginalTradeAccountStatus) & " to " & CStr(IsTradeAccount), Global.IXTETOR.History.HistoryEventType.htInformation, Customer.CustomerId)
                     End If
 
                     Dim pt As Integer = 0

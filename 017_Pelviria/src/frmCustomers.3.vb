@@ -214,9 +214,9 @@ Partial Public Class frmCustomers
 			' One selected customer logs its CustomerNo. Several log only the count, with customer
 			' number 0.
 			If Me.ListView1.SelectedIndices.Count = 1 Then
-				History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted Customer", History.HistoryEventType.hteCreate, DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo, Nothing)
+				History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted Customer", Global.IXTETOR.History.HistoryEventType.htInformation, DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo, Nothing)
 			Else
-				History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted " & Me.ListView1.SelectedIndices.Count & " customers", History.HistoryEventType.hteCreate, 0, Nothing)
+				History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted " & Me.ListView1.SelectedIndices.Count & " customers", Global.IXTETOR.History.HistoryEventType.htInformation, 0, Nothing)
 			End If
 		Catch ex As Exception
 			' On an error the selection and list stay as they were, because the method leaves

@@ -41,7 +41,7 @@ Public Class frmGetAuthorisedUser
         If UserID = 0 Then
             MessageBox.Show("Invalid username / password", "Invalid Username or Password", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             ' -- Log result:
-            IXTETOR.History.SecurityEvent(1, "POS credential check failed for username " & txtUsername.Text, IXTETOR.History.HistoryEventType.Warning, Nothing, Nothing)
+            IXTETOR.History.SecurityEvent(1, "POS credential check failed for username " & txtUsername.Text, Global.IXTETOR.History.HistoryEventType.htWarning, Nothing, Nothing)
             Exit Sub
         End If
         ' btnOK has no DialogResult of its own, so only this line closes the dialog with OK.

@@ -42,7 +42,7 @@ Partial Public Class frmMain
         ' missing current user, is swallowed so the logout still completes.
         Try
             'Audit logout event
-            History.SecurityEvent(gCurrentUser.PelviriaUserId, "User logged out", History.HistoryEventType.UserLogoffs)
+            History.SecurityEvent(gCurrentUser.PelviriaUserId, "User logged out", Global.IXTETOR.History.HistoryEventType.htSecurity, Nothing)
         Catch ex As Exception
         End Try
 

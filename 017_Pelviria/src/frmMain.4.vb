@@ -115,7 +115,7 @@ Partial Public Class frmMain
 
             ' The first order date is used only to test whether any order exists. The date itself
             ' is not passed to the reports form.
-            SaleDate = Reports.FirstOrderDate(Nothing)
+            SaleDate = Global.IXTETOR.Reports.FirstOrderDate(Nothing)
 
             If Not SaleDate.HasValue Then
                 PelviriaDlg.Show("There are no orders raised in Pelviria." & vbNewLine & vbNewLine &
@@ -382,7 +382,7 @@ Partial Public Class frmMain
 
             ' The report covers the range from the start of the first picked day to the end of the
             ' last one, as StartDate.DayStart and EndDate.DayEnd.
-            Dim html As String = Reports.Sales.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.Sales.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
             ' The last argument sets the page orientation. Sales by Product Category, the aged
             ' debtors and creditors reports, Active Jobs and Products Needed for Stock use
@@ -407,7 +407,7 @@ Partial Public Class frmMain
 
             ' The aged debtors report takes no date range and is built from the data as it stands
             ' when the report is opened.
-            Dim html = Reports.AgedDebtors.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.AgedDebtors.HTML(Nothing)
 
             ShowWpfReport("Who Owes You Money (Aged Debtors) Report", html, "https://www.pelviria.example/Help/V5/reports-who-owes-you-money-aged-debtors", Telerik.Windows.Documents.Model.PageOrientation.Landscape)
 
@@ -425,7 +425,7 @@ Partial Public Class frmMain
             Cursor = Cursors.WaitCursor
 
             ' Like aged debtors, the aged creditors report has no date range.
-            Dim html = Reports.AgedCreditors.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.AgedCreditors.HTML(Nothing)
 
             ShowWpfReport("Who You Owe Money (Aged Creditors) Report", html, "https://www.pelviria.example/Help/V5/reports-who-you-owe-money-aged-creditors", Telerik.Windows.Documents.Model.PageOrientation.Landscape)
 
@@ -448,7 +448,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim html As String = Reports.PaymentsReceived.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.PaymentsReceived.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
             ShowWpfReport("Payments Received Report", html, "https://www.pelviria.example/Help/V5/reports-payments-received", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -474,7 +474,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim html As String = Reports.PaymentsReceivedByTill.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.PaymentsReceivedByTill.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
             ShowWpfReport("Payments Received by Till Report", html, "https://www.pelviria.example/Help/V5/reports-payments-received-by-till", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -500,7 +500,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim html As String = Reports.PaymentsReceivedByCustomer.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.PaymentsReceivedByCustomer.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
 
             ShowWpfReport("Payments Received by Customer Report", html, "https://www.pelviria.example/Help/V5/reports-payments-received-by-customer", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
@@ -527,7 +527,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim html As String = Reports.SalesByProductCategory.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.SalesByProductCategory.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
             ShowWpfReport("Sales by Product Category Report", html, "https://www.pelviria.example/Help/V5/reports-sales-by-product-category", Telerik.Windows.Documents.Model.PageOrientation.Landscape)
 
@@ -557,7 +557,7 @@ Partial Public Class frmMain
 
             ' The Z report is the Payments Received report limited to one picked day, from its
             ' start to its end.
-            Dim html As String = Reports.PaymentsReceived.HTML(selectionForm.SelectionDate.DayStart, selectionForm.SelectionDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.PaymentsReceived.HTML(selectionForm.SelectionDate.DayStart, selectionForm.SelectionDate.DayEnd, Nothing)
 
             ShowWpfReport("End of Day Z Report", html, "https://www.pelviria.example/Help/V5/reports-end-of-day-z-report", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -583,7 +583,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim html As String = Reports.SalesBySupplier.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.SalesBySupplier.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
             ShowWpfReport("Sales by Supplier Report", html, "https://www.pelviria.example/Help/V5/reports-sales-by-supplier", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -608,7 +608,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim html As String = Reports.Purchases.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.Purchases.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
             ShowWpfReport("Purchases Report", html, "https://www.pelviria.example/Help/V5/reports-purchases", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -633,7 +633,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim html As String = Reports.TradeSales.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.TradeSales.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
             ShowWpfReport("Trade Sales Report", html, "https://www.pelviria.example/Help/V5/reports-trade-sales", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -663,7 +663,7 @@ Partial Public Class frmMain
 
             ' Profit and loss uses the same date picker and whole-day range as the other dated
             ' reports.
-            Dim html As String = Reports.ProfitAndLoss.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
+            Dim html As String = Global.IXTETOR.Reports.ProfitAndLoss.HTML(selectionForm.StartDate.DayStart, selectionForm.EndDate.DayEnd, Nothing)
 
             ShowWpfReport("Profit and Loss Report", html, "https://www.pelviria.example/Help/V5/reports-profit-and-loss", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -684,7 +684,7 @@ Partial Public Class frmMain
 
             ' The stock reports have no date input and reflect stock at the moment they are
             ' opened.
-            Dim html = Reports.StockTake.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.StockTake.HTML(Nothing)
 
             ShowWpfReport("Stock Take Report", html, "https://www.pelviria.example/Help/V5/reports-stock-take", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -701,7 +701,7 @@ Partial Public Class frmMain
 
             Cursor = Cursors.WaitCursor
 
-            Dim html = Reports.TotalValueOfStock.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.TotalValueOfStock.HTML(Nothing)
 
             ShowWpfReport("Total Value of Stock Report", html, "https://www.pelviria.example/Help/V5/reports-total-value-of-stock", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -718,7 +718,7 @@ Partial Public Class frmMain
 
             Cursor = Cursors.WaitCursor
 
-            Dim html = Reports.RetailPriceList.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.RetailPriceList.HTML(Nothing)
 
             ShowWpfReport("Retail Price List", html, "https://www.pelviria.example/Help/V5/reports-retail-price-list", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -737,7 +737,7 @@ Partial Public Class frmMain
 
             Cursor = Cursors.WaitCursor
 
-            Dim html = Reports.LoyaltyPoints.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.LoyaltyPoints.HTML(Nothing)
 
             ShowWpfReport("Loyalty Points Report", html, "https://www.pelviria.example/Help/V5/reports-loyalty-points", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -755,7 +755,7 @@ Partial Public Class frmMain
 
             Cursor = Cursors.WaitCursor
 
-            Dim html = Reports.TradePriceList.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.TradePriceList.HTML(Nothing)
 
             ShowWpfReport("Trade Price List", html, "https://www.pelviria.example/Help/V5/reports-trade-price-list", Telerik.Windows.Documents.Model.PageOrientation.Portrait)
 
@@ -772,7 +772,7 @@ Partial Public Class frmMain
 
             Cursor = Cursors.WaitCursor
 
-            Dim html = Reports.ActiveJobsList.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.ActiveJobsList.HTML(Nothing)
 
             ShowWpfReport("Active Jobs List Report", html, "https://www.pelviria.example/Help/V5/reports-active-jobs-list", Telerik.Windows.Documents.Model.PageOrientation.Landscape)
 
@@ -789,7 +789,7 @@ Partial Public Class frmMain
 
             Cursor = Cursors.WaitCursor
 
-            Dim html = Reports.ProductsNeededForStock.HTML(Nothing)
+            Dim html = Global.IXTETOR.Reports.ProductsNeededForStock.HTML(Nothing)
 
             ShowWpfReport("Products Needed for Stock Report", html, "https://www.pelviria.example/Help/V5/reports-products-needed-for-stock", Telerik.Windows.Documents.Model.PageOrientation.Landscape)
 

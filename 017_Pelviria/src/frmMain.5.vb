@@ -310,7 +310,7 @@ Partial Public Class frmMain
                     IXTETOR.History.BackupEvent(gCurrentUser.PelviriaUserId,
                                         "Backup Successful, Pelviria Database (Server: '" & serverName &
                                         "' Company: '" & fullCompanyName & "') ",
-                                        HistoryEventType.Manual, Nothing)
+                                        Global.IXTETOR.History.HistoryEventType.htInformation, Nothing)
                     ' Pending messages are processed so the window can repaint after the cursor
                     ' reset, before the modal message box blocks.
                     System.Windows.Forms.Application.DoEvents()
@@ -328,7 +328,7 @@ Partial Public Class frmMain
                     IXTETOR.History.BackupEvent(gCurrentUser.PelviriaUserId,
                                         "Backup Failed, Pelviria Database (Server: '" & serverName &
                                         "' Company: '" & fullCompanyName & "') ",
-                                        HistoryEventType.Manual, Nothing)
+                                        Global.IXTETOR.History.HistoryEventType.htInformation, Nothing)
 
                     MessageBox.Show(
                         "There was an error whilst attempting to backup your Pelviria database." &

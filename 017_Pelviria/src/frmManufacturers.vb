@@ -66,7 +66,7 @@ Public Class frmManufacturers
                 Call RefreshListView()
 
                 ' The history entry is written only if the delete and the refresh did not throw.
-                IXTETOR.History.ManufacturerEvent(Globals.gCurrentUser.PelviriaUserId, "Delete", IXTETOR.History.HistoryEventType.Delete, selectedId)
+                IXTETOR.History.ManufacturerEvent(Globals.gCurrentUser.PelviriaUserId, "Delete", Global.IXTETOR.History.HistoryEventType.htInformation, selectedId)
             Catch ex As Exception
                 MessageBox.Show("Could not delete manufacturer - the manufacturer is assigned to products.")
             End Try
@@ -156,7 +156,7 @@ Public Class frmManufacturers
             Call RefreshListView()
 
             ' This logs, for example, "Rename from (A) to (B)".
-            IXTETOR.History.ManufacturerEvent(Globals.gCurrentUser.PelviriaUserId, "Rename from (" & oldName & ") to (" & goodName & ")", IXTETOR.History.HistoryEventType.Delete, selectedId)
+            IXTETOR.History.ManufacturerEvent(Globals.gCurrentUser.PelviriaUserId, "Rename from (" & oldName & ") to (" & goodName & ")", Global.IXTETOR.History.HistoryEventType.htInformation, selectedId)
         End If
 
     End Sub

@@ -539,7 +539,7 @@ Partial Public Class frmOrder
                     'Check against the original assignment data
                     If _OriginalJobAssignments.Contains(lvi.Tag) = False Then
                         _OriginalJobAssignments.Add(lvi.Tag)
-                        History.JobAssignmentEvent(gCurrentUser.PelviriaUserId, gCurrentUser.PelviriaUsername & " assigned job to " & lvi.Text, History.HistoryEventType.Edit, _OrderNo)
+                        History.JobAssignmentEvent(gCurrentUser.PelviriaUserId, gCurrentUser.PelviriaUsername & " assigned job to " & lvi.Text, Global.IXTETOR.History.HistoryEventType.htInformation, _OrderNo)
                     End If
                 Else
                     If Orders.Assignments.IsAssigned(_OrderNo, CInt(lvi.Tag)) Then
@@ -549,7 +549,7 @@ Partial Public Class frmOrder
                     'Check against the original assignment data
                     If _OriginalJobAssignments.Contains(lvi.Tag) Then
                         _OriginalJobAssignments.Remove(lvi.Tag)
-                        History.JobAssignmentEvent(gCurrentUser.PelviriaUserId, gCurrentUser.PelviriaUsername & " unassigned " & lvi.Text & " from job", History.HistoryEventType.Edit, _OrderNo)
+                        History.JobAssignmentEvent(gCurrentUser.PelviriaUserId, gCurrentUser.PelviriaUsername & " unassigned " & lvi.Text & " from job", Global.IXTETOR.History.HistoryEventType.htInformation, _OrderNo)
                     End If
                 End If
             Next

@@ -256,7 +256,7 @@ Public Class frmPOSCustomerDetails
                 End If
 #End Region
 
-                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Customer Added (POS)", IXTETOR.History.HistoryEventType.Information, CustomerNo, Nothing)
+                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Customer Added (POS)", Global.IXTETOR.History.HistoryEventType.htInformation, CustomerNo, Nothing)
 
             ElseIf _Reason = FormShowReasons.rsnEdit Then
                 Customer = IXTETOR.Customers.Update(Customer, ctx)
@@ -298,7 +298,7 @@ Public Class frmPOSCustomerDetails
 
 #End Region
 
-                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Customer Edited (POS)", IXTETOR.History.HistoryEventType.Information, Customer.CustomerId, Nothing)
+                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Customer Edited (POS)", Global.IXTETOR.History.HistoryEventType.htInformation, Customer.CustomerId, Nothing)
 
             End If
 

@@ -392,7 +392,7 @@ Partial Public Class frmPOSMain
 
 			ReceiptPrinter.OpenCashDrawer()
 			' This is logged only after the drawer command has succeeded.
-			IXTETOR.History.SecurityEvent(Globals.gCurrentUser.PelviriaUserId, "Opened the till", IXTETOR.History.HistoryEventType.Main, Nothing, Nothing)
+			IXTETOR.History.SecurityEvent(Globals.gCurrentUser.PelviriaUserId, "Opened the till", Global.IXTETOR.History.HistoryEventType.htInformation, Nothing, Nothing)
 		Catch ex As Exception
 			ShowWarning("Could not open till - please check the Till Open Command in Pelviria Options->EPOS is correct.")
 		End Try

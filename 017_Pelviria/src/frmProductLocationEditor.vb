@@ -64,7 +64,7 @@ Public Class frmProductLocationEditor
             ' The history entry is written only if Delete does not throw. SelectedValue is read
             ' before PopulateListBox rebinds the list.
             IXTETOR.Products.Locations.Delete(Me.lbLocations.SelectedValue, Nothing)
-            IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Delete Product Location", IXTETOR.History.HistoryEventType.UserEdit, Me.lbLocations.SelectedValue, Nothing)
+            IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Delete Product Location", Global.IXTETOR.History.HistoryEventType.htSecurity, Me.lbLocations.SelectedValue, Nothing)
             PopulateListBox()
 
         Catch ex As Exception
@@ -178,7 +178,7 @@ Public Class frmProductLocationEditor
 
         Me.lbLocations.SelectedValue = LocationId
 
-        IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Rename product location from (" & locDesc & ") to (" & newName & ")", IXTETOR.History.HistoryEventType.UserEdit, Me.lbLocations.SelectedValue, Nothing)
+        IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Rename product location from (" & locDesc & ") to (" & newName & ")", Global.IXTETOR.History.HistoryEventType.htSecurity, Me.lbLocations.SelectedValue, Nothing)
 
     End Sub
 

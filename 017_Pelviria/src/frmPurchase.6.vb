@@ -200,7 +200,7 @@ Partial Public Class frmPurchase
                     ' entries.
                     If Not _OriginalPurchaseAssignments.Contains(lvi.Tag) Then
                         _OriginalPurchaseAssignments.Add(lvi.Tag)
-                        IXTETOR.History.JobAssignmentEvent(gCurrentUser.PelviriaUserId, gCurrentUser.PelviriaUsername & " assigned purchase to " & lvi.Text, IXTETOR.History.HistoryEventType.PurchaseOrderEvent, Me._PurchaseNo, Nothing)
+                        IXTETOR.History.JobAssignmentEvent(gCurrentUser.PelviriaUserId, gCurrentUser.PelviriaUsername & " assigned purchase to " & lvi.Text, Global.IXTETOR.History.HistoryEventType.htInformation, Me._PurchaseNo, Nothing)
                     End If
                 Else
                     'Unassign
@@ -210,7 +210,7 @@ Partial Public Class frmPurchase
 
                     If _OriginalPurchaseAssignments.Contains(lvi.Tag) Then
                         _OriginalPurchaseAssignments.Remove(lvi.Tag)
-                        IXTETOR.History.JobAssignmentEvent(gCurrentUser.PelviriaUserId, gCurrentUser.PelviriaUsername & " unassigned " & lvi.Text & " from purchase", IXTETOR.History.HistoryEventType.PurchaseOrderEvent, Me._PurchaseNo, Nothing)
+                        IXTETOR.History.JobAssignmentEvent(gCurrentUser.PelviriaUserId, gCurrentUser.PelviriaUsername & " unassigned " & lvi.Text & " from purchase", Global.IXTETOR.History.HistoryEventType.htInformation, Me._PurchaseNo, Nothing)
                     End If
                 End If
             Next

@@ -314,7 +314,7 @@ Partial Public Class frmStock
                 ' History is written only after Rename returns. An exception from either call is
                 ' reported as a duplicate name.
                 Categories.Rename(CInt(e.Node.Tag), e.Label)
-                IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Renamed product category to '" & e.Label & "'", IXTETOR.History.HistoryEventType.ProductManagement, CType(tvItemTypes.SelectedNode.Tag, Integer?))
+                IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Renamed product category to '" & e.Label & "'", Global.IXTETOR.History.HistoryEventType.htInformation, CType(tvItemTypes.SelectedNode.Tag, Integer?))
             Catch ex As Exception
                 e.CancelEdit = True
                 ' EndEdit(True) cancels the edit so the node keeps its previous text.
@@ -329,7 +329,7 @@ Partial Public Class frmStock
         If GetNodeLevel(tvItemTypes.SelectedNode) = 2 Then 'editing subtype
             Try
                 IXTETOR.Products.Categories.Subcategories.Rename(CInt(e.Node.Tag), e.Label)
-                IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Renamed product subcategory to '" & e.Label & "'", IXTETOR.History.HistoryEventType.ProductManagement, 0, tvItemTypes.SelectedNode.Tag)
+                IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Renamed product subcategory to '" & e.Label & "'", Global.IXTETOR.History.HistoryEventType.htInformation, 0, tvItemTypes.SelectedNode.Tag)
             Catch ex As Exception
                 e.CancelEdit = True
                 e.Node.EndEdit(True)

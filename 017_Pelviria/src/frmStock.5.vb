@@ -128,7 +128,7 @@ Partial Public Class frmStock
                     ' The database delete runs first, so the history entry and node removal only
                     ' happen if it succeeds. Text and Tag are read before Remove.
                     Products.Categories.Delete(tvItemTypes.SelectedNode.Tag, Nothing)
-                    Global.IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Deleted product category '" & tvItemTypes.SelectedNode.Text & "'", Global.IXTETOR.History.HistoryEventType.heChange, tvItemTypes.SelectedNode.Tag, 0, Nothing)
+                    Global.IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Deleted product category '" & tvItemTypes.SelectedNode.Text & "'", Global.IXTETOR.History.HistoryEventType.htInformation, tvItemTypes.SelectedNode.Tag, 0, Nothing)
                     tvItemTypes.SelectedNode.Remove()
                 Catch ex As Exception
                     MessageBox.Show("Could not delete product category """ & tvItemTypes.SelectedNode.Text & """", "Error Deleting Product Category", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -144,7 +144,7 @@ Partial Public Class frmStock
             End If
             Try
                 Products.Categories.Subcategories.Delete(tvItemTypes.SelectedNode.Tag, Nothing)
-                Global.IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Deleted product subcategory '" & tvItemTypes.SelectedNode.Text & "'", Global.IXTETOR.History.HistoryEventType.heChange, 0, tvItemTypes.SelectedNode.Tag)
+                Global.IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Deleted product subcategory '" & tvItemTypes.SelectedNode.Text & "'", Global.IXTETOR.History.HistoryEventType.htInformation, 0, tvItemTypes.SelectedNode.Tag)
                 tvItemTypes.SelectedNode.Remove()
             Catch ex As Exception
                 MessageBox.Show("Could not delete product subcategory """ & tvItemTypes.SelectedNode.Text & """ as it contains items", "Error Deleting Product Subcategory", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -144,7 +144,7 @@ Public Class frmSupplierDetails
 
             If Me.reason = FormCreateReason.rsnEdit Then 'Amend Supplier record
                 Suppliers.Update(Supplier, Ctx)
-                Global.IXTETOR.History.SupplierEvent(gCurrentUser.PelviriaUserId, "Supplier Edited", Global.IXTETOR.History.HistoryEventType.Update, Me.SupplierNo, Nothing)
+                Global.IXTETOR.History.SupplierEvent(gCurrentUser.PelviriaUserId, "Supplier Edited", Global.IXTETOR.History.HistoryEventType.htInformation, Me.SupplierNo, Nothing)
             Else
                 ' Add returns the new number, which the caller can read from SupplierNo after OK.
                 SupplierNo = Suppliers.Add(Supplier, Nothing)

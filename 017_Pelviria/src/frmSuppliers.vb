@@ -307,7 +307,7 @@ Public Class frmSuppliers
                 ' --------------------------------------------------------------------------------
                 ' 2008-07-18 ID:33 - Add History Log
                 ' --------------------------------------------------------------------------------
-                Global.IXTETOR.History.SupplierEvent(gCurrentUser.PelviriaUserId, "Delete", Global.IXTETOR.History.HistoryEventType.EditData, _
+                Global.IXTETOR.History.SupplierEvent(gCurrentUser.PelviriaUserId, "Delete", Global.IXTETOR.History.HistoryEventType.htInformation, _
                                       CType(ListView1.SelectedItems(0).Tag, Integer?), Nothing)
 
             Catch ex As IXTETOR.Exceptions.IXTETORReferentialIntegrityViolationException

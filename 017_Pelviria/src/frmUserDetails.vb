@@ -349,7 +349,7 @@ Public Class frmUserDetails
                 ' Revoke...
                 Revoke(_UserId, _PermissionId)
                 ' Log the revoke...
-                Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "Permission Revoked (" & lvItem.Text & ")", Global.IXTETOR.History.HistoryEventType.Security, _PermissionId)
+                Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "Permission Revoked (" & lvItem.Text & ")", Global.IXTETOR.History.HistoryEventType.htSecurity, _PermissionId)
             End If
 
             ' Has the permission been granted
@@ -358,7 +358,7 @@ Public Class frmUserDetails
                 ' Grant...
                 Grant(_UserId, _PermissionId)
                 ' Log the grant...
-                Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "Permission Granted (" & lvItem.Text & ")", Global.IXTETOR.History.HistoryEventType.Security, _PermissionId)
+                Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "Permission Granted (" & lvItem.Text & ")", Global.IXTETOR.History.HistoryEventType.htSecurity, _PermissionId)
             End If
 
         Next

@@ -375,9 +375,9 @@ Partial Public Class CustomersMainForm
             ' The selection still holds the deleted rows at this point; several deletions are
             ' logged once with customer number 0.
             If ListView1.SelectedIndices.Count = 1 Then
-                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted Customer", IXTETOR.History.HistoryEventType.hetDeleteCustomer, DirectCast(_listviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo)
+                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted Customer", Global.IXTETOR.History.HistoryEventType.htInformation, DirectCast(_listviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo)
             Else
-                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted " & ListView1.SelectedIndices.Count & " customers", IXTETOR.History.HistoryEventType.hetDeleteCustomer, CInt(0))
+                IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted " & ListView1.SelectedIndices.Count & " customers", Global.IXTETOR.History.HistoryEventType.htInformation, CInt(0))
             End If
         Catch ex As Exception
             MessageBox.Show("Error deleting customers - " & ex.Message, "Delete Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -270,7 +270,7 @@ Public Class UserDetailsForm
                     IXTETOR.History.SecurityEvent(Globals.gCurrentUser.PelviriaUserId,
                                               "User (" & txtUsername.Text.TrimStart(New Char() {}).TrimEnd(New Char() {}) &
                                               ") Added",
-                                              IXTETOR.History.HistoryEventType.UserAdded, Nothing, Nothing)
+                                              Global.IXTETOR.History.HistoryEventType.htSecurity, Nothing, Nothing)
 
                     ' Add default permissions for this user
                     IXTETOR.Users.Permissions.DefaultColumnPermissions(Me.UserId, True, Nothing)
@@ -351,7 +351,7 @@ Public Class UserDetailsForm
                 ' Add a history event for reovking the permission
                 IXTETOR.History.SecurityEvent(Globals.gCurrentUser.PelviriaUserId,
                                           "Permission Revoked (" & item.Text & ")",
-                                          IXTETOR.History.HistoryEventType.UsersPermissionChanged, permissionId, Nothing)
+                                          Global.IXTETOR.History.HistoryEventType.htSecurity, permissionId, Nothing)
             End If
 
 
@@ -362,7 +362,7 @@ Public Class UserDetailsForm
 
                 ' Add a history event for granting the permission
                 IXTETOR.History.SecurityEvent(Globals.gCurrentUser.PelviriaUserId, "Permission Granted (" & item.Text & ")",
-                                          IXTETOR.History.HistoryEventType.UsersPermissionChanged, permissionId, Nothing)
+                                          Global.IXTETOR.History.HistoryEventType.htSecurity, permissionId, Nothing)
 
             End If
 
