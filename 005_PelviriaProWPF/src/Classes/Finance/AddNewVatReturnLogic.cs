@@ -3,6 +3,7 @@ using System.Threading.Tasks;
 using IXTETOR;
 using IXTETOR.DAL.Interfaces;
 using Pelviria.Hmrc;
+using Pelviria.Pro.WPF.ViewModels.Finance.VatReturns;
 using Pelviria.Pro.WPF.Views.Finance.VatReturns;
 using Pelviria.Pro.WPF.Views.ViewFactory;
 using Pelviria.WPF.Framework.Notifications;

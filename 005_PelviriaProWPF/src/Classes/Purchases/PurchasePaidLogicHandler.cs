@@ -80,10 +80,10 @@ namespace Pelviria.Pro.WPF.Classes.Purchases
             List<PurchaseDetail> purchaseDetails = _purchasesModel.GetPurchaseDetails(purchaseId);
 
             // Totalled without discounts, with VAT taken from each line's rate.
-            var totaliser = new Totaliser(TaxcalculationModes.Vat, 0m, 0m);
+            var totaliser = new Totaliser(TaxcalculationModes.PerLine, 0m, 0m);
             foreach (PurchaseDetail purchaseDetail in purchaseDetails)
             {
-                totaliser.AddItem(new Totaliser.GenericItem { Price = purchaseDetail.PriceEach.GetValueOrDefault(), Quantity = purchaseDetail.Qty.GetValueOrDefault(), SKU = 0, TaxPercentage = purchaseDetail.VatRate.GetValueOrDefault() });
+                totaliser.AddItem(new Totaliser.GenericItem { Price = purchaseDetail.PriceEach.GetValueOrDefault(), Quantity = purchaseDetail.Qty.GetValueOrDefault(), SKU = 0, TaxPercentage = (decimal)purchaseDetail.VatRate.GetValueOrDefault() });
             }
 
             // A stored tax amount replaces the VAT worked out from the lines.

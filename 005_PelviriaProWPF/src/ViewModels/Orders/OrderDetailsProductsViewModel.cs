@@ -84,7 +84,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
                 {
                     ProductRow["StatusId"] = 5; // Delivered
 
-                    IXTETOR.Products.UpdateStockLevel((int)ProductRow["StockCode"], (int)ProductRow["Quantity"] * -1, updateOpener: true);                    
+                    IXTETOR.Products.UpdateStockLevel((int)ProductRow["StockCode"], (int)ProductRow["Quantity"] * -1, AddToExistingStockLevel: true);                    
                     UpdateAllocation(GetDataGridViewRowByDataTableRow(ProductRow));
                     stockLevelChanges.Add(new StockLevelChange((int)ProductRow["StockCode"], (int)ProductRow["Quantity"] * -1));
                 }

@@ -61,7 +61,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Security
             if (userId == 0)
             {
                 _userNotification.PresentErrorMessageToUser("Authentication Failed", "Invalid Username or Password!");
-                History.SecurityEvent(1, "POS credential check failed for username " + username, History.HistoryEventType.UserAuthenticationFailed);
+                History.SecurityEvent(1, "POS credential check failed for username " + username, History.HistoryEventType.htSecurity, null);
                 return false;
             }
 

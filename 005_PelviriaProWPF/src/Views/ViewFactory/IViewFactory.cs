@@ -73,7 +73,7 @@ namespace Pelviria.Pro.WPF.Views.ViewFactory
         /// <summary>
         /// A null accountId leaves the account unset.
         /// </summary>
-        ReconciliationNewEditView CreateReconciliationNewEditView(int reconciliationId, int? accountId = null, int winFormOwnerHandle = 0);
+        ReconciliationNewEditView CreateReconciliationNewEditView(int reconciliationId = 0, int? accountId = null, int winFormOwnerHandle = 0);
 
         AccountCustomerSupplierNotSetWarningView CreateAccountCustomerSupplierNotSetWarningView();
 
@@ -103,7 +103,7 @@ namespace Pelviria.Pro.WPF.Views.ViewFactory
 
         KnowledgebaseView CreateKnowledgebaseView();
 
-        frmKBEdit CreateKnowledgebaseArticleEditView(int articleId, int categoryId);
+        frmKBEdit CreateKnowledgebaseArticleEditView(int articleId = 0, int categoryId = 0);
 
         frmKBAddCategory CreateKnowledgebaseCategoryEditView(int categoryId);
 
@@ -134,7 +134,7 @@ namespace Pelviria.Pro.WPF.Views.ViewFactory
 
         PosButtonsLineItemsView CreatePosButtonsLineItemsView(OrderDetailsProductsViewModel viewmodel);
 
-        ProductView CreateProductEditorView(int sku, int initialCategoryId, int initialSubcategoryId, bool notifyWhenPriceChanged, int winFormOwnerHandle = 0);
+        ProductView CreateProductEditorView(int sku, int initialCategoryId = 0, int initialSubcategoryId = 0, bool notifyWhenPriceChanged = false, int winFormOwnerHandle = 0);
 
         
 

@@ -705,7 +705,7 @@ namespace Pelviria.Pro.WPF.Views.ViewFactory
 			return new frmManufacturers(IoC.Container.Resolve<IPelviriaUser>(), msgBus);
 		}
 
-		public ProductView CreateProductEditorView(int sku, int initialCategoryId, int initialSubcategoryId, bool notifyWhenPriceChanged, int winFormOwnerHandle = 0)
+		public ProductView CreateProductEditorView(int sku, int initialCategoryId = 0, int initialSubcategoryId = 0, bool notifyWhenPriceChanged = false, int winFormOwnerHandle = 0)
 		{
 
 			// One product window is kept per SKU. A reopened SKU returns the live window, and the
@@ -899,7 +899,7 @@ namespace Pelviria.Pro.WPF.Views.ViewFactory
 			return new KnowledgebaseView(viewModel);
 		}
 
-		public frmKBEdit CreateKnowledgebaseArticleEditView(int articleId, int categoryId)
+		public frmKBEdit CreateKnowledgebaseArticleEditView(int articleId = 0, int categoryId = 0)
 		{
 			var msgBus = IoC.Container.Resolve<IMessageBus>();
 			return new frmKBEdit(articleId, categoryId, msgBus);
@@ -938,7 +938,7 @@ namespace Pelviria.Pro.WPF.Views.ViewFactory
 
 		}
 
-		public ReconciliationNewEditView CreateReconciliationNewEditView(int reconciliationId, int? accountId = null, int winFormOwnerHandle = 0)
+		public ReconciliationNewEditView CreateReconciliationNewEditView(int reconciliationId = 0, int? accountId = null, int winFormOwnerHandle = 0)
 		{
 
 			var dataAdapter = IoC.Container.Resolve<IReconciliationNewEditViewModelDataAdapter<ReconciliationNewEditViewModel>>();

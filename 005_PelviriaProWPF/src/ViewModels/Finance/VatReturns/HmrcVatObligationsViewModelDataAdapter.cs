@@ -1,4 +1,5 @@
 using System.Threading;
+using Pelviria.Pro.WPF.Classes;
 using System.Threading.Tasks;
 using Pelviria.Hmrc;
 using Pelviria.Hmrc.SecurityHeaders;

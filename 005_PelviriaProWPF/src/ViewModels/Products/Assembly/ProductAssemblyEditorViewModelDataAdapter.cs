@@ -67,7 +67,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
 	        if (!IsNewProduct(viewModel))
 	        {
 		        var assemblyVersionsDto = _productsDynamic.GetAssemblyProductsAllVersions(viewModel.Product.SKU);
-		        assemblyVersionsDto.SerialiseToJson();
+		        IXTETOR.Helpers.SerialiseToJson(assemblyVersionsDto);
 		        ConvertDtoToViewModel(assemblyVersionsDto, viewModel);
 		        SetDefaultAssemblyVersion(viewModel);
 
@@ -155,9 +155,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
 					Enabled = version.AssemblyVersion.IsEnabled,
 					VersionNumber = version.AssemblyVersion.VersionNumber,
 					IsDefault = false,
-					CostPrice = version.AssemblyVersion.CostPrice ?? 0,
-					TradeMargin = version.AssemblyVersion.TradeMargin ?? 0,
-					RetailMargin = version.AssemblyVersion.RetailMargin ?? 0,
+					CostPrice = version.AssemblyVersion.CostPrice,
+					TradeMargin = version.AssemblyVersion.TradeMargin,
+					RetailMargin = version.AssemblyVersion.RetailMargin,
 					HasRelatedOrders = version.HasRelatedOrders
 				};
 
@@ -234,7 +234,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
 		        returnResult.Add(assemblyVersionDto);
 	        }
 
-			returnResult.SerialiseToJson();
+			IXTETOR.Helpers.SerialiseToJson(returnResult);
 	        return returnResult;
         }
 
@@ -350,13 +350,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
 	        var assemblyItem = new AssembliesPricingSharedViewModel.AssemblyItem
 	        {
 		        Description = product.Description,
-		        LineTotalCostPrice = assemblyVersionToAdd.AssemblyVersion.CostPrice ?? 0,
+		        LineTotalCostPrice = assemblyVersionToAdd.AssemblyVersion.CostPrice,
 		        IsAssembly = true,
 		        ParentId = null,
 		        AssemblyId = versionAssemblyId,
 		        IsRootItem = true,
 		        Sku = product.SKU,
-		        CostPrice = assemblyVersionToAdd.AssemblyVersion.CostPrice ?? 0,
+		        CostPrice = assemblyVersionToAdd.AssemblyVersion.CostPrice,
 		        BaseQty = 1,
 		        Qty = 1,
 		        Id = NextAssemblyItemId(viewModel),

@@ -1,4 +1,5 @@
 using System;
+using IXTETOR;
 using System.Collections.ObjectModel;
 using System.ComponentModel.DataAnnotations;
 using System.Linq;

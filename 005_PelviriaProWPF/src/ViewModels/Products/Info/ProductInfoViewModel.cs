@@ -260,7 +260,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info
         public class BrowserBehavior
         {
             public static readonly DependencyProperty HtmlProperty =
-                DependencyProperty.RegisterAttached(nameof(Html),
+                DependencyProperty.RegisterAttached("Html",
                     typeof(string),
                     typeof(BrowserBehavior),
                     new FrameworkPropertyMetadata(OnHtmlChanged));

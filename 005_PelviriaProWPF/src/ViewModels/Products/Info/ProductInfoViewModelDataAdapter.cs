@@ -122,7 +122,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info
         private void LoadOriginalImageThumbnails(ProductInfoViewModel viewModel, int infoId)
         {
             viewModel.OriginalImages =
-                new ObservableCollection<RawImage>(_productsDynamic.GetProductInfoImages(infoId, ThumbnailSizePixels));
+                new ObservableCollection<RawImage>(_productsDynamic.GetProductInfoImages(infoId, ThumbnailSizePixels, ThumbnailSizePixels));
         }
 
         public RawImage LoadFullSizedImage(string imageName, ProductInfoViewModel viewModel)
@@ -135,7 +135,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info
 
             if (modifiedImage?.Bytes == null)
             {
-                var syncImage = _productsDynamic.GetImageByName(imageName);
+                var syncImage = _productsDynamic.GetImageByName(imageName, 0, 0);
                 modifiedImage.Bytes = syncImage.Bytes;
                 modifiedImage.ImageSizeBytes = syncImage.ImageSizeBytes;
             }
@@ -151,7 +151,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info
 
                 if (modifiedImage?.Bytes == null)
                 {
-                    var syncImage = _productsDynamic.GetImageByName(modifiedImage.Name);
+                    var syncImage = _productsDynamic.GetImageByName(modifiedImage.Name, 0, 0);
                     modifiedImage.Bytes = syncImage.Bytes;
                     modifiedImage.ImageSizeBytes = syncImage.ImageSizeBytes;
                 }

@@ -39,10 +39,10 @@ namespace Pelviria.Pro.WPF.Views.Orders.OrderEditor
             // leaves the editor.
             viewModel.OnLostFocus += ViewModelOnOnLostFocus;
 
-            OrderDetailRowReorderBehaviour.SetIsEnabled(this.RadGridView, true);
+            GenericRowReorderBehavior.SetIsEnabled(this.RadGridView, true);
             // AfterRowMoved is subscribed as a static event, so it must be removed on Unload or
             // this view stays reachable and keeps receiving moves from other grids.
-            OrderDetailRowReorderBehaviour.AfterRowMoved += RowReorderBehaviorOnAfterRowMoved;
+            GenericRowReorderBehavior.AfterRowMoved += RowReorderBehaviorOnAfterRowMoved;
             DragDropManager.AddDropHandler(this.RadGridView, OnDrop);
             DragDropManager.AddDragOverHandler(this.RadGridView, OnDragOver);
 
@@ -395,7 +395,7 @@ namespace Pelviria.Pro.WPF.Views.Orders.OrderEditor
 
         private void OrderDetailsProductsView_OnUnloaded(object sender, RoutedEventArgs e)
         {
-            OrderDetailRowReorderBehaviour.AfterRowMoved -= RowReorderBehaviorOnAfterRowMoved;
+            GenericRowReorderBehavior.AfterRowMoved -= RowReorderBehaviorOnAfterRowMoved;
             DragDropManager.RemoveDropHandler(this.RadGridView, OnDrop);
             DragDropManager.RemoveDragOverHandler(this.RadGridView, OnDragOver);
             // Unload can fire again if the control is re-added to the tree, after which the view

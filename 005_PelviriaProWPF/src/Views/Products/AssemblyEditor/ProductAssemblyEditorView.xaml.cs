@@ -325,7 +325,7 @@ namespace Pelviria.Pro.WPF.Views.Products.AssemblyEditor
                 CostPriceLinkingButton,
                 "Click here if you want to change whether cost prices are automatically calculated...",
                 CostPriceLinkingCalloutId,
-                denseWidth: 260, denseHeight: 120, denseMode: true);
+                width: 260, height: 120, showArrow: true);
                 
         }
 
