@@ -26,7 +26,7 @@ Public Class frmDeleteCustomers
         Dim selected As Integer() = lvCustomers.SelectedIndices.Cast(Of Integer)().ToArray()
         pbProgress.Maximum = Math.Max(1, selected.Length)
         For i As Integer = 0 To selected.Length - 1
-            Dim customer = CType(lvCustomers.Items(selected(i)).Tag, Customers.CustomersMainForm.CustomerInfo)
+            Dim customer = CType(lvCustomers.Items(selected(i)).Tag, Global.Pelviria.Customers.CustomersMainForm.CustomerInfo)
             lblProgress.Text = "Deleting customer " & customer.CustomerNo & " (" & (i + 1) & " of " & selected.Length & ")"
             Application.DoEvents()
             Try
