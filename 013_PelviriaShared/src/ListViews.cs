@@ -20,7 +20,11 @@ namespace Pelviria.Shared
             LastElement = 4,
             Max = 5,
             Min = 6,
-            Sum = 7
+            Sum = 7,
+            AverageWithCaption = 8,
+            AverageNoCaption = 9,
+            CountWithCaption = 10,
+            CountNoCaption = 11
         }
     }
 }
