@@ -3249,6 +3249,12 @@ namespace IXTETOR
                 ProductDetailsViewPurchasesReportListView = 15,
                 SuppliersViewPurchasesReportListView = 16,
                 SupplierDetailsViewPurchasesReportListView = 17,
+                OrderSalesReportListView = 18,
+                SalespersonSalesReportListView = 19,
+                ProductRelatedDocumentsSalesReportListView = 20,
+                CustomerPurchasesReportListView = 21,
+                SalespersonPurchasesReportListView = 22,
+                ProductRelatedDocumentsPurchasesReportListView = 23,
 
             }
 
