@@ -417,6 +417,9 @@ namespace Telerik.Windows.Controls
             RefreshLayout();
         }
 
+        /// <summary>Brings the row of the given item into view.</summary>
+        public void ScrollIntoView(object item) => (ItemContainerGenerator.ContainerFromItem(item) as FrameworkElement)?.BringIntoView();
+
         /// <summary>Drops any style set on the grid so it takes its default look again.</summary>
         public void ResetTheme()
         {
