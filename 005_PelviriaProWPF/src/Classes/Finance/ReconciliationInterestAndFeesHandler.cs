@@ -242,7 +242,7 @@ namespace Pelviria.Pro.WPF.Classes.Finance
                 0.00m,
                 taxId,
                 taxRate,
-                StatusEnums.OrderDetailStatus.Charged,
+                (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered,
                 "Auto generated during account reconciliation.");
         }
 
@@ -263,10 +263,10 @@ namespace Pelviria.Pro.WPF.Classes.Finance
             return _paymentsModel.AddPayment(
                 accountId,
                 "",
-                (int)AccountsEnums.PaymentTypes.BankTakings,
+                (int)Enums.Payment.PaymentMethodLookup.Other,
                 -1,
                 false,
-                (int)PaymentsEnum.DocumentReferenceTypes.CustomerOrder,
+                (int)Enums.Payment.PaymentTypeLookup.CustomerPayment,
                 orderNo,
                 "Account interest receipt recorded during reconciliation",
                 amount,
@@ -285,10 +285,10 @@ namespace Pelviria.Pro.WPF.Classes.Finance
             return _paymentsModel.AddPayment(
                 accountId,
                 "",
-                (int)AccountsEnums.PaymentTypes.BankTakings,
+                (int)Enums.Payment.PaymentMethodLookup.Other,
                 -1,
                 false,
-                (int)PaymentsEnum.DocumentReferenceTypes.Purchase,
+                (int)Enums.Payment.PaymentTypeLookup.SupplierPayment,
                 purchaseNo,
                 "Account fees payment recorded during reconciliation",
                 0,
@@ -390,7 +390,7 @@ namespace Pelviria.Pro.WPF.Classes.Finance
                 if (interestPaymentId.OurRef > 0)
                 {
                     var interestOrderId = _ordersModel.GetOrder(interestPaymentId.OurRef.GetValueOrDefault());
-                    interestOrderId.StatusId = (int)StatusEnums.OrderStatus.Cancelled;
+                    interestOrderId.StatusId = (int)Pelviria.Shared.Orders.OrderStatusesSystemReserved.Cancelled;
                     _ordersModel.UpdateOrder(interestOrderId);
                 }
 
@@ -406,7 +406,7 @@ namespace Pelviria.Pro.WPF.Classes.Finance
                 if (feesPaymentId.OurRef > 0)
                 {
                     var feesPurchaseId = _purchasesModel.GetPurchase(feesPaymentId.OurRef.GetValueOrDefault());
-                    feesPurchaseId.PurchaseStatusId = (int)PurchaseEnums.PurchaseStatus.WaitingOrders;
+                    feesPurchaseId.PurchaseStatusId = (int)Pelviria.Shared.Purchases.PurchaseStatus.InProgress;
                     _purchasesModel.UpdatePurchase(feesPurchaseId);
                 }
 

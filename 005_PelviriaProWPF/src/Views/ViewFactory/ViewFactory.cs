@@ -110,7 +110,6 @@ using Pelviria.Pro.WPF.Views.Reports.ProductReporting;
 using Pelviria.Pro.WPF.Classes.Purchases;
 using Pelviria.Processes;
 using Pelviria.WPF.Framework;
-using Telerik.Windows.Controls.Navigation;
 using Pelviria.Feedback;
 using Pelviria.Pro.WPF.Security;
 using Pelviria.Pro.WPF.Views.Generic;

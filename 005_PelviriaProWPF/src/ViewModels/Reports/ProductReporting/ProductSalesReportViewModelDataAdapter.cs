@@ -101,22 +101,22 @@ namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
             switch (viewModel.HostType)
             {
                 case Shared.View.Views.ProductRelatedDocuments:
-                    viewModel.ListViewId = (int) ListViews.ReportProductRelatedDocumentsSales;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.ProductRelatedDocumentsSalesReportListView;
                     break;
                 case Shared.View.Views.Product:
-                    viewModel.ListViewId = (int) ListViews.ReportProductSales;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.ProductDetailsFormProducReportListView;
                     break;
                 case Shared.View.Views.Supplier:
-                    viewModel.ListViewId = (int) ListViews.ReportSupplierSales;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.SupplierDetailsFormProductReportListView;
                     break;
                 case Shared.View.Views.Customer:
-                    viewModel.ListViewId = (int) ListViews.ReportCustomerSales;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.CustomerDetailsFormProducReportListView;
                     break;
                 case Shared.View.Views.Order:
-                    viewModel.ListViewId = (int) ListViews.ReportOrderSales;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.OrderSalesReportListView;
                     break;
                 case Shared.View.Views.Salesperson:
-                    viewModel.ListViewId = (int) ListViews.ReportSalespersonSales;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.SalespersonSalesReportListView;
                     break;
             }
 

@@ -87,22 +87,22 @@ namespace Pelviria.Pro.WPF.ViewModels.Reports.ProductReporting
             switch (viewModel.HostType)
             {
                 case Shared.View.Views.ProductRelatedDocumentsPurchases:
-                    viewModel.ListViewId = (int) ListViews.ReportProductRelatedDocumentsPurchases;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.ProductRelatedDocumentsPurchasesReportListView;
                     break;
                 case Shared.View.Views.ProductPurchases:
-                    viewModel.ListViewId = (int) ListViews.ReportProductPurchases;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.ProductDetailsViewPurchasesReportListView;
                     break;
                 case Shared.View.Views.Supplier:
-                    viewModel.ListViewId = (int) ListViews.ReportSupplierPurchases;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.SupplierDetailsViewPurchasesReportListView;
                     break;
                 case Shared.View.Views.Customer:
-                    viewModel.ListViewId = (int) ListViews.ReportCustomerPurchases;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.CustomerPurchasesReportListView;
                     break;
                 case Shared.View.Views.Order:
-                    viewModel.ListViewId = (int) ListViews.ReportOrderPurchases;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.OrderDetailsViewPurchasesReportListView;
                     break;
                 case Shared.View.Views.Salesperson:
-                    viewModel.ListViewId = (int) ListViews.ReportSalespersonPurchases;
+                    viewModel.ListViewId = (int) IXTETOR.Config.ListViews.ListViewIds.SalespersonPurchasesReportListView;
                     break;
             }
 
