@@ -122,7 +122,7 @@ Partial Public Class OrderForm
 
             If (FormCreateReason = Globals.FormCreateReasons.fcrEdit) Then
                 Select Case _stockControlMode
-                    Case StockControlModes.Full
+                    Case StockControlModes.scmAutomatic
                 End Select
             End If
 

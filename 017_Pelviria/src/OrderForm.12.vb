@@ -98,7 +98,7 @@ Partial Public Class OrderForm
         'so we would like to move the associated files to the client folder where necessary
         'if there aren't any changes then it shouldn't do anything, but you must place this before setting HasChanges = false
         If (HandleDocumentManagementChanges()) Then
-            Await SaveResults(DataSaveReason.CloseWindowOK)
+            Await SaveResults(DataSaveReason.Ok)
             ' Clearing this flag stops the Closing handler from asking the save question a second
             ' time.
             _questionCloseAction = False
@@ -128,7 +128,7 @@ Partial Public Class OrderForm
                 If (HandleDocumentManagementChanges()) Then
                     ' The title, the caches and the last-modified stamp are only refreshed when
                     ' the save reports success. On failure the form keeps its current state.
-                    Dim result As Boolean = Await SaveResults(DataSaveReason.Appy)
+                    Dim result As Boolean = Await SaveResults(DataSaveReason.Apply)
                     If result Then
                         ' _initialised stays False while the task scheduler and tasks form are
                         ' rebuilt. Any Closing raised during that time is cancelled.
@@ -224,7 +224,7 @@ Partial Public Class OrderForm
                                 ' fails, nothing is saved and the form stays open.
                                 If ValidateForm() Then
                                     'close the window after saving changes if the order is in edit mode (existing order)
-                                    Await SaveResults(DataSaveReason.CloseWindowCancel)
+                                    Await SaveResults(DataSaveReason.Close)
                                     _questionCloseAction = False
                                     Close()
                                 End If
@@ -294,7 +294,7 @@ Partial Public Class OrderForm
                             ' before that Await.
                             If result = DialogResult.Yes Then
                                 'save changes and form can close as data is correct
-                                Await SaveResults(DataSaveReason.CloseWindowCancel)
+                                Await SaveResults(DataSaveReason.Close)
                                 _questionCloseAction = False
                             ElseIf result = DialogResult.No Then
                                 'form can close as user has chosen not to save changes

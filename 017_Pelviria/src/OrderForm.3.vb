@@ -532,7 +532,7 @@ Partial Public Class OrderForm
     Private Sub InitialiseStockControl()
         ' _stockControlMode is nullable. When it has no value, the comparison is Nothing, which If
         ' treats as False, so the plain tooltip is used and allocations are hidden.
-        If _stockControlMode = StockControlModes.ForeCourtAllocation Then
+        If _stockControlMode = StockControlModes.scmAutomatic Then
             tsbRefreshStockLevels.ToolTipText = "Refresh Free/On Hand stock levels"
             tsbViewAllocations.Visible = True
         Else

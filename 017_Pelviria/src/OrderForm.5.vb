@@ -271,7 +271,7 @@ Partial Public Class OrderForm
         If (product.StockLevel Is Nothing) OrElse (product.StockLevel = 0) Then
             Return 6
         Else
-            If _stockControlMode = IXTETOR.Config.Products.StockControlModes.product_level Then
+            If _stockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
                 ' Non-allocatable products skip the free-stock check.
                 If Not product.Allocatable Then
                     Return 1

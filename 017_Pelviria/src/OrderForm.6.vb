@@ -174,7 +174,7 @@ Partial Public Class OrderForm
             ' Only a line that was Delivered can put stock back on return. Moving to Returned from
             ' any other status only flips the quantity sign.
             If fromId = delivered Then
-                If _stockControlMode <> StockControlModes.NoStockControl AndAlso _productsStockLevelsViewModel.IsProductAllocatable(fromControl.Index) Then
+                If _stockControlMode <> StockControlModes.scmManual AndAlso _productsStockLevelsViewModel.IsProductAllocatable(fromControl.Index) Then
                     Select Case MessageBox.Show("You are setting this product to be 'Returned'." + ControlChars.NewLine + ControlChars.NewLine + "Do you want to add the returned product back into stock?" + ControlChars.NewLine + ControlChars.NewLine + "Clicking [Yes] will immediately increase the stock level of '" & fromControl.Cells("ElementDescription").Value & "' by " & fromControl.Cells("Quantity").Value & "." & ControlChars.NewLine & ControlChars.NewLine & "Clicking [No] will set the product as returned but will not change its stock levels.", "Confirm Return Product", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                         Case DialogResult.Cancel
                             toControl.SelectedValue = fromId
@@ -230,7 +230,7 @@ Partial Public Class OrderForm
                 Exit Sub
             End If
 
-            If _stockControlMode = StockControlModes.StockControlWithMinimumOnHand AndAlso _productsStockLevelsViewModel.IsProductAllocatable(fromControl.Index) Then
+            If _stockControlMode = StockControlModes.scmAutomatic AndAlso _productsStockLevelsViewModel.IsProductAllocatable(fromControl.Index) Then
                 MessageBox.Show("You cannot set this product to delivered until all required products have been allocated.", "Cannot Deliver Product", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 toControl.SelectedValue = fromId
                 Exit Sub
@@ -238,7 +238,7 @@ Partial Public Class OrderForm
 
             ' Stock is only reduced when stock control is on and the product is allocatable.
             ' Otherwise this branch changes nothing here.
-            If _stockControlMode <> StockControlModes.NoStockControl AndAlso _productsStockLevelsViewModel.IsProductAllocatable(fromControl.Index) = True Then
+            If _stockControlMode <> StockControlModes.scmManual AndAlso _productsStockLevelsViewModel.IsProductAllocatable(fromControl.Index) = True Then
                 If MessageBox.Show("Are you sure you want to move this product to delivered?" + ControlChars.NewLine + ControlChars.NewLine + "This will immediately reduce the stock level of " & fromControl.Cells("ElementDescription").Value & " by " & fromControl.Cells("Quantity").Value, "Confirm Deliver Product", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                     toControl.SelectedValue = fromId
                     Exit Sub
@@ -271,7 +271,7 @@ Partial Public Class OrderForm
         ' This runs after the chain only when no branch exited. That means a move from Delivered
         ' to any status except Returned, because the Returned branch handles its own stock and
         ' exits first.
-        If _stockControlMode <> StockControlModes.NoStockControl AndAlso IsOrderDetailStatusInState(CType(delivered, OrderDetailStatuses), CType(delivered, OrderDetailStatuses), fromControl, toControl, MatchPattern.FromNotTo) Then
+        If _stockControlMode <> StockControlModes.scmManual AndAlso IsOrderDetailStatusInState(CType(delivered, OrderDetailStatuses), CType(delivered, OrderDetailStatuses), fromControl, toControl, MatchPattern.FromNotTo) Then
             'Changing an item from delivered to something else
             If _productsStockLevelsViewModel.IsProductAllocatable(fromControl.Index) = True Then
 

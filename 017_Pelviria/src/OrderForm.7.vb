@@ -28,14 +28,14 @@ Partial Public Class OrderForm
             ' throw, so deleted lines are read from Original.
             Select Case dr.RowState
                 Case DataRowState.Deleted
-                    If dr("StatusId", DataRowVersion.Original) <> OrderDetailStatuses.Fulfilled Then
+                    If dr("StatusId", DataRowVersion.Original) <> Global.IXTETOR.Orders.OrderDetails.OrderDetailStatuses.Delivered Then
                         Continue For
                     End If
                     sku = dr("StockCode", DataRowVersion.Original)
                     qty = dr("Quantity", DataRowVersion.Original)
                     elementDescription = dr("ElementDescription", DataRowVersion.Original)
                 Case Else
-                    If dr("StatusId") <> OrderDetailStatuses.Fulfilled Then
+                    If dr("StatusId") <> Global.IXTETOR.Orders.OrderDetails.OrderDetailStatuses.Delivered Then
                         Continue For
                     End If
                     sku = dr("StockCode")

@@ -162,7 +162,7 @@ Partial Public Class frmProductBulkEditor
             lblRetailVAT.Text = "Inc " & TaxName
 
             ' If the stock level is the 'quantity on hand' rather than free stock, change the name of that box
-            If Config.Products.StockControlMode = Config.Products.StockControlModes.SCM_QUANTITY_ON_HAND Then
+            If Config.Products.StockControlMode = Config.Products.StockControlModes.scmAutomatic Then
                 lblStockLevel.Text = "Stock Level On Hand"
             End If
 
@@ -250,7 +250,7 @@ Partial Public Class frmProductBulkEditor
                 End If
             Catch ex As Exception
                 ErrorProvider1.SetIconAlignment(txtStockLevel, ErrorIconAlignment.MiddleLeft)
-                If Config.Products.StockControlMode = Config.Products.StockControlModes.SCM_QUANTITY_ON_HAND Then
+                If Config.Products.StockControlMode = Config.Products.StockControlModes.scmAutomatic Then
                     ErrorProvider1.SetError(txtStockLevel, "'Stock Level On Hand' is invalid")
                     MessageBox.Show("Please check the 'Stock Level On Hand' value, it appears to be invalid.", "Stock Level On Hand Invalid", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Else

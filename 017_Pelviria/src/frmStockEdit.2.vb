@@ -123,7 +123,7 @@ Partial Public Class frmStockEdit
             Catch ex As Exception
                 'Not an integer
                 ErrorProvider1.SetIconAlignment(txtStockLevel, ErrorIconAlignment.MiddleLeft)
-                If StockControlMode = IXTETOR.Config.Products.StockControlModes.AllocatableQuantities Then
+                If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
                     ErrorProvider1.SetError(txtStockLevel, "'Stock Level On Hand' is invalid")
                     MessageBox.Show("Please check the 'Stock Level On Hand' value, it appears to be invalid.", "Stock Level On Hand Invalid", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else

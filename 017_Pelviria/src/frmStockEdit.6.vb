@@ -76,12 +76,12 @@ Partial Public Class frmStockEdit
         Dim t6 = PopulateConditionDropDownListAsync()
 
         'Product Allocations - Only a Stock Control feature
-        If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmNone Then
+        If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmManual Then
             lblAllocatedFree.Visible = False
             lblAllocatedFreeLabel.Visible = False
             btnViewProductAllocations.Visible = False
 
-        ElseIf StockControlMode = IXTETOR.Config.Products.StockControlModes.scmPromptAtSale Then
+        ElseIf StockControlMode = IXTETOR.Config.Products.StockControlModes.scmSemiAutomatic Then
             lblAllocatedFree.Visible = False
             lblAllocatedFreeLabel.Visible = False
             btnViewProductAllocations.Visible = False
@@ -112,7 +112,7 @@ Partial Public Class frmStockEdit
             lblTradeVAT.Text = "Inc " & TaxName
             lblRetailVAT.Text = "Inc " & TaxName
 
-            If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmMinMax Then
+            If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
                 lblStockLevel.Text = "Stock Level On Hand"
             End If
             ' Must finish before InitialiseEdit or InitialiseNew and before a tax rate is

@@ -847,7 +847,7 @@ Partial Public Class MainPOSForm
     Private Sub ValidateOrderStockLevels()
 
         ' Stock warnings apply only in extended stock control mode.
-        If _stockControlMode <> Config.Products.StockControlModes.smStockExtended Then Exit Sub
+        If _stockControlMode <> Config.Products.StockControlModes.scmAutomatic Then Exit Sub
 
         Dim msg As String = String.Empty
 
