@@ -8,7 +8,6 @@ using Telerik.Windows.Controls;
 using Telerik.Windows.Controls.RichTextBoxUI;
 using Telerik.Windows.Controls.RichTextBoxUI.Menus;
 using Telerik.Windows.Documents.Base;
-using Telerik.Windows.Documents.Extensibility;
 using Telerik.Windows.Documents.FormatProviders;
 using Telerik.Windows.Documents.FormatProviders.Html;
 using Telerik.Windows.Documents.Model;
@@ -28,7 +27,7 @@ public partial class HtmlEditorView
         InitializeComponent();
         // Replaces the default UI layers builder and hyperlink dialog with the project's own.
         RadRichTextBox.UILayersBuilder = new UILayersBuilder();
-        RadRichTextBox.InsertHyperlinkDialog = new InsertHyperlinkDialog();
+        RadRichTextBox.InsertHyperlinkDialog = new TelerikCustomHyperlinkEditor();
         // Hides the dialog launchers on the font and paragraph groups, including the CSS variants.
         FontRadRibbonGroup.DialogLauncherVisibility = Visibility.Collapsed;
         FontRadRibbonGroupCss.DialogLauncherVisibility = Visibility.Collapsed;

@@ -7,7 +7,6 @@ using System.Windows.Controls;
 using System.Windows.Input;
 using Pelviria.Pro.WPF.ViewModels.Products.Info.Editor.Images;
 using Telerik.Windows.Controls;
-using Telerik.Windows.Imaging.Tools;
 using Telerik.Windows.Media.Imaging;
 using Telerik.Windows.Media.Imaging.ImageEditorCommands;
 using Telerik.Windows.Media.Imaging.Tools;
@@ -464,7 +463,7 @@ namespace Pelviria.Pro.WPF.Views.Products.InfoEditor
             var callout = new Classes.Callouts.GenericCallout();
             callout.ShowGeneric(this, button, "You can add a new image to this product by clicking the 'Open Image' button...",
                 OpenImageCalloutId,
-                maxWidth: 260, showNotNow: true);
+                260, 105);
         }
 
         private void ShowSaveImageButtonCallout()
@@ -485,7 +484,7 @@ namespace Pelviria.Pro.WPF.Views.Products.InfoEditor
             var callout = new Classes.Callouts.GenericCallout();
             callout.ShowGeneric(this, button, "When you are done editing your image, click the 'Apply changes' button...",
                 SaveImageCalloutId,
-                maxWidth: 260, showNotNow: true);
+                260, 105);
         }
 
         private void ShowPanToolButtonCallout()
@@ -510,7 +509,7 @@ namespace Pelviria.Pro.WPF.Views.Products.InfoEditor
             var callout = new Classes.Callouts.GenericCallout();
             callout.ShowGeneric(this, panToolButton, "The Pan tool allows you to drag the Image Preview around when zoomed in...", 
                 PanToolCalloutId,
-                maxWidth: 260, showNotNow: true);
+                260, 105);
         }
 
         private void UserControl_Unloaded(object sender, RoutedEventArgs e)
