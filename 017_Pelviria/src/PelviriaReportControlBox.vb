@@ -60,16 +60,16 @@ Public Class PelviriaReportControlBox
         ' The inner editor's LostFocus goes to the same handler as the element's own LostFocus.
         AddHandler TextBox.LostFocus, AddressOf PelviriaDesignerTextBox_LostFocus
         CornerRadius = 0
-        LeftBorderStyle = BorderStyles.BorderStyleNone
+        LeftBorderStyle = BorderStyles.None
         LeftBorderThickness = 1
         LeftBorderColour = Color.Black
-        TopBorderStyle = BorderStyles.BorderStyleNone
+        TopBorderStyle = BorderStyles.None
         TopBorderThickness = 1
         TopBorderColour = Color.Black
-        RightBorderStyle = BorderStyles.BorderStyleNone
+        RightBorderStyle = BorderStyles.None
         RightBorderThickness = 1
         RightBorderColour = Color.Black
-        BottomBorderStyle = BorderStyles.BorderStyleNone
+        BottomBorderStyle = BorderStyles.None
         BottomBorderThickness = 1
         BottomBorderColour = Color.Black
 

@@ -319,7 +319,7 @@ Public Class PelviriaReportSection
                 lblSectionType.Text = "Page Header"
             Case IXTETOR.Paperwork.ReportSectionTypes.DocumentHeader
                 lblSectionType.Text = "Document Header"
-            Case IXTETOR.Paperwork.ReportSectionTypes.Detail
+            Case IXTETOR.Paperwork.ReportSectionTypes.Details
                 lblSectionType.Text = "Details"
             Case IXTETOR.Paperwork.ReportSectionTypes.DocumentFooter
                 lblSectionType.Text = "Document Footer"

@@ -233,7 +233,7 @@ Public Class PrintReport
         'We need to handle the loading of the different tables
 
         Select Case CType(ReportInfo.ReportTypeId, IXTETOR.Paperwork.ReportTypes)
-            Case IXTETOR.Paperwork.ReportTypes.CreditNote
+            Case IXTETOR.Paperwork.ReportTypes.Order
                 Dim x As IXTETOR.PaperworkCache.Order.OrderProductsDataCache.OrderProductDataCache
                 For Each x In Globals.gPaperworkCache.OrderCache.ProductsTable.List()
 
@@ -252,7 +252,7 @@ Public Class PrintReport
                     Next
 
                 Next
-            Case IXTETOR.Paperwork.ReportTypes.CustomerStatement
+            Case IXTETOR.Paperwork.ReportTypes.Customer
                 ' Customer statements add the details sections once, not once per row, all keyed
                 ' by ProductCache.SKU.
                 For Each p In AllSections
@@ -261,7 +261,7 @@ Public Class PrintReport
                     End If
                 Next
 
-            Case IXTETOR.Paperwork.ReportTypes.PurchaseOrder
+            Case IXTETOR.Paperwork.ReportTypes.Purchase
                 ' One set of details sections per purchase product row, keyed by
                 ' PurchaseDetailsId.
                 For Each x In Globals.gPaperworkCache.PurchaseCache.ProductsTable.List()
@@ -272,7 +272,7 @@ Public Class PrintReport
                     Next
                 Next
 
-            Case IXTETOR.Paperwork.ReportTypes.Invoice
+            Case IXTETOR.Paperwork.ReportTypes.Order
                 Dim OrdersTable As IXTETOR.PaperworkCache.Customer.CustomerOrdersDataCache = gPaperworkCache.CustomerCache.OrdersTable
                 ' One set of details sections per customer order, keyed by OrderNo.
                 For Each c In OrdersTable.List

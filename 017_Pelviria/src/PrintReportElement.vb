@@ -93,13 +93,13 @@ Public Class PrintReportElement
 				' to be pre-applied to any value property definitions...
 				If Not String.IsNullOrEmpty(Info("FormatString")) Then
 					' Formatting of integer Values
-					If Info("DataTypeId") = DataTypes.eInteger Then
+					If Info("DataTypeId") = DataTypes.WholeNumber Then
 						' Non-numeric text throws outside any inner handler, so the outer message
 						' box shows and Text keeps the unformatted formula result.
 						Info("Text") = String.Format(Info("FormatString"), CInt(Info("Text")))
 
 						' Formatting of date values
-					Else If Info("DataTypeId") = DataTypes.eDate Then
+					Else If Info("DataTypeId") = DataTypes.Date Then
 
 						If Not String.IsNullOrEmpty(Info("Text")) Then
 							Info("Text") = String.Format(Info("FormatString"), _formulaEvaluator.ParseJintDate(Info("Text")))
@@ -107,7 +107,7 @@ Public Class PrintReportElement
 							Info("Text") = String.Empty
 						End If
 						' Formatting decimal and double values
-					Else If Info("DataTypeId") = DataTypes.eDecimal Or Info("DataTypeId") = DataTypes.eDouble Then
+					Else If Info("DataTypeId") = DataTypes.Decimal Or Info("DataTypeId") = DataTypes.Number Then
 						If Not String.IsNullOrEmpty(Info("Text")) Then
 							If IsNumeric(Info("Text")) Then
 								' Text with a "." goes through CDec and other text through CInt,
@@ -171,13 +171,13 @@ Public Class PrintReportElement
 					End Select
 				Else
 					Select Case CInt(Info("ReportTypeId"))
-						Case Reports.ReportTypes.eORDER
+						Case Global.IXTETOR.Paperwork.ReportTypes.Order
 							Result = gPaperworkCache.OrderCache.MergeFieldValue(Info("MergeFieldName"), PrimaryKey)
-						Case Reports.ReportTypes.eCUSTOMER
+						Case Global.IXTETOR.Paperwork.ReportTypes.Customer
 							Result = gPaperworkCache.CustomerCache.MergeFieldValue(Info("MergeFieldName"), PrimaryKey)
-						Case Reports.ReportTypes.eITEM
+						Case Global.IXTETOR.Paperwork.ReportTypes.Product
 							Result = gPaperworkCache.ProductCache.MergeFieldValue(Info("MergeFieldName"), PrimaryKey)
-						Case Reports.ReportTypes.ePURCHASE
+						Case Global.IXTETOR.Paperwork.ReportTypes.Purchase
 							Result = gPaperworkCache.PurchaseCache.MergeFieldValue(Info("MergeFieldName"), PrimaryKey)
 						Case Else
 							' Do Nothing.
@@ -203,11 +203,11 @@ Public Class PrintReportElement
 				' Formatting of all other values using field datatype...
 				If Not String.IsNullOrEmpty(Info("FormatString")) Then
 					' Formatting of integer Values
-					If Info("DataTypeId") = DataTypes.eInteger Then
+					If Info("DataTypeId") = DataTypes.WholeNumber Then
 						Result = String.Format(Info("FormatString"), CInt(Result))
 
 						' Formatting of date values
-					Else If Info("DataTypeId") = DataTypes.eDate Then
+					Else If Info("DataTypeId") = DataTypes.Date Then
 						Dim DateTimeValue As DateTime
 						Dim ParseSucessful = DateTime.TryParse(Result, DateTimeValue)
 						' When the text is not a date, Result is left unformatted.

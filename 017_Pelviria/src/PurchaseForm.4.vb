@@ -480,10 +480,10 @@ Partial Public Class PurchaseForm
             ' the purchase number or the supplier ID is passed. Any other type throws, and the
             ' error is shown below.
             Select Case CInt(dataRow("ReportTypeId"))
-                Case IXTETOR.Paperwork.ReportTypes.PurchaseOrderForm
+                Case IXTETOR.Paperwork.ReportTypes.Purchase
                     'Purchase Order Forms can be printed for one purchase only
                     ids.Add(Me.PurchaseNo)
-                Case IXTETOR.Paperwork.ReportTypes.SupplierLetters
+                Case IXTETOR.Paperwork.ReportTypes.Purchase
                     ids.Add(_supplier.SupplierId)
                 Case Else
                     Throw New Exception("OnPrintMenuItemClick() has not been coded to work with report type " & dataRow("ReportTypeId") & ".")

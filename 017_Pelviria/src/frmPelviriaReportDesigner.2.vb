@@ -26,28 +26,28 @@ Partial Public Class frmPelviriaReportDesigner
             tvFieldExplorer.Nodes.Clear()
             Dim parent As TreeNode = Nothing
             Select Case ReportType
-                Case ReportTypes.Orders
+                Case IXTETOR.Paperwork.ReportTypes.Order
                     parent = tvFieldExplorer.Nodes.Add("Order")
                     parent.ImageIndex = 0
                     parent.SelectedImageIndex = 0
                     Dim general = tvFieldExplorer.Nodes.Add("General")
                     general.ImageIndex = 0
                     general.SelectedImageIndex = 0
-                Case ReportTypes.Products
+                Case IXTETOR.Paperwork.ReportTypes.Product
                     parent = tvFieldExplorer.Nodes.Add("Product")
                     parent.ImageIndex = 0
                     parent.SelectedImageIndex = 0
                     Dim general = tvFieldExplorer.Nodes.Add("General")
                     general.ImageIndex = 0
                     general.SelectedImageIndex = 0
-                Case ReportTypes.Customers
+                Case IXTETOR.Paperwork.ReportTypes.Customer
                     parent = tvFieldExplorer.Nodes.Add("Customer")
                     parent.ImageIndex = 0
                     parent.SelectedImageIndex = 0
                     Dim general = tvFieldExplorer.Nodes.Add("General")
                     general.ImageIndex = 0
                     general.SelectedImageIndex = 0
-                Case ReportTypes.Purchases
+                Case IXTETOR.Paperwork.ReportTypes.Purchase
                     parent = tvFieldExplorer.Nodes.Add("Purchase")
                     parent.ImageIndex = 0
                     parent.SelectedImageIndex = 0
@@ -88,7 +88,7 @@ Partial Public Class frmPelviriaReportDesigner
                 Next
             Next
 
-            fieldList = MergeFields.List(ReportTypes.General, Nothing)
+            fieldList = MergeFields.List(IXTETOR.Paperwork.ReportTypes.General, Nothing)
             For Each mf In fieldList
                 Dim pathFields = mf.FieldName.Split(CType(".", Char))
                 Dim fieldName As String = pathFields(pathFields.GetUpperBound(0))

@@ -338,14 +338,14 @@ Partial Public Class frmPelviriaReportDesigner
 				' Category position decides the default type: 0 Invoice, 1 Order, 2 Receipt, 3
 				' General. This must match the node order used in the Select Case below.
 				Select Case ParentNode.Index
-					Case 0 : ReportType = ReportTypes.Invoice
-					Case 1 : ReportType = ReportTypes.Order
-					Case 2 : ReportType = ReportTypes.Receipt
-					Case 3 : ReportType = ReportTypes.GeneralDocumentation
+					Case 0 : ReportType = IXTETOR.Paperwork.ReportTypes.Order
+					Case 1 : ReportType = IXTETOR.Paperwork.ReportTypes.Order
+					Case 2 : ReportType = IXTETOR.Paperwork.ReportTypes.Order
+					Case 3 : ReportType = IXTETOR.Paperwork.ReportTypes.General
 				End Select
 			Else
 				' With nothing selected the dialog opens without a preset type.
-				ReportType = ReportTypes.NotSet
+				ReportType = CType(0, IXTETOR.Paperwork.ReportTypes)
 			End If
 
 			tmpDial = New frmNewReportDialogue
@@ -368,10 +368,10 @@ Partial Public Class frmPelviriaReportDesigner
 			' The node is filed under the category of the type chosen in the dialog, which may
 			' differ from the category that was selected.
 			Select Case tmpDial.ReportType
-				Case ReportTypes.Invoice : ParentNode = Me.tvReportBrowser.Nodes(0)
-				Case ReportTypes.Order : ParentNode = Me.tvReportBrowser.Nodes(1)
-				Case ReportTypes.Receipt : ParentNode = Me.tvReportBrowser.Nodes(2)
-				Case ReportTypes.GeneralDocumentation : ParentNode = Me.tvReportBrowser.Nodes(3)
+				Case IXTETOR.Paperwork.ReportTypes.Order : ParentNode = Me.tvReportBrowser.Nodes(0)
+				Case IXTETOR.Paperwork.ReportTypes.Order : ParentNode = Me.tvReportBrowser.Nodes(1)
+				Case IXTETOR.Paperwork.ReportTypes.Order : ParentNode = Me.tvReportBrowser.Nodes(2)
+				Case IXTETOR.Paperwork.ReportTypes.General : ParentNode = Me.tvReportBrowser.Nodes(3)
 			End Select
 
 			ParentNode.Nodes.Add(newTreeNode)
@@ -400,7 +400,7 @@ Partial Public Class frmPelviriaReportDesigner
 				tmpReport = tmpTreeNode.Tag
 				' The Invoice report described as "Statement" is reserved by the system and is
 				' never deleted here. The same rule applies in rename.
-				If tmpReport.ReportTypeId = ReportTypes.Invoice AndAlso tmpReport.ReportDescription = "Statement" Then
+				If tmpReport.ReportTypeId = IXTETOR.Paperwork.ReportTypes.Order AndAlso tmpReport.ReportDescription = "Statement" Then
 					MessageBox.Show("The Customer Statement paperwork cannot be deleted." & vbCrLf & vbCrLf & "It is reserved by the system.", "Cannot Delete", MessageBoxButtons.OK, MessageBoxIcon.Error)
 					Exit Sub
 				End If
@@ -425,7 +425,7 @@ Partial Public Class frmPelviriaReportDesigner
 		Try
 
 			Dim tmpReport As Report = CType(Me.tvReportBrowser.SelectedNode.Tag, Report)
-			If tmpReport.ReportTypeId = ReportTypes.Invoice AndAlso tmpReport.ReportDescription = "Statement" Then
+			If tmpReport.ReportTypeId = IXTETOR.Paperwork.ReportTypes.Order AndAlso tmpReport.ReportDescription = "Statement" Then
 				MessageBox.Show("The Customer Statement paperwork cannot be renamed." & vbCrLf & vbCrLf & "It is reserved by the system.", "Cannot Rename", MessageBoxButtons.OK, MessageBoxIcon.Error)
 				Exit Sub
 			End If

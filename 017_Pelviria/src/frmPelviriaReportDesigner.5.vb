@@ -334,10 +334,10 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
-                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
-                xcontrol.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
-                xcontrol.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.Double
+                xcontrol.TopBorderStyle = IXTETOR.Paperwork.BorderStyles.Double
+                xcontrol.RightBorderStyle = IXTETOR.Paperwork.BorderStyles.Double
+                xcontrol.BottomBorderStyle = IXTETOR.Paperwork.BorderStyles.Double
                 SetMinimumBorderAll(xcontrol)
                 xcontrol.Invalidate()
             Next
@@ -481,7 +481,7 @@ Partial Public Class frmPelviriaReportDesigner
             If SelectedControls.Count = 0 Then Exit Sub
 
             For Each xcontrol In SelectedControls
-                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.DoubleLine
+                xcontrol.LeftBorderStyle = IXTETOR.Paperwork.BorderStyles.Double
                 SetMinimumBorderLeft(xcontrol)
                 xcontrol.Invalidate()
             Next

@@ -422,7 +422,7 @@ Partial Public Class frmPelviriaReportDesigner
 
 
             'Load reports
-            Dim ReportListing As List(Of IXTETOR.db.Report) = IXTETOR.Paperwork.List(ReportTypes.Report, Nothing)
+            Dim ReportListing As List(Of IXTETOR.db.Report) = IXTETOR.Paperwork.List(IXTETOR.Paperwork.ReportTypes.General, Nothing)
             For Each _report In ReportListing
 
                 Dim ReportTree As New TreeNode(_report.ReportDescription)
@@ -438,7 +438,7 @@ Partial Public Class frmPelviriaReportDesigner
             Next
 
             'Load letters
-            ReportListing = IXTETOR.Paperwork.List(ReportTypes.Letter, Nothing)
+            ReportListing = IXTETOR.Paperwork.List(IXTETOR.Paperwork.ReportTypes.Customer, Nothing)
             For Each _report In ReportListing
 
                 Dim ReportTree As New TreeNode(_report.ReportDescription)
@@ -450,7 +450,7 @@ Partial Public Class frmPelviriaReportDesigner
             Next
 
             'Load receipts
-            ReportListing = IXTETOR.Paperwork.List(ReportTypes.Receipt, Nothing)
+            ReportListing = IXTETOR.Paperwork.List(IXTETOR.Paperwork.ReportTypes.Order, Nothing)
             For Each _report In ReportListing
 
                 Dim ReportTree As New TreeNode(_report.ReportDescription)
@@ -462,7 +462,7 @@ Partial Public Class frmPelviriaReportDesigner
             Next
 
             'Load docket labels
-            ReportListing = IXTETOR.Paperwork.List(ReportTypes.DocketLabel, Nothing)
+            ReportListing = IXTETOR.Paperwork.List(IXTETOR.Paperwork.ReportTypes.Order, Nothing)
             For Each _report In ReportListing
 
                 Dim ReportTree As New TreeNode(_report.ReportDescription)

@@ -93,7 +93,7 @@ Public Class SectionEditorForm
                     dwhList.Add(sd)
                 Case IXTETOR.Paperwork.ReportSectionTypes.PageHeader
                     phList.Add(sd)
-                Case IXTETOR.Paperwork.ReportSectionTypes.Detail
+                Case IXTETOR.Paperwork.ReportSectionTypes.Details
                     detList.Add(sd)
                 Case IXTETOR.Paperwork.ReportSectionTypes.DocumentFooter
                     dwfList.Add(sd)
@@ -229,7 +229,7 @@ Public Class SectionEditorForm
         numberOfItemsAdded = 0
         position = 0
         For Each sd As PelviriaReportSection.SectionData In _sectionList
-            If Not sd.IsDeleted AndAlso sd.SectionType = IXTETOR.Paperwork.ReportSectionTypes.Detail Then
+            If Not sd.IsDeleted AndAlso sd.SectionType = IXTETOR.Paperwork.ReportSectionTypes.Details Then
                 If numberOfItemsAdded = 0 Then
                     'just one, first time...
                     position = ListBox1.Items.Add(New ListBoxItem("Details", sd, sd.SectionType))
