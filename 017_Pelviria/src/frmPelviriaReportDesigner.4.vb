@@ -302,7 +302,7 @@ Partial Public Class frmPelviriaReportDesigner
 
 	Private Sub tbBrowserNewReport_Click(sender As Object, e As EventArgs) Handles tbBrowserNewReport.Click
 		Dim ParentNode As TreeNode, tmpDial As frmNewReportDialogue, newTreeNode As TreeNode, msgctrl As Windows.Forms.DialogResult
-		Dim ReportType As ReportTypes
+		Dim ReportType As IXTETOR.Paperwork.ReportTypes
 
 		Try
 

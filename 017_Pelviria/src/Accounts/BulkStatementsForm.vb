@@ -318,7 +318,7 @@ Public Class BulkStatementsForm
 
             ' DMS output is forced to the Dms report type. The email path uses the report's own
             ' type instead.
-            Dim result As New frmPelviriaReportForm(customerActionList, CInt(report("ReportId")), Nothing, CInt(report("PrintQty")), False, False, Nothing, _documentForm) With {.ReportType = ReportTypes.Dms}
+            Dim result As New frmPelviriaReportForm(customerActionList, CInt(report("ReportId")), Nothing, CInt(report("PrintQty")), False, False, Nothing, _documentForm) With {.ReportType = IXTETOR.Paperwork.ReportTypes.Customer}
             result.SaveReportToPDFForBulkInvoicer()
 
           End If
