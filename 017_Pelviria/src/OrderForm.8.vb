@@ -226,9 +226,8 @@ Partial Public Class OrderForm
             Exit Sub
         End If
 
-        Dim fosa As New frmViewStockAllocations
+        Dim fosa As New frmViewStockAllocations(_orderDetailsProductsView.ViewModel.SelectedOrderDetail.Sku, _messageBus)
         fosa.Owner = gMainForm
-        fosa.SKU = _orderDetailsProductsView.ViewModel.SelectedOrderDetail.Sku
         fosa.Show()
     End Sub
 

@@ -770,7 +770,7 @@ Public Class frmImportCustomers
             ' newline string is therefore narrowed to its first character, the carriage return. In
             ' a CRLF file, every line after the first keeps a leading line feed, and the Trim
             ' below strips it.
-            strfile = sr.ReadToEnd().Split(Environment.NewLine)
+            strfile = sr.ReadToEnd().Split(System.Environment.NewLine)
             sr.Close()
 
             ' num_rows is the highest line index, one less than the line count. Example: a header

@@ -237,7 +237,7 @@ Partial Public Class frmImportProducts
             ' Split receives only the first character of the separator, a carriage return. Each
             ' later row therefore starts with a line feed, which the Trim below removes along with
             ' any surrounding spaces.
-            RowArr = strData.Split(Environment.NewLine)
+            RowArr = strData.Split(System.Environment.NewLine)
             objReader.Close()
             ' UBound gives the last index, not a count. A header with 5 columns gives num_cols =
             ' 4, and a valid comma row then holds exactly 4 commas.

@@ -61,7 +61,7 @@ Partial Public Class frmMain
         'formal messaging structure instead.
         _viewLauncher = New ViewLauncher()
 
-        _messageBus = IoC.Container().Resolve(Of IMessageBus)()
+        _messageBus = IoC.Container.Resolve(Of IMessageBus)()
         ' The view launcher takes all the view launch and close messages. The form itself
         ' subscribes only to job assignment changes.
         _messageBus.Subscribe("ViewLaunchProductDetailsMessage", _viewLauncher)

@@ -167,8 +167,7 @@ Partial Public Class frmStockEdit
     End Function
 
     Private Sub btnViewProductAllocations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnViewProductAllocations.Click
-        Dim View As New frmViewStockAllocations
-        View.SKU = _SKU
+        Dim View As New frmViewStockAllocations(_SKU, Unity.UnityContainerExtensions.Resolve(Of Pelviria.MessageBus.IMessageBus)(Pro.WPF.IoC.Container))
         ' When this form is modal, other windows of the application are disabled. The allocations
         ' view must therefore also be modal here, or the user could not reach it.
         If Me.Modal = True Then

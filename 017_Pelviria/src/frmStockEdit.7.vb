@@ -3,7 +3,8 @@ Partial Public Class frmStockEdit
 
     Private Async Sub btnManufacturers_Click(sender As Object, e As EventArgs) Handles btnManufacturers.Click
 
-        Dim objProductManufacturers As New frmManufacturers()
+        Dim objProductManufacturers As New frmManufacturers(Unity.UnityContainerExtensions.Resolve(Of Pelviria.User.IPelviriaUser)(Pro.WPF.IoC.Container),
+                                                            Unity.UnityContainerExtensions.Resolve(Of Pelviria.MessageBus.IMessageBus)(Pro.WPF.IoC.Container))
         ' Holds the ID read back from the dialog, so it is still available after Dispose and the
         ' list reload.
         Dim intManufacturerId As Integer

@@ -342,7 +342,7 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
             ' characters.
             If txtNotes.Focused Then
                 Dim nextIndex As Integer = txtNotes.SelectionStart + 1
-                txtNotes.Text = txtNotes.Text.Insert(txtNotes.SelectionStart, Environment.NewLine)
+                txtNotes.Text = txtNotes.Text.Insert(txtNotes.SelectionStart, System.Environment.NewLine)
                 txtNotes.SelectionStart = nextIndex + 1
                 Exit Sub
             End If

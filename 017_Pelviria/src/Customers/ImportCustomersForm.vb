@@ -882,7 +882,7 @@ Public Class ImportCustomersForm
             ' String.Split here takes a Char array, so the NewLine string is converted to its
             ' first character and lines are split on the carriage return only. Each later line
             ' keeps its leading line feed until the Trim in the loop below removes it.
-            Dim lines = sr.ReadToEnd.Split(Environment.NewLine)
+            Dim lines = sr.ReadToEnd.Split(System.Environment.NewLine)
 
             sr.Close()
 
