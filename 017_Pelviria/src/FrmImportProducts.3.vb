@@ -10,7 +10,7 @@ Partial Public Class frmImportProducts
     ''' </summary>
     Private Property RowValidationResult As RowValidationResults
         Set(ByVal value As RowValidationResults)
-            If value = RowValidationResults.rvrNone Then _RowValidationResult = value
+            If value = RowValidationResults.rvrUnknown Then _RowValidationResult = value
             If value = RowValidationResults.rvrDataOk And _RowValidationResult < RowValidationResults.rvrDataOk Then _RowValidationResult = RowValidationResults.rvrDataOk
             If value = RowValidationResults.rvrDataWarning And _RowValidationResult < RowValidationResults.rvrDataWarning Then _RowValidationResult = RowValidationResults.rvrDataWarning
             If value = RowValidationResults.rvrDataError And _RowValidationResult < RowValidationResults.rvrDataError Then _RowValidationResult = RowValidationResults.rvrDataError

@@ -178,7 +178,7 @@ Partial Public Class OrderForm
 
             lvAssignUsers.Items.Clear()
 
-            For Each user In IXTETOR.Users.List(True, Nothing)
+            For Each user As Global.IXTETOR.db.User In IXTETOR.Users.List(True, Nothing)
 
                 li = New ListViewItem()
                 li.Text = user.UserName
@@ -203,7 +203,7 @@ Partial Public Class OrderForm
 
             assignedUsers = IXTETOR.Orders.Assignments.List(OrderNo, Nothing)
 
-            For Each user In assignedUsers
+            For Each user As IXTETOR.Orders.Assignments.AssignedUser In assignedUsers
 
                 For Each theItem As ListViewItem In lvAssignUsers.Items
                     If theItem.Tag = user.Userid Then

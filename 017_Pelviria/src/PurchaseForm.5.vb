@@ -271,7 +271,7 @@ Partial Public Class PurchaseForm
 
     Private Sub HandleChangesAffectingPayments()
         Try
-            Dim paymentCount = IXTETOR.Payments.Count(PurchaseNo, EnumSystemTypes.Purchase)
+            Dim paymentCount = IXTETOR.Payments.Count(PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
 
             ' With no payments there is nothing to offer for deletion.
             If paymentCount = 0 Then Exit Sub
@@ -308,7 +308,7 @@ Partial Public Class PurchaseForm
                         Exit Sub
                     End If
 
-                    IXTETOR.Payments.Delete(PurchaseNo, EnumSystemTypes.Purchase)
+                    IXTETOR.Payments.Delete(PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
 
                     'Refresh the finance form.
                     If Globals.FinanceForm IsNot Nothing AndAlso Globals.FinanceForm.IsDisposed = False Then
@@ -329,7 +329,7 @@ Partial Public Class PurchaseForm
     ''' treated as fully reconciled.
     ''' </summary>
     Private Function AllPaymentsReconciledAndComplete()
-        Dim payments = IXTETOR.Payments.List(PurchaseNo, EnumSystemTypes.Purchase)
+        Dim payments = IXTETOR.Payments.List(PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
 
         If payments.Count = 0 Then
             Return False
@@ -348,7 +348,7 @@ Partial Public Class PurchaseForm
     ''' An empty list returns False. A single payment without a VatReturnId makes the result False.
     ''' </summary>
     Private Function AllPaymentsOnVatReturn() As Boolean
-        Dim payments = IXTETOR.Payments.List(PurchaseNo, EnumSystemTypes.Purchase)
+        Dim payments = IXTETOR.Payments.List(PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
 
         If payments.Count = 0 Then
             Return False
@@ -370,7 +370,7 @@ Partial Public Class PurchaseForm
     ''' flags.
     ''' </summary>
     Private Function DoReconciledPaymentWarning()
-        Dim payments = IXTETOR.Payments.List(PurchaseNo, EnumSystemTypes.Purchase)
+        Dim payments = IXTETOR.Payments.List(PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
 
         Dim foundNotReconcilingOrReconciled = False
         Dim foundReconcilingOrReconciled = False
@@ -419,7 +419,7 @@ Partial Public Class PurchaseForm
     ''' True only if the user answers Yes.
     ''' </summary>
     Private Function DoVatReturnPaymentWarning()
-        Dim payments = IXTETOR.Payments.List(PurchaseNo, EnumSystemTypes.Purchase)
+        Dim payments = IXTETOR.Payments.List(PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
 
         Dim foundPaymentsOnReturn = False
 

@@ -176,7 +176,7 @@ Public Class frmAddOrderComment
 
         ' Get the previous assigned users
         Try
-            Dim Assignments As List(Of Pelviria.IXTETOR.Orders.Assignments.AssignedUser)
+            Dim Assignments As List(Of Global.IXTETOR.Orders.Assignments.AssignedUser)
             ' OrderNo must be set before the form loads, or assignments are looked up for order 0.
             Assignments = IXTETOR.Orders.Assignments.List(_OrderNo, Nothing)
             For Each Assignment As IXTETOR.Orders.Assignments.AssignedUser In Assignments

@@ -10,8 +10,8 @@ Public Class frmBackupDatabase
     Dim TasksForm As frmTasks = Nothing
 
     Private Sub frmBackupRestoreDatabase_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim strServerName As Object = Pelviria.IXTETOR.Backup.ServerName()
-        Dim strBackupPath As Object = Pelviria.IXTETOR.Backup.Path()
+        Dim strServerName As Object = Global.IXTETOR.Backup.ServerName()
+        Dim strBackupPath As Object = Global.IXTETOR.Backup.Path()
         ' The designer text must keep its {0} server and {1} folder placeholders.
         txtManualBackupDestination.Text = String.Format(txtManualBackupDestination.Text, strServerName, strBackupPath)
         txtScheduledBackupDestination.Text = String.Format(txtScheduledBackupDestination.Text, strServerName, strBackupPath)

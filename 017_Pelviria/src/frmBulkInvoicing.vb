@@ -852,8 +852,8 @@ Public Class frmBulkInvoicing
     Private Sub frmBulkInvoicing_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             'Remove the temporary email files
-            If System.IO.Directory.Exists(Environment.GetEnvironmentVariable("TEMP") & "\PelviriaTemp\" & "Email") Then
-                System.IO.Directory.Delete(Environment.GetEnvironmentVariable("TEMP") & "\PelviriaTemp\" & "Email", True)
+            If System.IO.Directory.Exists(System.Environment.GetEnvironmentVariable("TEMP") & "\PelviriaTemp\" & "Email") Then
+                System.IO.Directory.Delete(System.Environment.GetEnvironmentVariable("TEMP") & "\PelviriaTemp\" & "Email", True)
             End If
 
         Catch

@@ -139,7 +139,7 @@ Public Class frmFirstTimeUserHelper
     End Sub
 
     Private Sub llManufacturers_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llManufacturers.LinkClicked
-        Dim mf As New frmManufacturers
+        Dim mf As New frmManufacturers(Unity.UnityContainerExtensions.Resolve(Of Pelviria.User.IPelviriaUser)(Pro.WPF.IoC.Container), Unity.UnityContainerExtensions.Resolve(Of Pelviria.MessageBus.IMessageBus)(Pro.WPF.IoC.Container))
         mf.ShowDialog()
         ' ShowDialog does not dispose the form when it closes, so it is disposed here.
         mf.Dispose()

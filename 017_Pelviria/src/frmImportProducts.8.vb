@@ -350,7 +350,7 @@ Partial Public Class frmImportProducts
 
             'try to create mappings from previous mappings
             If ddlImportSettings.SelectedValue > 0 Then
-                SavedImportMapping = Pelviria.IXTETOR.Products.Importer.ListMappings(CInt(ddlImportSettings.SelectedValue), ctx)
+                SavedImportMapping = Global.IXTETOR.Products.Importer.ListMappings(CInt(ddlImportSettings.SelectedValue), ctx)
             End If
 
             For intCol = 0 To num_cols

@@ -110,7 +110,7 @@ Public Class VatOptions
         _vatDefaultOriginal = IXTETOR.Tax.[Default](Nothing)
 
         _taxRates = IXTETOR.Tax.List(Nothing)
-        _dtTaxRates = _taxRates.ToDataTable(Of TaxRate)
+        _dtTaxRates = ToDataTable(_taxRates)
         With Me.DataGridView1
             .AutoGenerateColumns = False
             .DataSource = _dtTaxRates
