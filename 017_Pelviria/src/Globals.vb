@@ -687,9 +687,9 @@ Public Module Globals
                       ByVal buttons As System.Windows.Forms.MessageBoxButtons, _
                       ByVal icon As System.Windows.Forms.MessageBoxIcon, _
                       ByVal DialogueId As String, _
-                      ByVal AllowDontShowAgain As Boolean, _
-                      ByVal AllowPrintText As Boolean, _
-                      ByVal HidementWarningMessage As String, _
+                      Optional ByVal AllowDontShowAgain As Boolean = False, _
+                      Optional ByVal AllowPrintText As Boolean = False, _
+                      Optional ByVal HidementWarningMessage As String = "", _
                       Optional ByVal HelpTopicURL As String = "") As System.Windows.Forms.DialogResult
 
             Dim PelviriaDlg As New frmPelviriaDlg(text, caption, buttons, icon, _
