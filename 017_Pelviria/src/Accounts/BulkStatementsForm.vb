@@ -314,7 +314,7 @@ Public Class BulkStatementsForm
             _documentForm.CustomerNo = _customerNo
 
             Dim customerActionList As New List(Of Integer)
-            customerActionList.Add(Customers.ActiveId(_customerNo))
+            customerActionList.Add(IXTETOR.Customers.ActiveId(_customerNo))
 
             ' DMS output is forced to the Dms report type. The email path uses the report's own
             ' type instead.
@@ -356,7 +356,7 @@ Public Class BulkStatementsForm
             _documentForm.CustomerNo = _customerNo
 
             Dim customerActionList As New List(Of Integer)
-            customerActionList.Add(Customers.ActiveId(_customerNo))
+            customerActionList.Add(IXTETOR.Customers.ActiveId(_customerNo))
 
             ' The email uses the report's own type, looked up from its id.
             Dim _reportTypeId As Integer = Paperwork.Report(CInt(report("ReportId"))).ReportTypeId
@@ -393,7 +393,7 @@ Public Class BulkStatementsForm
               Dim _reportTypeId As Integer = Paperwork.Report(CInt(report(PropName(Function() _reportPrintMenu.ReportId))), Nothing).ReportTypeId
 
               Dim customerActionList As New List(Of Integer)
-              customerActionList.Add(Customers.ActiveId(_customerNo))
+              customerActionList.Add(IXTETOR.Customers.ActiveId(_customerNo))
               Dim result As New frmPelviriaReportForm(customerActionList, CInt(report(PropName(Function() _reportPrintMenu.ReportId))), Nothing, CInt(report(PropName(Function() _reportPrintMenu.PrintQty))), False, False, _invoicePrinter, Nothing) With {.ReportType = _reportTypeId}
               result.Show()
 
