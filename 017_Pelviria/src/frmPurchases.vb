@@ -275,7 +275,7 @@ Public Class frmPurchases
             ' rebuilt headers below all read it back from the database.
             IXTETOR.Config.ListViews.UpdateColumnVisible(Globals.gCurrentUser.PelviriaUserId, CInt(DirectCast(sender, ToolStripMenuItem).Tag), DirectCast(sender, ToolStripMenuItem).Checked, Nothing)
             InitialiseListViewColumnSorter()
-            Columns = IXTETOR.Config.ListViews.ListColumns(Globals.gCurrentUser.PelviriaUserId, ListViewUserColumnsGroupId.UserSelectedColumns, Nothing)
+            Columns = IXTETOR.Config.ListViews.ListColumns(Globals.gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.PurchasesFormMainListView, Nothing)
             ListView1.Columns.Clear()
             ListView1.Items.Clear()
             CreateListViewColumns()
@@ -317,7 +317,7 @@ Public Class frmPurchases
             Else
                 newIndex = e.NewDisplayIndex
             End If
-            IXTETOR.Config.ListViews.UpdateColumnOrder(Globals.gCurrentUser.PelviriaUserId, ListViewUserColumnsGroupId.UserSelectedColumns,
+            IXTETOR.Config.ListViews.UpdateColumnOrder(Globals.gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.PurchasesFormMainListView,
                                       CInt(e.Header.Tag), newIndex, Nothing)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -614,7 +614,7 @@ Public Class frmPurchases
     Private Sub InitialiseListViewColumnSorter()
         lvwColumnSorter = New ListViewColumnSorter
 
-        Dim columns = IXTETOR.Config.ListViews.ListColumns(Globals.gCurrentUser.PelviriaUserId, ListViewUserColumnsGroupId.UserSelectedColumns, Nothing)
+        Dim columns = IXTETOR.Config.ListViews.ListColumns(Globals.gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.PurchasesFormMainListView, Nothing)
         For Each col In columns
             If col.ColumnVisible Then
                 lvwColumnSorter.ColumnTypes.Add(col.DataTypeName)
@@ -1500,7 +1500,7 @@ Public Class frmPurchases
             SetListViewHeight(ListView1, 22)
 
             Dim t1 = Task.Run(Sub() TaxName = IXTETOR.Config.Finance.RegionCurrencyTaxName)
-            Dim t2 = Task.Run(Sub() Columns = IXTETOR.Config.ListViews.ListColumns(Globals.gCurrentUser.PelviriaUserId, ListViewUserColumnsGroupId.UserSelectedColumns, Nothing))
+            Dim t2 = Task.Run(Sub() Columns = IXTETOR.Config.ListViews.ListColumns(Globals.gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.PurchasesFormMainListView, Nothing))
             Dim t3 = Task.Run(Sub() CancelledStatusId = IXTETOR.Config.SysDbPurchaseStatusCanceled)
 
             Me.tscbxSupplier.SelectedItem = "All Suppliers"
