@@ -16,6 +16,13 @@ Partial Public Class frmPelviriaReportDesigner
     Private PageHeight_mm As Double
     Private LeftMargin As Double
     Private RightMargin As Double
+    Private TopMargin As Double
+    Private BottomMargin As Double
+    Private IsLandscape As Boolean
+    ' Set while the code itself moves a tree's selection, so the select handlers skip that change.
+    Private _NodeCreated As Boolean
+    Private _ReportExplorerProgramSelect As Boolean
+    Private components As System.ComponentModel.IContainer
 
     ''' <summary>
     ''' Builds the field tree: a root for the current report type, then a "General" root, then one

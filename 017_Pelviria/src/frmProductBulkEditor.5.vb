@@ -460,7 +460,7 @@ Partial Public Class frmProductBulkEditor
     ''' </summary>
     Private Sub btnManufacturers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnManufacturers.Click
         Dim manId As Integer = 0
-        Dim manFrm As New frmManufacturers
+        Dim manFrm As New frmManufacturers(Unity.UnityContainerExtensions.Resolve(Of Pelviria.User.IPelviriaUser)(Pro.WPF.IoC.Container), Unity.UnityContainerExtensions.Resolve(Of Pelviria.MessageBus.IMessageBus)(Pro.WPF.IoC.Container))
         If ddlManufacturer.Items.Count > 0 Then
             manId = CInt(ddlManufacturer.SelectedValue)
             manFrm.ManufacturerId = manId

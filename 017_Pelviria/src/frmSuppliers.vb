@@ -176,7 +176,7 @@ Public Class frmSuppliers
     ''' A ListView row is at least as tall as its small images, so a 1-pixel-wide image list of the
     ''' given height sets the row height.
     ''' </summary>
-    Private Sub SetListViewHeight(listView As ListView, height As Integer)
+    Private Sub SetListViewHeight(listView As System.Windows.Forms.ListView, height As Integer)
         Dim list As New ImageList()
         list.ImageSize = New System.Drawing.Size(1, height)
         listView.SmallImageList = list

@@ -139,7 +139,7 @@ Public Class frmTasks
             Dim lvSubItem As ListViewItem.ListViewSubItem
             'construct datasource and databind to list
             Dim gTasks = IXTETOR.Tasks.List(Nothing, _TaskType, Nothing, _OurRef, _Active, Nothing)
-            Dim gTasksBound = gTasks.ToDataTable(Of IXTETOR.Tasks.TaskListViewData)()
+            Dim gTasksBound = ToDataTable(gTasks)
 
             Dim i = 0
             If gTasksBound IsNot Nothing Then

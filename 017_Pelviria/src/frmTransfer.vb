@@ -324,7 +324,7 @@ This change will apply to both the 'to' and 'from' account of the transfer.",
 
 
     Private Sub InitialisePaymentAccounts()
-        PaymentAccountsFrom = Accounts.List(True, Nothing)
+        PaymentAccountsFrom = Global.IXTETOR.Payments.Accounts.List(True, Nothing)
         ddlFromAccount.DataSource = PaymentAccountsFrom
         ddlFromAccount.DisplayMember = PropName(Of String)(Function() PaymentAccountsFrom(0).Description)
         ddlFromAccount.ValueMember = PropName(Of Integer)(Function() PaymentAccountsFrom(0).PaymentAccountId)
@@ -333,7 +333,7 @@ This change will apply to both the 'to' and 'from' account of the transfer.",
 
         ' This is a second list rather than the same one. Two combos bound to one data source
         ' share a currency manager, and picking an item in one would move the other.
-        PaymentAccountsTo = Accounts.List(True, Nothing)
+        PaymentAccountsTo = Global.IXTETOR.Payments.Accounts.List(True, Nothing)
         ddlToAccount.DataSource = PaymentAccountsTo
         ddlToAccount.DisplayMember = PropName(Of String)(Function() PaymentAccountsTo(0).Description)
         ddlToAccount.ValueMember = PropName(Of Integer)(Function() PaymentAccountsTo(0).PaymentAccountId)
