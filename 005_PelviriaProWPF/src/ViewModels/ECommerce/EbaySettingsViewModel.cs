@@ -37,7 +37,7 @@ namespace Pelviria.Pro.WPF.ViewModels.ECommerce
         /// Builds the view model for one inheritance level. The ids for the levels not in use may
         /// be null; GetConfig must run afterwards to load values and create the Ebay client.
         /// </summary>
-        public EbaySettingsViewModel(string username, string password, EntityTypes currentContextEntityType, int? categoryId, int? subcategoryId, int? productId)
+        public EbaySettingsViewModel(string username, string password, EntityTypes currentContextEntityType, int? categoryId = null, int? subcategoryId = null, int? productId = null)
         {
             Username = username;
             Password = password;
