@@ -69,7 +69,7 @@ Partial Public Class frmPelviriaReportDesigner
 			Me.ddlPrinter.Enabled = True
 			Me.lblDefaultPrinter.Enabled = True
 
-			Me.UsersWithPermission = ListActiveUserIds(Nothing)
+			Me.UsersWithPermission = Global.IXTETOR.Users.ListActiveUserIds(Nothing)
 
 		Catch ex As Exception
 			MessageBox.Show(ex.ToString)

@@ -110,7 +110,12 @@ Partial Public Class frmPelviriaReportDesigner
         End If
     End Sub
 
-    ''' <summary>
+        ''' <summary>The description the print permission of a paperwork is listed under.</summary>
+    Private Shared Function PermissionDescription(ByVal reportId As Integer) As String
+        Return "Print " & Global.IXTETOR.Paperwork.Description(reportId)
+    End Function
+
+''' <summary>
     ''' Order matters: make sure the permission exists, revoke it from everyone, then grant it to
     ''' each listed user. The list is therefore the complete set, and an empty list leaves no user
     ''' holding it.

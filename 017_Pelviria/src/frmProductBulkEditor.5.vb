@@ -63,7 +63,7 @@ Partial Public Class frmProductBulkEditor
         End If
 
         Try
-            If btnTradePrice.ImageIndex = Convert.ToInt32(ButtonImageStates.bisWarning) Then
+            If btnTradePrice.ImageIndex = Convert.ToInt32(ButtonImageStates.bisEdit) Then
                 'Make sure that the new price is < sqlmoney max value
                 Dim retailPriceValue As Double = CDbl(txtTradePrice.Text)
                 ' The conversion itself is the check and its result is discarded. An out-of-range
@@ -82,7 +82,7 @@ Partial Public Class frmProductBulkEditor
         End Try
 
         Try
-            If btnTradeIncVAT.ImageIndex = Convert.ToInt32(ButtonImageStates.bisWarning) Then
+            If btnTradeIncVAT.ImageIndex = Convert.ToInt32(ButtonImageStates.bisEdit) Then
                 'Make sure that the new price is < sqlmoney max value
                 Dim retailPriceIncVatValue As Double = CDbl(txtTradeIncVAT.Text)
                 Dim sqlRetailValidation As SqlTypes.SqlMoney = CType(retailPriceIncVatValue, SqlTypes.SqlMoney)
@@ -98,7 +98,7 @@ Partial Public Class frmProductBulkEditor
         End Try
 
         Try
-            If btnTradeMarkup.ImageIndex = Convert.ToInt32(ButtonImageStates.bisWarning) Then
+            If btnTradeMarkup.ImageIndex = Convert.ToInt32(ButtonImageStates.bisEdit) Then
                 Dim retailMarkupValue As Double = CDbl(txtTradeMarkup.Text)
                 Dim sqlRetailMarkupValidation As SqlTypes.SqlDouble = CType(retailMarkupValue, SqlTypes.SqlDouble)
             End If
@@ -113,7 +113,7 @@ Partial Public Class frmProductBulkEditor
         End Try
 
         Try
-            If btnTradeMargin.ImageIndex = Convert.ToInt32(ButtonImageStates.bisWarning) Then
+            If btnTradeMargin.ImageIndex = Convert.ToInt32(ButtonImageStates.bisEdit) Then
                 Dim retailMarginValue As Double = CDbl(txtTradeMargin.Text)
                 Dim sqlRetailMarginValidation As SqlTypes.SqlDouble = CType(retailMarginValue, SqlTypes.SqlDouble)
                 ' Margins of 100 or more are rejected because the price formula divides by 100
@@ -342,7 +342,7 @@ Partial Public Class frmProductBulkEditor
         End If
 
         Try
-            If btnRetailPrice.ImageIndex = Convert.ToInt32(ButtonImageStates.bisWarning) Then
+            If btnRetailPrice.ImageIndex = Convert.ToInt32(ButtonImageStates.bisEdit) Then
                 'Make sure that the new price is < sqlmoney max value
                 Dim retailPriceValue As Double = CDbl(txtRetailPrice.Text)
                 Dim sqlRetailValidation As SqlTypes.SqlMoney = CType(retailPriceValue, SqlTypes.SqlMoney)
@@ -358,7 +358,7 @@ Partial Public Class frmProductBulkEditor
         End Try
 
         Try
-            If btnRetailIncVAT.ImageIndex = Convert.ToInt32(ButtonImageStates.bisWarning) Then
+            If btnRetailIncVAT.ImageIndex = Convert.ToInt32(ButtonImageStates.bisEdit) Then
                 'Make sure that the new price is < sqlmoney max value
                 Dim retailPriceIncVatValue As Double = CDbl(txtRetailIncVAT.Text)
                 Dim sqlRetailValidation As SqlTypes.SqlMoney = CType(retailPriceIncVatValue, SqlTypes.SqlMoney)
@@ -374,7 +374,7 @@ Partial Public Class frmProductBulkEditor
         End Try
 
         Try
-            If btnRetailMarkup.ImageIndex = Convert.ToInt32(ButtonImageStates.bisWarning) Then
+            If btnRetailMarkup.ImageIndex = Convert.ToInt32(ButtonImageStates.bisEdit) Then
                 Dim retailMarkupValue As Double = CDbl(txtRetailMarkup.Text)
                 Dim sqlRetailMarkupValidation As SqlTypes.SqlDouble = CType(retailMarkupValue, SqlTypes.SqlDouble)
             End If
@@ -389,7 +389,7 @@ Partial Public Class frmProductBulkEditor
         End Try
 
         Try
-            If btnRetailMargin.ImageIndex = Convert.ToInt32(ButtonImageStates.bisWarning) Then
+            If btnRetailMargin.ImageIndex = Convert.ToInt32(ButtonImageStates.bisEdit) Then
                 Dim retailMarginValue As Double = CDbl(txtRetailMargin.Text)
                 Dim sqlRetailMarginValidation As SqlTypes.SqlDouble = CType(retailMarginValue, SqlTypes.SqlDouble)
                 If sqlRetailMarginValidation >= 100 Then

@@ -127,8 +127,7 @@ Public Class frmSuppliers
 
         If My.Settings.frmMainWindowSettingsSavedForFirstTime = True Then
             Dim sizer As New WPF.Framework.Views.WinFormsWindowSizer
-            Dim currentWindowPlacement As WPF.Framework.Views.WINDOWPLACEMENT
-            currentWindowPlacement = sizer.Restore(Me, My.Settings.SuppliersViewSize, My.Settings.SuppliersViewLocation, My.Settings.SuppliersViewState)
+            sizer.Restore(Me, My.Settings.SuppliersViewSize, My.Settings.SuppliersViewLocation, My.Settings.SuppliersViewState)
         End If
 
         pnCustomerNotes.Width = My.Settings.SuppliersViewNotesPaneWidth
