@@ -482,7 +482,7 @@ Partial Public Class frmStock
 
         If ProductReportView Is Nothing Then
             ProductHistoryViewFactory = IoC.Container.Resolve(Of IViewFactory)()
-            ProductReportView = ProductHistoryViewFactory.CreateProductSalesReportView(0, Views.Window)
+            ProductReportView = ProductHistoryViewFactory.CreateProductSalesReportView(0, Views.Product)
             ProductHistoryElementHost.Child = ProductReportView
         End If
 
@@ -504,7 +504,7 @@ Partial Public Class frmStock
 
         If PurchaseReportView Is Nothing Then
             ViewFactory = IoC.Container.Resolve(Of IViewFactory)()
-            PurchaseReportView = ViewFactory.CreatePurchasesReportView(0, Views.Window)
+            PurchaseReportView = ViewFactory.CreatePurchasesReportView(0, Views.ProductPurchases)
             PurchaseHistoryElementHost.Child = PurchaseReportView
         End If
 

@@ -286,7 +286,7 @@ Public Class frmSupplierDetails
         ' on every entry so the view follows the current supplier number.
         If ProductReportView Is Nothing Then
             Dim VF As IViewFactory = IoC.Container.Resolve(Of IViewFactory)()
-            ProductReportView = VF.CreateProductSalesReportView(0, Views.CustomerOrders)
+            ProductReportView = VF.CreateProductSalesReportView(0, Views.Supplier)
             Me.ProductHistoryElementHost.Child = ProductReportView
         End If
         ' A supplier that has not been saved has number 0 here.
@@ -334,7 +334,7 @@ Public Class frmSupplierDetails
     Private Sub tpPurchaseHistory_Enter(sender As Object, e As EventArgs) Handles tpPurchaseHistory.Enter
         If PurchasesReportView Is Nothing Then
             Dim VF As IViewFactory = IoC.Container.Resolve(Of IViewFactory)()
-            PurchasesReportView = VF.CreatePurchasesReportView(0, Views.CustomerOrders)
+            PurchasesReportView = VF.CreatePurchasesReportView(0, Views.Supplier)
             Me.PurchaseHistoryElementHost.Child = PurchasesReportView
         End If
         PurchasesReportView.PublicViewModel.SetPrivateKey(Me.SupplierNo)
