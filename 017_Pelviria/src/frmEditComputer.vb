@@ -141,7 +141,7 @@ Public Class frmEditComputer
 
             ' An edited computer that is a till but has never been cashed up gets the current time
             ' as its starting point.
-            If Computer.IsTill And IsNull(Computer.TillLastCashedUpDate) And CreateReason = CreateReasons.crEdit Then
+            If Computer.IsTill And Global.IXTETOR.Helpers.IsNull(Computer.TillLastCashedUpDate) And CreateReason = CreateReasons.crEdit Then
                 Computer.TillLastCashedUpDate = Now()
             End If
 
@@ -228,7 +228,7 @@ Public Class frmEditComputer
 
             ' This runs for non-tills too, so a computer promoted later already has a float
             ' source.
-            If IsNull(Computer.TillFloatAccountId) Then
+            If Global.IXTETOR.Helpers.IsNull(Computer.TillFloatAccountId) Then
                 Computer.TillFloatAccountId = IXTETOR.Config.EPOS.DefaultSourceAccountFloat
             End If
 

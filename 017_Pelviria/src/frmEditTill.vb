@@ -202,13 +202,13 @@ Public Class frmEditTill
 
     Private Sub SetupTillPaymentAccountRouting(ComputerId As Integer)
         Try
-            Dim Cash As New db.TillPaymentAccountRouting With {.TillComputerId = ComputerId, .PaymentMethodTypeId = POS.PaymentMethodTypes.Cash, .DestPaymentAccountId = ddlCashAccount.SelectedValue}
+            Dim Cash As New db.TillPaymentAccountRouting With {.TillComputerId = ComputerId, .PaymentMethodTypeId = Global.IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCash, .DestPaymentAccountId = ddlCashAccount.SelectedValue}
             Finance.Accounts.Routing.Add(Cash)
-            Dim Cheque As New db.TillPaymentAccountRouting With {.TillComputerId = ComputerId, .PaymentMethodTypeId = POS.PaymentMethodTypes.Cheque, .DestPaymentAccountId = ddlChequeAccount.SelectedValue}
+            Dim Cheque As New db.TillPaymentAccountRouting With {.TillComputerId = ComputerId, .PaymentMethodTypeId = Global.IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCheque, .DestPaymentAccountId = ddlChequeAccount.SelectedValue}
             Finance.Accounts.Routing.Add(Cheque)
-            Dim Card As New db.TillPaymentAccountRouting With {.TillComputerId = ComputerId, .PaymentMethodTypeId = POS.PaymentMethodTypes.Card, .DestPaymentAccountId = ddlCardAccount.SelectedValue}
+            Dim Card As New db.TillPaymentAccountRouting With {.TillComputerId = ComputerId, .PaymentMethodTypeId = Global.IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCard, .DestPaymentAccountId = ddlCardAccount.SelectedValue}
             Finance.Accounts.Routing.Add(Card)
-            Dim Other As New db.TillPaymentAccountRouting With {.TillComputerId = ComputerId, .PaymentMethodTypeId = POS.PaymentMethodTypes.Other, .DestPaymentAccountId = ddlOtherAccount.SelectedValue}
+            Dim Other As New db.TillPaymentAccountRouting With {.TillComputerId = ComputerId, .PaymentMethodTypeId = Global.IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtOther, .DestPaymentAccountId = ddlOtherAccount.SelectedValue}
             Finance.Accounts.Routing.Add(Other)
         Catch ex As Exception
             Throw

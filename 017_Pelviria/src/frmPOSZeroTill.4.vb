@@ -280,13 +280,13 @@ Partial Public Class frmPOSZeroTill
             Dim paymentTypeId = IXTETOR.Payments.Methods.Types.PaymentMethodType(CInt(row.Item(IXTETOR.Helpers.PropName(Function() Payments(0).PaymentMethodId))), Nothing)
             ' Payments whose method type is none of these four are not listed anywhere.
             Select Case paymentTypeId
-                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.Cash
+                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCash
                     AddItemToListBox(lvCash, row)
-                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.Cheque
+                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCheque
                     AddItemToListBox(lvCheques, row)
-                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.Card
+                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCard
                     AddItemToListBox(lvCards, row)
-                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.Other
+                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtOther
                     AddItemToListBox(lvOther, row)
             End Select
 
@@ -316,13 +316,13 @@ Partial Public Class frmPOSZeroTill
         For Each summaryItem In totals
             Dim paymentMethodTypeId = summaryItem.PaymentMethodTypeId
             Select Case paymentMethodTypeId
-                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.Cash
+                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCash
                     _ExpectedCash += summaryItem.Takings
-                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.Cheque
+                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCheque
                     _ExpectedCheque = summaryItem.Takings
-                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.Card
+                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtCard
                     _ExpectedCard = summaryItem.Takings
-                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.Other
+                Case IXTETOR.Payments.Methods.Types.PaymentMethodTypes.pmtOther
                     _ExpectedOther = summaryItem.Takings
             End Select
         Next

@@ -369,10 +369,10 @@ Partial Public Class frmPOSZeroTill
         ' MoneyIn and MoneyOut are added, with nulls counted as 0. For example, MoneyIn 12.50 and
         ' a null MoneyOut show as "12.50".
         Dim Amount As Decimal = 0
-        If IsNull(dr(PropName(Of Decimal)(Function() Payments(0).MoneyIn))) = False Then
+        If Global.IXTETOR.Helpers.IsNull(dr(PropName(Of Decimal)(Function() Payments(0).MoneyIn))) = False Then
             Amount += dr(PropName(Of Decimal)(Function() Payments(0).MoneyIn))
         End If
-        If IsNull(dr(PropName(Of Decimal)(Function() Payments(0).MoneyOut))) = False Then
+        If Global.IXTETOR.Helpers.IsNull(dr(PropName(Of Decimal)(Function() Payments(0).MoneyOut))) = False Then
             Amount += dr(PropName(Of Decimal)(Function() Payments(0).MoneyOut))
         End If
         itm.SubItems.Add(Format(Amount, "0.00"))

@@ -61,7 +61,7 @@ Public Class frmPostcodeLookup
 
             ' GetExceptionMessageAsEnum returns Nothing when the detail is empty or is not a
             ' member name. CInt(Nothing) is 0, so that case becomes the enum value 0.
-            Dim _exMessage As wsPostcodeLookup.ExceptionMessages = CType(CInt(GetExceptionMessageAsEnum(ex, GetType(wsPostcodeLookup.ExceptionMessages))), wsPostcodeLookup.ExceptionMessages)
+            Dim _exMessage As wsPostcodeLookup.ExceptionMessages = CType(Convert.ToInt32(GetExceptionMessageAsEnum(ex, GetType(wsPostcodeLookup.ExceptionMessages))), wsPostcodeLookup.ExceptionMessages)
 
             Dim _message As String = String.Empty
 
