@@ -427,7 +427,7 @@ Public Class frmBulkInvoicing
                             orderNos = New List(Of Integer)
                             orderNos.Add(orderNo)
 
-                            Dim printDlg As New frmPelviriaReportForm(orderNos, CInt(Report(PropName(Function() _ReportPrintMenu.ReportId))), CInt(Report(PropName(Function() _ReportPrintMenu.PrintQty))), False, False, Nothing, _DocumentForm)
+                            Dim printDlg As New frmPelviriaReportForm(orderNos, CInt(Report(PropName(Function() _ReportPrintMenu.ReportId))), Nothing, CInt(Report(PropName(Function() _ReportPrintMenu.PrintQty))), False, False, Nothing, _DocumentForm)
                             printDlg.SaveReportToPDFForBulkInvoicer()
 
                             If cbAutoInvoiced.Checked Then
@@ -490,7 +490,7 @@ Public Class frmBulkInvoicing
 
                             Dim repId As Integer = IXTETOR.Paperwork.Report(CInt(report(PropName(Function() _ReportPrintMenu.ReportId))), Nothing).ReportTypeId
 
-                            Dim printDlg As New frmPelviriaReportForm(orderNos, CInt(report(PropName(Function() _ReportPrintMenu.ReportId))), CInt(report(PropName(Function() _ReportPrintMenu.PrintQty))), False, False, Nothing, _DocumentForm)
+                            Dim printDlg As New frmPelviriaReportForm(orderNos, CInt(report(PropName(Function() _ReportPrintMenu.ReportId))), Nothing, CInt(report(PropName(Function() _ReportPrintMenu.PrintQty))), False, False, Nothing, _DocumentForm)
                             printDlg.ReportType = repId
                             printDlg.AttachReportViaOutlookForBulkInvoicer(dgvr.Cells("OrderNo").Value)
                             If cbAutoInvoiced.Checked Then
@@ -544,7 +544,7 @@ Public Class frmBulkInvoicing
                                 infos.Add(IXTETOR.Orders.CustomerId(orderNo, Nothing))
                             End If
 
-                            Dim printDlg As New frmPelviriaReportForm(infos, CInt(report(PropName(Function() _ReportPrintMenu.ReportId))), CInt(report(PropName(Function() _ReportPrintMenu.PrintQty))), False, False, _InvoicePrinter, Nothing)
+                            Dim printDlg As New frmPelviriaReportForm(infos, CInt(report(PropName(Function() _ReportPrintMenu.ReportId))), Nothing, CInt(report(PropName(Function() _ReportPrintMenu.PrintQty))), False, False, _InvoicePrinter, Nothing)
                             printDlg.ReportType = reporttype
                             printDlg.Show()
 

@@ -376,7 +376,7 @@ Partial Public Class frmProductBulkEditor
     End Sub
 
     Private Sub ddlLocation_KeyUp(sender As Object, e As KeyEventArgs) Handles ddlLocation.KeyUp
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = System.Windows.Forms.Keys.Enter Then
             AddNewLocation()
         End If
     End Sub

@@ -313,7 +313,7 @@ Partial Public Class frmStock
             Try
                 ' History is written only after Rename returns. An exception from either call is
                 ' reported as a duplicate name.
-                Categories.Rename(CInt(e.Node.Tag), e.Label)
+                Global.IXTETOR.Products.Categories.Rename(CInt(e.Node.Tag), e.Label)
                 IXTETOR.History.ProductEvent(gCurrentUser.PelviriaUserId, "Renamed product category to '" & e.Label & "'", Global.IXTETOR.History.HistoryEventType.htInformation, CType(tvItemTypes.SelectedNode.Tag, Integer?))
             Catch ex As Exception
                 e.CancelEdit = True

@@ -163,7 +163,7 @@ Public Class frmTasks
                         lvSubItem.Font = lvItem.Font
                     End If
                     ' Backup rows show "N/A" instead of their ref.
-                    If lRow.Item(Globals.PropName(Function() gTasks(0).TaskTypeId)) = IXTETOR.Tasks.TaskTypeLookup.Backups Then
+                    If lRow.Item(Globals.PropName(Function() gTasks(0).TaskTypeId)) = IXTETOR.Tasks.TaskTypeLookup.Backup Then
                         lvSubItem = lvItem.SubItems.Add("N/A")
                     Else
                         lvSubItem = lvItem.SubItems.Add(lRow.Item(Globals.PropName(Function() gTasks(0).OurRef)))
