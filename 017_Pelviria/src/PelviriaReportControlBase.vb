@@ -1028,7 +1028,7 @@ Public MustInherit Class PelviriaReportControlBase
         Dim pen As Pen
         pen = New Pen(RESIZE_BORDER_PEN_COLOUR)
         pen.DashStyle = Drawing2D.DashStyle.Dot
-        g.DrawRectangle(pen, HALF_HANDLE_SIZE - 1, HALF_HANDLE_SIZE - 1, Me.Width - CInt(HALF_HANDLE_SIZE + 1) - 1, Me.Height - CInt(HALF_HANDLE_SIZE + 1) - 1)
+        g.DrawRectangle(pen, CSng(HALF_HANDLE_SIZE - 1), CSng(HALF_HANDLE_SIZE - 1), Me.Width - CInt(HALF_HANDLE_SIZE + 1) - 1, Me.Height - CInt(HALF_HANDLE_SIZE + 1) - 1)
 
         ' Resize Handles (Shared)
         g.FillRectangle(RESIZE_HANDLE_FILL_COLOUR, 0, 0, RESIZE_HANDLE_SIZE, RESIZE_HANDLE_SIZE)

@@ -109,7 +109,7 @@ Public Class PrintPage
             ' Type 2 sections are created in reverse DatabaseSections order.
             For s = Report.DatabaseSections.Count - 1 To 0 Step -1
                 If Report.DatabaseSections.Item(s).ReportSectionTypeId = 2 Then
-                    Call New PrintSection(Report.DatabaseSections.Item(s), PrintPage, 0, Report.PrimaryKey)
+                    Dim section As New PrintSection(Report.DatabaseSections.Item(s), PrintPage, 0, Report.PrimaryKey)
                 End If
             Next
         Catch Overflow As TooManyPrintPagesException
@@ -129,7 +129,7 @@ Public Class PrintPage
             ' Unlike the headers, type 5 sections are created in forward order.
             For Each FileSection As IXTETOR.db.ReportSection In Report.DatabaseSections
                 If FileSection.ReportSectionTypeId = 5 Then
-                    Call New PrintSection(FileSection, PrintPage, 0, Report.PrimaryKey)
+                    Dim section As New PrintSection(FileSection, PrintPage, 0, Report.PrimaryKey)
                 End If
             Next
         Catch Overflow As TooManyPrintPagesException

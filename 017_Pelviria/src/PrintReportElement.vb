@@ -140,10 +140,10 @@ Public Class PrintReportElement
 			Dim Result As Object = String.Empty
 
 			' Labels return before the final assignment, so their stored Text is kept.
-			If CInt(Info("ReportElementTypeId")) = Reports.RepElementType.LABEL Then
+			If CInt(Info("ReportElementTypeId")) = IXTETOR.Paperwork.ReportElementTypes.TextBox Then
 				' This block only applies to label report elements. The above text Formula setting applies to any text property
 				Return
-			ElseIf CInt(Info("ReportElementTypeId")) = Reports.RepElementType.DATABOUND Then
+			ElseIf CInt(Info("ReportElementTypeId")) = IXTETOR.Paperwork.ReportElementTypes.MergeField Then
 				' If the merge Field Name contains "General." is referencing some data other than value - returning data marker or record merge field.
 				If Info("MergeFieldName").ToLower.Contains("general.") Then
 					' These cases match case-sensitively, so a name differing only in case leaves

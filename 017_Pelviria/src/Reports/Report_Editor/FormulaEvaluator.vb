@@ -208,7 +208,7 @@ Namespace Reports.Report_Editor
             End Try
         End Function
 
-        Private Function ReplaceMergeField(ByVal formula As String, ByVal mergeFieldValue As Object, dr As MergeFields.PaperworkMergeField) As String
+        Private Function ReplaceMergeField(ByVal formula As String, ByVal mergeFieldValue As Object, dr As IXTETOR.db.ReportMergeField) As String
 
             Select Case dr.DataTypeId
                 Case IXTETOR.Paperwork.DataTypes.Text
@@ -263,7 +263,7 @@ Namespace Reports.Report_Editor
 
             ' The formula's value is the completion value of its last statement, converted to
             ' text.
-            Return engine.Evaluate(formula, Nothing).ToString
+            Return engine.Execute(formula).GetCompletionValue().ToString
         End Function
 
         Public Shared Sub ConfigureOptions(ByVal opts As Jint.Options)
