@@ -323,7 +323,7 @@ Partial Public Class frmImportProducts
             End If
 
             If IXTETOR.Helpers.IsDBNull(dr.Subcategory) OrElse dr.Subcategory = String.Empty Then
-                If Categories.Exists(dr.Category, Nothing) Then
+                If Global.IXTETOR.Products.Categories.Exists(dr.Category, Nothing) Then
                     If IXTETOR.Helpers.IsDBNull(dr.Subcategory) OrElse dr.Subcategory = String.Empty Then
                         ' A category chosen in the UI takes the subcategory chosen in the UI. A
                         ' category from Pelviria_Import takes that category's default subcategory,
@@ -333,11 +333,11 @@ Partial Public Class frmImportProducts
                             dr.Subcategory = ddlSubcategory.Text
                             dr.SubcategorySource = CommonDataSources.Roll_Spreadsheet_UI
                         ElseIf CDbl(dr.CategorySource) = CommonDataSources.Pelviria_Import Then
-                            Dim ResultSubcatId As Integer = DefaultSubCategory(Categories.Id(dr.Category, Nothing), Nothing)
+                            Dim ResultSubcatId As Integer = DefaultSubCategory(Global.IXTETOR.Products.Categories.Id(dr.Category, Nothing), Nothing)
                             If ResultSubcatId = 0 Then
                                 dr.Subcategory = dr.Category
                             Else
-                                dr.Subcategory = Subcategory(ResultSubcatId, Nothing).Description
+                                dr.Subcategory = Global.IXTETOR.Products.Categories.Subcategories.Subcategory(ResultSubcatId, Nothing).Description
                             End If
                             dr.SubcategorySource = CommonDataSources.Roll_Spreadsheet_UI
                         End If
@@ -354,15 +354,15 @@ Partial Public Class frmImportProducts
                     Dim CategoryId As Integer = 0
                     Dim SubcategoryId As Integer = 0
                     If Not String.IsNullOrEmpty(dr.Category) Then
-                        CategoryId = Categories.Id(dr.Category, Nothing)
-                        SubcategoryId = IIf(CategoryId > 0, Subcategories.Id(dr.Subcategory, CategoryId, Nothing), 0)
+                        CategoryId = Global.IXTETOR.Products.Categories.Id(dr.Category, Nothing)
+                        SubcategoryId = IIf(CategoryId > 0, Global.IXTETOR.Products.Categories.Subcategories.Id(dr.Subcategory, CategoryId, Nothing), 0)
                     End If
 
                     ' A subcategory default margin is used whenever the subcategory is found, even
                     ' if that default is zero. The importer's default margin applies only when no
                     ' subcategory id is found.
                     If SubcategoryId > 0 Then
-                        Dim DefaultSubcatTradeMargin As Double = Subcategories.DefaultTradeMargin(SubcategoryId, Nothing)
+                        Dim DefaultSubcatTradeMargin As Double = Global.IXTETOR.Products.Categories.Subcategories.DefaultTradeMargin(SubcategoryId, Nothing)
                         dr.TradeMargin = New Decimal(DefaultSubcatTradeMargin)
                         dr.TradeMarginSource = CommonDataSources.Roll_Spreadsheet_UI
                     Else
@@ -380,14 +380,14 @@ Partial Public Class frmImportProducts
                     Dim CategoryId As Integer = 0
                     Dim SubcategoryId As Integer = 0
                     If Not String.IsNullOrEmpty(dr.Category) Then
-                        CategoryId = Categories.Id(dr.Category, Nothing)
-                        SubcategoryId = IIf(CategoryId > 0, Subcategories.Id(dr.Subcategory, CategoryId, Nothing), 0)
+                        CategoryId = Global.IXTETOR.Products.Categories.Id(dr.Category, Nothing)
+                        SubcategoryId = IIf(CategoryId > 0, Global.IXTETOR.Products.Categories.Subcategories.Id(dr.Subcategory, CategoryId, Nothing), 0)
                     End If
 
                     ' Same precedence as the trade margin: a found subcategory's default wins over
                     ' the importer setting.
                     If SubcategoryId > 0 Then
-                        Dim DefaultSubcatRetailMargin As Double = Subcategories.DefaultRetailMargin(SubcategoryId, Nothing)
+                        Dim DefaultSubcatRetailMargin As Double = Global.IXTETOR.Products.Categories.Subcategories.DefaultRetailMargin(SubcategoryId, Nothing)
                         dr.RetailMargin = New Decimal(DefaultSubcatRetailMargin)
                         dr.RetailMarginSource = CommonDataSources.Roll_Spreadsheet_UI
                     Else

@@ -1004,7 +1004,7 @@ Partial Public Class frmImportProducts
                 ' Condition has no auto-import option, so a non-blank condition must always match
                 ' an existing one.
                 If Not String.IsNullOrEmpty(Value) Then
-                    Dim ConditionId = Conditions.Id(Value, Nothing)
+                    Dim ConditionId = Global.IXTETOR.Products.Conditions.Id(Value, Nothing)
                     If ConditionId = 0 Then
                         RowValidationResult = RowValidationResults.rvrDataError
                         dr.ConditionSource = DefinitionSource.dsUserSet

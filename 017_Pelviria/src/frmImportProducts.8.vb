@@ -91,7 +91,7 @@ Partial Public Class frmImportProducts
     ''' <remarks></remarks>
     Private Function GetMappingName(OriginalColumnIndex As Integer) As String
 
-        Dim drProductImportMapping As ProductImportMapping
+        Dim drProductImportMapping As IXTETOR.db.ProductImportMapping
 
         ' Any exception here returns String.Empty, the same result as an unmapped column.
         Try
@@ -339,14 +339,14 @@ Partial Public Class frmImportProducts
             Next
 
             If ImportMapping Is Nothing Then
-                ImportMapping = New List(Of ProductImportMapping)
+                ImportMapping = New List(Of IXTETOR.db.ProductImportMapping)
             End If
 
             ' The same list instance is cleared and refilled, so the grid binds to one list that
             ' holds only this file's columns.
             ImportMapping.Clear()
 
-            Dim SavedImportMapping As List(Of ProductImportMapping) = Nothing
+            Dim SavedImportMapping As List(Of IXTETOR.db.ProductImportMapping) = Nothing
 
             'try to create mappings from previous mappings
             If ddlImportSettings.SelectedValue > 0 Then
@@ -355,9 +355,9 @@ Partial Public Class frmImportProducts
 
             For intCol = 0 To num_cols
 
-                Dim newMapping As New ProductImportMapping()
+                Dim newMapping As New IXTETOR.db.ProductImportMapping()
 
-                Dim previousMapping As ProductImportMapping = Nothing
+                Dim previousMapping As IXTETOR.db.ProductImportMapping = Nothing
                 If SavedImportMapping IsNot Nothing Then
                     previousMapping = SavedImportMapping.FirstOrDefault(Function(x) x.PelviriaColumnName = GetMappingName(intCol))
                 End If
