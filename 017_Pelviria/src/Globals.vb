@@ -686,7 +686,7 @@ Public Module Globals
                       ByVal caption As String, _
                       ByVal buttons As System.Windows.Forms.MessageBoxButtons, _
                       ByVal icon As System.Windows.Forms.MessageBoxIcon, _
-                      ByVal DialogueId As String, _
+                      Optional ByVal DialogueId As String = "", _
                       Optional ByVal AllowDontShowAgain As Boolean = False, _
                       Optional ByVal AllowPrintText As Boolean = False, _
                       Optional ByVal HidementWarningMessage As String = "", _

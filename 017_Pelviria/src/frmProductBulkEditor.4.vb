@@ -14,7 +14,7 @@ Partial Public Class frmProductBulkEditor
         ' MyProductList(0) is read below, so _ProductList must hold at least one SKU. Each SKU is
         ' loaded through the same tracking context.
         Dim MyProductList As List(Of Product) = (From ProductSKU As Integer In _ProductList
-                                        Select GetProduct(ProductSKU, PelviriaDBO)).ToList
+                                        Select Global.IXTETOR.Products.Product(ProductSKU, PelviriaDBO)).ToList
 
         Dim DescriptionDifferent As Boolean = False
         Dim ManufacturerDifferent As Boolean = False

@@ -23,6 +23,11 @@ Partial Public Class frmStockEdit
 
     End Function
 
+    ''' <summary>Loads the VAT rates, as listed for choosing, into Tax (run off the UI thread).</summary>
+    Private Sub GetTax()
+        Tax = IXTETOR.Tax.FormattedList(Nothing)
+    End Sub
+
 #End Region
 
 #Region "Manufacturers"
