@@ -26,6 +26,10 @@ namespace RenvaTra
         public string HttpPassword { get; set; }
         public string PrivateKey { get; set; }
         public int? SubscriptionTypeId { get; set; }
+        /// <summary>
+        /// Off: a failed item waits until it is retried by hand (its retry count reset).
+        /// </summary>
+        public bool AutoRetryEnabled { get; set; }
 
         /// <summary>
         /// Items and linked entity names both start empty in the constructor.

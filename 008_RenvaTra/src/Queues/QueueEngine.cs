@@ -65,7 +65,7 @@ namespace RenvaTra.Queues
             }
         }
 
-        /// <summary>Sends the items that are due, oldest first; a sent item is removed, a failed one waits RetryDelaySeconds per try made.</summary>
+        /// <summary>Sends the items that are due, oldest first; a sent item is removed, a failed one waits RetryDelaySeconds per try made, or, without auto retry, until retried by hand.</summary>
         private void ProcessQueues()
         {
             if (Interlocked.Exchange(ref Sending, 1) == 1)
@@ -77,7 +77,7 @@ namespace RenvaTra.Queues
                     foreach (var queue in db.EcommerceQueues.Where(q => q.Enabled).ToList())
                     {
                         var items = queue.EcommerceQueueItems.OrderBy(i => i.DateAdded).ThenBy(i => i.Id).ToList();
-                        foreach (var item in items.Where(i => i.DateAdded.AddSeconds((double)queue.RetryDelaySeconds * i.RetryCount) <= DateTime.Now))
+                        foreach (var item in items.Where(i => (i.RetryCount == 0 || queue.AutoRetryEnabled) && i.DateAdded.AddSeconds((double)queue.RetryDelaySeconds * i.RetryCount) <= DateTime.Now))
                         {
                             if (queue.DelaySendMilliseconds > 0)
                                 Thread.Sleep(queue.DelaySendMilliseconds);

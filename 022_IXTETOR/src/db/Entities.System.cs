@@ -240,6 +240,7 @@ namespace IXTETOR.db
         public string HttpPassword { get; set; }
         public string PrivateKey { get; set; }
         public int? SubscriptionTypeId { get; set; }
+        public bool AutoRetryEnabled { get; set; }
         public Collection<EcommerceQueueItem> EcommerceQueueItems { get; set; } = new Collection<EcommerceQueueItem>();
         public Collection<EcommerceEntityName> EcommerceEntityNames { get; set; } = new Collection<EcommerceEntityName>();
     }

@@ -161,7 +161,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             catch (Exception ex)
             {
                 MessageBox.Show(
-                    "Error Creating Channel" + Environment.NewLine + Environment.NewLine + ex.Message,
+                    "Error Creating Channel" + System.Environment.NewLine + System.Environment.NewLine + ex.Message,
                     "Error Adding Channel", MessageBoxButton.OK, MessageBoxImage.Error);
 
                 Trace.TraceError("frmECommerceManager.btnNew_Click: EXCEPTION: " + Exceptions.ToString(ex));
@@ -214,7 +214,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             {
                 // Unlike the other handlers, this shows the full exception text rather than only
                 // the message.
-                MessageBox.Show("Error Editing ECommerce Channel." + Environment.NewLine + Environment.NewLine + Exceptions.ToString(ex),
+                MessageBox.Show("Error Editing ECommerce Channel." + System.Environment.NewLine + System.Environment.NewLine + Exceptions.ToString(ex),
                     "Error Editing Channel", MessageBoxButton.OK, MessageBoxImage.Error);
 
                 Trace.TraceError("frmECommerceManager.btnEdit_Click: EXCEPTION: " + Exceptions.ToString(ex));
@@ -252,7 +252,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             catch (Exception ex)
             {
                 MessageBox.Show(
-                    "Error Deleting Channel" + Environment.NewLine + Environment.NewLine + ex.Message,
+                    "Error Deleting Channel" + System.Environment.NewLine + System.Environment.NewLine + ex.Message,
                     "Error Deleting Channel", MessageBoxButton.OK, MessageBoxImage.Error);
 
                 Trace.TraceError("frmECommerceManager.btnDelete_Click: EXCEPTION: " + Exceptions.ToString(ex));
@@ -281,7 +281,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             }
             catch (Exception ex)
             {
-                MessageBox.Show("Error Resuming Channel" + Environment.NewLine + Environment.NewLine + ex.Message,
+                MessageBox.Show("Error Resuming Channel" + System.Environment.NewLine + System.Environment.NewLine + ex.Message,
                     "Error Resuming Channel", MessageBoxButton.OK, MessageBoxImage.Error);
 
                 Trace.TraceError("frmECommerceManager.btnResume_Click: EXCEPTION: " + Exceptions.ToString(ex));
@@ -307,7 +307,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             }
             catch (Exception ex)
             {
-                MessageBox.Show("Error Pausing Channel" + Environment.NewLine + Environment.NewLine + ex.Message,
+                MessageBox.Show("Error Pausing Channel" + System.Environment.NewLine + System.Environment.NewLine + ex.Message,
                     "Error Pausing Channel", MessageBoxButton.OK, MessageBoxImage.Error);
 
                 Trace.TraceError("frmECommerceManager.btnPause_Click: EXCEPTION: " + Exceptions.ToString(ex));
@@ -340,7 +340,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             }
             catch (Exception ex)
             {
-                MessageBox.Show("Error Purging Channel" + Environment.NewLine + Environment.NewLine + ex.Message,
+                MessageBox.Show("Error Purging Channel" + System.Environment.NewLine + System.Environment.NewLine + ex.Message,
                     "Error Purging Channel", MessageBoxButton.OK, MessageBoxImage.Error);
 
                 Trace.TraceError("frmECommerceManager.btnPurge_Click: EXCEPTION: " + Exceptions.ToString(ex));
@@ -367,7 +367,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             }
             catch (Exception ex)
             {
-                MessageBox.Show("Error Viewing Channel" + Environment.NewLine + Environment.NewLine + ex.Message,
+                MessageBox.Show("Error Viewing Channel" + System.Environment.NewLine + System.Environment.NewLine + ex.Message,
                     "Error Viewing Channel", MessageBoxButton.OK, MessageBoxImage.Error);
 
                 Trace.TraceError("frmECommerceManager.btnView_Click: EXCEPTION: " + Exceptions.ToString(ex));
@@ -394,7 +394,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             }
             catch (Exception ex)
             {
-                MessageBox.Show("Error Refreshing Channel" + Environment.NewLine + Environment.NewLine + ex.Message,
+                MessageBox.Show("Error Refreshing Channel" + System.Environment.NewLine + System.Environment.NewLine + ex.Message,
                     "Error Refreshing Channel", MessageBoxButton.OK, MessageBoxImage.Error);
 
                 Trace.TraceError("frmECommerceManager.btnRefresh_Click: EXCEPTION: " + Exceptions.ToString(ex));

@@ -59,7 +59,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
 
             Height = 471;
 
-            CreateReason = QueueId == 0 ? FormCreateReasons.New : FormCreateReasons.Update;
+            CreateReason = QueueId == 0 ? FormCreateReasons.New : FormCreateReasons.Edit;
 
             this.QueueId = QueueId;
 
@@ -85,7 +85,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             txtConfirmPrivateKey.Password = txtPrivateKey.Password;
 
             tiEbay.Visibility = Visibility.Collapsed;
-            if ((int)(ddlChannelType.SelectedValue ?? 0) == (int)EnumECommerceChannelType.Ebay)
+            if ((int)(ddlChannelType.SelectedValue ?? 0) == (int)SubscriptionTypes.EbayConnector)
             {
                 tiEbay.Visibility = Visibility.Visible;
             }
@@ -155,7 +155,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
         private async Task SaveEbaySettings()
         {
             // save these now, as they config passwords might be different to those in the settings tab.
-            if (((int?)ddlChannelType.SelectedValue).GetValueOrDefault() != (int)EnumECommerceChannelType.Ebay)
+            if (((int?)ddlChannelType.SelectedValue).GetValueOrDefault() != (int)SubscriptionTypes.EbayConnector)
             {
                 return;
             }
@@ -309,7 +309,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
                 if(!proxy.AuthenticateUserAgainstPelviriaWebsite(txtHttpUsername.Text, txtHttpPassword.Password))
                 {
                     tabControl.SelectedItem = tiSecurity;
-                    MessageBox.Show($"Subscription username and/or password is invalid.{Environment.NewLine}{Environment.NewLine}" +
+                    MessageBox.Show($"Subscription username and/or password is invalid.{System.Environment.NewLine}{System.Environment.NewLine}" +
                                     "The Subscription username and password are the ones you were emailed when you purchased your subscription.", "Invalid username or password.", MessageBoxButton.OK, MessageBoxImage.Hand);
                     txtHttpUsername.Focus();
                     return false;
@@ -317,19 +317,19 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
 
                 var channelType = (ECommerceChannelEditorViewModel.ComboBoxPairs)ddlChannelType.SelectedItem;
 
-                if (!Subscriptions.CheckSubscriptionIsOfType(txtHttpUsername.Text, channelType.Value))
+                if (!IXTETOR.Subscriptions.CheckSubscriptionIsOfType(txtHttpUsername.Text, channelType.Value))
                 {
                     tabControl.SelectedItem = tiSecurity;
-                    MessageBox.Show($"The subscription associated with this username and password is not for the selected channel type.{Environment.NewLine}{Environment.NewLine}" +
+                    MessageBox.Show($"The subscription associated with this username and password is not for the selected channel type.{System.Environment.NewLine}{System.Environment.NewLine}" +
                                     "Please select the correct channel type on the General Settings tab.", "Wrong Channel Type.", MessageBoxButton.OK, MessageBoxImage.Hand);
                     txtHttpUsername.Focus();
                     return false;
                 }
 
-                if(!Subscriptions.SubscriptionHasServerGuid(txtHttpUsername.Text, IXTETOR.Config.ServerGuid))
+                if(!IXTETOR.Subscriptions.SubscriptionHasServerGuid(txtHttpUsername.Text, IXTETOR.Config.ServerGuid))
                 {
                     tabControl.SelectedItem = tiSecurity;
-                    MessageBox.Show("The subscription associated with this username and password is not for the Pelviria Server you are connected to." + Environment.NewLine + Environment.NewLine +
+                    MessageBox.Show("The subscription associated with this username and password is not for the Pelviria Server you are connected to." + System.Environment.NewLine + System.Environment.NewLine +
                         "Either connect to the Pelviria Server that you purchased this subscription for, or contact Pelviria Technical Support if you have recently moved or restored your Pelviria Server.", "Wrong Pelviria Server.", MessageBoxButton.OK, MessageBoxImage.Hand);
                     txtHttpUsername.Focus();
                     return false;
@@ -346,7 +346,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
                     return false;
                 }
 
-            if(((int?)ddlChannelType.SelectedValue).GetValueOrDefault() == (int)EnumECommerceChannelType.Ebay)
+            if(((int?)ddlChannelType.SelectedValue).GetValueOrDefault() == (int)SubscriptionTypes.EbayConnector)
             {
                 string[] emails = txtEbayEmailRecipients.Text.Replace(" ", string.Empty).Split(',');
 
@@ -385,7 +385,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
                 {
                     // can't connect, means token is bad, or urls are bad.
                     tabControl.SelectedItem = tiEbay;
-                    MessageBox.Show($"Could not connect to eBay using the API Token Provided.{Environment.NewLine}{Environment.NewLine}" +
+                    MessageBox.Show($"Could not connect to eBay using the API Token Provided.{System.Environment.NewLine}{System.Environment.NewLine}" +
                                     $"Make sure the API Token is valid, and that you have selected the correct eBay Server URLs (Live or Sandbox)", 
                         "Validation Error", MessageBoxButton.OK, MessageBoxImage.Hand);
                     return false;
@@ -438,7 +438,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
 
             gbPrivateKey.IsEnabled = true;
 
-            if(channelType?.Value == 2 || channelType?.Value == (int)EnumECommerceChannelType.Ebay)
+            if(channelType?.Value == 2 || channelType?.Value == (int)SubscriptionTypes.EbayConnector)
             {
                 foreach(ECommerceChannelEditorViewModel.PelviriaEntityItem item in ViewModel.PelviriaEntityItems)
                 {
@@ -460,7 +460,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
                 gbPrivateKey.IsEnabled = false;
             }
 
-            if (channelType?.Value == (int)EnumECommerceChannelType.Ebay)
+            if (channelType?.Value == (int)SubscriptionTypes.EbayConnector)
             {
                 tiEbay.Visibility = Visibility.Visible;
                 if (IXTETOR.Config.Sandbox)
@@ -500,7 +500,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             cbAutoRetry.IsEnabled = true;
             ViewModel.EcommerceQueue.AutoRetryEnabled = true;
 
-            if (channelType?.Value == (int)EnumECommerceChannelType.Ebay)
+            if (channelType?.Value == (int)SubscriptionTypes.EbayConnector)
             {
                 tiEbay.Visibility = Visibility.Visible;
                 if(IXTETOR.Config.Sandbox)
@@ -593,8 +593,8 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
 
                 if(!ebay.Initialised)
                 {
-                    MessageBox.Show($"Could not initialise eBay API.{Environment.NewLine}{Environment.NewLine}" +
-                        $"This could be due to network or internet problems.{Environment.NewLine}{Environment.NewLine}" +
+                    MessageBox.Show($"Could not initialise eBay API.{System.Environment.NewLine}{System.Environment.NewLine}" +
+                        $"This could be due to network or internet problems.{System.Environment.NewLine}{System.Environment.NewLine}" +
                         "Please re-start Pelviria Pro and try again.", "eBay Error", MessageBoxButton.OK, MessageBoxImage.Hand);
                     return;
                 }
@@ -696,8 +696,8 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
 
                 if(!ebay.Initialised)
                 {
-                    MessageBox.Show("Could not initialise eBay API." + Environment.NewLine + Environment.NewLine +
-                        "This could be due to network or internet problems." + Environment.NewLine + Environment.NewLine +
+                    MessageBox.Show("Could not initialise eBay API." + System.Environment.NewLine + System.Environment.NewLine +
+                        "This could be due to network or internet problems." + System.Environment.NewLine + System.Environment.NewLine +
                         "Please re-start Pelviria Pro and try again.", "eBay Error", MessageBoxButton.OK, MessageBoxImage.Hand);
                     return;
                 }
