@@ -234,5 +234,89 @@ namespace RenvaTra
             using (var db = new PelviriaEntities())
                 return CustomerList(db, SearchString, RelationshipFilter, TypeFilter, SortColumn, SortDirection).FindIndex(r => r.CustomerId == CustomerId);
         }
+
+        // ---- loyalty points ----
+
+        /// <summary>The customer's points not yet redeemed on rows not yet expired, oldest expiry first.</summary>
+        private static List<LoyaltyPoint> LivePoints(PelviriaEntities db, int customerNo)
+        {
+            var now = DateTime.Now;
+            return db.LoyaltyPoints.Where(p => p.CustomerNo == customerNo && p.ExpiryDate > now && p.Points > p.Redeemed)
+                .OrderBy(p => p.ExpiryDate).ToList();
+        }
+
+        [WebGet]
+        public decimal Discount_LoyaltyPoints(int CustomerNo)
+        {
+            using (var db = new PelviriaEntities())
+                return (decimal)LivePoints(db, CustomerNo).Sum(p => p.Points - p.Redeemed);
+        }
+
+        /// <summary>The money value of the customer's points: points times the configured value of a point.</summary>
+        [WebGet]
+        public decimal Discount_LoyaltyPointsMoneyValue(int CustomerNo) => Discount_LoyaltyPoints(CustomerNo) * IXTETOR.Config.DiscountLoyaltyPointsEarnValue;
+
+        /// <summary>Redeems the points from the rows that expire first.</summary>
+        [WebGet]
+        public string Discount_DeductLoyaltyPoints(int customerNo, decimal points)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                Redeem(LivePoints(db, customerNo), (double)points);
+                db.SaveChanges();
+                return null;
+            }
+        }
+
+        internal static void Redeem(IEnumerable<LoyaltyPoint> rows, double points)
+        {
+            foreach (var row in rows)
+            {
+                if (points <= 0) break;
+                double take = Math.Min(points, row.Points - row.Redeemed);
+                row.Redeemed += take;
+                points -= take;
+            }
+        }
+
+        /// <summary>
+        /// The hidden loyalty discount lines (SKU -100) worth pointsMoneyValue gross: one per tax rate of the order's
+        /// other lines, each taking that rate's share of the order's gross, priced ex tax at that rate. With saveToDatabase
+        /// they replace the order's earlier loyalty lines. JSON of the lines (as List of OrderDetail).
+        /// </summary>
+        [WebGet]
+        public string Discount_ApplyLoyaltyDiscountToOrder(int orderNo, decimal pointsMoneyValue, bool saveToDatabase)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var lines = db.OrderDetails.Where(od => od.OrderNo == orderNo && od.Sku != -100)
+                    .Select(od => new { od.TaxId, od.TaxRate, od.UnitPrice, od.Qty }).ToList();
+                var byRate = lines.GroupBy(l => new { l.TaxId, l.TaxRate })
+                    .Select(g => new { g.Key.TaxId, g.Key.TaxRate, Gross = g.Sum(l => IXTETOR.Maths.RoundedIncTaxPrice(l.UnitPrice, l.TaxRate, l.Qty ?? 0)) })
+                    .Where(g => g.Gross != 0).ToList();
+                decimal orderGross = byRate.Sum(g => g.Gross);
+                var discounts = byRate.Select(g => new OrderDetail
+                {
+                    OrderNo = orderNo,
+                    Sku = -100,
+                    Qty = 1,
+                    TaxId = g.TaxId,
+                    TaxRate = g.TaxRate,
+                    UnitPrice = -Math.Round(pointsMoneyValue * g.Gross / orderGross / (1 + (decimal)(g.TaxRate ?? 0) / 100), 4),
+                    BuyPrice = 0,
+                    Comments = "Loyalty points"
+                }).ToList();
+                if (saveToDatabase)
+                {
+                    db.OrderDetails.RemoveRange(db.OrderDetails.Where(od => od.OrderNo == orderNo && od.Sku == -100));
+                    db.OrderDetails.AddRange(discounts);
+                    db.SaveChanges();
+                }
+                return IXTETOR.Helpers.SerialiseToJson(discounts.Select(od => new
+                {
+                    od.OrderDetailsId, od.Sku, od.Qty, od.OrderNo, od.UnitPrice, od.Comments, od.BuyPrice, od.TaxRate, od.TaxId
+                }).ToList());
+            }
+        }
     }
 }
