@@ -41,7 +41,8 @@ namespace Pelviria.Pro.WPF.ECommerce
 
                 try
                 {
-                    var config = new Config(queue.HttpUsername, queue.HttpPassword);
+                    // The channel editor stores the password encrypted (SimpleAES, all-zero key and vector).
+                    var config = new Config(queue.HttpUsername, new IXTETOR.Security.SimpleAES(new byte[32], new byte[16]).DecryptString(queue.HttpPassword));
                     var token = await config.Get(Pelviria.Ebay.Common.Config.ApiToken);
                     if (string.IsNullOrEmpty(token) || GetEbayClass(token) != null) continue;
 
