@@ -6,6 +6,7 @@ namespace RenvaTra
     using System.ServiceModel.Web;
     using IXTETOR;
     using CustomerCache = IXTETOR.PaperworkCache.Customer;
+    using View = Pelviria.Shared.View;
 
     /// <summary>
     /// The paperwork data caches (a customer and its orders, for printing customer paperwork) and the
@@ -144,6 +145,108 @@ namespace RenvaTra
                 DateOrdered = s.Order.DateOrdered ?? DateTime.MinValue, OrderType = s.OrderType, ExTaxPrice = s.Net
             }).ToList();
             return Helpers.Serialise(list, typeof(List<Reports.SalesChartView>));
+        }
+        /// <summary>
+        /// The order lines ordered in the range, with their customer, product, order and supplier: for a product
+        /// (primaryKey = SKU), a customer (its id), a supplier (its id), a category or a manufacturer; other hosts get all lines.
+        /// </summary>
+        [WebGet]
+        public string Report_ProductSalesHistory(int primaryKey, int hostType, DateTime fromDate, DateTime toDate)
+        {
+            var lines = CurrentDataSource.OrderDetails.Where(d => d.Order.DateOrdered >= fromDate && d.Order.DateOrdered <= toDate);
+            switch ((View.Views)hostType)
+            {
+                case View.Views.ProductDetails: case View.Views.Product: case View.Views.ProductView: lines = lines.Where(d => d.Sku == primaryKey); break;
+                case View.Views.CustomerDetails: case View.Views.Customer: case View.Views.CustomerView: lines = lines.Where(d => d.Order.CustomerId == primaryKey); break;
+                case View.Views.SupplierDetails: case View.Views.Supplier: case View.Views.SupplierView: lines = lines.Where(d => d.Product.SupplierId == primaryKey); break;
+                case View.Views.CategoriesListView: lines = lines.Where(d => d.Product.CategoryId == primaryKey); break;
+                case View.Views.ManufacturersListView: case View.Views.BrandsListView: lines = lines.Where(d => d.Product.ManufacturerId == primaryKey); break;
+            }
+            var rows = lines.OrderBy(d => d.OrderNo).Select(d => new
+            {
+                d.Qty, d.UnitPrice, d.TaxRate, d.BuyPrice, d.Sku, d.Comments, d.Order, d.Order.Customer, d.Product, Supplier = d.Product.Supplier,
+                Relationship = d.Order.Customer.CustomerRelationship.Description, CustomerType = d.Order.Customer.CustomerType.Description,
+                CustomerTerms = d.Order.Customer.PaymentTerm.Description, Manufacturer = d.Product.Manufacturer.Name, Category = d.Product.ProductCategory.Description,
+                Subcategory = d.Product.ProductSubcategory.Description, Location = d.Product.ProductLocation.Description, TaxCode = d.TaxRates.Code,
+                Status = d.Order.OrderStatus.Description, OrderType = d.Order.OrderType.Description, OrderTerms = d.Order.PaymentTerm.Description,
+                SupplierTerms = d.Product.Supplier.PaymentTerm.Description
+            }).ToList();
+            var figures = FiguresOf(rows.Where(r => r.Order != null).Select(r => r.Order.OrderNo).Distinct().ToList());
+            var list = rows.Select(r =>
+            {
+                decimal qty = (decimal)(r.Qty ?? 0), net = r.UnitPrice ?? 0, cost = r.BuyPrice ?? r.Product?.CostPrice ?? 0, rate = (decimal)(r.TaxRate ?? 0);
+                decimal gross = Math.Round(net * (1 + rate / 100), 2);
+                var f = r.Order != null ? figures[r.Order.OrderNo] : new OrderFigures();
+                var c = r.Customer;
+                var s = r.Supplier;
+                return new IXTETOR.DAL.ReportsProductSalesHistory.SalesHistoryListView
+                {
+                    CustomerNo = c?.CustomerNo, CustomerName = c == null ? null : Customers.FormatCustomerName(c.Title, c.Company, c.FirstName, c.Surname),
+                    CustomerWorkTel = c?.WorkTel, CustomerHomeTel = c?.HomeTel, CustomerMobileTel = c?.MobileTel, CustomerOtherTel = c?.OtherTel, CustomerFax = c?.Fax,
+                    CustomerEmail = c?.Email, CustomerTown = c?.Town, CustomerCounty = c?.County, CustomerPostcode = c?.Postcode, CustomerCountry = c?.Country,
+                    CustomerRelationship = r.Relationship, CustomerType = r.CustomerType, CustomerSubscribedToNewsletter = c?.SubscribeToNewsletter == true,
+                    CustomerTradeAccount = c?.TradeAccount == true,
+                    CustomerDeliveryName = c == null ? null : Customers.FormatCustomerName(c.DelTitle, c.DelCompany, c.DelFirstname, c.DelSurname),
+                    CustomerDeliveryTel = c?.DelTelephone, CustomerDeliveryEmail = c?.DelEmail, CustomerDeliveryTown = c?.DelTown, CustomerDeliveryCounty = c?.DelCounty,
+                    CustomerDeliveryPostcode = c?.DelPostcode, CustomerDeliveryCountry = c?.DelCountry, CustomerNotes = c?.Notes, CustomerPaymentTerms = r.CustomerTerms,
+                    CustomerCreditLimit = c?.CreditLimit ?? 0,
+                    ProductDescription = r.Product?.Description, ProductManufacturer = r.Manufacturer, ProductCategory = r.Category, ProductSubcategory = r.Subcategory,
+                    ProductSupplier = s?.Name, ProductSKU = r.Sku, ProductOurStockCode = r.Product?.OurStockCode, ProductManufacturerStockCode = r.Product?.ManufacturerStockCode,
+                    ProductEANNo = r.Product?.EANCode, ProductShippingWeight = (decimal)(r.Product?.Weight ?? 0), ProductQty = (int)qty,
+                    ProductNetPriceEa = net, ProductGrossPriceEa = gross, ProductNetTotal = Math.Round(net * qty, 2), ProductGrossTotal = Math.Round(gross * qty, 2),
+                    ProductLocation = r.Location, ProductNotes = r.Comments, ProductMargin = Maths.Margin(net, cost), ProductMarkup = Maths.Markup(Maths.Margin(net, cost)),
+                    ProductProfitEa = net - cost, ProductStockLevel = r.Product?.StockLevel ?? 0, ProductPriceCheckDate = r.Product?.PriceChangeDate,
+                    ProductStockControlEnabled = r.Product?.ReorderWhenLow == true, ProductCostPrice = cost, ProductTotalProfit = Math.Round((net - cost) * qty, 2),
+                    ProductTaxRate = rate, ProductTaxCode = r.TaxCode,
+                    OrderNo = r.Order?.OrderNo, DateOrdered = r.Order?.DateOrdered, OrderStatus = r.Status, OrderType = r.OrderType, OrderComments = r.Order?.Comments,
+                    OrderPriceBand = r.Order?.UseTradeMargins == true ? "Trade" : "Retail", OrderNetTotal = f.Net, OrderTaxTotal = f.Tax, OrderGrossTotal = f.Net + f.Tax,
+                    OrderInvoiced = r.Order?.Invoiced == true, OrderPaid = r.Order?.Paid == true, OrderPaymentTerms = r.OrderTerms,
+                    SupplierId = s?.SupplierId, SupplierName = s?.Name, SupplierTown = s?.Town, SupplierCounty = s?.County, SupplierPostcode = s?.Postcode,
+                    SupplierCountry = s?.Country, SupplierTel = s?.TelNo, SupplierFax = s?.FaxNo, SupplierWebsite = s?.WebAddress, SupplierContactName = s?.ContactName,
+                    SupplierContactTel = s?.ContactTel, SupplierContactFax = s?.ContactFax, SupplierContactEmail = s?.ContactEmail, SupplierAccountNo = s?.AccountNo,
+                    SupplierNotes = s?.Notes, SupplierPaymentTerms = r.SupplierTerms, SupplierCreditLimit = s?.CreditLimit ?? 0
+                };
+            }).ToList();
+            return Helpers.Serialise(list, typeof(List<IXTETOR.DAL.ReportsProductSalesHistory.SalesHistoryListView>));
+        }
+
+        /// <summary>
+        /// The purchases created in the range with their supplier: for a product (primaryKey = SKU, the purchases
+        /// holding it) or a supplier (its id); other hosts get all purchases.
+        /// </summary>
+        [WebGet]
+        public string Report_PurchasesSalesHistory(int primaryKey, int hostType, DateTime fromDate, DateTime toDate)
+        {
+            string sku = primaryKey.ToString(System.Globalization.CultureInfo.InvariantCulture);
+            var purchases = PurchasesInRange(fromDate, toDate, 1, null, true);
+            switch ((View.Views)hostType)
+            {
+                case View.Views.ProductDetails: case View.Views.Product: case View.Views.ProductView: case View.Views.ProductPurchases:
+                    var ids = CurrentDataSource.PurchaseDetails.Where(d => d.OurSku == sku && d.PurchaseId != null).Select(d => d.PurchaseId.Value).Distinct().ToList();
+                    purchases = purchases.Where(p => ids.Contains(p.Purchase.PurchaseId)).ToList();
+                    break;
+                case View.Views.SupplierDetails: case View.Views.Supplier: case View.Views.SupplierView:
+                    purchases = purchases.Where(p => p.Purchase.SupplierId == primaryKey).ToList();
+                    break;
+            }
+            var list = purchases.Select(p =>
+            {
+                var pu = p.Purchase;
+                var s = pu.Supplier;
+                return new IXTETOR.DAL.ReportsPurchaseHistory.PurchasesHistoryListView
+                {
+                    PurchaseNo = pu.PurchaseId, PurchaseDateCreated = pu.DateCreated, PurchaseDateOrdered = pu.DateOrdered, PurchaseDateReceived = pu.DateReceived,
+                    PurchaseDateInvoiced = pu.DateInvoiced, PurchaseDateRequired = pu.DateRequired, PurchaseDateExpected = pu.DateExpected,
+                    PurchaseDatePaymentDue = pu.DatePaymentDue, PurchaseDatePaid = pu.DatePaid, PurchasePaid = pu.Paid == true, PurchaseComments = pu.Comments,
+                    PurchaseStatus = p.Status, PurchaseSupplierRef = pu.SupplierRef, PurchaseSupplierInvoiceNo = pu.SupplierInvoiceNo, PurchaseType = p.PurchaseType,
+                    PurchasePaymentTerms = p.Terms, PurchaseSerialNumbers = pu.SerialNumbers, PurchaseTax = p.Tax, PurchaseNetTotal = p.Net, PurchaseGrossTotal = p.Net + p.Tax,
+                    PurchaseNotesToSupplier = pu.NotesToSupplier, SupplierName = s?.Name, SupplierId = pu.SupplierId, SupplierTown = s?.Town, SupplierCounty = s?.County,
+                    SupplierPostcode = s?.Postcode, SupplierCountry = s?.Country, SupplierTel = s?.TelNo, SupplierFax = s?.FaxNo, SupplierWebsite = s?.WebAddress,
+                    SupplierContactName = s?.ContactName, SupplierContactTel = s?.ContactTel, SupplierContactFax = s?.ContactFax, SupplierContactEmail = s?.ContactEmail,
+                    SupplierAccountNo = s?.AccountNo, SupplierNotes = s?.Notes, SupplierPaymentTerms = s?.PaymentTerm?.Description, SupplierCreditLimit = s?.CreditLimit ?? 0
+                };
+            }).ToList();
+            return Helpers.Serialise(list, typeof(List<IXTETOR.DAL.ReportsPurchaseHistory.PurchasesHistoryListView>));
         }
     }
 }
