@@ -8,6 +8,7 @@ namespace RenvaTra
     using IXTETOR;
     using Pelviria.Shared.Accounts.Export;
     using Totaliser = IXTETOR.Orders.Totaliser;
+    using OrderListView = IXTETOR.Orders.ListView;
     using OrderDetailDataDto = IXTETOR.Orders.OrderDetails.OrderDetailData;
 
     /// <summary>
@@ -17,8 +18,9 @@ namespace RenvaTra
     public partial class RenvaTraService
     {
         /// <summary>The order columns the Totaliser needs that the server's Order class does not carry.</summary>
-        private class OrderTotalSettings
+        internal class OrderTotalSettings
         {
+            public int OrderNo { get; set; }
             public int? TaxCalculationMethod { get; set; }
             public decimal? DiscountFixedGross { get; set; }
             public decimal? DiscountPercentageGross { get; set; }
@@ -28,12 +30,27 @@ namespace RenvaTra
         private static Totaliser OrderTotaliser(PelviriaEntities db, int orderNo, int? taxId = null, bool withOrderDiscounts = true)
         {
             var settings = db.Database.SqlQuery<OrderTotalSettings>(
-                "SELECT TaxCalculationMethod, DiscountFixedGross, DiscountPercentageGross FROM Orders WHERE OrderNo = @p0", orderNo).FirstOrDefault()
+                "SELECT OrderNo, TaxCalculationMethod, DiscountFixedGross, DiscountPercentageGross FROM Orders WHERE OrderNo = @p0", orderNo).FirstOrDefault()
                 ?? new OrderTotalSettings();
+            var lines = db.OrderDetails.Where(od => od.OrderNo == orderNo && (taxId == null || od.TaxId == taxId))
+                .Select(od => new OrderLine { UnitPrice = od.UnitPrice, Sku = od.Sku, Qty = od.Qty, TaxRate = od.TaxRate }).ToList();
+            return Totaliser(settings, lines, withOrderDiscounts);
+        }
+
+        /// <summary>The priced part of an order line.</summary>
+        internal class OrderLine
+        {
+            public decimal? UnitPrice { get; set; }
+            public int? Sku { get; set; }
+            public float? Qty { get; set; }
+            public double? TaxRate { get; set; }
+        }
+
+        /// <summary>A Totaliser in the order's tax calculation mode over the lines, with the order-wide discounts when asked.</summary>
+        internal static Totaliser Totaliser(OrderTotalSettings settings, IEnumerable<OrderLine> lines, bool withOrderDiscounts = true)
+        {
             var t = new Totaliser((IXTETOR.Config.Finance.TaxcalculationModes)settings.TaxCalculationMethod.GetValueOrDefault(),
                 withOrderDiscounts ? settings.DiscountFixedGross : null, withOrderDiscounts ? settings.DiscountPercentageGross : null);
-            var lines = db.OrderDetails.Where(od => od.OrderNo == orderNo && (taxId == null || od.TaxId == taxId))
-                .Select(od => new { od.UnitPrice, od.Sku, od.Qty, od.TaxRate }).ToList();
             foreach (var od in lines)
                 t.AddItem(new Totaliser.GenericItem
                 {
@@ -121,6 +138,137 @@ namespace RenvaTra
             using (var db = new PelviriaEntities())
                 db.Database.ExecuteSqlCommand("DBCC CHECKIDENT ('" + table + "', RESEED, @p0)", seed);
             return null;
+        }
+
+
+        // ---- the order list ----
+
+        /// <summary>
+        /// The orders matching the search text (customer, reference, comments or order number) and the filters
+        /// that are given (status, paid, invoiced, year placed), newest first, each with its net, tax and gross
+        /// after discounts.
+        /// </summary>
+        private static List<OrderListView> OrderList(PelviriaEntities db, string SearchString, int? StatusId, bool? Paid, bool? Invoiced, int? Year)
+        {
+            var orders = db.Orders.AsQueryable();
+            if (!string.IsNullOrWhiteSpace(SearchString))
+                orders = orders.Where(o => o.Customer.Company.Contains(SearchString) || o.Customer.FirstName.Contains(SearchString) ||
+                                           o.Customer.Surname.Contains(SearchString) || o.CustomerRef.Contains(SearchString) ||
+                                           o.Comments.Contains(SearchString) || o.OrderNo.ToString() == SearchString);
+            if (StatusId != null) orders = orders.Where(o => o.StatusId == StatusId);
+            if (Paid == true) orders = orders.Where(o => o.Paid == true);
+            if (Paid == false) orders = orders.Where(o => o.Paid != true);
+            if (Invoiced == true) orders = orders.Where(o => o.Invoiced == true);
+            if (Invoiced == false) orders = orders.Where(o => o.Invoiced != true);
+            if (Year != null) orders = orders.Where(o => o.DatePlaced.Value.Year == Year);
+
+            var rows = orders.OrderByDescending(o => o.OrderNo).Select(o => new
+            {
+                o.OrderNo, o.CustomerRef, o.DatePlaced, o.DateOrdered, o.Customer.Company, o.Customer.FirstName, o.Customer.Surname,
+                OrderStatus = o.OrderStatus.Description, o.Comments, o.Paid, o.Invoiced, o.DueDate, o.DueTime, o.Scheduled, o.Duration,
+                o.DueDate2, OrderType = o.OrderType.Description, o.DatePaid, o.DateInvoiced,
+                Lines = o.OrderDetails.Select(od => new OrderLine { UnitPrice = od.UnitPrice, Sku = od.Sku, Qty = od.Qty, TaxRate = od.TaxRate })
+            }).ToList();
+            var settings = db.Database.SqlQuery<OrderTotalSettings>(
+                "SELECT OrderNo, TaxCalculationMethod, DiscountFixedGross, DiscountPercentageGross FROM Orders").ToDictionary(o => o.OrderNo);
+
+            return rows.Select(o =>
+            {
+                var t = Totaliser(settings.TryGetValue(o.OrderNo, out var s) ? s : new OrderTotalSettings(), o.Lines);
+                return new OrderListView
+                {
+                    OrderNo = o.OrderNo, CustomerRef = o.CustomerRef, DatePlaced = o.DatePlaced, DateOrdered = o.DateOrdered,
+                    Company = o.Company, FirstName = o.FirstName, Surname = o.Surname, OrderStatus = o.OrderStatus, Comments = o.Comments,
+                    Paid = o.Paid, Invoiced = o.Invoiced, DueDate = o.DueDate, DueTime = o.DueTime, Scheduled = o.Scheduled ?? false,
+                    Duration = o.Duration ?? 0, DueDate2 = o.DueDate2, OrderType = o.OrderType, DatePaid = o.DatePaid,
+                    DateInvoiced = o.DateInvoiced,
+                    Net = (double)t.NetTotal(), Tax = (double)t.TaxTotal(), Gross = (double)t.GrossTotal()
+                };
+            }).ToList();
+        }
+
+        /// <summary>JSON of List of Orders.ListView.</summary>
+        [WebGet]
+        public string Order_List(string SearchString, int? StatusId, bool? Paid, bool? Invoiced, int? Year)
+        {
+            using (var db = new PelviriaEntities())
+                return Helpers.SerialiseToJson(OrderList(db, SearchString, StatusId, Paid, Invoiced, Year));
+        }
+
+        /// <summary>Rows StartIndex up to (not including) EndIndex, sorted by the list column SortColumn names (XML of List of Orders.ListView, as the caller reads it).</summary>
+        [WebGet]
+        public string Order_VirtualListViewData(int StartIndex, int EndIndex, string SearchString, int? StatusId, bool? Paid, bool? Invoiced, int? Year, int SortColumn, int SortDirection, int UserId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var rows = SortByColumn(db, OrderList(db, SearchString, StatusId, Paid, Invoiced, Year), SortColumn, SortDirection, r => -r.OrderNo);
+                return Helpers.Serialise(rows.Skip(StartIndex).Take(Math.Max(0, EndIndex - StartIndex)).ToList(), typeof(List<OrderListView>));
+            }
+        }
+
+        [WebGet]
+        public int Order_VirtualListViewItemsCount(string SearchString, int? StatusId, bool? Paid, bool? Invoiced, int? Year)
+        {
+            using (var db = new PelviriaEntities())
+                return OrderList(db, SearchString, StatusId, Paid, Invoiced, Year).Count;
+        }
+
+        [WebGet]
+        public double Order_VirtualListViewStatusBarNet(string SearchString, int? StatusId, bool? Paid, bool? Invoiced, int? Year)
+        {
+            using (var db = new PelviriaEntities())
+                return OrderList(db, SearchString, StatusId, Paid, Invoiced, Year).Sum(o => o.Net);
+        }
+
+        [WebGet]
+        public double Order_VirtualListViewStatusBarTax(string SearchString, int? StatusId, bool? Paid, bool? Invoiced, int? Year)
+        {
+            using (var db = new PelviriaEntities())
+                return OrderList(db, SearchString, StatusId, Paid, Invoiced, Year).Sum(o => o.Tax);
+        }
+
+        [WebGet]
+        public double Order_VirtualListViewStatusBarGross(string SearchString, int? StatusId, bool? Paid, bool? Invoiced, int? Year)
+        {
+            using (var db = new PelviriaEntities())
+                return OrderList(db, SearchString, StatusId, Paid, Invoiced, Year).Sum(o => o.Gross);
+        }
+
+        /// <summary>
+        /// The jobs ready for bulk invoicing: orders of a Complete status type not yet invoiced, with their
+        /// total after discounts, what is still due after the payments against them, and whether a payment
+        /// plan covers them (XML of List of Orders.BulkInvoicing.ListView, as the caller reads it).
+        /// </summary>
+        [WebGet]
+        public string Order_BulkInvoicing()
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var orders = db.Orders.Where(o => o.OrderStatus.OrderStatusType.Description == "Complete" && o.Invoiced != true)
+                    .OrderBy(o => o.OrderNo)
+                    .Select(o => new
+                    {
+                        o.OrderNo, o.Comments, o.DateOrdered, o.Customer.Title, o.Customer.Company, o.Customer.FirstName, o.Customer.Surname, o.Customer.Email,
+                        Paid = db.Payments.Where(p => p.OurRef == o.OrderNo).Sum(p => (p.MoneyIn ?? 0) - (p.MoneyOut ?? 0)) as decimal?
+                    }).ToList();
+                var plans = new HashSet<int>(db.Database.SqlQuery<int>("SELECT OrderOrPurchaseNo FROM PaymentPlans"));
+                var list = orders.Select(o =>
+                {
+                    decimal total = OrderTotaliser(db, o.OrderNo).GrossTotal();
+                    return new IXTETOR.Orders.BulkInvoicing.ListView
+                    {
+                        OrderNo = o.OrderNo,
+                        Customer = IXTETOR.Customers.FormatCustomerName(o.Title, o.Company, o.FirstName, o.Surname),
+                        Comments = o.Comments,
+                        DateOrdered = o.DateOrdered,
+                        InvoiceTotal = total,
+                        TotalDue = total - (o.Paid ?? 0),
+                        EmailAddress = o.Email,
+                        HasPaymentPlan = plans.Contains(o.OrderNo)
+                    };
+                }).ToList();
+                return Helpers.Serialise(list, typeof(List<IXTETOR.Orders.BulkInvoicing.ListView>));
+            }
         }
 
         /// <summary>An order line as the client's order detail lists read it.</summary>
