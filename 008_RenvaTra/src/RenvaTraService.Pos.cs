@@ -248,5 +248,23 @@ namespace RenvaTra
             }).ToList();
             return Helpers.Serialise(list, typeof(List<IXTETOR.DAL.ReportsPurchaseHistory.PurchasesHistoryListView>));
         }
+        // ---- products needed by supplier: the products-needed-for-stock report, kept to one supplier's products ----
+
+        private ReportEngine.Report ProductsNeededBySupplier(int supplierId)
+        {
+            string supplierName = CurrentDataSource.Suppliers.Where(s => s.SupplierId == supplierId).Select(s => s.Name).FirstOrDefault();
+            var report = new ReportEngine.ProductsNeededForStock { ReportType = Reports.ReportTypeLookup.ProductsNeededBySupplier };
+            report.ReportXML.Descendants("Row").Where(r => (string)r.Element("SupplierName") != supplierName).ToList().ForEach(r => r.Remove());
+            return report;
+        }
+
+        [WebGet]
+        public string Report_ProductsNeededBySupplier_HTML(int supplierId) => ProductsNeededBySupplier(supplierId).SaveAs(Reports.StringFormats.HTML);
+
+        [WebGet]
+        public string Report_ProductsNeededBySupplier_XML(int supplierId) => ProductsNeededBySupplier(supplierId).SaveAs(Reports.StringFormats.XML);
+
+        [WebGet]
+        public byte[] Report_ProductsNeededBySupplier_PDF(int supplierId) => ProductsNeededBySupplier(supplierId).SaveAs(Reports.ByteArrayFormats.PDF);
     }
 }
