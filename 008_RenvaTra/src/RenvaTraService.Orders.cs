@@ -271,6 +271,100 @@ namespace RenvaTra
             }
         }
 
+
+        // ---- shop (POS) orders ----
+
+        /// <summary>A new shop sale, not saved: no customer (-1), in progress, of the shop sale type, as the POS starts it.</summary>
+        [WebGet]
+        public Order Order_CreateNewPosOrder() => NewPosOrder(-1, false);
+
+        private static Order NewPosOrder(int customerId, bool useTradeMode) => new Order
+        {
+            DatePlaced = DateTime.Now,
+            CustomerId = customerId,
+            Invoiced = false,
+            Comments = "Shop Sale",
+            Paid = false,
+            StatusId = IXTETOR.Config.SysDbOrderStatusInProgress,
+            OrderTypeId = IXTETOR.Config.Orders.ShopSaleTypeId,
+            DateOrdered = DateTime.Now,
+            PaymentTermsId = 1,
+            UseTradeMargins = useTradeMode
+        };
+
+        /// <summary>Saves a new shop sale for the customer raised by the user, in the default tax calculation mode; its order number.</summary>
+        [WebGet]
+        public int Order_AddPosOrder(int pelviriaUserId, int customerId, bool useTradeMode)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var order = NewPosOrder(customerId, useTradeMode);
+                order.RaisedBy = pelviriaUserId;
+                db.Orders.Add(order);
+                db.SaveChanges();
+                db.Database.ExecuteSqlCommand("UPDATE Orders SET TaxCalculationMethod = @p0 WHERE OrderNo = @p1",
+                    (int)IXTETOR.Config.Finance.DefaultTaxCalculationMode, order.OrderNo);
+                return order.OrderNo;
+            }
+        }
+
+        /// <summary>
+        /// Adds one of the product to the order, priced ex tax from its cost and its retail (or trade) margin at its tax rate;
+        /// with Allocate, one of its free stock is allocated to the line when there is any. The new line's id.
+        /// </summary>
+        [WebGet]
+        public int Order_AddPOSItem(int SKU, int OrderNo, bool Allocate, bool UseTradeMargins)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var product = db.Products.Find(SKU) ?? throw new ArgumentException("No product " + SKU + ".");
+                var line = new OrderDetail
+                {
+                    OrderNo = OrderNo,
+                    Sku = SKU,
+                    Qty = 1,
+                    UnitPrice = (decimal)Maths.RoundedExTaxPrice((double?)product.CostPrice, UseTradeMargins ? product.TradeMargin : product.RetailMargin),
+                    BuyPrice = product.CostPrice,
+                    TaxId = product.TaxId,
+                    TaxRate = product.TaxRate?.Rate,
+                    LastModified = DateTime.Now
+                };
+                db.OrderDetails.Add(line);
+                db.SaveChanges();
+                if (Allocate && product.Allocatable == true && FreeStock(db, SKU, 0) > 0)
+                {
+                    db.ProductsAllocatedToOrders.Add(new ProductsAllocatedToOrder { Sku = SKU, OrderDetailsId = line.OrderDetailsId, QtyAllocated = 1 });
+                    db.SaveChanges();
+                }
+                return line.OrderDetailsId;
+            }
+        }
+
+        /// <summary>The order's lines as the order grid reads them; Free shows allocated/stock level, or N/A where the product is not allocatable (JSON of List of OrderDetailRow).</summary>
+        [WebGet]
+        public string Order_ListDataTable(int OrderNo)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var lines = db.OrderDetails.Where(od => od.OrderNo == OrderNo).OrderBy(od => od.OrderDetailsId).Select(od => new
+                {
+                    od.OrderDetailsId, od.OrderNo, Manufacturer = od.Product.Manufacturer.Name, od.Product.Description, od.Sku, od.Qty,
+                    od.Product.StockLevel, od.Product.Allocatable, od.UnitPrice, od.BuyPrice, od.StatusId, od.Spare, TaxCode = od.TaxRates.Code,
+                    od.TaxId, od.TaxRate, od.Comments, od.ParentId, od.ExtParentId, od.ExtOrderDetailsId,
+                    Allocated = od.ProductsAllocatedToOrders.Sum(a => (int?)a.QtyAllocated) ?? 0
+                }).ToList();
+                var rows = lines.Select(l => new IXTETOR.Orders.OrderDetails.OrderDetailRow
+                {
+                    OrderDetailsId = l.OrderDetailsId, OrderNo = l.OrderNo, Manufacturer = l.Manufacturer, ElementDescription = l.Description,
+                    StockCode = l.Sku, Quantity = (int?)l.Qty, Free = l.Allocatable == true ? l.Allocated + "/" + (l.StockLevel ?? 0) : "N/A",
+                    StockLevel = l.StockLevel, UnitPrice = l.UnitPrice, BuyPrice = l.BuyPrice, StatusId = l.StatusId ?? 0, Spare = l.Spare,
+                    TaxCode = l.TaxCode, TaxId = l.TaxId, TaxRate = (decimal?)l.TaxRate, Comments = l.Comments, Allocatable = l.Allocatable,
+                    ParentId = l.ParentId, ExParentId = l.ExtParentId, ExOrderDetailsId = l.ExtOrderDetailsId
+                }).ToList();
+                return Helpers.SerialiseToJson(rows);
+            }
+        }
+
         /// <summary>An order line as the client's order detail lists read it.</summary>
         private static OrderDetailDataDto OrderDetailData(OrderDetail od) => new OrderDetailDataDto
         {
