@@ -235,7 +235,7 @@ Public Class PrintReport
         Select Case CType(ReportInfo.ReportTypeId, IXTETOR.Paperwork.ReportTypes)
             Case IXTETOR.Paperwork.ReportTypes.Order
                 Dim x As IXTETOR.PaperworkCache.Order.OrderProductsDataCache.OrderProductDataCache
-                For Each x In Globals.gPaperworkCache.OrderCache.ProductsTable.List()
+                For Each x In Globals.gPaperworkCache.OrderCache.ProductsTable.List
 
                     ' Only credit notes order their sections by SortOrder. The other types keep
                     ' the order PaperworkSections returns.
@@ -264,7 +264,7 @@ Public Class PrintReport
             Case IXTETOR.Paperwork.ReportTypes.Purchase
                 ' One set of details sections per purchase product row, keyed by
                 ' PurchaseDetailsId.
-                For Each x In Globals.gPaperworkCache.PurchaseCache.ProductsTable.List()
+                For Each x In Globals.gPaperworkCache.PurchaseCache.ProductsTable.List
                     For Each p In AllSections
                         If p.ReportSectionTypeId = 3 Then
                             DetailsSectionInfos.Insert(0, New SectionInfo(p, x.PurchaseDetailsId))
@@ -874,8 +874,7 @@ Public Class PrintReport
                     ' XFont sizes are in points, like the page, so only zoom is applied.
                     Dim MyFont As New XFont(CStr(RE.Info("FontName")), CSng(RE.Info("FontSize") * _Zoom), MyStyle)
                     tf.Font = MyFont
-                    Dim myBrush As New XSolidBrush(Drawing.Color.FromArgb(RE.Info("FontColour")))
-                    g.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+                    Dim myBrush As New XSolidBrush(XColor.FromArgb(CInt(RE.Info("FontColour"))))
                     Select Case CInt(RE.Info("Justify"))
                         Case 2
                             tf.Alignment = XParagraphAlignment.Center
@@ -895,8 +894,8 @@ Public Class PrintReport
 
                 If CInt(RE.Info("ReportElementTypeId")) = 2 Then
                     Dim bytes As Byte() = CType(RE.Info("Image"), Byte())
-                    ' Relies on PDFsharp's conversion from a GDI+ Image to XImage.
-                    Dim image__1 As XImage = Drawing.Image.FromStream(New System.IO.MemoryStream(bytes))
+                    ' The image bytes are read by PDFsharp itself.
+                    Dim image__1 As XImage = XImage.FromStream(New System.IO.MemoryStream(bytes))
 
                     g.DrawImage(image__1, CInt(RE.Info("Left") * _DotsPerMillimeter * _Zoom), _
                                 CInt(RE.Info("Top") * _DotsPerMillimeter * _Zoom) + VerticalCursorPosition, _
@@ -951,7 +950,7 @@ Public Class PrintReport
                                                  CInt(e.Info("Width") * _DotsPerMillimeter * _Zoom), _
                                                  CInt(e.Info("Height") * _DotsPerMillimeter * _Zoom))
 
-            Dim MyBrush As New XSolidBrush(Drawing.Color.FromArgb(e.Info("BackColour")))
+            Dim MyBrush As New XSolidBrush(XColor.FromArgb(CInt(e.Info("BackColour"))))
 
             ' DrawRectangle with a brush fills the area without an outline.
             g.DrawRectangle(MyBrush, MyNoBorderRectangle)
@@ -960,7 +959,7 @@ Public Class PrintReport
 
             'TopLeft Rounded Corner
             If TopLeftRadius > 0 Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("LeftBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("LeftBorderColour"))))
                 p.DashStyle = e.Info("LeftBorderStyle")
                 ' 2.8346 divided by POINTS_TO_MM is about 0.9998, so a BorderSize of 1 draws a
                 ' line about 1 point wide.
@@ -971,7 +970,7 @@ Public Class PrintReport
                 MyNoBorderRectangle.Top + p.Width / 2, _
                 TopLeftRadius * 2, _
                 TopLeftRadius * 2)
-                g.DrawRectangle(Drawing.Brushes.White, MyNoBorderRectangle.Left, MyNoBorderRectangle.Top, TopLeftRect.Width, TopLeftRect.Height)
+                g.DrawRectangle(XBrushes.White, MyNoBorderRectangle.Left, MyNoBorderRectangle.Top, TopLeftRect.Width, TopLeftRect.Height)
                 '--------------------------------------
                 Dim gp As New XGraphicsPath
                 gp.AddLine(TopLeftRect.Right, TopLeftRect.Top, TopLeftRect.Right, TopLeftRect.Bottom)
@@ -981,7 +980,7 @@ Public Class PrintReport
             End If
             'BottomLeft Rounded Corner
             If BottomLeftRadius > 0 Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("BottomBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("BottomBorderColour"))))
                 p.DashStyle = e.Info("BottomBorderStyle")
                 p.Width = e.Info("BottomBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
 
@@ -990,7 +989,7 @@ Public Class PrintReport
                 MyNoBorderRectangle.Bottom - p.Width / 2 - BottomLeftRadius * 2, _
                 BottomLeftRadius * 2, _
                 BottomLeftRadius * 2)
-                g.DrawRectangle(Drawing.Brushes.White, MyNoBorderRectangle.Left, MyNoBorderRectangle.Bottom - BottomLeftRect.Height, BottomLeftRect.Width, BottomLeftRect.Height)
+                g.DrawRectangle(XBrushes.White, MyNoBorderRectangle.Left, MyNoBorderRectangle.Bottom - BottomLeftRect.Height, BottomLeftRect.Width, BottomLeftRect.Height)
                 '--------------------------------------
                 Dim gp As New XGraphicsPath
                 gp.AddLine(BottomLeftRect.Left, BottomLeftRect.Top, BottomLeftRect.Right, BottomLeftRect.Top)
@@ -1001,7 +1000,7 @@ Public Class PrintReport
 
             'TopRight Rounded Corner
             If TopRightRadius > 0 Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("TopBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("TopBorderColour"))))
                 p.DashStyle = e.Info("TopBorderStyle")
                 p.Width = e.Info("TopBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
 
@@ -1010,7 +1009,7 @@ Public Class PrintReport
                 MyNoBorderRectangle.Top + p.Width / 2, _
                 TopRightRadius * 2, _
                 TopRightRadius * 2)
-                g.DrawRectangle(Drawing.Brushes.White, MyNoBorderRectangle.Right - TopRightRect.Width, MyNoBorderRectangle.Top, TopRightRect.Width, TopRightRect.Height)
+                g.DrawRectangle(XBrushes.White, MyNoBorderRectangle.Right - TopRightRect.Width, MyNoBorderRectangle.Top, TopRightRect.Width, TopRightRect.Height)
                 '--------------------------------------
                 Dim gp As New XGraphicsPath
                 gp.AddLine(TopRightRect.Right, TopRightRect.Bottom, TopRightRect.Left, TopRightRect.Bottom)
@@ -1021,7 +1020,7 @@ Public Class PrintReport
 
             'BottomRight Rounded Corner
             If BottomRightRadius > 0 Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("RightBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("RightBorderColour"))))
                 p.DashStyle = e.Info("RightBorderStyle")
                 p.Width = e.Info("RightBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
 
@@ -1030,7 +1029,7 @@ Public Class PrintReport
                 MyNoBorderRectangle.Bottom - p.Width / 2 - BottomRightRadius * 2, _
                 BottomRightRadius * 2, _
                 BottomRightRadius * 2)
-                g.DrawRectangle(Drawing.Brushes.White, MyNoBorderRectangle.Right - BottomRightRect.Width, MyNoBorderRectangle.Bottom - BottomRightRect.Height, BottomRightRect.Width, BottomRightRect.Height)
+                g.DrawRectangle(XBrushes.White, MyNoBorderRectangle.Right - BottomRightRect.Width, MyNoBorderRectangle.Bottom - BottomRightRect.Height, BottomRightRect.Width, BottomRightRect.Height)
                 '--------------------------------------
                 Dim gp As New XGraphicsPath
                 gp.AddLine(BottomRightRect.Left, BottomRightRect.Bottom, BottomRightRect.Left, BottomRightRect.Top)
@@ -1041,7 +1040,7 @@ Public Class PrintReport
 
             'LeftBorderColour
             If (e.Info("LeftBorderStyle") <> IXTETOR.Paperwork.BorderStyles.None) And (e.Info("LeftBorderSize") > 0) Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("LeftBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("LeftBorderColour"))))
                 p.DashStyle = e.Info("LeftBorderStyle")
                 p.Width = e.Info("LeftBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
                 g.DrawLine(p, MyNoBorderRectangle.Left + p.Width / 2, MyNoBorderRectangle.Top + TopLeftRadius, MyNoBorderRectangle.Left + p.Width / 2, MyNoBorderRectangle.Bottom - BottomLeftRadius)
@@ -1049,7 +1048,7 @@ Public Class PrintReport
 
             'TopBorderColour
             If (e.Info("TopBorderStyle") <> IXTETOR.Paperwork.BorderStyles.None) And (e.Info("TopBorderSize") > 0) Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("TopBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("TopBorderColour"))))
                 p.DashStyle = e.Info("TopBorderStyle")
                 p.Width = e.Info("TopBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
                 g.DrawLine(p, MyNoBorderRectangle.Left + TopLeftRadius, MyNoBorderRectangle.Top + p.Width / 2, MyNoBorderRectangle.Right - TopRightRadius, MyNoBorderRectangle.Top + p.Width / 2)
@@ -1057,7 +1056,7 @@ Public Class PrintReport
 
             'RightBorderColour
             If (e.Info("RightBorderStyle") <> IXTETOR.Paperwork.BorderStyles.None) And (e.Info("RightBorderSize") > 0) Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("RightBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("RightBorderColour"))))
                 p.DashStyle = e.Info("RightBorderStyle")
                 p.Width = e.Info("RightBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
                 g.DrawLine(p, MyNoBorderRectangle.Right - p.Width / 2, MyNoBorderRectangle.Top + TopRightRadius, MyNoBorderRectangle.Right - p.Width / 2, MyNoBorderRectangle.Bottom - BottomRightRadius)
@@ -1065,7 +1064,7 @@ Public Class PrintReport
 
             'BottomBorderColour
             If (e.Info("BottomBorderStyle") <> IXTETOR.Paperwork.BorderStyles.None) And (e.Info("BottomBorderSize") > 0) Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("BottomBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("BottomBorderColour"))))
                 p.DashStyle = e.Info("BottomBorderStyle")
                 p.Width = e.Info("BottomBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
                 g.DrawLine(p, MyNoBorderRectangle.Left + BottomLeftRadius, MyNoBorderRectangle.Bottom - p.Width / 2, MyNoBorderRectangle.Right - BottomRightRadius, MyNoBorderRectangle.Bottom - p.Width / 2)
@@ -1073,12 +1072,12 @@ Public Class PrintReport
 
             'TopLeft Rounded Corner
             If TopLeftRadius > 0 Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("LeftBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("LeftBorderColour"))))
                 p.DashStyle = e.Info("LeftBorderStyle")
                 p.Width = e.Info("LeftBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
 
                 '-------------------------------------
-                Dim TopLeftRect As New Drawing.Rectangle(MyNoBorderRectangle.Left + p.Width / 2, _
+                Dim TopLeftRect As New XRect(MyNoBorderRectangle.Left + p.Width / 2, _
                 MyNoBorderRectangle.Top + p.Width / 2, _
                 TopLeftRadius * 2, _
                 TopLeftRadius * 2)
@@ -1087,12 +1086,12 @@ Public Class PrintReport
             End If
             'BottomLeft Rounded Corner
             If BottomLeftRadius > 0 Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("BottomBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("BottomBorderColour"))))
                 p.DashStyle = e.Info("BottomBorderStyle")
                 p.Width = e.Info("BottomBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
 
                 '-------------------------------------
-                Dim BottomLeftRect As New Drawing.Rectangle(MyNoBorderRectangle.Left + p.Width / 2, _
+                Dim BottomLeftRect As New XRect(MyNoBorderRectangle.Left + p.Width / 2, _
                 MyNoBorderRectangle.Bottom - p.Width / 2 - BottomLeftRadius * 2, _
                 BottomLeftRadius * 2, _
                 BottomLeftRadius * 2)
@@ -1102,12 +1101,12 @@ Public Class PrintReport
 
             'TopRight Rounded Corner
             If TopRightRadius > 0 Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("TopBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("TopBorderColour"))))
                 p.DashStyle = e.Info("TopBorderStyle")
                 p.Width = e.Info("TopBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
 
                 '-------------------------------------
-                Dim TopRightRect As New Drawing.Rectangle(MyNoBorderRectangle.Right - p.Width / 2 - TopRightRadius * 2, _
+                Dim TopRightRect As New XRect(MyNoBorderRectangle.Right - p.Width / 2 - TopRightRadius * 2, _
                 MyNoBorderRectangle.Top + p.Width / 2, _
                 TopRightRadius * 2, _
                 TopRightRadius * 2)
@@ -1117,12 +1116,12 @@ Public Class PrintReport
 
             'BottomRight Rounded Corner
             If BottomRightRadius > 0 Then
-                p = New XPen(Drawing.Color.FromArgb(e.Info("RightBorderColour")))
+                p = New XPen(XColor.FromArgb(CInt(e.Info("RightBorderColour"))))
                 p.DashStyle = e.Info("RightBorderStyle")
                 p.Width = e.Info("RightBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
 
                 '-------------------------------------
-                Dim BottomRightRect As New Drawing.Rectangle(MyNoBorderRectangle.Right - p.Width / 2 - BottomRightRadius * 2, _
+                Dim BottomRightRect As New XRect(MyNoBorderRectangle.Right - p.Width / 2 - BottomRightRadius * 2, _
                 MyNoBorderRectangle.Bottom - p.Width / 2 - BottomRightRadius * 2, _
                 BottomRightRadius * 2, _
                 BottomRightRadius * 2)

@@ -11,12 +11,19 @@ Partial Public Class frmPOSZeroTill
         Public Amount As Decimal
     End Class
 
+    ' Petty cash is the account this till's float is drawn from (the default float source when the till names none).
+    Private ReadOnly Property PettyCashAccountId As Integer
+        Get
+            Return If(IXTETOR.Payments.Accounts.TillFloatAccountId(My.Computer.Name, Nothing), IXTETOR.Config.EPOS.DefaultSourceAccountFloat)
+        End Get
+    End Property
+
     ''' <summary>
     ''' Rows shown in green go back to black, except the FLOAT row, and rows reading "???" are
     ''' removed. The redraw is then picked by the control's name, so renaming a list view stops it
     ''' redrawing here.
     ''' </summary>
-    Private Sub ClearDownListView(ByVal lv As ListView)
+    Private Sub ClearDownListView(ByVal lv As System.Windows.Forms.ListView)
         Dim toRemove As New ArrayList
         For Each lvi As ListViewItem In lv.Items
             Dim colourGreen As Color = lvi.ForeColor
@@ -274,23 +281,23 @@ Partial Public Class frmPOSZeroTill
         If tillBalance > 0 Then
             IXTETOR.Payments.Transfers.Transfer(tillBalance,
                                             TillAccountId,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             "Cashing up " & TillName & " - till account did not zero, raising discrepancy.",
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Other,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Other,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
 
         If tillBalance < 0 Then
             IXTETOR.Payments.Transfers.Transfer(tillBalance * -1,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             TillAccountId,
                                             "Cashing up " & TillName & " - till account did not zero, raising discrepancy.",
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Other,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Other,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -327,11 +334,11 @@ Partial Public Class frmPOSZeroTill
             p.DateCreated = Now
             p.UserId = gCurrentUser.PelviriaUserId
             p.Paid = True
-            p.PurchaseStatusId = Globals.PurchaseStatus.Invoiced
+            p.PurchaseStatusId = IXTETOR.Config.SysDbPurchaseStatusReceived
             p.DateInvoiced = Now
             p.DatePaid = Now
             p.DateOrdered = Now
-            p.PurchaseTypeId = Globals.PurchaseTypes.GoodsReceipt
+            p.PurchaseTypeId = IXTETOR.Config.PurchasesDefaultPurchaseTypeID
             p.Comments = "Receipt(s) for " & Format(Amount, "0.00") & " - auto created whilst cashing up " & IXTETOR.Config.EPOS.TillName(My.Computer.Name, Nothing)
 
             Dim iTax As Integer = IXTETOR.Tax.Default(Nothing)
@@ -379,9 +386,9 @@ Partial Public Class frmPOSZeroTill
             ' The purchase id is stored as both the transaction reference and OurRef, which ties
             ' the payment to the purchase.
             payment.TransactionRef = CStr(PurchaseId)
-            payment.PaymentMethodId = Globals.PaymentMethods.Cash
+            payment.PaymentMethodId = IXTETOR.Enums.Payment.PaymentMethodLookup.Cash
             payment.UserId = gCurrentUser.PelviriaUserId
-            payment.PaymentTypeId = Globals.PaymentTypes.GoodsReceipts
+            payment.PaymentTypeId = IXTETOR.Enums.PaymentTypes.Supplier
             payment.OurRef = PurchaseId
             payment.Comments = "Payment of receipt(s) for " & Format(Amount, "0.00") & " - auto created whilst cashing up."
             payment.MoneyOut = Amount
@@ -419,7 +426,7 @@ Partial Public Class frmPOSZeroTill
                                             "Cashing up " & TillName,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Cash,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Cash,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -434,12 +441,12 @@ Partial Public Class frmPOSZeroTill
             ' before it is posted.
             If transferText.Length > 255 Then transferText = transferText.Substring(0, 255)
             IXTETOR.Payments.Transfers.Transfer(Discrepancy,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             TillAccount,
                                             transferText,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Cash,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Cash,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -451,11 +458,11 @@ Partial Public Class frmPOSZeroTill
             If transferText.Length > 255 Then transferText = transferText.Substring(0, 255)
             IXTETOR.Payments.Transfers.Transfer(Discrepancy * -1,
                                             TillAccount,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             transferText,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Cash,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Cash,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -482,7 +489,7 @@ Partial Public Class frmPOSZeroTill
                                             "Cashing up " & TillName,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Cheque,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Cheque,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -494,12 +501,12 @@ Partial Public Class frmPOSZeroTill
             Dim transferText As String = "Cashing up " & TillName & " - too much cheques in till" & _ChequeDiscrepancyComments
             If transferText.Length > 255 Then transferText = transferText.Substring(0, 255)
             IXTETOR.Payments.Transfers.Transfer(Discrepancy,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             TillAccount,
                                             transferText,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Cheque,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Cheque,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -509,11 +516,11 @@ Partial Public Class frmPOSZeroTill
             If transferText.Length > 255 Then transferText = transferText.Substring(0, 255)
             IXTETOR.Payments.Transfers.Transfer(Discrepancy * -1,
                                             TillAccount,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             transferText,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Cheque,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Cheque,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -529,7 +536,7 @@ Partial Public Class frmPOSZeroTill
                                             "Cashing up " & TillName,
                                             lvi.SubItems(0).Text,
                                             Now,
-                                            Globals.PaymentTypes.Cheque,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Cheque,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         Next
@@ -557,7 +564,7 @@ Partial Public Class frmPOSZeroTill
                                             "Cashing up " & TillName,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Other,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Other,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -566,12 +573,12 @@ Partial Public Class frmPOSZeroTill
             Dim transferText As String = "Cashing up " & TillName & " - too much 'other' payment in till" & _OtherDiscrepancyComments
             If transferText.Length > 255 Then transferText = transferText.Substring(0, 255)
             IXTETOR.Payments.Transfers.Transfer(Discrepancy,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             TillAccount,
                                             transferText,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Other,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Other,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -583,11 +590,11 @@ Partial Public Class frmPOSZeroTill
             ' till account to petty cash.
             IXTETOR.Payments.Transfers.Transfer(Discrepancy * -1,
                                             TillAccount,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             transferText,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Other,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Other,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -616,7 +623,7 @@ Partial Public Class frmPOSZeroTill
                                             "Cashing up " & TillName,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Card,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Card,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -625,12 +632,12 @@ Partial Public Class frmPOSZeroTill
             Dim transferText As String = "Cashing up " & TillName & " - too much card payment in till" & _CardDiscrepancyComments
             If transferText.Length > 255 Then transferText = transferText.Substring(0, 255)
             IXTETOR.Payments.Transfers.Transfer(Discrepancy,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             TillAccount,
                                             transferText,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Card,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Card,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -640,11 +647,11 @@ Partial Public Class frmPOSZeroTill
             If transferText.Length > 255 Then transferText = transferText.Substring(0, 255)
             IXTETOR.Payments.Transfers.Transfer(Discrepancy * -1,
                                             TillAccount,
-                                            Globals.SystemPaymentAccountIds.PettyCash,
+                                            PettyCashAccountId,
                                             transferText,
                                             "",
                                             Now,
-                                            Globals.PaymentTypes.Card,
+                                            IXTETOR.Enums.Payment.PaymentMethodLookup.Card,
                                             gCurrentUser.PelviriaUserId,
                                             Nothing)
         End If
@@ -660,13 +667,13 @@ Partial Public Class frmPOSZeroTill
 
             For Each route As TillPaymentAccountRouting In routes
                 Select Case route.PaymentMethodTypeId
-                    Case PaymentMethods.Card
+                    Case Globals.PaymentMethodTypes.pmtCard
                         _CardDestinationAccount = route.DestPaymentAccountId
-                    Case PaymentMethods.Cash
+                    Case Globals.PaymentMethodTypes.pmtCash
                         _CashDestinationAccount = route.DestPaymentAccountId
-                    Case PaymentMethods.Cheque
+                    Case Globals.PaymentMethodTypes.pmtCheque
                         _ChequeDestinationAccount = route.DestPaymentAccountId
-                    Case PaymentMethods.Other
+                    Case Globals.PaymentMethodTypes.pmtOther
                         _OtherDestinationAccount = route.DestPaymentAccountId
                 End Select
             Next
