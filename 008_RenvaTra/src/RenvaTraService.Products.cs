@@ -171,5 +171,108 @@ namespace RenvaTra
                 db.Database.ExecuteSqlCommand("UPDATE Products SET CostPriceChangesSellPrice = @p0", costPriceChangesSellPrice);
             return true;
         }
+
+        // ---- the product lists ----
+
+        /// <summary>
+        /// The products (not the hidden -100 one) matching the search text (SKU, description, any stock code or tags),
+        /// the category and subcategory (0: any), without the discontinued unless asked, and only those in stock when asked.
+        /// </summary>
+        private static IQueryable<Product> ProductQuery(PelviriaEntities db, string SearchString, int CategoryFilter, int SubCategoryFilter, bool ShowDiscontinued, bool ShowInStockOnly)
+        {
+            var products = db.Products.Where(p => p.SKU != -100);
+            if (!string.IsNullOrWhiteSpace(SearchString))
+                products = products.Where(p => p.SKU.ToString() == SearchString || p.Description.Contains(SearchString) ||
+                                               p.OurStockCode.Contains(SearchString) || p.EANCode.Contains(SearchString) ||
+                                               p.ManufacturerStockCode.Contains(SearchString) || p.SupplierStockCode.Contains(SearchString) ||
+                                               p.Tags.Contains(SearchString));
+            if (CategoryFilter != 0) products = products.Where(p => p.CategoryId == CategoryFilter);
+            if (SubCategoryFilter != 0) products = products.Where(p => p.SubcategoryId == SubCategoryFilter);
+            if (!ShowDiscontinued) products = products.Where(p => p.Discontinued != true);
+            if (ShowInStockOnly) products = products.Where(p => p.StockLevel > 0);
+            return products;
+        }
+
+        [WebGet]
+        public string Products_VirtualListViewCount(string SearchString, int CategoryFilter, int SubCategoryFilter, bool ShowDiscontinued, bool ShowInStockOnly)
+        {
+            using (var db = new PelviriaEntities())
+                return ProductQuery(db, SearchString, CategoryFilter, SubCategoryFilter, ShowDiscontinued, ShowInStockOnly).Count().ToString();
+        }
+
+        /// <summary>Rows StartIndex up to (not including) EndIndex, sorted by the list column SortColumn names, with prices from cost and margins (JSON of List of Products.ProductsListViewData).</summary>
+        [WebGet]
+        public string Products_VirtualListViewData2(int StartIndex, int EndIndex, string SearchString, int CategoryFilter, int SubCategoryFilter, bool ShowDiscontinued, bool ShowInStockOnly, int SortColumn, int SortDirection)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var rows = ProductQuery(db, SearchString, CategoryFilter, SubCategoryFilter, ShowDiscontinued, ShowInStockOnly).Select(p => new
+                {
+                    p.SKU, p.OurStockCode, ManufacturerName = p.Manufacturer.Name, SubCategory = p.ProductSubcategory.Description, p.CategoryId,
+                    p.SubcategoryId, p.Description, p.CostPrice, p.RetailMargin, p.TradeMargin, Rate = (double?)p.TaxRate.Rate, p.StockLevel,
+                    p.PriceChangeDate, p.MinStockLevel, p.Discontinued, SupplierName = p.Supplier.Name, p.Published,
+                    Allocated = p.ProductsAllocatedToOrders.Sum(a => (int?)a.QtyAllocated) ?? 0, Category = p.ProductCategory.Description,
+                    p.ManufacturerStockCode, p.Comments, p.SupplierStockCode, p.EANCode, p.ReorderWhenLow, p.ReorderQty, p.ManufacturerId,
+                    p.LastStockCheckDate, p.SupplierId, p.TaxId, p.LoyaltyPoints, p.Weight, Location = p.ProductLocation.Description,
+                    p.WebInfoPresent, ConditionName = p.ProductCondition.Description, p.ConditionDescription, p.Tags
+                }).ToList();
+                var list = rows.Select(p =>
+                {
+                    double retail = Maths.RoundedExTaxPrice((double?)p.CostPrice, p.RetailMargin);
+                    return new IXTETOR.Products.ProductsListViewData
+                    {
+                        SKU = p.SKU, OurStockCode = p.OurStockCode, ManufacturerName = p.ManufacturerName, SubCategory = p.SubCategory,
+                        CategoryId = p.CategoryId, SubcategoryId = p.SubcategoryId, Description = p.Description, RetailPrice = retail,
+                        TradePrice = Maths.RoundedExTaxPrice((double?)p.CostPrice, p.TradeMargin),
+                        RetailIncVatPrice = (double)Maths.RoundedIncTaxPrice((decimal)retail, p.Rate, 1), StockLevel = p.StockLevel,
+                        PriceChangeDate = p.PriceChangeDate, MinStockLevel = p.MinStockLevel, Discontinued = p.Discontinued,
+                        SupplierName = p.SupplierName, Published = p.Published, Allocated = p.Allocated, Category = p.Category,
+                        ManufacturerStockCode = p.ManufacturerStockCode, CostPrice = (double?)p.CostPrice, Comments = p.Comments,
+                        SupplierStockCode = p.SupplierStockCode, EANCode = p.EANCode, RetailMargin = p.RetailMargin, TradeMargin = p.TradeMargin,
+                        ReorderWhenLow = p.ReorderWhenLow, OrderAmount = p.ReorderQty, ManufacturerId = p.ManufacturerId,
+                        LastStockCheck = p.LastStockCheckDate, SupplierId = p.SupplierId, TaxId = p.TaxId, TaxRate = p.Rate,
+                        LoyaltyPoints = p.LoyaltyPoints ?? 0, Weight = p.Weight, Location = p.Location, WebInfoPresent = p.WebInfoPresent,
+                        ConditionName = p.ConditionName, ConditionDescription = p.ConditionDescription, Tags = p.Tags
+                    };
+                }).ToList();
+                var page = SortByColumn(db, list, SortColumn, SortDirection, r => r.SKU).Skip(StartIndex).Take(Math.Max(0, EndIndex - StartIndex)).ToList();
+                return Helpers.SerialiseToJson(page);
+            }
+        }
+
+        [WebGet]
+        public string Products_VirtualListViewBriefCount(string SearchString)
+        {
+            using (var db = new PelviriaEntities())
+                return ProductQuery(db, SearchString, 0, 0, false, false).Count().ToString();
+        }
+
+        /// <summary>
+        /// Rows StartIndex up to (not including) EndIndex of the products the search finds, by SKU: the price with tax at the
+        /// retail (or, in TradeMode, trade) margin and the stock as free/in stock, or just in stock where the product is not
+        /// allocatable (JSON of List of Products.ProductsListViewBriefData).
+        /// </summary>
+        [WebGet]
+        public string Products_VirtualListViewBriefData(int StartIndex, int EndIndex, string SearchString, bool TradeMode)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var rows = ProductQuery(db, SearchString, 0, 0, false, false).OrderBy(p => p.SKU)
+                    .Skip(StartIndex).Take(Math.Max(0, EndIndex - StartIndex))
+                    .Select(p => new
+                    {
+                        p.SKU, p.Description, p.CostPrice, Margin = TradeMode ? p.TradeMargin : p.RetailMargin, Rate = (double?)p.TaxRate.Rate,
+                        p.StockLevel, p.Allocatable, Allocated = p.ProductsAllocatedToOrders.Sum(a => (int?)a.QtyAllocated) ?? 0
+                    }).ToList();
+                var list = rows.Select(p => new IXTETOR.Products.ProductsListViewBriefData
+                {
+                    SKU = p.SKU,
+                    Description = p.Description,
+                    IncVatPrice = (double)Maths.RoundedIncTaxPrice(p.CostPrice, p.Margin, p.Rate, 1),
+                    StockLevels = p.Allocatable == true ? ((p.StockLevel ?? 0) - p.Allocated) + "/" + (p.StockLevel ?? 0) : (p.StockLevel ?? 0).ToString()
+                }).ToList();
+                return Helpers.SerialiseToJson(list);
+            }
+        }
     }
 }
