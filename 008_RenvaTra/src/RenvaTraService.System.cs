@@ -164,7 +164,7 @@ namespace RenvaTra
         [WebGet]
         public string Execute_Sql(string cmd)
         {
-            CurrentDataSource.Database.ExecuteSqlCommand(Helpers.Base64Decode(cmd));
+            CurrentDataSource.Database.ExecuteSqlCommand(SqlOf(cmd));
             return null;
         }
 
@@ -178,7 +178,7 @@ namespace RenvaTra
             {
                 using (var command = connection.CreateCommand())
                 {
-                    command.CommandText = Helpers.Base64Decode(cmd);
+                    command.CommandText = SqlOf(cmd);
                     object value = command.ExecuteScalar();
                     return value == null || value is DBNull ? null : Convert.ToString(value, CultureInfo.InvariantCulture);
                 }
@@ -188,6 +188,9 @@ namespace RenvaTra
                 connection.Close();
             }
         }
+
+        /// <summary>The SQL from its Base64 form; the client sends it unescaped, so a '+' of it arrives as a space.</summary>
+        internal static string SqlOf(string cmd) => Helpers.Base64Decode(cmd.Replace(' ', '+'));
 
         // ---- licence, users, versions, history ----
 

@@ -532,7 +532,7 @@ namespace System.Data.Services
             var args = operation.GetParameters().Select(p =>
             {
                 string text = query[p.Name];
-                if (text == null)
+                if (string.IsNullOrEmpty(text))
                     return p.ParameterType.IsValueType && Nullable.GetUnderlyingType(p.ParameterType) == null ? Activator.CreateInstance(p.ParameterType) : null;
                 return ConvertTo(ExpressionParser.Literal(text), p.ParameterType);
             }).ToArray();
