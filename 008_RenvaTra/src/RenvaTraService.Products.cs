@@ -274,5 +274,30 @@ namespace RenvaTra
                 return Helpers.SerialiseToJson(list);
             }
         }
+
+        // ---- tax rate changes ----
+
+        /// <summary>When a tax rate changes, the retail and trade margins of the products at that rate change so their prices with tax stay as they were.</summary>
+        [WebGet]
+        public string Tax_UpdateProductMarginOnTaxChange(int TaxId, decimal OldRate, decimal NewRate)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                foreach (var product in db.Products.Where(p => p.TaxId == TaxId).ToList())
+                {
+                    product.RetailMargin = MarginKeepingGross(product.RetailMargin, (double)OldRate, (double)NewRate);
+                    product.TradeMargin = MarginKeepingGross(product.TradeMargin, (double)OldRate, (double)NewRate);
+                }
+                db.SaveChanges();
+            }
+            return null;
+        }
+
+        /// <summary>
+        /// The margin that gives the same price with tax at the new rate: the price ex tax is cost * 100 / (100 - margin), so
+        /// (100 - margin') = (100 - margin) * (100 + new) / (100 + old). No margin stays none.
+        /// </summary>
+        internal static double? MarginKeepingGross(double? margin, double oldRate, double newRate) =>
+            margin == null ? (double?)null : 100.0 - (100.0 - margin.Value) * (100.0 + newRate) / (100.0 + oldRate);
     }
 }
