@@ -57,11 +57,11 @@ namespace RenvaTra
             var computer = CurrentDataSource.Computers.FirstOrDefault(c => c.ComputerName == computerName);
             if (computer == null)
                 return null;
-            DateTime since = computer.TillLastCashedUpDate ?? DateTime.MinValue;
+            DateTime? since = computer.TillLastCashedUpDate;
             var takings = new List<PaymentsView.Accounts.TillTakingsSummary>();
             foreach (var route in CurrentDataSource.TillPaymentAccountRoutings.Where(r => r.TillComputerId == computer.ComputerId).ToList())
             {
-                var payments = CurrentDataSource.Payments.Where(p => p.PaymentAccountId == route.DestPaymentAccountId && p.PaymentMethod.PaymentMethodTypeId == route.PaymentMethodTypeId && p.PaymentDate > since);
+                var payments = CurrentDataSource.Payments.Where(p => p.PaymentAccountId == route.DestPaymentAccountId && p.PaymentMethod.PaymentMethodTypeId == route.PaymentMethodTypeId && (since == null || p.PaymentDate > since));
                 takings.Add(new PaymentsView.Accounts.TillTakingsSummary
                 {
                     PaymentMethodTypeId = route.PaymentMethodTypeId,
