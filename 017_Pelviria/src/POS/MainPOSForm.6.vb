@@ -4,109 +4,18 @@ Partial Public Class MainPOSForm
 
     Private Async Sub MainPosForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
-            Dim oldProgress As Integer
             Dim showClock As Boolean
             Dim nLastFloatAmount As Decimal
 
             Cursor = Windows.Forms.Cursors.WaitCursor
-            'Prepare Database in its own thread
-            Await Task.Run(
-                Sub()
-                    gProgressDb.SetMessage("Setting up database, please wait...")
 
-                    AddHandler gProgressDb.OnProgress, Sub(s, l, t)
-                                                           ' VB's "/" yields a Double, which is rounded when
-                                                           ' stored in the Integer, e.g. l = 3, t = 8 gives
-                                                           ' 37.5, which rounds to 38.
-                                                           Dim progress As Integer = (100 * l / t)
-                                                           ' present (relative) progress if progress has changed
-                                                           If progress = oldProgress Then Return
-                                                           gProgressDb.SetProgress(progress)
-                                                           oldProgress = progress
-                                                       End Sub
-
-                    gProgressDb.SetCloseAfterCount(0)
-                    ' Every background block below pairs Use with Done around its database work.
-                    gProgressDb.Use()
-
-                    AddSystemInfo()
-
-                    AddParameters()
-                    ' Done is called once parameters are loaded, so AddNames and the table sync
-                    ' run after this block releases the progress dialog.
-                    gProgressDb.Done()
-                    AddNames()
-                    blnEventHandlersEnabled = Config.EPOS.MasterPosForm.EventHandlersEnabled
-
-                    ' Now we've got our lookups - instantiate the table
-                    Dim syncDb As New DAL.DbFactory
-                    ' This runs after the lookups are loaded because the table sync relies on
-                    ' them.
-                    syncDb.SyncAllParts(gTable, , Config.EPOS.EditStatus)
-                End Sub)
-
-            ' These tasks start only after database preparation has finished, then run alongside
-            ' each other and the UI setup below.
+            ' These lookups run alongside each other and the UI setup below.
             Dim tasks As New List(Of Task)
 
-            tasks.Add(Task.Run(
-                Sub()
-                    gProgressDb.Use()
-                    ' showClock and nLastFloatAmount are set on worker threads and only read after
-                    ' Task.WhenAll.
-                    showClock = Config.EPOS.LEDDateTimeClock
-                    gProgressDb.Done()
-                End Sub))
-
-            tasks.Add(Task.Run(
-                Sub()
-                    gProgressDb.Use()
-                    nLastFloatAmount = GetLastFloatAmount()
-                    gProgressDb.Done()
-                End Sub))
-
-            tasks.Add(Task.Run(
-                Sub()
-                    gProgressDb.Use()
-                    Dim printerName As String
-                    Dim printerExists As Boolean
-
-                    'This is depreciated and will be removed
-                    printerExists = Config.EPOS.ReportPrinterEnabled
-                    If printerExists Then
-                        printerName = Config.EPOS.ReportPrinterName
-                        printer = printerName
-                        ppdSetPrinter(printer)
-                    End If
-
-                    'And this is the brand new way
-                    printerExists = Config.EPOS.ReceiptPrinterEnabled
-                    ' This runs after the report printer setup, so when both are enabled the
-                    ' receipt printer is the one left in printer.
-                    If printerExists Then
-                        printerName = Config.EPOS.ReceiptPrinterName
-                        printer = printerName
-                        ppdSetPrinter(printer)
-                    End If
-
-                    gProgressDb.Done()
-                End Sub))
-
-            tasks.Add(Task.Run(
-                Sub()
-                    gProgressDb.Use()
-
-                    ' Now we've got our lookups. Set up other bits and bobs 
-                    SetupSupport()
-
-                    ' Populate our menuitem.
-                    PopulateEditPartsMenu()
-
-                    ' determine whether photos can be used.
-                    EnablePhotosIfNecessary()
-
-                    gProgressDb.Done()
-                End Sub))
+            ' showClock and nLastFloatAmount are set on worker threads and only read after
+            ' Task.WhenAll.
+            tasks.Add(Task.Run(Sub() showClock = IXTETOR.Config.EPOS.ShowClock))
+            tasks.Add(Task.Run(Sub() nLastFloatAmount = IXTETOR.Payments.Accounts.Float(My.Computer.Name, Nothing)))
 
             ' The UI setup from here to Task.WhenAll runs on the UI thread while the tasks are
             ' still working.
@@ -241,10 +150,10 @@ Partial Public Class MainPOSForm
                     If MessageBox.Show("Would you like to re-print the last receipt?", _
                                        "Re-print last receipt?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
 
-                        If Not Config.EPOS.ReceiptPrinterPresent Then
+                        If Not IXTETOR.Config.EPOS.ReceiptPrinterPresent Then
                             MessageBox.Show("Receipt printer not enabled", "Cannot re-print", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Else
-                            gReceipt.Print(Config.EPOS.ReceiptPrinterForcePreview, False)
+                            gReceipt.Print(IXTETOR.Config.EPOS.ReceiptPrinterForcePreview, False)
                         End If
                     End If
                 Else
