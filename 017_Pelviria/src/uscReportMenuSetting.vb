@@ -42,7 +42,7 @@ Public Class uscReportMenuSetting
             If ReportId = 0 Then Throw New Exception("ReportId must be initialised!")
             If MenuId = 0 Then Throw New Exception("MenuId must be initialised!")
 
-            Me.GroupBox1.Text = Menus.Menu(MenuId, Nothing).MenuDescription
+            Me.GroupBox1.Text = Menus.Menu(MenuId).MenuDescription
 
             ReportMenu = Menus.Menu(ReportId, MenuId, Nothing)
 
