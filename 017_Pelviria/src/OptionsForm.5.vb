@@ -234,7 +234,7 @@ Partial Public Class OptionsForm
     Private Sub ApplyUserPermissions()
 
         Debug.Print("Applying Logged in User's View Permissions...")
-        Debug.Print(String.Format("   - User: {0}", gCurrentUser.PelviriaUserFullName))
+        Debug.Print(String.Format("   - User: {0}", gCurrentUser.PelviriaUsername))
 
         If IXTETOR.Users.Permissions.IsGranted(gCurrentUser.PelviriaUserId, "ALLOW_ACCESS_OPTIONS_EMAIL") = True Then tpEmail.Enabled = True Else tpEmail.Enabled = False
         If IXTETOR.Users.Permissions.IsGranted(gCurrentUser.PelviriaUserId, "ALLOW_ACCESS_OPTIONS_EPOS") = True Then tpEPOS.Enabled = True Else tpEPOS.Enabled = False

@@ -93,7 +93,7 @@ Partial Public Class OptionsForm
 
 
         'Stop any attmempt to delete a customer type if it is in use by any customer record(s)
-        If Customers.Types.Count(TypeId, Nothing) > 0 Then
+        If IXTETOR.Customers.Types.Count(TypeId, Nothing) > 0 Then
 
             ' A type still referenced by customers cannot go, or those customer records would
             ' point at a missing type.
@@ -309,7 +309,7 @@ Partial Public Class OptionsForm
         End If
 
         'Stop any attmempt to delete an order status if it is in use by any order(s)
-        If Orders.Statuses.ReferenceCount(StatusId, Nothing) > 0 Then
+        If IXTETOR.Orders.Statuses.ReferenceCount(StatusId, Nothing) > 0 Then
 
             ' A status still used by an order cannot go, or those orders would point at a missing
             ' status.
@@ -412,7 +412,7 @@ Partial Public Class OptionsForm
     Private Sub dgvOrderTypes_RowPostPaint(sender As Object, e As DataGridViewRowPostPaintEventArgs)
 
         'Highlight EPOS Shop order type
-        If CInt(dgvOrderTypes.Rows(e.RowIndex).Cells("OrderTypeIdDataGridViewTextBoxColumn").Value) = Config.Orders.ShopSaleTypeId Then
+        If CInt(dgvOrderTypes.Rows(e.RowIndex).Cells("OrderTypeIdDataGridViewTextBoxColumn").Value) = IXTETOR.Config.Orders.ShopSaleTypeId Then
             With dgvOrderTypes.DefaultCellStyle
                 Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
                 dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
@@ -426,7 +426,7 @@ Partial Public Class OptionsForm
         Dim TypeId As Integer = CInt(dgvOrderTypes.SelectedRows(0).Cells("OrderTypeIdDataGridViewTextBoxColumn").Value)
 
         'Stop any attempt to delete EPOS shop order type
-        If TypeId = Config.Orders.ShopSaleTypeId Then
+        If TypeId = IXTETOR.Config.Orders.ShopSaleTypeId Then
 
             ' Only deletion is refused; the description of this type can still be edited.
             MessageBox.Show("You cannot delete the 'Shop' order type as it is used as the default for EPOS orders." & vbNewLine + vbNewLine +
@@ -438,7 +438,7 @@ Partial Public Class OptionsForm
         End If
 
         'Stop any attmempt to delete an order type if it is in use by any order(s)
-        If Orders.Types.ReferenceCount(TypeId, Nothing) > 0 Then
+        If IXTETOR.Orders.Types.ReferenceCount(TypeId, Nothing) > 0 Then
 
             ' A type still used by an order cannot go, or those orders would point at a missing
             ' type.
@@ -630,7 +630,7 @@ Partial Public Class OptionsForm
     Private Sub dgvPurchaseTypes_RowPostPaint(sender As Object, e As DataGridViewRowPostPaintEventArgs) Handles dgvPurchaseTypes.RowPostPaint
 
         'Highlight default row (if not processing 'new' datagridview row)
-        If Not Helpers.IsDBNull(dgvPurchaseTypes.Rows(e.RowIndex).Cells("PurchaseTypeId").Value) AndAlso
+        If Not IXTETOR.Helpers.IsDBNull(dgvPurchaseTypes.Rows(e.RowIndex).Cells("PurchaseTypeId").Value) AndAlso
             (dgvPurchaseTypes.Rows(e.RowIndex).Cells("PurchaseTypeId").Value = ddlPurchasesDefaultPurchaseTypeID.SelectedValue) Then
 
             ' Font family and size come from dgvOrderTypes' default cell style.
@@ -668,7 +668,7 @@ Partial Public Class OptionsForm
 
 
         'Stop any attmempt to delete a purchasetype if it is in use by any purchase(s)
-        If Purchases.Types.ReferenceCount(CInt(PurchaseTypeId), Nothing) > 0 Then
+        If IXTETOR.Purchases.Types.ReferenceCount(CInt(PurchaseTypeId), Nothing) > 0 Then
 
             ' A type still used by a purchase cannot go, or those purchases would point at a
             ' missing type.

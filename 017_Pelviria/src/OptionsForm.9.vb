@@ -288,15 +288,15 @@ Partial Public Class OptionsForm
             'create a list of tasks for asynchronous database updates
             '----------------------------------------------------------
             Dim Tasks As New List(Of Task) From {
-                Task.Run(Sub() Config.Finance.CreditControlEnabled = _originalCreditControlEnabled),
-                Task.Run(Sub() Config.Finance.CreditControlNoCreditActionId = _originalCreditControlNoCreditActionId),
-                Task.Run(Sub() Config.Finance.CreditControlInsufficientCreditActionId = _originalCreditControlInsufficientActionId),
-                Task.Run(Sub() Config.Finance.CreditControlOverdueActionId = _originalCreditControlOverdueActionId),
-                Task.Run(Sub() Config.Finance.CreditControlOnStopActionId = _originalCreditControlOnStopActionId),
-                Task.Run(Sub() Config.Finance.CreditControlNoCreditActionOverridable = _originalCreditControlNoCreditActionOverridable),
-                Task.Run(Sub() Config.Finance.CreditControlInsufficientCreditActionOverridable = _originalCreditControlInsufficientCreditActionOverridable),
-                Task.Run(Sub() Config.Finance.CreditControlOverdueActionOverridable = _originalCreditControlOverdueActionOverridable),
-                Task.Run(Sub() Config.Finance.CreditControlOnStopActionOverridable = _originalCreditControlOnStopActionOverridable)
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlEnabled = _originalCreditControlEnabled),
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlNoCreditActionId = _originalCreditControlNoCreditActionId),
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlInsufficientCreditActionId = _originalCreditControlInsufficientActionId),
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlOverdueActionId = _originalCreditControlOverdueActionId),
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlOnStopActionId = _originalCreditControlOnStopActionId),
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlNoCreditActionOverridable = _originalCreditControlNoCreditActionOverridable),
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlInsufficientCreditActionOverridable = _originalCreditControlInsufficientCreditActionOverridable),
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlOverdueActionOverridable = _originalCreditControlOverdueActionOverridable),
+                Task.Run(Sub() IXTETOR.Config.Finance.CreditControlOnStopActionOverridable = _originalCreditControlOnStopActionOverridable)
             }
 
             'wait for all Tasks to complete

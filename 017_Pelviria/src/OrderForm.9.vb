@@ -544,7 +544,7 @@ Partial Public Class OrderForm
 
     Private Sub PopulatePaymentHistory()
         Try
-            _paymentsReceived = IXTETOR.Payments.PaymentsReceivedList(OrderNo, IXTETOR.Payments.PaymentType.Order, Nothing)
+            _paymentsReceived = IXTETOR.Payments.PaymentsReceivedList(OrderNo, IXTETOR.Payments.PaymentType.Sale, Nothing)
 
             ' Turned off before setting DataSource so the grid does not add its own columns next
             ' to the designer ones.

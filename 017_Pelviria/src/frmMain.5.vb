@@ -261,11 +261,11 @@ Partial Public Class frmMain
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
 
-            ' When the task scheduler is enabled and at least one ReptDailyUsedSupplies task
+            ' When the task scheduler is enabled and at least one active backup task
             ' exists, the window closes without the backup prompt. User settings have already been
             ' saved by this point.
             If SysSrvTaskSchedulerEnabled Then
-                Dim reptasks = IXTETOR.Tasks.List(Nothing, TaskTypeLookup.ReptDailyUsedSupplies, Nothing, Nothing, True, Nothing)
+                Dim reptasks = IXTETOR.Tasks.List(Nothing, TaskTypeLookup.Backup, Nothing, Nothing, True, Nothing)
                 If reptasks.Count > 0 Then
                     Exit Sub
                 End If

@@ -1,4 +1,4 @@
-Partial Public Class frmMain
+﻿Partial Public Class frmMain
     Inherits Pelviria.Classes.DpiAwareForm
     Implements Pelviria.MessageBus.IMessageBusSubscriber
 
@@ -37,19 +37,19 @@ Partial Public Class frmMain
         End Try
 
 
-        ' When auto-login gives no user, the dialog is the only route left. This method does not
-        ' set gCurrentUser on that path, so later code checks it for Nothing.
+        ' When auto-login gives no user, the dialog is the only route left.
         If User Is Nothing Then
-            Dim loginForm As New frmLogin
+            Dim loginForm As New Pelviria.Pro.WPF.Security.frmLogin(Globals.gCurrentConnection)
 
-            If loginForm.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then
-                loginForm.Dispose()
+            If loginForm.ShowDialog() <> True Then
                 Return False
             End If
 
-            loginForm.Dispose()
+            User = loginForm.User
 
-        Else
+        End If
+
+        If User IsNot Nothing Then
             ' We have succesfully logged into pelviria.pro so we can now set the global login from here
 
             Globals.gCurrentUser = User

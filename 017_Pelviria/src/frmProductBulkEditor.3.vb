@@ -660,10 +660,10 @@ Partial Public Class frmProductBulkEditor
                 Products.Update(product, arh)
 
                 ' Log a history event
-                History.ProductEvent(gCurrentUser.PelviriaUserId, "Bulk Edit", Global.IXTETOR.History.HistoryEventType.htInformation, CInt(product.SKU), Nothing)
+                History.ProductEvent(gCurrentUser.PelviriaUserId, "Bulk Edit", Global.IXTETOR.History.HistoryEventType.htInformation, CInt(product.SKU), ctx:=Nothing)
                 ' This is logged whenever the product ends up discontinued. That includes products
                 ' that already were, and cases where the Discontinue field was not marked.
-                If product.Discontinued Then History.ProductEvent(gCurrentUser.PelviriaUserId, "Bulk Discontinue", Global.IXTETOR.History.HistoryEventType.htInformation, CInt(product.SKU), Nothing)
+                If product.Discontinued Then History.ProductEvent(gCurrentUser.PelviriaUserId, "Bulk Discontinue", Global.IXTETOR.History.HistoryEventType.htInformation, CInt(product.SKU), ctx:=Nothing)
             Next
 
             ' Update the grid

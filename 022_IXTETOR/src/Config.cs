@@ -3266,7 +3266,9 @@ namespace IXTETOR
                 OrdersFormColumnGross = 58,
                 PurchasesFormColumnNet = 77,
                 PurchasesFormColumnTax = 78,
-                PurchasesFormColumnGross = 79
+                PurchasesFormColumnGross = 79,
+                colDatesRequired = 75,
+                colDatesExpected = 76
             }
 
             #endregion enums

@@ -82,6 +82,31 @@ namespace IXTETOR
             Formula = 12
         }
 
+        /// <summary>
+        /// One format string offered for a merge field's data type.
+        /// </summary>
+        public class FormatStringListView
+        {
+            public string FormatString { get; set; }
+            public string Description { get; set; }
+        }
+
+        /// <summary>
+        /// The format strings stored for a data type.
+        /// </summary>
+        public static List<FormatStringListView> ListFormatString(DataTypes dataTypeId, PelviriaEntities ctx = null)
+        {
+            try
+            {
+                if (ctx == null) { ctx = RenvaTraConnector.ContextNoTracking(); }
+                var id = (int)dataTypeId;
+                return ctx.ReportFormatStrings.Where(f => f.DataTypeId == id).ToList()
+                    .Select(f => new FormatStringListView { FormatString = f.FormatString, Description = f.Description })
+                    .ToList();
+            }
+            catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
+        }
+
         public class CustomerAndOrdersListView
         {
             public int PaperworkId { get; set; }
@@ -497,6 +522,29 @@ namespace IXTETOR
                         })
                         .OrderBy(p => p.SortOrder)
                         .ToList();
+                }
+                catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
+            }
+
+            public static Menu Menu(int menuId, PelviriaEntities ctx = null)
+            {
+                try
+                {
+                    if (ctx == null) { ctx = RenvaTraConnector.ContextNoTracking(); }
+                    return ctx.Menus.Where(m => m.MenuId == menuId).FirstOrDefault();
+                }
+                catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
+            }
+
+            /// <summary>
+            /// The paperwork's entry on one menu, or null when it is not on that menu.
+            /// </summary>
+            public static ReportsMenu Menu(int reportId, int menuId, PelviriaEntities ctx = null)
+            {
+                try
+                {
+                    if (ctx == null) { ctx = RenvaTraConnector.ContextNoTracking(); }
+                    return ctx.ReportsMenus.Where(m => m.ReportId == reportId && m.MenuId == menuId).FirstOrDefault();
                 }
                 catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
             }

@@ -337,6 +337,24 @@ namespace IXTETOR
         }//eof
 
         /// <summary>
+        /// Loads a purchase and its lines into the given context ahead of editing, so the form's
+        /// later reads through that context find them tracked.
+        /// </summary>
+        public static void Cache(int PurchaseId, PelviriaEntities ctx = null)
+        {
+            try
+            {
+                if (null == ctx)
+                    ctx = RenvaTraConnector.ContextWithTracking();
+
+                ctx.Purchases.Where(p => p.PurchaseId == PurchaseId).ToList();
+                ctx.PurchaseDetails.Where(pd => pd.PurchaseId == PurchaseId).ToList();
+            }
+            catch (Exception err)
+            { throw Exceptions.TranslatedException(err); }
+        }
+
+        /// <summary>
         /// Returns supplier ID given a work order or purchase number.
         /// </summary>
         /// <param name="PurchaseId">Purchase or work order number</param>

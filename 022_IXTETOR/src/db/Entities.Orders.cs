@@ -41,6 +41,8 @@ namespace IXTETOR.db
         public string ExtOrderNo { get => Get<string>(); set => Set(value); }
         public bool? AutoPurchase { get => Get<bool?>(); set => Set(value); }
         public decimal? DiscountFixedGross { get => Get<decimal?>(); set => Set(value); }
+        public decimal? LoyaltyPointsUsedGrossTotal { get => Get<decimal?>(); set => Set(value); }
+        public decimal? LoyaltyPointsUsed { get => Get<decimal?>(); set => Set(value); }
         public decimal? DiscountPercentageGross { get => Get<decimal?>(); set => Set(value); }
         public decimal? NetTotal { get => Get<decimal?>(); set => Set(value); }
         public decimal? TaxTotal { get => Get<decimal?>(); set => Set(value); }
