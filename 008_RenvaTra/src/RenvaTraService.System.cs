@@ -202,25 +202,29 @@ namespace RenvaTra
         }
 
         /// <summary>
-        /// Gives the user a column setting for every list view column it lacks (all of them anew when ForceReset),
+        /// Gives the user a column setting for every list view column it lacks (and resets those it has when ForceReset),
         /// visible and in the columns' order.
         /// </summary>
         [WebGet]
         public string User_DefaultColumnPermissions(int UserId, bool ForceReset)
         {
             var existing = CurrentDataSource.ListViewUsersColumns.Where(c => c.UserId == UserId).ToList();
-            if (ForceReset)
-            {
-                CurrentDataSource.ListViewUsersColumns.RemoveRange(existing);
-                existing.Clear();
-            }
             foreach (var view in CurrentDataSource.ListViewColumns.ToList().GroupBy(c => c.ListViewId))
             {
                 int index = 0;
                 foreach (var column in view.OrderBy(c => c.ListViewColumnId))
                 {
-                    if (!existing.Any(e => e.ColumnId == column.ListViewColumnId))
-                        CurrentDataSource.ListViewUsersColumns.Add(new ListViewUsersColumn { UserId = UserId, ColumnId = column.ListViewColumnId, ColumnVisible = true, ColumnOrder = (index * 10) + 1, ColumnWidth = 100 });
+                    var setting = existing.FirstOrDefault(e => e.ColumnId == column.ListViewColumnId);
+                    if (setting == null)
+                        CurrentDataSource.ListViewUsersColumns.Add(setting = new ListViewUsersColumn { UserId = UserId, ColumnId = column.ListViewColumnId });
+                    else if (!ForceReset)
+                    {
+                        index++;
+                        continue;
+                    }
+                    setting.ColumnVisible = true;
+                    setting.ColumnOrder = (index * 10) + 1;
+                    setting.ColumnWidth = 100;
                     index++;
                 }
             }
