@@ -14,7 +14,7 @@ namespace RenvaTra
     public partial class RenvaTraService
     {
         /// <summary>One unpaid invoiced order: its lines' total with tax, what was paid against it and when it falls due.</summary>
-        internal class OwedOrder
+        public class OwedOrder
         {
             public int OrderNo;
             public decimal Total;
@@ -46,9 +46,9 @@ namespace RenvaTra
             }).ToList();
         }
 
-        internal static decimal Debt(IEnumerable<OwedOrder> orders) => orders.Sum(o => o.Owed);
+        public static decimal Debt(IEnumerable<OwedOrder> orders) => orders.Sum(o => o.Owed);
 
-        internal static decimal OverdueDebt(IEnumerable<OwedOrder> orders, DateTime now) => orders.Where(o => now >= o.DueDate).Sum(o => o.Owed);
+        public static decimal OverdueDebt(IEnumerable<OwedOrder> orders, DateTime now) => orders.Where(o => now >= o.DueDate).Sum(o => o.Owed);
 
         [WebGet]
         public int Customer_Count()
@@ -268,7 +268,7 @@ namespace RenvaTra
             }
         }
 
-        internal static void Redeem(IEnumerable<LoyaltyPoint> rows, double points)
+        public static void Redeem(IEnumerable<LoyaltyPoint> rows, double points)
         {
             foreach (var row in rows)
             {

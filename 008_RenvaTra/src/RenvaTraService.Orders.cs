@@ -18,7 +18,7 @@ namespace RenvaTra
     public partial class RenvaTraService
     {
         /// <summary>The order columns the Totaliser needs that the server's Order class does not carry.</summary>
-        internal class OrderTotalSettings
+        public class OrderTotalSettings
         {
             public int OrderNo { get; set; }
             public int? TaxCalculationMethod { get; set; }
@@ -38,7 +38,7 @@ namespace RenvaTra
         }
 
         /// <summary>The priced part of an order line.</summary>
-        internal class OrderLine
+        public class OrderLine
         {
             public decimal? UnitPrice { get; set; }
             public int? Sku { get; set; }
@@ -47,7 +47,7 @@ namespace RenvaTra
         }
 
         /// <summary>A Totaliser in the order's tax calculation mode over the lines, with the order-wide discounts when asked.</summary>
-        internal static Totaliser Totaliser(OrderTotalSettings settings, IEnumerable<OrderLine> lines, bool withOrderDiscounts = true)
+        public static Totaliser Totaliser(OrderTotalSettings settings, IEnumerable<OrderLine> lines, bool withOrderDiscounts = true)
         {
             var t = new Totaliser((IXTETOR.Config.Finance.TaxcalculationModes)settings.TaxCalculationMethod.GetValueOrDefault(),
                 withOrderDiscounts ? settings.DiscountFixedGross : null, withOrderDiscounts ? settings.DiscountPercentageGross : null);
@@ -86,7 +86,7 @@ namespace RenvaTra
                 return GrossDiscount(OrderTotaliser(db, orderNo));
         }
 
-        internal static decimal GrossDiscount(Totaliser t) => (t.OrderTotalDiscountGross() + t.LoyaltyPointsDiscountGrossTotal()) * -1;
+        public static decimal GrossDiscount(Totaliser t) => (t.OrderTotalDiscountGross() + t.LoyaltyPointsDiscountGrossTotal()) * -1;
 
         /// <summary>The order's tax at one rate: that rate's lines' tax, with the order-wide discount taken from it in proportion.</summary>
         [WebGet]
@@ -96,7 +96,7 @@ namespace RenvaTra
                 return TaxAtRate(OrderTotaliser(db, orderNo), OrderTotaliser(db, orderNo, taxId, false));
         }
 
-        internal static decimal TaxAtRate(Totaliser order, Totaliser rateLines)
+        public static decimal TaxAtRate(Totaliser order, Totaliser rateLines)
         {
             decimal before = order.TaxTotal(true);
             return before == 0 ? 0.0m : Maths.Round(rateLines.TaxTotal(true) * order.TaxTotal() / before);

@@ -297,7 +297,7 @@ namespace RenvaTra
         /// The margin that gives the same price with tax at the new rate: the price ex tax is cost * 100 / (100 - margin), so
         /// (100 - margin') = (100 - margin) * (100 + new) / (100 + old). No margin stays none.
         /// </summary>
-        internal static double? MarginKeepingGross(double? margin, double oldRate, double newRate) =>
+        public static double? MarginKeepingGross(double? margin, double oldRate, double newRate) =>
             margin == null ? (double?)null : 100.0 - (100.0 - margin.Value) * (100.0 + newRate) / (100.0 + oldRate);
     }
 }

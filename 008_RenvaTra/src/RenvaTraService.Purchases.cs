@@ -61,7 +61,7 @@ namespace RenvaTra
         }
 
         /// <summary>A purchase's VAT: its Tax when that is set (not 0), which stands for the lines' VAT, else the lines' VAT.</summary>
-        internal static decimal PurchaseVat(decimal? tax, IEnumerable<decimal> lineVat) =>
+        public static decimal PurchaseVat(decimal? tax, IEnumerable<decimal> lineVat) =>
             (tax ?? 0.0m) != 0.0m ? tax.Value : lineVat.Sum();
 
         /// <summary>XML of List of Purchases.ListView.</summary>
