@@ -199,54 +199,31 @@ Partial Public Class OrderForm
     End Sub
 
     ''' <summary>
-    ''' These run on thread-pool threads and their results are discarded; only the caching they do
-    ''' matters.
+    ''' Each task writes its own field from a pool thread; the fields are read only after the
+    ''' await.
     ''' </summary>
     Private Async Function CacheConfigValuesAsync() As Task
-        'cache the NominalConfig
         Await Task.WhenAll(
-                            Task.Run(Sub()
-                                         Config.NominalConfig.CreditCustomerAccountsInTheLedgerAsCustomerTransactions()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         Config.NominalConfig.CreditSupplierAccountsInTheLedgerAsSupplierTransactions()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         Config.NominalConfig.NominalsRequiredByConfig()
-                                     End Sub)
+                            Task.Run(Sub() _regionCurrencyTaxName = IXTETOR.Config.Finance.RegionCurrencyTaxName),
+                            Task.Run(Sub() _stockControlMode = IXTETOR.Config.Products.StockControlMode),
+                            Task.Run(Sub() _isVatRegistered = IXTETOR.Config.Finance.IsVATRegistered)
                             )
     End Function
 
+    ''' <summary>
+    ''' The order types, statuses and payment terms the drop-downs bind to, and the order's
+    ''' completion, invoice, total and deposit as they stood when the form opened. OrderNo must be
+    ''' set before this runs.
+    ''' </summary>
     Private Async Function CacheInitialOrderValuesAsync() As Task
-        'cache the OrderStatuses to avoid hits on DB
-        'cache the OrderTypes to avoid hits on DB
-        'cache the Nominals to avoid hits on DB
-        'cache the PaymentTerms to avoid hits on DB
         Await Task.WhenAll(
-                            Task.Run(Sub()
-                                         IXTETOR.Orders.Types.GetStockOrderTypes()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         IXTETOR.Orders.Types.GetCustomerOrderTypes()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         IXTETOR.Orders.Types.GetSupplierOrderTypes()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         IXTETOR.Orders.PaymentTerms.GetAll()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         Config.Orders.UseCustomerOrderNumbers()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         Config.Orders.UseSupplierOrderNumbers()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         Config.Orders.AllowChangeOfCustomerPaymentTerms()
-                                     End Sub),
-                            Task.Run(Sub()
-                                         Config.Orders.AllowChangeOfSupplierPaymentTerms()
-                                     End Sub)
+                            Task.Run(Sub() _orderTypes = IXTETOR.Orders.Types.List(Nothing)),
+                            Task.Run(Sub() _orderStatuses = IXTETOR.Orders.Statuses.ListSummary(Nothing)),
+                            Task.Run(Sub() _paymentTerms = IXTETOR.Payments.Terms.List(Nothing)),
+                            Task.Run(Sub() _isOrderComplete = IXTETOR.Orders.IsComplete(OrderNo, Nothing)),
+                            Task.Run(Sub() _isOrderInvoiced = IXTETOR.Orders.Invoiced(OrderNo, Nothing)),
+                            Task.Run(Sub() _originalOrderTotal = IXTETOR.Orders.Total(OrderNo, Nothing)),
+                            Task.Run(Sub() _originalAmountPaid = IXTETOR.Orders.Deposit(OrderNo, Nothing))
                              )
     End Function
 
@@ -254,67 +231,24 @@ Partial Public Class OrderForm
 
         Dim tasks As New List(Of Task)()
 
+        ' The tracking context and the default tax code are set only when editing.
         If FormCreateReason = Globals.FormCreateReasons.fcrEdit Then
-
-            ' The context is created here and used by only one background task. Entity Framework
-            ' contexts do not support concurrent operations, so other tasks must not use it while
-            ' Load runs.
             _orderContext = ContextWithTracking(Nothing)
-            ' Load OrderPayments data. 
-            tasks.Add(
-                       Task.Run(Sub()
-                                    ' Load fills the context's tracked set with this order's
-                                    ' payments; nothing is returned.
-                                    _orderContext _
-                                    .Set(Of OrderPayments)() _
-                                    .Where(Function(p) p.OrderID.Equals(_orderId)) _
-                                    .Load()
-                                End Sub)
-            )
-
-            ' load the order's credit card settings
-            tasks.Add(
-                       Task.Run(Sub()
-                                    PopulateCreditCardAccounts()
-                                End Sub)
-            )
+            tasks.Add(Task.Run(Sub() _defaultTaxCode = IXTETOR.Tax.Default(Nothing)))
         End If
 
-        ' populating the COMPANY_REG value
-        tasks.Add(
-                   Task.Run(Sub()
-                                SetCompanyDetails()
-                            End Sub)
-        )
-
-        'populating the VAT reg no
-        tasks.Add(
-                   Task.Run(Sub()
-                                SetVatRegistrationNo()
-                            End Sub)
-        )
-        tasks.Add(
-                   Task.Run(Sub()
-                                SetEpdqCountries()
-                            End Sub)
-        )
+        tasks.Add(Task.Run(Sub() _orderElementsStatuses = IXTETOR.Orders.OrderDetails.StatusesList(Nothing)))
 
         Await Task.WhenAll(tasks)
 
     End Function
 
-#Disable Warning BC42105 ' Function doesn't return a value on all code paths
     ''' <summary>
-    ''' GetAllVats runs off the UI thread; the edit path in frmOrder_Shown waits for it before
+    ''' The tax rates load off the UI thread; the edit path in frmOrder_Shown waits for them before
     ''' InitEditOrder.
     ''' </summary>
     Private Async Function CacheOrderDetailsAsync() As Task
-#Enable Warning BC42105 ' Function doesn't return a value on all code paths
-        Dim getAllVatsTask = Task.Run(Sub()
-                                          GetAllVats()
-                                      End Sub)
-
-        Await Task.WhenAll(getAllVatsTask)
+        Await Task.Run(Sub() _taxList = IXTETOR.Tax.List(Nothing))
     End Function
 
 End Class

@@ -15,24 +15,21 @@ Partial Public Class frmStockEdit
 
         Me.Text = "Edit Product " & SKU
 
-        Me.ProductContext = ContextWithTracking() 'need to load edit data with tracking!
+        Me.ProductContext = RenvaTraConnector.ContextWithTracking() 'need to load edit data with tracking!
 
         Dim GetProductTask As Task
-        Dim GetNewsTask As Task
 
         GetProductTask = Task.Run(Sub() GetProduct())
-        GetNewsTask = Task.Run(Sub() GetNews())
 
         ' Only the product load is awaited here, so the lookup load below never starts before
-        ' GetProduct has finished. The news load keeps running alongside both.
+        ' GetProduct has finished.
         Await Task.WhenAll(GetProductTask)
 
         Dim GetLookupDataTask = Task.Run(Sub() PopulateLookupData())
 
-        ' The product task is already complete, so this waits for the news and lookup loads. The
-        ' code after it resumes on the form's thread, while the three loads run on the thread
-        ' pool.
-        Await Task.WhenAll(GetProductTask, GetNewsTask, GetLookupDataTask)
+        ' The product task is already complete, so this waits for the lookup load. The code after
+        ' it resumes on the form's thread, while the loads run on the thread pool.
+        Await Task.WhenAll(GetProductTask, GetLookupDataTask)
 
         ddlSubcategory.DataSource = Subcategories
         ddlSubcategory.ValueMember = PropName(Function() Subcategories(0).SubCategoryId)
@@ -173,7 +170,7 @@ Partial Public Class frmStockEdit
     End Function
 
     Private Async Function PopulateSuppliersDropDownListAsync() As Task
-        Suppliers = Await DropDownListDataAsync(Nothing)
+        Suppliers = Await IXTETOR.Suppliers.DropDownListDataAsync(Nothing)
             ' An empty supplier list leaves the drop-down unbound.
             If Suppliers.Count > 0 Then
 
@@ -205,6 +202,25 @@ Partial Public Class frmStockEdit
             ddlLocation.DisplayMember = PropName(Function() Locations(0).Description)
         End If
     End Function
+
+    ''' <summary>Loads the product to edit on the form's tracking context, and its allocated stock.</summary>
+    Private Sub GetProduct()
+        Product = IXTETOR.Products.Product(SKU, ProductContext)
+        _StockAllocated = IXTETOR.Products.Allocated(SKU, Nothing)
+    End Sub
+
+    ''' <summary>The subcategories of the product's category, for its subcategory list.</summary>
+    Private Sub PopulateLookupData()
+        Subcategories = IXTETOR.Products.Categories.Subcategories.List(If(Product.CategoryId, 0))
+    End Sub
+
+    Private Sub GetCategories()
+        Categories = IXTETOR.Products.Categories.List(False, Nothing)
+    End Sub
+
+    Private Sub GetLocations()
+        Locations = IXTETOR.Products.Locations.List(Nothing)
+    End Sub
 
 #End Region
 
