@@ -6,6 +6,7 @@ namespace RenvaTra
     using System.ServiceModel.Web;
     using System.Threading;
     using IXTETOR;
+    using IXTETOR.classes.Compression;
     using Pelviria.Shared.Accounts.Export;
     using Totaliser = IXTETOR.Orders.Totaliser;
     using OrderListView = IXTETOR.Orders.ListView;
@@ -362,6 +363,101 @@ namespace RenvaTra
                     ParentId = l.ParentId, ExParentId = l.ExtParentId, ExOrderDetailsId = l.ExtOrderDetailsId
                 }).ToList();
                 return Helpers.SerialiseToJson(rows);
+            }
+        }
+
+
+        // ---- writing an order, reallocating stock ----
+
+        /// <summary>
+        /// Saves the client's order (compressed JSON of its Order): the columns of the server's Order class, then those it does
+        /// not carry (discounts, loyalty points used, totals, tax calculation mode, payment plan, VAT return, auto purchase).
+        /// </summary>
+        [WebGet]
+        public string Order_UpdateOrder(string serialisedOrder)
+        {
+            string json = new StringCompressor().DecompressString(serialisedOrder);
+            var sent = Newtonsoft.Json.Linq.JObject.Parse(json);
+            var values = sent.ToObject<Order>(Newtonsoft.Json.JsonSerializer.Create(new Newtonsoft.Json.JsonSerializerSettings { Error = (o, e) => e.ErrorContext.Handled = true }));
+            using (var db = new PelviriaEntities())
+            {
+                var order = db.Orders.Find(values.OrderNo) ?? throw new ArgumentException("No order " + values.OrderNo + ".");
+                db.Entry(order).CurrentValues.SetValues(values);
+                db.SaveChanges();
+                db.Database.ExecuteSqlCommand(
+                    "UPDATE Orders SET AutoPurchase = @p0, DiscountFixedGross = @p1, LoyaltyPointsUsedGrossTotal = @p2, LoyaltyPointsUsed = @p3, " +
+                    "DiscountPercentageGross = @p4, NetTotal = @p5, TaxTotal = @p6, GrossTotal = @p7, PaymentPlanId = @p8, TaxCalculationMethod = @p9, " +
+                    "VatReturnId = @p10 WHERE OrderNo = @p11",
+                    Column<bool?>(sent, "AutoPurchase"), Column<decimal?>(sent, "DiscountFixedGross"), Column<decimal?>(sent, "LoyaltyPointsUsedGrossTotal"),
+                    Column<decimal?>(sent, "LoyaltyPointsUsed"), Column<decimal?>(sent, "DiscountPercentageGross"), Column<decimal?>(sent, "NetTotal"),
+                    Column<decimal?>(sent, "TaxTotal"), Column<decimal?>(sent, "GrossTotal"), Column<int?>(sent, "PaymentPlanId"),
+                    Column<int?>(sent, "TaxCalculationMethod"), Column<int?>(sent, "VatReturnId"), order.OrderNo);
+            }
+            return null;
+        }
+
+        /// <summary>A sent value as a SQL parameter value (DBNull where it is missing or null).</summary>
+        private static object Column<T>(Newtonsoft.Json.Linq.JObject sent, string name)
+        {
+            var token = sent[name];
+            object value = token == null || token.Type == Newtonsoft.Json.Linq.JTokenType.Null ? null : (object)token.ToObject<T>();
+            return value ?? DBNull.Value;
+        }
+
+        /// <summary>The orders holding the SKU allocated, for reallocating it (compressed JSON of ReallocatorOrderItemsDto).</summary>
+        [WebGet]
+        public string Order_GetReallocatorOrderItemsDto(int sku)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var rows = db.ProductsAllocatedToOrders.Where(a => a.Sku == sku && a.OrderDetails.OrderNo != null)
+                    .GroupBy(a => a.OrderDetails.OrderNo.Value)
+                    .Select(g => new
+                    {
+                        OrderNo = g.Key,
+                        Qty = g.Sum(a => a.QtyAllocated),
+                        Order = db.Orders.Where(o => o.OrderNo == g.Key)
+                            .Select(o => new { o.Comments, o.Customer.Title, o.Customer.Company, o.Customer.FirstName, o.Customer.Surname }).FirstOrDefault()
+                    }).OrderBy(r => r.OrderNo).ToList();
+                var dto = new IXTETOR.Data.Orders.ReallocatorOrderItemsDto
+                {
+                    ReallocatorOrderItems = rows.Select(r => new IXTETOR.Data.Orders.ReallocatorOrderItemDto
+                    {
+                        OrderNo = r.OrderNo,
+                        CustomerName = r.Order == null ? null : IXTETOR.Customers.FormatCustomerName(r.Order.Title, r.Order.Company, r.Order.FirstName, r.Order.Surname),
+                        OrderComments = r.Order?.Comments,
+                        OriginalQtyAllocated = r.Qty
+                    }).ToList()
+                };
+                return new StringCompressor().CompressString(Helpers.SerialiseToJson(dto));
+            }
+        }
+
+        /// <summary>Takes back the given quantity of the SKU's allocations from each order (compressed JSON of order number to quantity).</summary>
+        [WebGet]
+        public string Order_DeleteAllocations(int sku, string serialisedAllocationData)
+        {
+            var quantities = Helpers.DeserialiseFromJson<Dictionary<int, int>>(new StringCompressor().DecompressString(serialisedAllocationData));
+            using (var db = new PelviriaEntities())
+            {
+                foreach (var pair in quantities)
+                    Deallocate(db.ProductsAllocatedToOrders.Where(a => a.Sku == sku && a.OrderDetails.OrderNo == pair.Key).ToList(), pair.Value,
+                        a => db.ProductsAllocatedToOrders.Remove(a));
+                db.SaveChanges();
+            }
+            return null;
+        }
+
+        /// <summary>Lowers the allocations by qty in turn, removing those that reach nothing.</summary>
+        public static void Deallocate(IEnumerable<ProductsAllocatedToOrder> allocations, int qty, Action<ProductsAllocatedToOrder> remove)
+        {
+            foreach (var allocation in allocations)
+            {
+                if (qty <= 0) break;
+                int take = Math.Min(qty, allocation.QtyAllocated);
+                allocation.QtyAllocated -= take;
+                qty -= take;
+                if (allocation.QtyAllocated == 0) remove(allocation);
             }
         }
 

@@ -58,6 +58,19 @@ namespace Pelviria.Tests
         }
 
         [Fact]
+        public void DeallocatingLowersAllocationsInTurnAndRemovesEmptiedOnes()
+        {
+            var first = new ProductsAllocatedToOrder { OrderDetailsId = 1, QtyAllocated = 3 };
+            var second = new ProductsAllocatedToOrder { OrderDetailsId = 2, QtyAllocated = 4 };
+            var removed = new List<ProductsAllocatedToOrder>();
+
+            RenvaTraService.Deallocate(new[] { first, second }, 5, removed.Add);
+
+            Assert.Equal(new[] { first }, removed);
+            Assert.Equal(2, second.QtyAllocated);
+        }
+
+        [Fact]
         public void TaxChangeMarginKeepsThePriceWithTax()
         {
             // cost 60 at a 40% margin is 100 ex tax, 120 at 20%; at 5% the same 120 needs 114.29 ex tax: a 47.5% margin
