@@ -172,10 +172,13 @@ namespace RenvaTra
         {
             var customers = db.Customers.Where(c => c.Active == true);
             if (!string.IsNullOrWhiteSpace(SearchString) && SearchString != "%")
+            {
+                int? number = int.TryParse(SearchString, out int n) ? n : (int?)null;
                 customers = customers.Where(c => c.Company.Contains(SearchString) || c.FirstName.Contains(SearchString) || c.Surname.Contains(SearchString) ||
                                                  c.Postcode.Contains(SearchString) || c.Email.Contains(SearchString) || c.Address1.Contains(SearchString) ||
                                                  c.Town.Contains(SearchString) || c.WorkTel.Contains(SearchString) || c.HomeTel.Contains(SearchString) ||
-                                                 c.MobileTel.Contains(SearchString) || c.CustomerNo.ToString() == SearchString);
+                                                 c.MobileTel.Contains(SearchString) || c.CustomerNo == number);
+            }
             string relationship = (RelationshipFilter ?? "").Trim('%');
             if (relationship.Length > 0) customers = customers.Where(c => c.CustomerRelationship.Description == relationship);
             string type = (TypeFilter ?? "").Trim('%');

@@ -152,10 +152,11 @@ namespace RenvaTra
         private static List<OrderListView> OrderList(PelviriaEntities db, string SearchString, int? StatusId, bool? Paid, bool? Invoiced, int? Year)
         {
             var orders = db.Orders.AsQueryable();
+            int? number = int.TryParse(SearchString, out int n) ? n : (int?)null;
             if (!string.IsNullOrWhiteSpace(SearchString))
                 orders = orders.Where(o => o.Customer.Company.Contains(SearchString) || o.Customer.FirstName.Contains(SearchString) ||
                                            o.Customer.Surname.Contains(SearchString) || o.CustomerRef.Contains(SearchString) ||
-                                           o.Comments.Contains(SearchString) || o.OrderNo.ToString() == SearchString);
+                                           o.Comments.Contains(SearchString) || o.OrderNo == number);
             if (StatusId != null) orders = orders.Where(o => o.StatusId == StatusId);
             if (Paid == true) orders = orders.Where(o => o.Paid == true);
             if (Paid == false) orders = orders.Where(o => o.Paid != true);
@@ -250,7 +251,7 @@ namespace RenvaTra
                     .Select(o => new
                     {
                         o.OrderNo, o.Comments, o.DateOrdered, o.Customer.Title, o.Customer.Company, o.Customer.FirstName, o.Customer.Surname, o.Customer.Email,
-                        Paid = db.Payments.Where(p => p.OurRef == o.OrderNo).Sum(p => (p.MoneyIn ?? 0) - (p.MoneyOut ?? 0)) as decimal?
+                        Paid = db.Payments.Where(p => p.OurRef == o.OrderNo).Sum(p => (decimal?)((p.MoneyIn ?? 0) - (p.MoneyOut ?? 0)))
                     }).ToList();
                 var plans = new HashSet<int>(db.Database.SqlQuery<int>("SELECT OrderOrPurchaseNo FROM PaymentPlans"));
                 var list = orders.Select(o =>

@@ -181,8 +181,9 @@ namespace RenvaTra
         private static IQueryable<Product> ProductQuery(PelviriaEntities db, string SearchString, int CategoryFilter, int SubCategoryFilter, bool ShowDiscontinued, bool ShowInStockOnly)
         {
             var products = db.Products.Where(p => p.SKU != -100);
+            int? number = int.TryParse(SearchString, out int n) ? n : (int?)null;
             if (!string.IsNullOrWhiteSpace(SearchString))
-                products = products.Where(p => p.SKU.ToString() == SearchString || p.Description.Contains(SearchString) ||
+                products = products.Where(p => p.SKU == number || p.Description.Contains(SearchString) ||
                                                p.OurStockCode.Contains(SearchString) || p.EANCode.Contains(SearchString) ||
                                                p.ManufacturerStockCode.Contains(SearchString) || p.SupplierStockCode.Contains(SearchString) ||
                                                p.Tags.Contains(SearchString));

@@ -22,10 +22,11 @@ namespace RenvaTra
         private static List<PurchaseListView> PurchaseList(PelviriaEntities db, string SearchString, int? StatusId, int? SupplierId, int? Year, bool? Paid)
         {
             var purchases = db.Purchases.AsQueryable();
+            int? number = int.TryParse(SearchString, out int n) ? n : (int?)null;
             if (!string.IsNullOrWhiteSpace(SearchString))
                 purchases = purchases.Where(p => p.Supplier.Name.Contains(SearchString) || p.SupplierRef.Contains(SearchString) ||
                                                  p.SupplierInvoiceNo.Contains(SearchString) || p.Comments.Contains(SearchString) ||
-                                                 p.PurchaseId.ToString() == SearchString);
+                                                 p.PurchaseId == number);
             if (StatusId != null) purchases = purchases.Where(p => p.PurchaseStatusId == StatusId);
             if (SupplierId != null) purchases = purchases.Where(p => p.SupplierId == SupplierId);
             if (Year != null) purchases = purchases.Where(p => p.DateCreated.Year == Year);
