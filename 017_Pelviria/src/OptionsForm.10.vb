@@ -139,14 +139,13 @@ Partial Public Class OptionsForm
     Private Async Function LoadSettingsGeneral() As Task
 
 
-        ' Task.Run puts both loads on the thread pool, so those methods must not touch controls;
-        ' after the Await this method resumes on the UI thread.
+        ' Task.Run puts the load on the thread pool, so it must not touch controls; after the
+        ' Await this method resumes on the UI thread.
         Await Task.WhenAll(New List(Of Task) From {
-                    Task.Run(AddressOf LoadSettingsSysInfoSettings),
-                    Task.Run(AddressOf LoadsettingsCompanyAsync)
+                    Task.Run(AddressOf LoadSettingsSysInfoSettings)
                     })
 
-        ' The stored field is read only after both loads have finished, so it holds the loaded
+        ' The stored field is read only after the load has finished, so it holds the loaded
         ' value.
         cbGeneralUpdatesEnabled.Checked = _OriginalGeneralUpdatesEnabled
 
@@ -158,12 +157,9 @@ Partial Public Class OptionsForm
     Private Async Function LoadSettingsDocumentManagement() As Task
 
 
-        ' Three loads run in parallel on pool threads; the checkbox and textbox assignments below
-        ' wait for all three.
+        ' The load runs on a pool thread; the checkbox and textbox assignments below wait for it.
         Await Task.WhenAll(New List(Of Task) From {
-                    Task.Run(AddressOf LoadSettingsDocuments),
-                    Task.Run(AddressOf LoadsettingsEnableme),
-                    Task.Run(AddressOf LoadsettingsZipCodeApi)
+                    Task.Run(AddressOf LoadSettingsDocuments)
                                           })
 
         ' Back on the UI thread here, so setting controls directly is allowed.
@@ -173,5 +169,18 @@ Partial Public Class OptionsForm
         cbDocumentEnableOutlook.Checked = _OriginalDocumentManagementEnableOutlook
 
     End Function
+
+    ''' <summary>Reads the update and task scheduler settings into their original fields.</summary>
+    Private Sub LoadSettingsSysInfoSettings()
+        _OriginalGeneralUpdatesEnabled = IXTETOR.Config.UpdatesEnabled
+        _OriginalGeneralTaskShedulerEnabled = IXTETOR.Config.SysSrvTaskSchedulerEnabled
+    End Sub
+
+    ''' <summary>Reads the document management settings CommitDocumentManagementData writes.</summary>
+    Private Sub LoadSettingsDocuments()
+        _OriginalDocumentManagementEnabled = IXTETOR.Config.DocumentManagementEnabled
+        _OriginalDocumentManagementRootPath = _userSettings.DmsRootPath
+        _OriginalDocumentManagementEnableOutlook = IXTETOR.Config.DocumentManagementOutlookEnabled
+    End Sub
 
 End Class

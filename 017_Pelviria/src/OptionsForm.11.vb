@@ -17,18 +17,9 @@ Partial Public Class OptionsForm
             .Add(PopulateFinanceComputerListView)
             ' These run on pool threads with no order among them, so none may rely on another
             ' having finished.
-            .Add(Task.Run(Sub() InitRatesCheckBox()))
-            .Add(Task.Run(Sub() DisplayBasePredefinedRateLines()))
-            .Add(Task.Run(Sub() DisplayMarginPredefinedRateLines()))
-            .Add(Task.Run(Sub() DisplayDiscountPredefinedRateLines()))
-            .Add(Task.Run(Sub() DisplayLocations()))
-            .Add(Task.Run(Sub() DisplayOtherSalesRates()))
-            .Add(Task.Run(Sub() DisplayReceiptLineAppends()))
             .Add(Task.Run(Sub() DisplayAccounts()))
             .Add(Task.Run(Sub() DisplayTaxRates()))
-            .Add(Task.Run(Sub() DisplayAdditionalMarkupLines()))
-            .Add(Task.Run(Sub() DisplayAdditionalNotes()))
-            .Add(Task.Run(Sub() DisplayAdyenSplitMerchantAccounts()))
+            .Add(Task.Run(Sub() CurrentAML = IXTETOR.Config.EPOS.ReceiptCurrencyChar))
             .Add(LoadSettingsFinanceCreditControl())
         End With
 
@@ -126,9 +117,6 @@ Partial Public Class OptionsForm
         'populate customer id urls
         Dim Tasks As New List(Of Task)
         Tasks.Add(Task.Run(Sub() DisplayCustomerGroups()))
-        Tasks.Add(Task.Run(Sub() DisplayCustomerSalutations()))
-        Tasks.Add(Task.Run(Sub() DisplayCustomerFieldStates()))
-        Tasks.Add(Task.Run(Sub() DisplayCustomerTitles()))
         Tasks.Add(LoadsettingsCustomerTypesAsync())
 
         Await Task.WhenAll(Tasks)
@@ -148,7 +136,6 @@ Partial Public Class OptionsForm
             'show
             Await Task.Run(Sub() DisplayPurchaseTypes())
             ' Awaited in turn, so accounts reload only after the purchase types are displayed.
-            Await Task.Run(Sub() ReloadPurchaseTypeAccounts())
 
 
             'set columns
@@ -261,5 +248,69 @@ Partial Public Class OptionsForm
 
 
 #End Region
+
+    ''' <summary>The accounts the card terminal's cashback can go to, and the terminal's settings.</summary>
+    Private Sub DisplayAccounts()
+        PaymentSenseAccounts = IXTETOR.Payments.Accounts.List(True, Nothing)
+        _OriginalFinancePaymentSenseAccount = IXTETOR.Config.Finance.PaymentSenseCashBackDestinationAccount
+        _OriginalFinancePaymentSenseTerminalId = IXTETOR.Config.Finance.PaymentSenseTerminalId
+        _OriginalFinancePaymentSenseHostAddress = IXTETOR.Config.Finance.PaymentSenseHostAddress
+        _OriginalFinancePaymentSenseAPIKey = IXTETOR.Config.Finance.PaymentSenseAPIKey
+        _OriginalFinancePaymentSenseEnabled = IXTETOR.Config.Finance.PaymentSenseEnabled
+    End Sub
+
+    ''' <summary>The countries and the region's currency and tax naming.</summary>
+    Private Sub DisplayTaxRates()
+        Countries = IXTETOR.Countries.List(Nothing)
+        _OriginalFinanceRegionCountryId = IXTETOR.Config.Finance.RegionCountryId
+        _OriginalFinanceRegionCurrencySymbol = IXTETOR.Config.Finance.RegionCurrencySymbol
+        _OriginalFinanceRegionISO4217Code = IXTETOR.Config.Finance.RegionISO4217Code
+        _OriginalFinanceRegionTaxName = IXTETOR.Config.Finance.RegionCurrencyTaxName
+    End Sub
+
+    Private Sub GetComputersAsync()
+        Computers = IXTETOR.Computers.List(ctx)
+    End Sub
+
+    ''' <summary>The customer settings CommitCustomerData writes.</summary>
+    Private Sub DisplayCustomerGroups()
+        _OriginalCustomerURLPrefix = IXTETOR.Config.Customers.URLPrefix
+        _OriginalCustomerURLSuffix = IXTETOR.Config.Customers.URLSuffix
+        _OriginalCustomerPostcodeLookupEnabled = IXTETOR.Config.Customers.PostcodeLookupEnabled
+        _OriginalCustomerPostcodePIN = IXTETOR.Config.Customers.PostcodePin
+    End Sub
+
+    Private Sub DisplayPurchaseTypes()
+        PurchaseTypes = IXTETOR.Purchases.Types.List(Nothing)
+        dtPurchaseTypes = ToDataTable(Of IXTETOR.db.PurchaseType)(PurchaseTypes)
+    End Sub
+
+    Private Sub DisplaySMTPServer()
+        _OriginalSMTPServer = IXTETOR.Config.SmtpServerName
+    End Sub
+
+    Private Sub DisplaySMTPPort()
+        _OriginalSMTPPort = IXTETOR.Config.SmtpPort
+    End Sub
+
+    Private Sub DisplaySMTPSTARTTLS()
+        _OriginalSMTPSTARTTLS = IXTETOR.Config.SmtpSTARTTLS
+    End Sub
+
+    Private Sub DisplaySMTPUsername()
+        _OriginalSMTPUsername = IXTETOR.Config.SmtpUsername
+    End Sub
+
+    Private Sub DisplaySMTPPassword()
+        _OriginalSMTPPassword = IXTETOR.Config.SmtpPassword
+    End Sub
+
+    Private Sub DisplaySMTPAuthentication()
+        _OriginalSMTPAuthentication = IXTETOR.Config.SmtpAuthentication
+    End Sub
+
+    Private Sub DisplaySMTPSender()
+        _OriginalSMTPSender = IXTETOR.Config.EmailSenderDatabot
+    End Sub
 
 End Class

@@ -13,20 +13,8 @@ Partial Public Class OptionsForm
     Private Async Function LoadSettingsProducts() As Task
 
         Dim loadTasks As New List(Of Task) From {
-                            Task.Run(AddressOf LoadProductsSettings),
-                            Task.Run(AddressOf LoadProductsSettingsFields),
-                            Task.Run(AddressOf LoadProductsSettingsImportFields),
-                            Task.Run(AddressOf LoadProductsSettingsFeeds),
                             Task.Run(AddressOf LoadProductsSettingsInfo),
-                            Task.Run(AddressOf LoadProductsSettingsPictures),
-                            Task.Run(AddressOf LoadProductsSettingsHandheld),
-                            Task.Run(AddressOf LoadProductsSettingsWebsites),
-                            Task.Run(AddressOf LoadProductsSettingsBarcodes),
-                            Task.Run(AddressOf LoadProductsSettingsDescriptions),
-                            Task.Run(AddressOf LoadProductsSettingsSerials),
-                            Task.Run(AddressOf LoadProductsSettingsSoftAttributes),
-                            Task.Run(AddressOf LoadProductsSettingsTablets),
-                            Task.Run(AddressOf LoadProductsSettingsAllergens)}
+                            Task.Run(AddressOf LoadProductsSettingsPictures)}
 
         Dim LoyaltyProgrammeEnabled As Boolean = False
         ' The lambda writes this local from a pool thread; it is read only after WhenAll, so the
@@ -34,8 +22,6 @@ Partial Public Class OptionsForm
         loadTasks.Add(Task.Run(Sub() LoyaltyProgrammeEnabled = LoadLoyaltyProgrammeSettings()))
         loadTasks.Add(Task.Run(AddressOf LoadProductsSettingsAssemblies))
         loadTasks.Add(Task.Run(AddressOf LoadProductsSettingsPricing))
-        loadTasks.Add(Task.Run(AddressOf LoadProductsSettingsPurchasing))
-        loadTasks.Add(Task.Run(AddressOf LoadProductsSettingsStockTake))
 
         ' Waits for every loader; if any of them throws, the await rethrows and none of the
         ' controls below are filled.
@@ -112,15 +98,15 @@ Partial Public Class OptionsForm
             ' The groups save in parallel on pool threads. If any throws, WhenAll rethrows after
             ' all have finished, and none of the commits below run.
             Await Task.WhenAll(New List(Of Task) From {
-               Task.Run(AddressOf SaveGeneralSettings),
-               Task.Run(AddressOf SaveProductsSettings),
-               Task.Run(AddressOf SaveCustomersSettings),
-               Task.Run(AddressOf SaveSuppliersSettings),
-               Task.Run(AddressOf SaveSalesSettings),
-               Task.Run(AddressOf SaveHardwareSettings),
-               Task.Run(AddressOf SaveReceiptsSettings),
-               Task.Run(AddressOf SaveEcommerceSettings),
-               Task.Run(AddressOf SaveAccountsSettings)
+               Task.Run(AddressOf CommitDocumentManagementData),
+               Task.Run(AddressOf CommitSMTPData),
+               Task.Run(AddressOf CommitProducts),
+               Task.Run(AddressOf CommitCustomerData),
+               Task.Run(AddressOf CommitPaymentTermsData),
+               Task.Run(AddressOf CommitEPOSData),
+               Task.Run(AddressOf CommitEPOSReceipt),
+               Task.Run(AddressOf CommitFinanceData),
+               Task.Run(AddressOf CommitCreditControlData)
             })
 #Enable Warning ET005
 
@@ -224,5 +210,42 @@ Partial Public Class OptionsForm
 
     End Sub
 
+
+    ''' <summary>Whether descriptions use inline HTML styles.</summary>
+    Private Sub LoadProductsSettingsInfo()
+        _OriginalProductInfoHtmlUseInlineStyles = IXTETOR.Config.Products.ProductInfoHtmlUseInlineStyles
+    End Sub
+
+    ''' <summary>How product info pictures are resized, as CommitProducts writes it.</summary>
+    Private Sub LoadProductsSettingsPictures()
+        _OriginalProductInfoResize = IXTETOR.Config.Products.InfoImageResize
+        _OriginalProductInfoResizeBGColour = IXTETOR.Config.Products.InfoImageResizeBGColour
+        _OriginalProductInfoResizeHeight = IXTETOR.Config.Products.InfoImageResizeHeight
+        _OriginalProductInfoResizeHeightSize = IXTETOR.Config.Products.InfoImageResizeHeightSize
+        _OriginalProductInfoResizeWidth = IXTETOR.Config.Products.InfoImageResizeWidth
+        _OriginalProductInfoResizeWidthSize = IXTETOR.Config.Products.InfoImageResizeWidthSize
+        _OriginalProductInfoResizeMakeSquare = IXTETOR.Config.Products.InfoImageResizeMakeSquare
+        _OriginalProductInfoResizeSquareSize = IXTETOR.Config.Products.InfoImageResizeSquareSize
+        _OriginalProductInfoResizeJPGCompression = IXTETOR.Config.Products.InfoImageResizeJpgCompression
+    End Sub
+
+    ''' <summary>The loyalty points settings; returns whether the programme is on.</summary>
+    Private Function LoadLoyaltyProgrammeSettings() As Boolean
+        _OriginalDiscountPointsEnabled = IXTETOR.Config.DiscountLoyaltyPointsEnabled
+        _OriginalDiscountPointsEarnValue = IXTETOR.Config.DiscountLoyaltyPointsEarnValue
+        _OriginalDiscountPointsExpiryDays = IXTETOR.Config.DiscountLoyaltyPointsExpiryDays
+        _OriginalDiscountPointsPerPoundValue = IXTETOR.Config.DiscountLoyaltyPointsPerPoundValue
+        Return _OriginalDiscountPointsEnabled
+    End Function
+
+    Private Sub LoadProductsSettingsAssemblies()
+        _OriginalProductsAssembliesEnabled = IXTETOR.Config.Products.AssembliesEnabled
+        _OriginalProductsAssembliesVersionsUseSameSellPrice = IXTETOR.Config.Products.AssembliesVersionsUseSameSellPrice
+        _OriginalProductsAssembliesAutoCalcCostPrice = IXTETOR.Config.Products.AssembliesUseAutoCostPrice
+    End Sub
+
+    Private Sub LoadProductsSettingsPricing()
+        _OriginalProductsAdvancedDoNotChangeSellPrice = IXTETOR.Config.Products.CostPriceChangesMargin
+    End Sub
 
 End Class

@@ -13,28 +13,13 @@ Partial Public Class OptionsForm
     ''' because they run off the UI thread.
     ''' </summary>
     Private Async Function LoadSettingsEPOS() As Task
-        Dim TasksToRun As New List(Of Task) From {
-            Task.Run(AddressOf LoadSettingsEPOSDisplay),
-            Task.Run(AddressOf LoadSettingsEPOSFeatures),
-            Task.Run(AddressOf LoadSettingsEPOSMenuOptions),
-            Task.Run(AddressOf LoadSettingsEPOSFont),
-            Task.Run(AddressOf LoadSettingsEPOSCoinDropper),
-            Task.Run(AddressOf SetDefaultEposMenuOptions),
-            Task.Run(AddressOf LoadCategoryOptions),
-            Task.Run(AddressOf LoadClockOptions),
-            Task.Run(AddressOf LoadPoleDisplayCharset),
-            Task.Run(AddressOf LoadSettingsPOSTheme),
-            Task.Run(AddressOf LoadSettingsPOSTotalMethod)}
+        Dim TasksToRun As New List(Of Task)
 
         Dim CurrentSelectedPrinter As String = String.Empty
         ' The lambda writes to a local variable. That local is read only after WhenAll below, so
         ' the loaded name is complete by then.
         TasksToRun.Add(Task.Run(Sub() CurrentSelectedPrinter = LoadSettingsEPOSReceiptPrinterName()))
-        TasksToRun.Add(Task.Run(AddressOf LoadSettingsPOSScreenResolution))
-        TasksToRun.Add(Task.Run(AddressOf LoadSettingsBarcodeOptions))
         TasksToRun.Add(Task.Run(AddressOf LoadSettingsEPOSStockLevelOptions))
-        TasksToRun.Add(Task.Run(AddressOf LoadPaymentOptions))
-        TasksToRun.Add(Task.Run(AddressOf LoadSettingsPOSBasket))
         TasksToRun.Add(Task.Run(AddressOf LoadSettingsEPOSReceiptPrinter))
         TasksToRun.Add(Task.Run(AddressOf LoadSettingsEPOSReceiptLayout))
         TasksToRun.Add(Task.Run(AddressOf LoadSettingsEPOSTillOpenString))
@@ -225,4 +210,310 @@ Partial Public Class OptionsForm
     End Function
 
 #End Region
+#Region "Loaders"
+
+    Private Function LoadSettingsEPOSReceiptPrinterName() As String
+        Return IXTETOR.Config.EPOS.ReceiptPrinterName
+    End Function
+
+    Private Sub LoadSettingsEPOSStockLevelOptions()
+        _OriginalEPOSShowStockLevels = IXTETOR.Config.EPOS.ShowStockLevels
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptPrinter()
+        _OriginalEPOSReceiptEnable = IXTETOR.Config.EPOS.ReceiptPrinterPresent
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptLayout()
+        _OriginalEPOSReceiptMultipleLines = IXTETOR.Config.EPOS.ReceiptPrintIndividualLineItems
+        _OriginalEPOSReceiptColWidth = IXTETOR.Config.EPOS.ReceiptColWidth
+        _OriginalEPOSReceiptCurrencyChar = IXTETOR.Config.EPOS.ReceiptCurrencyChar
+    End Sub
+
+    Private Sub LoadSettingsEPOSTillOpenString()
+        _OriginalEPOSTillOpenString = IXTETOR.Config.EPOS.TillOpenString
+        _OriginalEPOSReceiptPostPrintCode = IXTETOR.Config.EPOS.ReceiptPrinterPostPrintCode
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptPrintDriver()
+        _OriginalEPOSReceiptESCPOS = IXTETOR.Config.EPOS.ReceiptPrinterESCPOS
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptContents()
+        _OriginalEPOSReceiptPrintLogo = IXTETOR.Config.EPOS.ReceiptPrintLogo
+        _OriginalEPOSReceiptShowPaymentSummary = IXTETOR.Config.EPOS.ReceiptPrinterShowPaymentSummary
+        _OriginalEPOSReceiptShowProductSKU = IXTETOR.Config.EPOS.ReceiptPrinterShowProductSku
+    End Sub
+
+    Private Sub LoadSettingsEPOSPoleDisplay()
+        _OriginalEPOSPoleDisplayEnable = IXTETOR.Config.EPOS.PolePresent
+        _OriginalEPOSPoleDisplayPort = CStr(IXTETOR.Config.EPOS.PoleComPort)
+        _OriginalEPOSPoleDisplayCurrencyChar = IXTETOR.Config.EPOS.PoleCurrencyChar
+        _OriginalEPOSPoleInitCommand = IXTETOR.Config.EPOS.PoleInitCommand
+    End Sub
+
+    Private Sub LoadSettingsEPOSPoleDisplayText()
+        _OriginalEPOSPoleDisplayWelcomeMessage = IXTETOR.Config.EPOS.PoleWelcomeMessage
+        _OriginalEPOSPoleAmountDueText = IXTETOR.Config.EPOS.PoleAmountDueText
+        _OriginalEPOSPoleChangeText = IXTETOR.Config.EPOS.PoleChangeText
+        _OriginalEPOSPoleTotalText = IXTETOR.Config.EPOS.PoleTotalText
+    End Sub
+
+    Private Sub LoadSettingsEPOSPoleDisplayLayout()
+        _OriginalEPOSPoleCharactersPerLine = IXTETOR.Config.EPOS.PoleCharactersPerLine
+        _OriginalEPOSPoleLineCount = IXTETOR.Config.EPOS.PoleLineCount
+    End Sub
+
+    Private Sub LoadSettingsEPOSAdvancedPrinting()
+        _OriginalEPOSAdvancedPrintingEnabled = IXTETOR.Config.EPOS.PrintEnableAdvanced
+    End Sub
+
+    Private Sub LoadSettingsEPOSShowClock()
+        _OriginalEPOSShowClock = IXTETOR.Config.EPOS.ShowClock
+    End Sub
+
+    Private Sub LoadSettingsEPOSProductButtons()
+        _OriginalEPOSShowProductButtons = IXTETOR.Config.EPOS.ShowProductButtons
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptHeader1()
+        _OriginalEPOSReceiptHeader1 = IXTETOR.Config.EPOS.ReceiptHeader1
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptHeader2()
+        _OriginalEPOSReceiptHeader2 = IXTETOR.Config.EPOS.ReceiptHeader2
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptHeader3()
+        _OriginalEPOSReceiptHeader3 = IXTETOR.Config.EPOS.ReceiptHeader3
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptHeader4()
+        _OriginalEPOSReceiptHeader4 = IXTETOR.Config.EPOS.ReceiptHeader4
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptHeader5()
+        _OriginalEPOSReceiptHeader5 = IXTETOR.Config.EPOS.ReceiptHeader5
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptHeader6()
+        _OriginalEPOSReceiptHeader6 = IXTETOR.Config.EPOS.ReceiptHeader6
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooterNoteLine1()
+        _OriginalEPOSREceiptFooterNoteLine1 = IXTETOR.Config.EPOS.ReceiptFooterNoteLine1
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooterNoteLine2()
+        _OriginalEPOSREceiptFooterNoteLine2 = IXTETOR.Config.EPOS.ReceiptFooterNoteLine2
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooter1()
+        _OriginalEPOSReceiptFooter1 = IXTETOR.Config.EPOS.ReceiptFooter1
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooter2()
+        _OriginalEPOSReceiptFooter2 = IXTETOR.Config.EPOS.ReceiptFooter2
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooter3()
+        _OriginalEPOSReceiptFooter3 = IXTETOR.Config.EPOS.ReceiptFooter3
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooter4()
+        _OriginalEPOSReceiptFooter4 = IXTETOR.Config.EPOS.ReceiptFooter4
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooter5()
+        _OriginalEPOSReceiptFooter5 = IXTETOR.Config.EPOS.ReceiptFooter5
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooter6()
+        _OriginalEPOSReceiptFooter6 = IXTETOR.Config.EPOS.ReceiptFooter6
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptFooterCenterAlign()
+        _OriginalEPOSReceiptCenterAlignFooter = IXTETOR.Config.EPOS.ReceiptPrinterCenterAlignFooterText
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptHeaderCenterAlign()
+        _OriginalEPOSReceiptCenterAlignHeader = IXTETOR.Config.EPOS.ReceiptPrinterCenterAlignHeaderText
+    End Sub
+
+    Private Sub LoadSettingsEPOSReceiptNoteCenterAlign()
+        _OriginalEPOSReceiptCenterAlignNotes = IXTETOR.Config.EPOS.ReceiptPrinterCenterAlignNoteText
+    End Sub
+
+    Private Sub LoadPaymentTerms()
+        PaymentTerms = IXTETOR.Payments.Terms.List(Nothing)
+    End Sub
+
+    Private Sub LoadPaymentTermsTable()
+        dtPaymentTerms = ToDataTable(Of PaymentTerm)(PaymentTerms)
+    End Sub
+
+#End Region
+
+#Region "Saving (point of sale, receipt text, payment terms)"
+
+    Private Sub CommitEPOSReceipt()
+        Try
+            ' Control values are read on the UI thread through Invoke and copied into fields
+            ' first, so the background tasks below never touch a control. Invoke also works when
+            ' this already runs on the UI thread.
+            Me.Invoke(Sub() _OriginalEPOSReceiptHeader1 = ReceiptOptions.txtReceiptHeader1.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptHeader2 = ReceiptOptions.txtReceiptHeader2.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptHeader3 = ReceiptOptions.txtReceiptHeader3.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptHeader4 = ReceiptOptions.txtReceiptHeader4.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptHeader5 = ReceiptOptions.txtReceiptHeader5.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptHeader6 = ReceiptOptions.txtReceiptHeader6.Text)
+            Me.Invoke(Sub() _OriginalEPOSREceiptFooterNoteLine1 = ReceiptOptions.txtReceiptFooterNoteLine1.Text)
+            Me.Invoke(Sub() _OriginalEPOSREceiptFooterNoteLine2 = ReceiptOptions.txtReceiptFooterNoteLine2.Text)
+
+            Me.Invoke(Sub() _OriginalEPOSReceiptFooter1 = ReceiptOptions.txtReceiptFooter1.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptFooter2 = ReceiptOptions.txtReceiptFooter2.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptFooter3 = ReceiptOptions.txtReceiptFooter3.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptFooter4 = ReceiptOptions.txtReceiptFooter4.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptFooter5 = ReceiptOptions.txtReceiptFooter5.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptFooter6 = ReceiptOptions.txtReceiptFooter6.Text)
+
+            Me.Invoke(Sub() _OriginalEPOSReceiptCenterAlignFooter = ReceiptOptions.cbPOSReceiptCenterAlignFooterText.Checked)
+            Me.Invoke(Sub() _OriginalEPOSReceiptCenterAlignHeader = ReceiptOptions.cbPOSReceiptCenterAlignHeaderText.Checked)
+            Me.Invoke(Sub() _OriginalEPOSReceiptCenterAlignNotes = ReceiptOptions.cbPOSReceiptCenterAlignNoteText.Checked)
+
+            ' Each setting is written on its own thread-pool task. They may finish in any order,
+            ' so no write may depend on another having completed.
+            Dim tasks As New List(Of Task)
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_HEADER_1", _OriginalEPOSReceiptHeader1)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_HEADER_2", _OriginalEPOSReceiptHeader2)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_HEADER_3", _OriginalEPOSReceiptHeader3)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_HEADER_4", _OriginalEPOSReceiptHeader4)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_HEADER_5", _OriginalEPOSReceiptHeader5)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_HEADER_6", _OriginalEPOSReceiptHeader6)))
+
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_FOOTER_NOTE_LINE_1", _OriginalEPOSREceiptFooterNoteLine1)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_FOOTER_NOTE_LINE_2", _OriginalEPOSREceiptFooterNoteLine2)))
+
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_FOOTER_1", _OriginalEPOSReceiptFooter1)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_FOOTER_2", _OriginalEPOSReceiptFooter2)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_FOOTER_3", _OriginalEPOSReceiptFooter3)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_FOOTER_4", _OriginalEPOSReceiptFooter4)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_FOOTER_5", _OriginalEPOSReceiptFooter5)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_FOOTER_6", _OriginalEPOSReceiptFooter6)))
+
+
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.ReceiptPrinterCenterAlignFooterText = _OriginalEPOSReceiptCenterAlignFooter))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.ReceiptPrinterCenterAlignHeaderText = _OriginalEPOSReceiptCenterAlignHeader))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.ReceiptPrinterCenterAlignNoteText = _OriginalEPOSReceiptCenterAlignNotes))
+
+            ' WaitAll blocks until every write has run, even if some fail. Any failure surfaces as
+            ' one AggregateException, so ex.Message below is that wrapper's message rather than
+            ' the inner error.
+            System.Threading.Tasks.Task.WaitAll(tasks.ToArray())
+        Catch ex As Exception
+            MessageBox.Show("Could not save changes to point of sale receipt options." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, _
+                      "Save Error", MessageBoxButtons.OK, _
+                        MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub CommitEPOSData()
+        Try
+            ' As in CommitEPOSReceipt, controls are read on the UI thread and the tasks use only
+            ' the copied fields.
+            Me.Invoke(Sub() _OriginalEPOSReceiptEnable = cbEnableReceiptPrinter.Checked)
+            Me.Invoke(Sub() _OriginalEPOSReceiptPrinterName = cbReceiptPrinter.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptESCPOS = rbPOSPrintDriverTypeESCPOS.Checked)
+            Me.Invoke(Sub() _OriginalEPOSReceiptMultipleLines = cbReceiptPrintMultipleLines.Checked)
+            Me.Invoke(Sub() _OriginalEPOSReceiptColWidth = txtPrinterColumns.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptCurrencyChar = txtTillCurrencySymbol.Text)
+            Me.Invoke(Sub() _OriginalEPOSTillOpenString = txtTillOpenString.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptPostPrintCode = txtPOSPostPrintCommand.Text)
+            Me.Invoke(Sub() _OriginalEPOSReceiptPrintLogo = cbPOSPrintLogoOnReceipts.Checked)
+            Me.Invoke(Sub() _OriginalEPOSReceiptShowPaymentSummary = cbPOSPrintPaymentSummaryOnReceipts.Checked)
+            Me.Invoke(Sub() _OriginalEPOSReceiptShowProductSKU = cbPOSPrintSKUOnReceipts.Checked)
+
+
+            Me.Invoke(Sub() _OriginalEPOSPoleDisplayEnable = cbEnablePoleDisplay.Checked)
+            ' NumericUpDown.Value is a Decimal, so a port of 3 is stored as "3".
+            Me.Invoke(Sub() _OriginalEPOSPoleDisplayPort = CStr(nudComPort.Value))
+            Me.Invoke(Sub() _OriginalEPOSPoleDisplayWelcomeMessage = txtIdlePoleText.Text)
+            Me.Invoke(Sub() _OriginalEPOSPoleAmountDueText = txtPoleAmountDueText.Text)
+            Me.Invoke(Sub() _OriginalEPOSPoleChangeText = txtPoleChangeText.Text)
+            Me.Invoke(Sub() _OriginalEPOSPoleCharactersPerLine = CInt(nudPoleCharacters.Value))
+            Me.Invoke(Sub() _OriginalEPOSPoleInitCommand = txtPoleInitCommand.Text)
+            Me.Invoke(Sub() _OriginalEPOSPoleLineCount = CInt(nudPoleLines.Value))
+            Me.Invoke(Sub() _OriginalEPOSPoleTotalText = txtPoleTotalText.Text)
+            Me.Invoke(Sub() _OriginalEPOSPoleDisplayCurrencyChar = txtPoleDisplayCurrencySymbol.Text)
+
+            Me.Invoke(Sub() _OriginalEPOSAdvancedPrintingEnabled = cbEnableAdvancedPrintOptions.Checked)
+
+            Me.Invoke(Sub() _OriginalEPOSShowClock = cbPOSShowClock.Checked)
+
+            Me.Invoke(Sub() _OriginalEPOSShowStockLevels = cbPOSShowStockLevels.Checked)
+
+            Dim tasks As New List(Of Task)
+            ' Booleans are stored in their string form, "True" or "False".
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_PRINTER_PRESENT", CStr(_OriginalEPOSReceiptEnable), True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_PRINTER_NAME", _OriginalEPOSReceiptPrinterName, True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_PRINTER_DRIVER_TYPE_ESCPOS", CStr(_OriginalEPOSReceiptESCPOS), True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_PRINT_INDIVIDUAL_LINE_ITEMS", _OriginalEPOSReceiptMultipleLines)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_PRINTER_COL_WIDTH", _OriginalEPOSReceiptColWidth, True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_PRINTER_CURRENCY_CHAR", _OriginalEPOSReceiptCurrencyChar, True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_TILL_OPEN_STRING", _OriginalEPOSTillOpenString, True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_RECEIPT_PRINTER_POST_PRINT_CODE", _OriginalEPOSReceiptPostPrintCode, True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.ReceiptPrintLogo = _OriginalEPOSReceiptPrintLogo))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.ReceiptPrinterShowPaymentSummary = _OriginalEPOSReceiptShowPaymentSummary))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.ReceiptPrinterShowProductSku = _OriginalEPOSReceiptShowProductSKU))
+
+
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_POLE_PRESENT", CStr(_OriginalEPOSPoleDisplayEnable), True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_POLE_COM_PORT", _OriginalEPOSPoleDisplayPort, True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_POLE_WELCOME_MESSAGE", _OriginalEPOSPoleDisplayWelcomeMessage)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.PoleAmountDueText = _OriginalEPOSPoleAmountDueText))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.PoleChangeText = _OriginalEPOSPoleChangeText))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_POLE_CHARACTERS_PER_LINE", CStr(_OriginalEPOSPoleCharactersPerLine), True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_POLE_INIT_COMMAND", _OriginalEPOSPoleInitCommand, True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_POLE_LINE_COUNT", CStr(_OriginalEPOSPoleLineCount), True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.PoleTotalText = _OriginalEPOSPoleTotalText))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_POLE_CURRENCY_CHAR", _OriginalEPOSPoleDisplayCurrencyChar, True)))
+
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.SetConfigValue("EPOS_PRINT_ENABLE_ADVANCED", CStr(_OriginalEPOSAdvancedPrintingEnabled), True)))
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.ShowClock = _OriginalEPOSShowClock))
+
+            tasks.Add(System.Threading.Tasks.Task.Run(Sub() IXTETOR.Config.EPOS.ShowStockLevels = _OriginalEPOSShowStockLevels))
+
+            System.Threading.Tasks.Task.WaitAll(tasks.ToArray())
+        Catch ex As Exception
+            MessageBox.Show("Could not save changes to point of sale options." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, _
+                        "Save Error", MessageBoxButtons.OK, _
+                        MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+
+    Private Sub CommitPaymentTermsData()
+        Try
+            If HasPaymentTermsDatachanged() Then
+                ' GetChanges returns only added, modified and deleted rows, so the save sees just
+                ' what the user changed.
+                Dim newPaymentTermsData As DataTable = dtPaymentTerms.GetChanges()
+                ' Wait rethrows a failed save wrapped in an AggregateException, which the Catch
+                ' below handles.
+                System.Threading.Tasks.Task.Run(Sub() IXTETOR.Payments.Terms.Update(newPaymentTermsData, Nothing)).Wait()
+                ' This runs only after the save returned. If the save throws, the changes stay
+                ' pending in dtPaymentTerms and are sent again on the next commit.
+                dtPaymentTerms.AcceptChanges()
+            End If
+        Catch ex As Exception
+            MessageBox.Show("Could not save changes to payment term options." & ControlChars.CrLf & ControlChars.CrLf & _
+                        "Please make sure no orders or customers are using the term you wish to delete.", _
+                        "Save Error", MessageBoxButtons.OK, _
+                        MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+
+#End Region
+
 End Class
