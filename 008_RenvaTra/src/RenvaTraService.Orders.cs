@@ -462,6 +462,20 @@ namespace RenvaTra
             }
         }
 
+        /// <summary>Who gets an email copy of an order's internal note: the active users with an email address assigned to the order or receiving all internal notes (JSON of List of EmailRecipientDto).</summary>
+        [WebGet]
+        public string Order_InternalNoteRecipientList(int orderNo)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var assigned = db.Orders.Where(o => o.OrderNo == orderNo).SelectMany(o => o.AssignedUsers).Select(u => u.UserId).ToList();
+                var list = db.Users.Where(u => u.Active == true && u.Email != null && u.Email != "" && (u.ReceiveAllInternalNotes == true || assigned.Contains(u.UserId)))
+                    .OrderBy(u => u.UserName)
+                    .Select(u => new IXTETOR.Data.Users.EmailRecipientDto { UserId = u.UserId, Username = u.UserName, Email = u.Email }).ToList();
+                return Helpers.SerialiseToJson(list);
+            }
+        }
+
         /// <summary>An order line as the client's order detail lists read it.</summary>
         private static OrderDetailDataDto OrderDetailData(OrderDetail od) => new OrderDetailDataDto
         {
