@@ -177,7 +177,7 @@ Partial Public Class MainPOSForm
             End If
             Dim res = mFrm.ShowDialog
             If res = DialogResult.OK Then
-                _posOrder.Customer = Customers.Customer(mFrm.CustomerId, Nothing)
+                _posOrder.Customer = IXTETOR.Customers.Customer(mFrm.CustomerId, Nothing)
 
                 If _posOrder.IsOrderLoaded Then
                     _posOrder.Order.DbOrder.UseTradeMargins =
@@ -533,7 +533,7 @@ Partial Public Class MainPOSForm
         Dim cashBackAccount = Config.Finance.CashBackAccountId
         ' The whole cashback balance moves in one go. Money out of the cashback account equals
         ' money in to the destination. A zero balance still records two zero-value rows.
-        Dim cashBackBalance = Accounts.Balance(cashBackAccount, Nothing)
+        Dim cashBackBalance = IXTETOR.Payments.Accounts.Balance(cashBackAccount, Nothing)
 
         'Deduct from the cashback account
         Dim cashBackTransfer As New IXTETOR.db.Payment With _

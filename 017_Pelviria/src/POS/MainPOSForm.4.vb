@@ -288,23 +288,23 @@ Partial Public Class MainPOSForm
         ' on return.
         Dim result As Object = Keys.None
 
-        If modifier.HasFlag(ModifierKeys.Alt) Then
+        If modifier.HasFlag(System.Windows.Input.ModifierKeys.Alt) Then
             result = result Or Keys.Alt
         End If
 
-        If modifier.HasFlag(ModifierKeys.Control) Then
+        If modifier.HasFlag(System.Windows.Input.ModifierKeys.Control) Then
             result = result Or Keys.Control
         End If
 
-        If modifier.HasFlag(ModifierKeys.None) Then
+        If modifier.HasFlag(System.Windows.Input.ModifierKeys.None) Then
             result = result Or Keys.None
         End If
 
-        If modifier.HasFlag(ModifierKeys.Shift) Then
+        If modifier.HasFlag(System.Windows.Input.ModifierKeys.Shift) Then
             result = result Or Keys.Shift
         End If
 
-        If modifier.HasFlag(ModifierKeys.Windows) Then
+        If modifier.HasFlag(System.Windows.Input.ModifierKeys.Windows) Then
         End If
 
         Return result
