@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 Imports Pelviria.DocumentManagement
-Imports Microsoft.Reporting.WinForms
 
 Partial Public Class OptionsForm
     Inherits Classes.DpiAwareForm

@@ -23,7 +23,6 @@ Imports Pelviria.Pro.WPF
 Imports System.Windows.Threading
 Imports IXTETOR.Tax
 Imports Pelviria.Environment
-Imports System.ComponentModel.Design.ObjectSelectorEditor
 Imports System.ComponentModel.Design
 
 Partial Public Class OrderForm

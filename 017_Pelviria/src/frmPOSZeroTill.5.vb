@@ -8,7 +8,6 @@ Imports Pelviria.Shared
 Imports Pelviria.Environment
 Imports Pelviria.Ebay.Common
 Imports Pelviria.Feedback
-Imports Microsoft.Reporting.WinForms
 Imports Pelviria.WinForms
 Imports Pelviria.PaymentSense.Common
 

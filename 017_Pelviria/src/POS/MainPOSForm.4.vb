@@ -323,13 +323,13 @@ Partial Public Class MainPOSForm
     Private Function ConvertWpfKeyEvent(wpfEventArgs As KeyEventArgs) As System.Windows.Forms.KeyEventArgs
         Dim winformsModifierKeyCodes As Keys = KeyInterop.VirtualKeyFromKey(wpfEventArgs.Key)
         ' Modifiers come from the current keyboard state, not from the event args.
-        If (Keyboard.Modifiers And ModifierKeys.Shift) = ModifierKeys.Shift Then
+        If (Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Shift) = System.Windows.Input.ModifierKeys.Shift Then
             winformsModifierKeyCodes = winformsModifierKeyCodes Or Keys.Shift
         End If
-        If (Keyboard.Modifiers And ModifierKeys.Control) = ModifierKeys.Control Then
+        If (Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) = System.Windows.Input.ModifierKeys.Control Then
             winformsModifierKeyCodes = winformsModifierKeyCodes Or Keys.Control
         End If
-        If (Keyboard.Modifiers And ModifierKeys.Alt) = ModifierKeys.Alt Then
+        If (Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Alt) = System.Windows.Input.ModifierKeys.Alt Then
             winformsModifierKeyCodes = winformsModifierKeyCodes Or Keys.Alt
         End If
 

@@ -5,7 +5,6 @@ Imports Pelviria.HMRC
 Imports Pelviria.PaymentSense.Common
 Imports Pelviria.Pro.WPF
 Imports Pelviria.WinForms
-Imports Microsoft.ReportingServices.RdlExpressions.ExpressionHostObjectModel
 Imports Pelviria.Pro.WPF.ViewModels.Debugging
 Imports System.ComponentModel
 Imports Pelviria.Pro.WPF.Views.Orders
