@@ -41,7 +41,7 @@
         If User Is Nothing Then
             Dim loginForm As New Pelviria.Pro.WPF.Security.frmLogin(Globals.gCurrentConnection)
 
-            If loginForm.ShowDialog() <> True Then
+            If Not loginForm.ShowDialog().GetValueOrDefault() Then
                 Return False
             End If
 
