@@ -129,10 +129,8 @@ namespace Telerik.Windows.Controls
             var landscape = options.PageOrientation == Telerik.Windows.Documents.Model.PageOrientation.Landscape
                             || options.PageOrientation == Telerik.Windows.Documents.Model.PageOrientation.Rotate270;
             // Fonts come from the Windows fonts folder unless the program has set its own font resolver.
-            if (PdfSharp.Fonts.GlobalFontSettings.FontResolver == null)
-                PdfSharp.Fonts.GlobalFontSettings.UseWindowsFontsUnderWindows = true;
             var font = new XFont("Arial", 8);
-            var bold = new XFont("Arial", 8, XFontStyleEx.Bold);
+            var bold = new XFont("Arial", 8, XFontStyle.Bold);
             const double margin = 36, lineHeight = 12;
             using (var document = new PdfDocument())
             {

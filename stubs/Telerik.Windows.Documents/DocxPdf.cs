@@ -137,8 +137,6 @@ namespace Telerik.Windows.Documents.FormatProviders.Pdf
         /// <summary>Lays the text out line by line (tables as rows of equal cells); each page gets the section's default footer.</summary>
         public void Export(RadDocument document, Stream output)
         {
-            if (PdfSharp.Fonts.GlobalFontSettings.FontResolver == null)
-                PdfSharp.Fonts.GlobalFontSettings.UseWindowsFontsUnderWindows = true;
             var pages = new List<(Section Section, List<List<(double X, double Width, string Text, XFont Font)>> Lines)>();
             foreach (var section in document.Sections)
             {
@@ -223,8 +221,8 @@ namespace Telerik.Windows.Documents.FormatProviders.Pdf
                 }
                 var paragraph = (Paragraph)block;
                 var first = paragraph.Inlines.OfType<Span>().FirstOrDefault();
-                var style = first == null ? XFontStyleEx.Regular
-                    : (first.FontWeight.ToOpenTypeWeight() >= 600 ? XFontStyleEx.Bold : XFontStyleEx.Regular) | (first.FontStyle == System.Windows.FontStyles.Italic ? XFontStyleEx.Italic : XFontStyleEx.Regular);
+                var style = first == null ? XFontStyle.Regular
+                    : (first.FontWeight.ToOpenTypeWeight() >= 600 ? XFontStyle.Bold : XFontStyle.Regular) | (first.FontStyle == System.Windows.FontStyles.Italic ? XFontStyle.Italic : XFontStyle.Regular);
                 var xfont = new XFont(first?.FontFamily?.Source ?? "Arial", Unit.DipToPoint(first?.FontSize ?? Unit.PointToDip(11)), style);
                 var text = ParagraphText(paragraph);
                 var charWidth = xfont.Size * 0.5;
