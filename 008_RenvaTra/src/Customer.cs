@@ -3,7 +3,7 @@ namespace RenvaTra
     using System;
     using System.Collections.Generic;
     
-    public class Customer
+    public partial class Customer
     {
         public Customer()
         {

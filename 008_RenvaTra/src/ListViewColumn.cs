@@ -5,7 +5,7 @@ namespace RenvaTra
     /// <summary>
     /// Column definition for a list view: caption, alignment, data type and name.
     /// </summary>
-    public class ListViewColumn
+    public partial class ListViewColumn
     {
         public ListViewColumn()
         {

@@ -115,6 +115,25 @@ namespace RenvaTra
         public DbSet<OrderDetail> OrderDetails { get; set; }
         public DbSet<EmailQueue> EmailQueues { get; set; }
         public DbSet<ProductCondition> ProductConditions { get; set; }
+        public DbSet<ProductInfoImage> ProductInfoImages { get; set; }
+        public DbSet<BlobTransfer> BlobTransfers { get; set; }
+        public DbSet<Reconciliation> Reconciliations { get; set; }
+        public DbSet<Instalment> Instalments { get; set; }
+        public DbSet<PaymentPlan> PaymentPlans { get; set; }
+        public DbSet<VatReturn> VatReturns { get; set; }
+        public DbSet<VatScheme> VatSchemes { get; set; }
+        public DbSet<CreditControlAction> CreditControlActions { get; set; }
+        public DbSet<ColumnAggregationMethod> ColumnAggregationMethods { get; set; }
+        public DbSet<View> Views { get; set; }
+        public DbSet<UserSetting> UserSettings { get; set; }
+        public DbSet<ProductCommodityCode> ProductCommodityCodes { get; set; }
+        public DbSet<Assembly> Assemblies { get; set; }
+        public DbSet<AssembliesComponent> AssembliesComponents { get; set; }
+        public DbSet<PurchaseDetailDetail> PurchaseDetailDetails { get; set; }
+        public DbSet<VatAdjustment> VatAdjustments { get; set; }
+        public DbSet<OrderDetailState> OrderDetailStates { get; set; }
+        public DbSet<OrderDetailStateType> OrderDetailStateTypes { get; set; }
+        public DbSet<OrderDetailStateTypeBase> OrderDetailStateTypeBases { get; set; }
 
         /// <summary>Override of SaveChanges to create a list of entities involved in the transaction and then pass that to the queue manager for processing through ecommerce queues.</summary>
         /// <returns></returns>

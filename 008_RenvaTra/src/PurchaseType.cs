@@ -2,7 +2,7 @@ namespace RenvaTra
 {
     using System.Collections.Generic;
     
-    public class PurchaseType
+    public partial class PurchaseType
     {
         public PurchaseType()
         {

@@ -6,7 +6,7 @@ namespace RenvaTra
     using System.ServiceModel.Web;
     using IXTETOR;
     using CustomerCache = IXTETOR.PaperworkCache.Customer;
-    using View = Pelviria.Shared.View;
+    using SharedView = Pelviria.Shared.View;
 
     /// <summary>
     /// The paperwork data caches (a customer and its orders, for printing customer paperwork) and the
@@ -154,13 +154,13 @@ namespace RenvaTra
         public string Report_ProductSalesHistory(int primaryKey, int hostType, DateTime fromDate, DateTime toDate)
         {
             var lines = CurrentDataSource.OrderDetails.Where(d => d.Order.DateOrdered >= fromDate && d.Order.DateOrdered <= toDate);
-            switch ((View.Views)hostType)
+            switch ((SharedView.Views)hostType)
             {
-                case View.Views.ProductDetails: case View.Views.Product: case View.Views.ProductView: lines = lines.Where(d => d.Sku == primaryKey); break;
-                case View.Views.CustomerDetails: case View.Views.Customer: case View.Views.CustomerView: lines = lines.Where(d => d.Order.CustomerId == primaryKey); break;
-                case View.Views.SupplierDetails: case View.Views.Supplier: case View.Views.SupplierView: lines = lines.Where(d => d.Product.SupplierId == primaryKey); break;
-                case View.Views.CategoriesListView: lines = lines.Where(d => d.Product.CategoryId == primaryKey); break;
-                case View.Views.ManufacturersListView: case View.Views.BrandsListView: lines = lines.Where(d => d.Product.ManufacturerId == primaryKey); break;
+                case SharedView.Views.ProductDetails: case SharedView.Views.Product: case SharedView.Views.ProductView: lines = lines.Where(d => d.Sku == primaryKey); break;
+                case SharedView.Views.CustomerDetails: case SharedView.Views.Customer: case SharedView.Views.CustomerView: lines = lines.Where(d => d.Order.CustomerId == primaryKey); break;
+                case SharedView.Views.SupplierDetails: case SharedView.Views.Supplier: case SharedView.Views.SupplierView: lines = lines.Where(d => d.Product.SupplierId == primaryKey); break;
+                case SharedView.Views.CategoriesListView: lines = lines.Where(d => d.Product.CategoryId == primaryKey); break;
+                case SharedView.Views.ManufacturersListView: case SharedView.Views.BrandsListView: lines = lines.Where(d => d.Product.ManufacturerId == primaryKey); break;
             }
             var rows = lines.OrderBy(d => d.OrderNo).Select(d => new
             {
@@ -219,13 +219,13 @@ namespace RenvaTra
         {
             string sku = primaryKey.ToString(System.Globalization.CultureInfo.InvariantCulture);
             var purchases = PurchasesInRange(fromDate, toDate, 1, null, true);
-            switch ((View.Views)hostType)
+            switch ((SharedView.Views)hostType)
             {
-                case View.Views.ProductDetails: case View.Views.Product: case View.Views.ProductView: case View.Views.ProductPurchases:
+                case SharedView.Views.ProductDetails: case SharedView.Views.Product: case SharedView.Views.ProductView: case SharedView.Views.ProductPurchases:
                     var ids = CurrentDataSource.PurchaseDetails.Where(d => d.OurSku == sku && d.PurchaseId != null).Select(d => d.PurchaseId.Value).Distinct().ToList();
                     purchases = purchases.Where(p => ids.Contains(p.Purchase.PurchaseId)).ToList();
                     break;
-                case View.Views.SupplierDetails: case View.Views.Supplier: case View.Views.SupplierView:
+                case SharedView.Views.SupplierDetails: case SharedView.Views.Supplier: case SharedView.Views.SupplierView:
                     purchases = purchases.Where(p => p.Purchase.SupplierId == primaryKey).ToList();
                     break;
             }

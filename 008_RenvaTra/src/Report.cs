@@ -3,7 +3,7 @@ namespace RenvaTra
     using System;
     using System.Collections.Generic;
     
-    public class Report
+    public partial class Report
     {
         public Report()
         {

@@ -3,7 +3,7 @@ namespace RenvaTra
     using System;
     using System.Collections.Generic;
     
-    public class ReportSection
+    public partial class ReportSection
     {
         public ReportSection()
         {

@@ -6,7 +6,7 @@ namespace RenvaTra.Version_Control
     {
         public static String ServerAssemblyVersionString()
         {
-            var version = Assembly.GetExecutingAssembly().GetName().Version;
+            var version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version;
             String versionString = version.Major + "." + version.Minor;
 
             // Only add build number if it is not zero

@@ -1,0 +1,7 @@
+namespace RenvaTra
+{
+    public partial class PurchaseDetailDetail
+    {
+        public int Id { get; set; }
+    }
+}
