@@ -5,6 +5,8 @@ namespace RenvaTra
     using System.Linq;
     using System.ServiceModel.Web;
     using IXTETOR;
+    using IXTETOR.classes.Compression;
+    using IXTETOR.Data.Products;
     using AllocationData = IXTETOR.Products.StockControl.AllocationData;
 
     /// <summary>
@@ -274,6 +276,220 @@ namespace RenvaTra
                 }).ToList();
                 return Helpers.SerialiseToJson(list);
             }
+        }
+
+        // ---- blobs, assemblies ----
+
+        /// <summary>The value the client left as a blob, taken out of the store (the client adds one for each call).</summary>
+        private static string TakeBlob(PelviriaEntities db, int blobId)
+        {
+            var blob = db.BlobTransfers.FirstOrDefault(b => b.BlobId == blobId);
+            if (blob == null) return null;
+            db.BlobTransfers.Remove(blob);
+            db.SaveChanges();
+            return blob.Blob;
+        }
+
+        /// <summary>Products_AllocateStock with the allocations left as a blob (URL-encoded JSON of List of AllocationData).</summary>
+        [WebGet]
+        public string Products_AllocateStockByBlob(int blobId)
+        {
+            string json;
+            using (var db = new PelviriaEntities())
+                json = TakeBlob(db, blobId);
+            return Products_AllocateStock(System.Web.HttpUtility.UrlDecode(json ?? ""));
+        }
+
+        private static IXTETOR.db.Assembly ClientAssembly(Assembly a) => new IXTETOR.db.Assembly
+        {
+            Id = a.Id, SKU = a.SKU, VersionNumber = a.VersionNumber, Description = a.Description, IsEnabled = a.IsEnabled,
+            CostPrice = a.CostPrice, TradeMargin = a.TradeMargin, RetailMargin = a.RetailMargin
+        };
+
+        /// <summary>The components of an assembly version, each sub-assembly with its own components below it (a version met again on the way down is not opened again).</summary>
+        private static List<AssemblyComponentDto> AssemblyComponents(PelviriaEntities db, int assemblyId, HashSet<int> opened)
+        {
+            var list = new List<AssemblyComponentDto>();
+            if (!opened.Add(assemblyId)) return list;
+            var rows = (from c in db.AssembliesComponents
+                        where c.ParentAssemblyId == assemblyId
+                        join p in db.Products on c.ComponentSKU equals p.SKU into ps
+                        from p in ps.DefaultIfEmpty()
+                        join v in db.Assemblies on c.SubAssemblyId equals (int?)v.Id into vs
+                        from v in vs.DefaultIfEmpty()
+                        orderby c.Id
+                        select new { c, Description = p.Description, ProductCost = p.CostPrice, Manufacturer = p.Manufacturer.Name, Version = v }).ToList();
+            foreach (var r in rows)
+                list.Add(new AssemblyComponentDto
+                {
+                    Component = new AssemblyComponentWithDescription
+                    {
+                        AssembliesComponent = new IXTETOR.db.AssembliesComponent { Id = r.c.Id, ParentAssemblyId = r.c.ParentAssemblyId, ComponentSKU = r.c.ComponentSKU, SubAssemblyId = r.c.SubAssemblyId, Qty = r.c.Qty },
+                        Description = r.Description,
+                        CostPrice = r.Version != null ? r.Version.CostPrice : r.ProductCost ?? 0m,
+                        VersionDescription = r.Version == null ? null : $"Version {r.Version.VersionNumber} ({r.Version.Description})",
+                        Manufacturer = r.Manufacturer
+                    },
+                    AssembliesComponents = r.c.SubAssemblyId != null ? AssemblyComponents(db, r.c.SubAssemblyId.Value, new HashSet<int>(opened)) : new List<AssemblyComponentDto>()
+                });
+            return list;
+        }
+
+        private static AssemblyVersionDto AssemblyVersion(PelviriaEntities db, Assembly a) => new AssemblyVersionDto
+        {
+            AssemblyVersion = ClientAssembly(a),
+            Components = AssemblyComponents(db, a.Id, new HashSet<int>()),
+            HasRelatedOrders = db.OrderDetails.Any(od => od.AssemblyId == a.Id)
+        };
+
+        private static List<AssemblyVersionDto> AssemblyVersions(PelviriaEntities db, int sku) =>
+            db.Assemblies.Where(a => a.SKU == sku).OrderBy(a => a.VersionNumber).ToList().Select(a => AssemblyVersion(db, a)).ToList();
+
+        /// <summary>Every assembly version of the product with its components (JSON of List of AssemblyVersionDto).</summary>
+        [WebGet]
+        public string Products_GetAssemblyProductsAllVersions(int sku)
+        {
+            using (var db = new PelviriaEntities())
+                return Helpers.SerialiseToJson(AssemblyVersions(db, sku));
+        }
+
+        /// <summary>One assembly version of the product (JSON of AssemblyVersionDto); versionAssemblyId 0 names the product's default version.</summary>
+        [WebGet]
+        public string Products_GetAssemblyProductsSpecificVersion(int sku, int versionAssemblyId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                if (versionAssemblyId == 0)
+                    versionAssemblyId = db.Products.Where(p => p.SKU == sku).Select(p => p.AssemblyIdDefaultVersion).FirstOrDefault() ?? 0;
+                var version = db.Assemblies.FirstOrDefault(a => a.SKU == sku && a.Id == versionAssemblyId);
+                return version == null ? null : Helpers.SerialiseToJson(AssemblyVersion(db, version));
+            }
+        }
+
+        /// <summary>
+        /// Saves the product's assembly versions as sent (a compressed blob of URL-encoded JSON of List of AssemblyVersionDto): new
+        /// versions are added, the others updated, and each version's components become its root components as sent. Answers
+        /// the versions as stored (JSON of List of AssemblyVersionDto), so new versions carry their ids.
+        /// </summary>
+        [WebGet]
+        public string Products_UpdateAssemblyProductsAllVersions(int blobId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var json = System.Web.HttpUtility.UrlDecode(new StringCompressor().DecompressString(TakeBlob(db, blobId)));
+                var versions = Helpers.DeserialiseFromJson<List<AssemblyVersionDto>>(json) ?? new List<AssemblyVersionDto>();
+                int sku = 0;
+                foreach (var dto in versions)
+                {
+                    var sent = dto.AssemblyVersion;
+                    sku = sent.SKU;
+                    var version = db.Assemblies.FirstOrDefault(a => a.Id == sent.Id && sent.Id > 0);
+                    if (version == null) db.Assemblies.Add(version = new Assembly());
+                    version.SKU = sent.SKU;
+                    version.VersionNumber = sent.VersionNumber;
+                    version.Description = sent.Description;
+                    version.IsEnabled = sent.IsEnabled;
+                    version.CostPrice = sent.CostPrice;
+                    version.TradeMargin = sent.TradeMargin;
+                    version.RetailMargin = sent.RetailMargin;
+                    db.SaveChanges();
+                    db.AssembliesComponents.RemoveRange(db.AssembliesComponents.Where(c => c.ParentAssemblyId == version.Id));
+                    foreach (var component in (dto.Components ?? new List<AssemblyComponentDto>()).Select(c => c.Component.AssembliesComponent))
+                        db.AssembliesComponents.Add(new AssembliesComponent
+                        {
+                            ParentAssemblyId = version.Id,
+                            ComponentSKU = component.ComponentSKU,
+                            SubAssemblyId = component.SubAssemblyId == 0 ? null : component.SubAssemblyId,
+                            Qty = component.Qty
+                        });
+                    db.SaveChanges();
+                }
+                return Helpers.SerialiseToJson(AssemblyVersions(db, sku));
+            }
+        }
+
+        /// <summary>Deletes the product's assembly version with its components; a product whose default it was is left with none.</summary>
+        [WebGet]
+        public string Products_DeleteAssemblyVersion(int sku, int versionNumber)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                foreach (var version in db.Assemblies.Where(a => a.SKU == sku && a.VersionNumber == versionNumber).ToList())
+                {
+                    db.AssembliesComponents.RemoveRange(db.AssembliesComponents.Where(c => c.ParentAssemblyId == version.Id));
+                    foreach (var product in db.Products.Where(p => p.AssemblyIdDefaultVersion == version.Id).ToList())
+                        product.AssemblyIdDefaultVersion = null;
+                    db.Assemblies.Remove(version);
+                }
+                db.SaveChanges();
+            }
+            return null;
+        }
+
+        /// <summary>
+        /// The assembly versions that hold any of the listed versions as a sub-assembly (JSON list of assembly ids in; compressed
+        /// JSON of List of ProductsRelatedAssembliesDto out).
+        /// </summary>
+        [WebGet]
+        public string Products_GetProductsRelatedAssembliesDto(string assemblyVersionsList)
+        {
+            var ids = Helpers.DeserialiseFromJson<List<int>>(assemblyVersionsList) ?? new List<int>();
+            using (var db = new PelviriaEntities())
+            {
+                var rows = (from c in db.AssembliesComponents
+                            where c.SubAssemblyId != null && ids.Contains(c.SubAssemblyId.Value)
+                            join sub in db.Assemblies on c.SubAssemblyId equals (int?)sub.Id
+                            join parent in db.Assemblies on c.ParentAssemblyId equals parent.Id
+                            join p in db.Products on parent.SKU equals p.SKU
+                            select new { p.SKU, p.Description, This = sub.VersionNumber, ThisDescription = sub.Description, UsedIn = parent.VersionNumber, UsedInDescription = parent.Description })
+                           .Distinct().ToList();
+                var list = rows.Select(r => new ProductsRelatedAssembliesDto
+                {
+                    Sku = r.SKU,
+                    Description = r.Description,
+                    ThisAssemblyVersion = $"Version {r.This} ({r.ThisDescription})",
+                    UsedInAssemblyVersion = $"Version {r.UsedIn} ({r.UsedInDescription})"
+                }).ToList();
+                return new StringCompressor().CompressString(Helpers.SerialiseToJson(list));
+            }
+        }
+
+        /// <summary>Whether putting the source product into the destination's assembly would make it contain itself: the source is the destination, or holds it somewhere below in any version.</summary>
+        [WebGet]
+        public bool Products_ProductContainsItself(int sourceProductSku, int destinationProductSku)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var components = (from c in db.AssembliesComponents
+                                  join a in db.Assemblies on c.ParentAssemblyId equals a.Id
+                                  select new { a.SKU, c.ComponentSKU }).ToList()
+                                 .ToLookup(x => x.SKU, x => x.ComponentSKU);
+                return ContainsSku(sourceProductSku, destinationProductSku, sku => components[sku]);
+            }
+        }
+
+        /// <summary>Whether the product is, or holds at any depth, the SKU sought (each product is opened once, so a loop already stored ends the search).</summary>
+        public static bool ContainsSku(int sku, int soughtSku, Func<int, IEnumerable<int>> componentSkusOf)
+        {
+            var seen = new HashSet<int>();
+            var pending = new Stack<int>();
+            pending.Push(sku);
+            while (pending.Count > 0)
+            {
+                var current = pending.Pop();
+                if (current == soughtSku) return true;
+                if (!seen.Add(current)) continue;
+                foreach (var component in componentSkusOf(current)) pending.Push(component);
+            }
+            return false;
+        }
+
+        /// <summary>Whether more than one assembly version of the product is enabled (the order editor asks which one to use).</summary>
+        [WebGet]
+        public bool Products_ProductHasMultipleActiveAssemblyVersions(int productSku)
+        {
+            using (var db = new PelviriaEntities())
+                return db.Assemblies.Count(a => a.SKU == productSku && a.IsEnabled) > 1;
         }
 
         // ---- tax rate changes ----
