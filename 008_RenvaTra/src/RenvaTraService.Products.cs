@@ -8,6 +8,7 @@ namespace RenvaTra
     using IXTETOR.classes.Compression;
     using IXTETOR.Data.Products;
     using AllocationData = IXTETOR.Products.StockControl.AllocationData;
+    using RawImage = IXTETOR.Products.Info.Images.RawImage;
 
     /// <summary>
     /// The product operations: stock levels and allocations of stock to order lines, the product list
@@ -490,6 +491,121 @@ namespace RenvaTra
         {
             using (var db = new PelviriaEntities())
                 return db.Assemblies.Count(a => a.SKU == productSku && a.IsEnabled) > 1;
+        }
+
+        // ---- product images (ProductInfoImages name them; the images lie in the server's Images folder) ----
+
+        private static string ImagesFolder => System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Images");
+
+        /// <summary>The stored image by name, shrunk to fit width x height when both are given (0: as stored); null when there is no such file.</summary>
+        private static RawImage ReadImage(string name, int? sortOrder, int width, int height)
+        {
+            var path = System.IO.Path.Combine(ImagesFolder, System.IO.Path.GetFileName(name ?? ""));
+            if (!System.IO.File.Exists(path)) return null;
+            var bytes = System.IO.File.ReadAllBytes(path);
+            var size = bytes.Length;
+            if (width > 0 && height > 0)
+                bytes = Shrunk(bytes, width, height);
+            return new RawImage { Name = name, Bytes = bytes, ImageSizeBytes = size, SortOrder = sortOrder };
+        }
+
+        private static byte[] Shrunk(byte[] bytes, int width, int height)
+        {
+            using (var source = System.Drawing.Image.FromStream(new System.IO.MemoryStream(bytes)))
+            {
+                var scale = Math.Min((double)width / source.Width, (double)height / source.Height);
+                if (scale >= 1) return bytes;
+                using (var thumbnail = new System.Drawing.Bitmap(source, Math.Max(1, (int)(source.Width * scale)), Math.Max(1, (int)(source.Height * scale))))
+                using (var output = new System.IO.MemoryStream())
+                {
+                    thumbnail.Save(output, System.Drawing.Imaging.ImageFormat.Png);
+                    return output.ToArray();
+                }
+            }
+        }
+
+        /// <summary>The product info's images in their order, each shrunk to fit width x height (compressed JSON of List of RawImage).</summary>
+        [WebGet]
+        public string Products_GetImages(int productInfoId, int width, int height)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var rows = db.ProductInfoImages.Where(i => i.ProductInfoId == productInfoId).OrderBy(i => i.SortOrder).ToList();
+                var images = rows.Select(i => ReadImage(i.ImageName, i.SortOrder, width, height)).Where(i => i != null).ToList();
+                return new StringCompressor().CompressString(Helpers.SerialiseToJson(images));
+            }
+        }
+
+        /// <summary>One image by name (XML of RawImage).</summary>
+        [WebGet]
+        public string Products_GetImageByName(string name, int width, int height)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var sortOrder = db.ProductInfoImages.Where(i => i.ImageName == name).Select(i => i.SortOrder).FirstOrDefault();
+                var image = ReadImage(name, sortOrder, width, height);
+                return image == null ? null : Helpers.Serialise(image, typeof(RawImage));
+            }
+        }
+
+        /// <summary>
+        /// Sets the product info's images to those sent (a compressed blob of JSON of Info.Images.SavedImages): images sent with
+        /// bytes are written, those no longer sent are removed, and each keeps its sort order.
+        /// </summary>
+        [WebGet]
+        public string Products_SaveImages(int blobId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var saved = Helpers.DeserialiseFromJson<IXTETOR.Products.Info.Images.SavedImages>(new StringCompressor().DecompressString(TakeBlob(db, blobId)));
+                if (saved == null) return null;
+                var images = saved.Images ?? new List<RawImage>();
+                System.IO.Directory.CreateDirectory(ImagesFolder);
+                var rows = db.ProductInfoImages.Where(i => i.ProductInfoId == saved.ProductInfoId).ToList();
+                foreach (var row in rows.Where(r => images.All(i => i.Name != r.ImageName)))
+                {
+                    db.ProductInfoImages.Remove(row);
+                    System.IO.File.Delete(System.IO.Path.Combine(ImagesFolder, System.IO.Path.GetFileName(row.ImageName)));
+                }
+                foreach (var image in images)
+                {
+                    if (image.Bytes != null)
+                        System.IO.File.WriteAllBytes(System.IO.Path.Combine(ImagesFolder, System.IO.Path.GetFileName(image.Name)), image.Bytes);
+                    var row = rows.FirstOrDefault(r => r.ImageName == image.Name);
+                    if (row == null)
+                        db.ProductInfoImages.Add(row = new ProductInfoImage { ProductInfoId = saved.ProductInfoId, ImageName = image.Name });
+                    row.SortOrder = image.SortOrder;
+                }
+                db.SaveChanges();
+            }
+            return null;
+        }
+
+        /// <summary>
+        /// Writes the images still held in the database (ProductInfo.Image) to the Images folder as images of their product info,
+        /// named SKU_ProductInfoId.png, after any images it already has.
+        /// </summary>
+        [WebGet]
+        public bool Products_DumpToDisk()
+        {
+            using (var db = new PelviriaEntities())
+            {
+                System.IO.Directory.CreateDirectory(ImagesFolder);
+                foreach (var info in db.ProductInfo.Where(i => i.Image != null).ToList())
+                {
+                    var name = $"{info.SKU}_{info.ProductInfoId}.png";
+                    System.IO.File.WriteAllBytes(System.IO.Path.Combine(ImagesFolder, name), info.Image);
+                    if (!db.ProductInfoImages.Any(i => i.ProductInfoId == info.ProductInfoId && i.ImageName == name))
+                        db.ProductInfoImages.Add(new ProductInfoImage
+                        {
+                            ProductInfoId = info.ProductInfoId,
+                            ImageName = name,
+                            SortOrder = (db.ProductInfoImages.Where(i => i.ProductInfoId == info.ProductInfoId).Max(i => i.SortOrder) ?? -1) + 1
+                        });
+                    db.SaveChanges();
+                }
+            }
+            return true;
         }
 
         // ---- tax rate changes ----
