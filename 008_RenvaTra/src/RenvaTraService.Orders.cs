@@ -7,6 +7,8 @@ namespace RenvaTra
     using System.Threading;
     using IXTETOR;
     using IXTETOR.classes.Compression;
+    using IXTETOR.Data.Orders;
+    using IXTETOR.Data.Finances.VAT;
     using Pelviria.Shared.Accounts.Export;
     using Totaliser = IXTETOR.Orders.Totaliser;
     using OrderListView = IXTETOR.Orders.ListView;
@@ -473,6 +475,232 @@ namespace RenvaTra
                     .OrderBy(u => u.UserName)
                     .Select(u => new IXTETOR.Data.Users.EmailRecipientDto { UserId = u.UserId, Username = u.UserName, Email = u.Email }).ToList();
                 return Helpers.SerialiseToJson(list);
+            }
+        }
+
+        // ---- the order line editor (lines with assemblies, their state quantities) ----
+
+        /// <summary>Each state type of a line with its quantity on the line (0 where none is stored).</summary>
+        private static List<OrderDetailStateQty> StateQtys(List<OrderDetailStateType> types, IEnumerable<OrderDetailState> states) =>
+            types.Select(t => new OrderDetailStateQty
+            {
+                Id = t.OrderDetailStateTypeId,
+                Name = t.Description,
+                Qty = states.Where(st => st.OrderDetailStateTypeId == t.OrderDetailStateTypeId).Sum(st => st.Qty)
+            }).ToList();
+
+        /// <summary>The order's lines for the line editor, parents before their components (compressed JSON of OrderDetailsReadDto).</summary>
+        [WebGet]
+        public string Order_GetOrderDetailsDtoByOrderNo(int orderNo)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var rows = db.OrderDetails.Where(od => od.OrderNo == orderNo)
+                    .OrderBy(od => od.SortOrder).ThenBy(od => od.OrderDetailsId)
+                    .Select(od => new
+                    {
+                        od,
+                        od.Product.Description, Manufacturer = od.Product.Manufacturer.Name, od.Product.StockLevel, od.Product.Allocatable,
+                        od.Product.TradeMargin, od.Product.RetailMargin, od.Product.Discontinued,
+                        Allocated = od.ProductsAllocatedToOrders.Sum(a => (int?)a.QtyAllocated) ?? 0
+                    }).ToList();
+                var ids = rows.Select(r => r.od.OrderDetailsId).ToList();
+                var states = db.OrderDetailStates.Where(st => ids.Contains(st.OrderDetailId)).ToList();
+                var types = db.OrderDetailStateTypes.OrderBy(t => t.OrderDetailStateTypeId).ToList();
+                var qtyOf = rows.ToDictionary(r => r.od.OrderDetailsId, r => (int)(r.od.Qty ?? 0));
+                var lines = rows.Select(r =>
+                {
+                    var qty = (int)(r.od.Qty ?? 0);
+                    var parentQty = r.od.ParentId != null && qtyOf.TryGetValue(r.od.ParentId.Value, out var pq) ? pq : 0;
+                    return new OrderDetailRead
+                    {
+                        Id = r.od.OrderDetailsId,
+                        ParentOrderDetailsId = r.od.ParentId,
+                        Sku = r.od.Sku ?? 0,
+                        AssemblyId = r.od.AssemblyId,
+                        Description = r.Description,
+                        Manufacturer = r.Manufacturer,
+                        Qty = qty,
+                        BaseQty = parentQty != 0 ? qty / parentQty : qty,
+                        Allocated = r.Allocated.ToString(),
+                        Allocatable = r.Allocatable ?? false,
+                        StockLevel = (r.StockLevel ?? 0).ToString(),
+                        TaxRateId = r.od.TaxId ?? 0,
+                        CostPrice = r.od.BuyPrice ?? 0m,
+                        TradeMargin = r.TradeMargin ?? 0,
+                        RetailMargin = r.RetailMargin ?? 0,
+                        PriceEach = r.od.UnitPrice ?? 0m,
+                        LineTotal = (r.od.UnitPrice ?? 0m) * qty,
+                        SelectedOrderDetailStatusId = r.od.StatusId ?? 0,
+                        Comments = r.od.Comments,
+                        SerialNumber = r.od.Spare,
+                        SortOrder = r.od.SortOrder ?? 0,
+                        IsRootItem = r.od.ParentId == null || r.od.ParentId == 0,
+                        IsAssembly = r.od.AssemblyId != null,
+                        AutoPurchase = r.od.AutoPurchase ?? false,
+                        StateQtyCollection = StateQtys(types, states.Where(st => st.OrderDetailId == r.od.OrderDetailsId)),
+                        Discontinued = r.Discontinued ?? false
+                    };
+                }).ToList();
+                return new StringCompressor().CompressString(Helpers.SerialiseToJson(new OrderDetailsReadDto { OrderDetails = lines }));
+            }
+        }
+
+        /// <summary>
+        /// The lines a product adds to an order: the product (ids count from 1 within the list, the root's parent is 0) and, when
+        /// it is added as an assembly version, that version's components below it at every depth, each quantity being its
+        /// quantity per parent times the parent's (JSON of OrderDetailsReadDto).
+        /// </summary>
+        [WebGet]
+        public string Order_GetProductHierarchyBySku(int sku, int? defaultAssemblyId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var types = db.OrderDetailStateTypes.OrderBy(t => t.OrderDetailStateTypeId).ToList();
+                var lines = new List<OrderDetailRead>();
+                AddHierarchyLine(db, types, lines, sku, defaultAssemblyId, 0, 1, 1, new HashSet<int>());
+                return Helpers.SerialiseToJson(new OrderDetailsReadDto { OrderDetails = lines });
+            }
+        }
+
+        private static void AddHierarchyLine(PelviriaEntities db, List<OrderDetailStateType> types, List<OrderDetailRead> lines, int sku, int? assemblyId, int parentId, int baseQty, int qty, HashSet<int> opened)
+        {
+            var product = db.Products.Where(p => p.SKU == sku)
+                .Select(p => new { p.Description, Manufacturer = p.Manufacturer.Name, p.StockLevel, p.Allocatable, p.CostPrice, p.TradeMargin, p.RetailMargin, p.TaxId, p.Discontinued, p.AutoPurchase })
+                .FirstOrDefault();
+            if (product == null) return;
+            var version = assemblyId == null ? null : db.Assemblies.FirstOrDefault(a => a.Id == assemblyId);
+            var id = lines.Count + 1;
+            lines.Add(new OrderDetailRead
+            {
+                Id = id,
+                ParentOrderDetailsId = parentId,
+                Sku = sku,
+                AssemblyId = version?.Id,
+                Description = product.Description,
+                Manufacturer = product.Manufacturer,
+                Qty = qty,
+                BaseQty = baseQty,
+                Allocated = "0",
+                Allocatable = product.Allocatable ?? false,
+                StockLevel = (product.StockLevel ?? 0).ToString(),
+                TaxRateId = product.TaxId ?? 0,
+                CostPrice = version?.CostPrice ?? product.CostPrice ?? 0m,
+                TradeMargin = version?.TradeMargin ?? product.TradeMargin ?? 0,
+                RetailMargin = version?.RetailMargin ?? product.RetailMargin ?? 0,
+                IsRootItem = parentId == 0,
+                IsAssembly = version != null,
+                AutoPurchase = product.AutoPurchase ?? false,
+                StateQtyCollection = StateQtys(types, Enumerable.Empty<OrderDetailState>()),
+                Discontinued = product.Discontinued ?? false
+            });
+            if (version == null || !opened.Add(version.Id)) return;
+            foreach (var component in db.AssembliesComponents.Where(c => c.ParentAssemblyId == version.Id).OrderBy(c => c.Id).ToList())
+                AddHierarchyLine(db, types, lines, component.ComponentSKU, component.SubAssemblyId, id, component.Qty, component.Qty * qty, new HashSet<int>(opened));
+        }
+
+        /// <summary>The orders with a line of the assembly version (compressed JSON of List of OrderPickerByAssemblyVersionDto).</summary>
+        [WebGet]
+        public string Order_GetOrderPickerByAssemblyVersionDto(int assemblyId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var orders = db.Orders.Where(o => o.OrderDetails.Any(od => od.AssemblyId == assemblyId)).OrderBy(o => o.OrderNo)
+                    .Select(o => new { o.OrderNo, o.Comments, o.Customer.Title, o.Customer.Company, o.Customer.FirstName, o.Customer.Surname }).ToList();
+                var list = orders.Select(o => new OrderPickerByAssemblyVersionDto
+                {
+                    OrderNo = o.OrderNo,
+                    Comments = o.Comments,
+                    Customer = IXTETOR.Customers.FormatCustomerName(o.Title, o.Company, o.FirstName, o.Surname)
+                }).ToList();
+                return new StringCompressor().CompressString(Helpers.SerialiseToJson(list));
+            }
+        }
+
+        /// <summary>
+        /// Writes the order's changed lines (compressed JSON of OrderDetailsWriteDto): deleted lines go with their allocations
+        /// and states, new lines (id 0 or below, parents before their components) are added, the others updated, and each
+        /// line's state quantities are stored. Answers each new line's id for the one the client gave it (JSON of List of
+        /// OrderDetailsUpdatedDto).
+        /// </summary>
+        [WebGet]
+        public string Order_UpdateOrderDetails(string serialisedOrderDetails)
+        {
+            var write = Helpers.DeserialiseFromJson<OrderDetailsWriteDto>(new StringCompressor().DecompressString(serialisedOrderDetails));
+            var updated = new List<OrderDetailsUpdatedDto>();
+            if (write == null) return Helpers.SerialiseToJson(updated);
+            using (var db = new PelviriaEntities())
+            {
+                var newIds = new Dictionary<int, int>();
+                foreach (var sent in write.OrderDetails)
+                {
+                    var line = sent.Id > 0 ? db.OrderDetails.FirstOrDefault(od => od.OrderDetailsId == sent.Id) : null;
+                    if (sent.IsDeleted)
+                    {
+                        if (line == null) continue;
+                        db.ProductsAllocatedToOrders.RemoveRange(db.ProductsAllocatedToOrders.Where(a => a.OrderDetailsId == line.OrderDetailsId));
+                        db.OrderDetailStates.RemoveRange(db.OrderDetailStates.Where(st => st.OrderDetailId == line.OrderDetailsId));
+                        db.OrderDetails.Remove(line);
+                        db.SaveChanges();
+                        continue;
+                    }
+                    if (line == null) db.OrderDetails.Add(line = new OrderDetail());
+                    var parentId = sent.ParentOrderDetailsId ?? 0;
+                    if (parentId < 0 && newIds.TryGetValue(parentId, out var savedParent)) parentId = savedParent;
+                    line.OrderNo = write.OrderNo;
+                    line.Sku = sent.Sku;
+                    line.Qty = sent.Qty;
+                    line.TaxId = sent.TaxRateId;
+                    line.TaxRate = db.TaxRates.Where(t => t.TaxId == sent.TaxRateId).Select(t => (double?)t.Rate).FirstOrDefault();
+                    line.BuyPrice = sent.CostPrice;
+                    line.UnitPrice = sent.PriceEach;
+                    line.StatusId = sent.SelectedOrderDetailStatusId;
+                    line.Comments = sent.Comments;
+                    line.Spare = sent.SerialNumber;
+                    line.SortOrder = sent.SortOrder;
+                    line.AssemblyId = sent.AssemblyId;
+                    line.ParentId = parentId > 0 ? parentId : (int?)null;
+                    line.AutoPurchase = sent.AutoPurchase;
+                    line.LastModified = DateTime.Now;
+                    db.SaveChanges();
+                    if (sent.Id <= 0)
+                    {
+                        newIds[sent.Id] = line.OrderDetailsId;
+                        updated.Add(new OrderDetailsUpdatedDto { OriginalId = sent.Id, NewId = line.OrderDetailsId });
+                    }
+                    foreach (var stateQty in sent.StateQtys ?? new List<OrderDetailsStateQtysWrite>())
+                    {
+                        var state = db.OrderDetailStates.FirstOrDefault(st => st.OrderDetailId == line.OrderDetailsId && st.OrderDetailStateTypeId == stateQty.TypeId);
+                        if (state == null)
+                            db.OrderDetailStates.Add(state = new OrderDetailState { OrderDetailId = line.OrderDetailsId, OrderDetailStateTypeId = stateQty.TypeId });
+                        state.Qty = stateQty.Qty;
+                    }
+                    db.SaveChanges();
+                }
+            }
+            return Helpers.SerialiseToJson(updated);
+        }
+
+        /// <summary>Every VAT adjustment with its return's description, committed once the return is complete (compressed JSON of List of VatAdjustmentsDto).</summary>
+        [WebGet]
+        public string Order_GetVatAdjustmentsDtos()
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var list = (from a in db.VatAdjustments
+                            join r in db.VatReturns on a.VatReturnId equals r.VatReturnId into rs
+                            from r in rs.DefaultIfEmpty()
+                            orderby a.Id
+                            select new VatAdjustmentsDto
+                            {
+                                Id = a.Id,
+                                Description = r.Description,
+                                Amount = a.Amount,
+                                Notes = a.Notes,
+                                VatReturnId = a.VatReturnId,
+                                IsCommitted = r.IsComplete == true
+                            }).ToList();
+                return new StringCompressor().CompressString(Helpers.SerialiseToJson(list));
             }
         }
 
