@@ -9,6 +9,7 @@ namespace RenvaTra
     using IXTETOR.classes.Compression;
     using IXTETOR.Data.Orders;
     using IXTETOR.Data.Finances.VAT;
+    using VatReturnItem = IXTETOR.Data.VatReturnItem;
     using Pelviria.Shared.Accounts.Export;
     using Totaliser = IXTETOR.Orders.Totaliser;
     using OrderListView = IXTETOR.Orders.ListView;
@@ -702,6 +703,111 @@ namespace RenvaTra
                             }).ToList();
                 return new StringCompressor().CompressString(Helpers.SerialiseToJson(list));
             }
+        }
+
+        // ---- VAT returns ----
+
+        /// <summary>
+        /// Puts the period's invoiced orders and vatable purchases (DateInvoiced, else DateCreated, within the return's dates)
+        /// that no other return holds into the return, and sets its boxes from them and its adjustments. A completed return
+        /// stays as it is.
+        /// </summary>
+        [WebGet]
+        public string Tax_GenerateVatReturn(int vatReturnId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var vatReturn = db.VatReturns.FirstOrDefault(r => r.VatReturnId == vatReturnId);
+                if (vatReturn == null || vatReturn.IsComplete == true) return null;
+                var start = vatReturn.StartDate ?? DateTime.MinValue;
+                var end = (vatReturn.EndDate ?? DateTime.MaxValue.Date).Date.AddDays(1);
+
+                foreach (var order in db.Orders.Where(o => o.VatReturnId == vatReturnId)) order.VatReturnId = null;
+                foreach (var purchase in db.Purchases.Where(p => p.VatReturnId == vatReturnId)) purchase.VatReturnId = null;
+                foreach (var order in db.Orders.Where(o => o.VatReturnId == null && o.Invoiced == true && o.DateInvoiced >= start && o.DateInvoiced < end))
+                    order.VatReturnId = vatReturnId;
+                foreach (var purchase in db.Purchases.Where(p => p.VatReturnId == null && p.PurchaseType.IsVatable != false &&
+                                                                 (p.DateInvoiced ?? p.DateCreated) >= start && (p.DateInvoiced ?? p.DateCreated) < end))
+                    purchase.VatReturnId = vatReturnId;
+                db.SaveChanges();
+
+                SetVatBoxes(vatReturn, VatReturnItems(db, vatReturnId));
+                db.SaveChanges();
+            }
+            return null;
+        }
+
+        /// <summary>The return's transactions: its orders (box 1), purchases (box 4) and adjustments (box 1, dated at the period's end) (JSON of List of VatReturnItem).</summary>
+        [WebGet]
+        public string Tax_GetVatReturnData(int vatReturnId)
+        {
+            using (var db = new PelviriaEntities())
+                return Helpers.SerialiseToJson(VatReturnItems(db, vatReturnId));
+        }
+
+        /// <summary>Marks the return complete, so generating it again changes nothing.</summary>
+        [WebGet]
+        public string Tax_CompleteVatReturn(int vatReturnId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var vatReturn = db.VatReturns.FirstOrDefault(r => r.VatReturnId == vatReturnId);
+                if (vatReturn == null) return null;
+                vatReturn.IsComplete = true;
+                db.SaveChanges();
+            }
+            return null;
+        }
+
+        private static List<VatReturnItem> VatReturnItems(PelviriaEntities db, int vatReturnId)
+        {
+            var items = new List<VatReturnItem>();
+            var orders = db.Orders.Where(o => o.VatReturnId == vatReturnId).OrderBy(o => o.OrderNo)
+                .Select(o => new { o.OrderNo, o.DateInvoiced, o.DatePlaced, o.Comments, Type = o.OrderType.Description }).ToList();
+            foreach (var o in orders)
+            {
+                var t = OrderTotaliser(db, o.OrderNo);
+                items.Add(new VatReturnItem
+                {
+                    EntityId = o.OrderNo, OurRef = o.OrderNo.ToString(), Type = "Sale", SubType = o.Type, Comments = o.Comments,
+                    Date = o.DateInvoiced ?? o.DatePlaced ?? DateTime.MinValue, Net = t.NetTotal(), Vat = t.TaxTotal(), VatBoxNumber = 1
+                });
+            }
+            var purchases = db.Purchases.Where(p => p.VatReturnId == vatReturnId).OrderBy(p => p.PurchaseId)
+                .Select(p => new { p.PurchaseId, p.DateInvoiced, p.DateCreated, p.Comments, p.Tax, Type = p.PurchaseType.Description,
+                                   Lines = p.PurchaseDetails.Select(d => new { d.PriceEach, d.VatRate, d.Qty }) }).ToList();
+            foreach (var p in purchases)
+                items.Add(new VatReturnItem
+                {
+                    EntityId = p.PurchaseId, OurRef = p.PurchaseId.ToString(), Type = "Purchase", SubType = p.Type, Comments = p.Comments,
+                    Date = p.DateInvoiced ?? p.DateCreated,
+                    Net = p.Lines.Sum(d => Maths.RoundedExTaxPrice(d.PriceEach, d.Qty ?? 0)),
+                    Vat = PurchaseVat(p.Tax, p.Lines.Select(d => Maths.RoundedTaxAmount(d.PriceEach, d.VatRate, d.Qty ?? 0))),
+                    VatBoxNumber = 4
+                });
+            var endDate = db.VatReturns.Where(r => r.VatReturnId == vatReturnId).Select(r => r.EndDate).FirstOrDefault() ?? DateTime.Today;
+            foreach (var a in db.VatAdjustments.Where(a => a.VatReturnId == vatReturnId).OrderBy(a => a.Id).ToList())
+                items.Add(new VatReturnItem { EntityId = a.Id, OurRef = a.Id.ToString(), Type = "Adjustment", Comments = a.Notes, Date = endDate, Vat = a.Amount, VatBoxNumber = 1 });
+            return items;
+        }
+
+        /// <summary>
+        /// The boxes from the return's transactions: 1 the VAT of the box-1 items (sales and adjustments), 4 that of the box-4
+        /// items (purchases), 3 = 1 + 2, 5 the difference of 3 and 4 either way, 6 and 7 the net of the sales and the purchases;
+        /// 2, 8 and 9 (EU acquisitions and supplies) 0.
+        /// </summary>
+        public static void SetVatBoxes(VatReturn vatReturn, IEnumerable<VatReturnItem> items)
+        {
+            var list = items.ToList();
+            vatReturn.VatDueSales = list.Where(i => i.VatBoxNumber == 1).Sum(i => i.Vat ?? 0m);
+            vatReturn.VatDueAcquisitions = 0m;
+            vatReturn.TotalVatDue = vatReturn.VatDueSales + vatReturn.VatDueAcquisitions;
+            vatReturn.VatReclaimedCurrentPeriod = list.Where(i => i.VatBoxNumber == 4).Sum(i => i.Vat ?? 0m);
+            vatReturn.NetVatDue = Math.Abs(vatReturn.TotalVatDue.Value - vatReturn.VatReclaimedCurrentPeriod.Value);
+            vatReturn.TotalValueSalesExVat = list.Where(i => i.VatBoxNumber == 1).Sum(i => i.Net ?? 0m);
+            vatReturn.TotalValuePurchasesExVat = list.Where(i => i.VatBoxNumber == 4).Sum(i => i.Net ?? 0m);
+            vatReturn.TotalValueGoodsSuppliedExVat = 0m;
+            vatReturn.TotalAcquisitionsExVat = 0m;
         }
 
         /// <summary>An order line as the client's order detail lists read it.</summary>
