@@ -8,6 +8,8 @@ namespace RenvaTra
     using IXTETOR.classes.Compression;
     using IXTETOR.Data.Purchases;
     using PurchaseListView = IXTETOR.Purchases.ListView;
+    using OrderDetailsPurchaseBrowserDto = IXTETOR.Data.Orders.OrderDetailsPurchaseBrowserDto;
+    using PurchaseState = Pelviria.Shared.Purchases.PurchaseStatus;
 
     /// <summary>
     /// The purchase operations: the purchase list (filtered, sorted, paged) with each purchase's net, VAT and
@@ -113,6 +115,191 @@ namespace RenvaTra
                 }).ToList();
                 return new StringCompressor().CompressString(Helpers.SerialiseToJson(list));
             }
+        }
+
+        // ---- purchases for order lines (a purchase line is for an order line through its OurOrderNo and OurSku) ----
+
+        /// <summary>The purchase lines for the order line, on purchases of the statuses given.</summary>
+        private static IQueryable<PurchaseDetail> OrderLinePurchaseLines(PelviriaEntities db, int orderDetailsId, params int[] statusIds)
+        {
+            var line = db.OrderDetails.Where(od => od.OrderDetailsId == orderDetailsId).Select(od => new { od.OrderNo, od.Sku }).FirstOrDefault();
+            if (line == null || line.Sku == null) return db.PurchaseDetails.Where(d => false);
+            var orderNo = line.OrderNo;
+            var sku = line.Sku.Value.ToString();
+            return db.PurchaseDetails.Where(d => d.OurOrderNo == orderNo && d.OurSku == sku && statusIds.Contains(d.Purchase.PurchaseStatusId ?? 0));
+        }
+
+        private static int QtyOnPurchases(PelviriaEntities db, int orderDetailsId, params PurchaseState[] statuses) =>
+            OrderLinePurchaseLines(db, orderDetailsId, statuses.Select(st => (int)st).ToArray()).Sum(d => d.Qty) ?? 0;
+
+        /// <summary>How much of the order line is on purchases placed with the supplier and not yet received.</summary>
+        [WebGet]
+        public int Purchase_GetQtyOnOrder(int orderDetailsId)
+        {
+            using (var db = new PelviriaEntities())
+                return QtyOnPurchases(db, orderDetailsId, PurchaseState.OnOrder);
+        }
+
+        /// <summary>The purchases of the status that hold the order line, with the quantity each holds (JSON of List of OrderDetailsPurchaseBrowserDto).</summary>
+        [WebGet]
+        public string Purchase_GetPurchasesByStatus(int orderDetailsId, int purchaseStatusId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var list = OrderLinePurchaseLines(db, orderDetailsId, purchaseStatusId)
+                    .GroupBy(d => d.PurchaseId)
+                    .Select(g => new
+                    {
+                        PurchaseId = g.Key ?? 0,
+                        Comments = g.Select(d => d.Purchase.Comments).FirstOrDefault(),
+                        Supplier = g.Select(d => d.Purchase.Supplier.Name).FirstOrDefault(),
+                        Qty = g.Sum(d => d.Qty) ?? 0,
+                        Eta = g.Select(d => d.Purchase.DateExpected).FirstOrDefault()
+                    })
+                    .OrderBy(x => x.PurchaseId).ToList()
+                    .Select(x => new OrderDetailsPurchaseBrowserDto { PurchaseId = x.PurchaseId, Comments = x.Comments, Supplier = x.Supplier, Qty = x.Qty, Eta = x.Eta })
+                    .ToList();
+                return Helpers.SerialiseToJson(list);
+            }
+        }
+
+        /// <summary>What is left to put on purchases in progress when qty of the order line is wanted: qty less what is placed or received.</summary>
+        public static int QtyToPurchase(int qtyWanted, int qtyPlacedOrReceived) => Math.Max(0, qtyWanted - qtyPlacedOrReceived);
+
+        /// <summary>
+        /// Makes the quantity of the order line on purchases in progress what is still to be bought of qty (0 takes it off them):
+        /// a new line goes on an in-progress purchase of the product's supplier, a new purchase where there is none. Answers the
+        /// quantity now on purchases in progress.
+        /// </summary>
+        private static int AutoPurchase(PelviriaEntities db, int sku, int orderDetailsId, int qty)
+        {
+            var orderLine = db.OrderDetails.Where(od => od.OrderDetailsId == orderDetailsId).Select(od => new { od.OrderNo, od.Order.RaisedBy }).FirstOrDefault();
+            if (orderLine == null) return 0;
+            var wanted = QtyToPurchase(qty, QtyOnPurchases(db, orderDetailsId, PurchaseState.OnOrder, PurchaseState.Received));
+            var inProgress = OrderLinePurchaseLines(db, orderDetailsId, (int)PurchaseState.InProgress).ToList();
+            if (inProgress.Sum(d => d.Qty ?? 0) == wanted) return wanted;
+            db.PurchaseDetails.RemoveRange(inProgress);
+            if (wanted > 0)
+            {
+                var product = db.Products.First(p => p.SKU == sku);
+                var purchase = db.Purchases.Where(p => p.PurchaseStatusId == (int)PurchaseState.InProgress && p.SupplierId == product.SupplierId)
+                                   .OrderBy(p => p.PurchaseId).FirstOrDefault()
+                               ?? db.Purchases.Add(new Purchase
+                               {
+                                   DateCreated = DateTime.Now,
+                                   PurchaseStatusId = (int)PurchaseState.InProgress,
+                                   SupplierId = product.SupplierId,
+                                   UserId = orderLine.RaisedBy ?? 0
+                               });
+                purchase.PurchaseDetails.Add(new PurchaseDetail
+                {
+                    Description = product.Description,
+                    OurSku = sku.ToString(),
+                    OurOrderNo = orderLine.OrderNo,
+                    SupplierSku = product.SupplierStockCode,
+                    Qty = wanted,
+                    PriceEach = product.CostPrice,
+                    VatId = product.TaxId,
+                    VatRate = db.TaxRates.Where(t => t.TaxId == product.TaxId).Select(t => (double?)t.Rate).FirstOrDefault(),
+                    Received = false
+                });
+            }
+            db.SaveChanges();
+            return wanted;
+        }
+
+        [WebGet]
+        public string Purchase_AutoPurchaseOrderDetail(int sku, int orderDetailsId, int qty)
+        {
+            using (var db = new PelviriaEntities())
+                AutoPurchase(db, sku, orderDetailsId, qty);
+            return null;
+        }
+
+        /// <summary>What Purchase_AutoPurchaseOrderDetail would change on purchases in progress for the line, without changing it.</summary>
+        [WebGet]
+        public string Purchase_PurchasingActionRequired(int sku, int orderDetailsId, int qty)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                var wanted = QtyToPurchase(qty, QtyOnPurchases(db, orderDetailsId, PurchaseState.OnOrder, PurchaseState.Received));
+                var current = QtyOnPurchases(db, orderDetailsId, PurchaseState.InProgress);
+                return wanted > current ? $"Add {wanted - current} of SKU {sku} to purchases"
+                     : wanted < current ? $"Remove {current - wanted} of SKU {sku} from purchases"
+                     : "None";
+            }
+        }
+
+        /// <summary>
+        /// Puts each order line's quantity not covered by its allocated stock on purchases and answers the line's status:
+        /// purchasing when some is to be bought, picking otherwise (JSON of List of AutoPurchasesOrderDetailDto in, compressed
+        /// JSON of List of AutoPurchasesOrderDetailResultDto out).
+        /// </summary>
+        [WebGet]
+        public string Purchase_AddOrderLineItemsToPurchases(string orderDetails)
+        {
+            var lines = Helpers.DeserialiseFromJson<List<AutoPurchasesOrderDetailDto>>(new StringCompressor().DecompressString(orderDetails)) ?? new List<AutoPurchasesOrderDetailDto>();
+            var results = new List<AutoPurchasesOrderDetailResultDto>();
+            using (var db = new PelviriaEntities())
+                foreach (var line in lines)
+                {
+                    var allocated = db.ProductsAllocatedToOrders.Where(a => a.OrderDetailsId == line.OrderDetailId).Sum(a => (int?)a.QtyAllocated) ?? 0;
+                    var purchasing = AutoPurchase(db, line.Sku, line.OrderDetailId, line.TotalQtyToPurchase - allocated);
+                    results.Add(new AutoPurchasesOrderDetailResultDto
+                    {
+                        OrderDetailId = line.OrderDetailId,
+                        StatusId = (int)(purchasing > 0 ? Pelviria.Shared.Orders.OrderDetailStatus.Purchasing : Pelviria.Shared.Orders.OrderDetailStatus.Picking)
+                    });
+                }
+            return new StringCompressor().CompressString(Helpers.SerialiseToJson(results));
+        }
+
+        /// <summary>
+        /// Writes the purchase's changed lines (compressed JSON of PurchaseDetailsWriteDto): deleted lines go, new lines (id 0 or
+        /// below) are added, the others updated; a line for order lines takes the order number of the first; what a line has
+        /// newly received goes into its product's stock. Answers each new line's id for the one the client gave it (JSON of
+        /// List of PurchaseDetailsUpdatedDto).
+        /// </summary>
+        [WebGet]
+        public string Purchase_UpdatePurchaseDetails(string serialisedPurchaseDetails)
+        {
+            var write = Helpers.DeserialiseFromJson<PurchaseDetailsWriteDto>(new StringCompressor().DecompressString(serialisedPurchaseDetails));
+            var updated = new List<PurchaseDetailsUpdatedDto>();
+            if (write == null) return Helpers.SerialiseToJson(updated);
+            using (var db = new PelviriaEntities())
+            {
+                foreach (var sent in write.PurchaseDetails)
+                {
+                    var line = sent.Id > 0 ? db.PurchaseDetails.FirstOrDefault(d => d.PurchaseDetailsId == sent.Id) : null;
+                    if (sent.IsDeleted)
+                    {
+                        if (line != null) db.PurchaseDetails.Remove(line);
+                        db.SaveChanges();
+                        continue;
+                    }
+                    if (line == null) db.PurchaseDetails.Add(line = new PurchaseDetail());
+                    line.PurchaseId = write.PurchaseNo;
+                    line.Description = sent.Description;
+                    line.OurSku = sent.OurSku;
+                    line.SupplierSku = sent.SupplierSku;
+                    line.Qty = sent.Qty;
+                    line.PriceEach = sent.PriceEach;
+                    line.VatId = sent.TaxRateId;
+                    line.VatRate = sent.TaxRate;
+                    line.Received = sent.Qty > 0 && sent.ReceivedQty >= sent.Qty;
+                    var forOrderLine = sent.PurchaseDetailDetails?.FirstOrDefault()?.OrderDetailsId;
+                    if (forOrderLine != null)
+                        line.OurOrderNo = db.OrderDetails.Where(od => od.OrderDetailsId == forOrderLine).Select(od => od.OrderNo).FirstOrDefault() ?? line.OurOrderNo;
+                    if (sent.ReceivedQtyDelta != 0 && int.TryParse(sent.OurSku, out var sku))
+                    {
+                        var product = db.Products.FirstOrDefault(p => p.SKU == sku);
+                        if (product != null) product.StockLevel = (product.StockLevel ?? 0) + sent.ReceivedQtyDelta;
+                    }
+                    db.SaveChanges();
+                    if (sent.Id <= 0) updated.Add(new PurchaseDetailsUpdatedDto { OriginalId = sent.Id, NewId = line.PurchaseDetailsId });
+                }
+            }
+            return Helpers.SerialiseToJson(updated);
         }
 
         [WebGet]
