@@ -9,7 +9,7 @@ namespace Pelviria.Tests
     /// <summary>
     /// The rules behind the server's customer, order, product and purchase operations that need no database:
     /// what a customer owes and what is overdue, redeeming loyalty points, an order's discount and its tax per
-    /// rate, margins kept on a tax change and a purchase's VAT.
+    /// rate, margins kept on a tax change, a purchase's VAT, an assembly containing itself and a VAT return's boxes.
     /// </summary>
     public class ServiceOperationsRulesTests
     {
@@ -84,6 +84,37 @@ namespace Pelviria.Tests
             Assert.Equal(7m, RenvaTraService.PurchaseVat(7m, new[] { 2m, 3m }));
             Assert.Equal(5m, RenvaTraService.PurchaseVat(0m, new[] { 2m, 3m }));
             Assert.Equal(5m, RenvaTraService.PurchaseVat(null, new[] { 2m, 3m }));
+        }
+
+        [Fact]
+        public void AssemblyContainsItselfThroughAnyDepthAndAStoredLoopEndsTheSearch()
+        {
+            // 1 holds 2, 2 holds 3, 3 holds 2 again (a loop already stored); 4 holds nothing.
+            var components = new Dictionary<int, int[]> { [1] = new[] { 2 }, [2] = new[] { 3 }, [3] = new[] { 2 } };
+            Func<int, IEnumerable<int>> of = sku => components.TryGetValue(sku, out var c) ? c : new int[0];
+
+            Assert.True(RenvaTraService.ContainsSku(1, 3, of));
+            Assert.True(RenvaTraService.ContainsSku(4, 4, of));
+            Assert.False(RenvaTraService.ContainsSku(1, 4, of));
+        }
+
+        [Fact]
+        public void VatReturnBoxesSumSalesAndAdjustmentsAgainstPurchases()
+        {
+            var vatReturn = new VatReturn();
+            RenvaTraService.SetVatBoxes(vatReturn, new[]
+            {
+                new global::IXTETOR.Data.VatReturnItem { Type = "Sale", Net = 100m, Vat = 20m, VatBoxNumber = 1 },
+                new global::IXTETOR.Data.VatReturnItem { Type = "Adjustment", Vat = 5m, VatBoxNumber = 1 },
+                new global::IXTETOR.Data.VatReturnItem { Type = "Purchase", Net = 300m, Vat = 60m, VatBoxNumber = 4 }
+            });
+
+            Assert.Equal(25m, vatReturn.VatDueSales);
+            Assert.Equal(25m, vatReturn.TotalVatDue);
+            Assert.Equal(60m, vatReturn.VatReclaimedCurrentPeriod);
+            Assert.Equal(35m, vatReturn.NetVatDue);
+            Assert.Equal(100m, vatReturn.TotalValueSalesExVat);
+            Assert.Equal(300m, vatReturn.TotalValuePurchasesExVat);
         }
     }
 }
