@@ -56,6 +56,12 @@ namespace RenvaTra
         public Nullable<int> InterestProductTaxId { get; set; }
     }
 
+    public partial class PurchaseDetail
+    {
+        public string Comments { get; set; }
+        public Nullable<int> SortOrder { get; set; }
+    }
+
     public partial class Purchase
     {
         public Nullable<int> PaymentPlanId { get; set; }

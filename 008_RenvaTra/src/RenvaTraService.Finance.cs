@@ -23,7 +23,7 @@ namespace RenvaTra
         [WebGet]
         public string Payments_Balance(int paymentAccountId)
         {
-            return AccountBalance(paymentAccountId).ToString(CultureInfo.CurrentCulture);
+            return AccountBalance(paymentAccountId).ToString(CultureInfo.InvariantCulture);
         }
 
         private decimal AccountBalance(int paymentAccountId)
@@ -73,11 +73,12 @@ namespace RenvaTra
 
         /// <summary>
         /// The cash book: payments in the date range, filtered by search text (reference, comments, transaction
-        /// reference), account, payment method, reconciled state, section (TransferType: SALES, PURCHASES or
-        /// TRANSFERS) and the order or purchase type within it (PurchaseType; a section's own name means all).
+        /// reference), account, payment method, reconciled and reconciling state, reconciliation, section (TransferType:
+        /// SALES, PURCHASES or TRANSFERS) and the order or purchase type within it (PurchaseType; a section's own name
+        /// means all); each with its share of its order's or purchase's tax.
         /// </summary>
         [WebGet]
-        public string Payments_List(string SearchString, string AccountName, string PaymentMethod, bool? Reconciled, bool? Reconciling,
+        public string Payments_List(string SearchString, string AccountName, string PaymentMethod, bool? Reconciled, bool? Reconciling, int? ReconciliationId,
                                     string PurchaseType, string TransferType, DateTime StartDate, DateTime EndDate)
         {
             var query = CurrentDataSource.Payments.Where(p => p.PaymentDate >= StartDate && p.PaymentDate <= EndDate);
@@ -87,6 +88,10 @@ namespace RenvaTra
                 query = query.Where(p => p.PaymentMethod.Description == PaymentMethod);
             if (Reconciled != null)
                 query = Reconciled.Value ? query.Where(p => p.Reconciled == true) : query.Where(p => p.Reconciled != true);
+            if (Reconciling != null)
+                query = Reconciling.Value ? query.Where(p => p.Reconciling == true) : query.Where(p => p.Reconciling != true);
+            if (ReconciliationId != null)
+                query = query.Where(p => p.ReconciliationId == ReconciliationId);
             int? section = SectionPaymentType(TransferType);
             if (section != null)
                 query = query.Where(p => p.PaymentTypeId == section);
@@ -95,13 +100,15 @@ namespace RenvaTra
             {
                 p.PaymentId, p.Reconciled, p.PaymentDate, p.OurRef, p.Comments, Account = p.PaymentAccount.Description, p.MoneyIn, p.MoneyOut,
                 p.TransactionRef, PaymentMethod = p.PaymentMethod.Description, p.UserId, p.PaymentTypeId, p.PaymentAccountId, p.PaymentMethodId,
-                p.ReconciledDate, PaymentType = p.PaymentType.Description
+                p.ReconciledDate, PaymentType = p.PaymentType.Description, p.Reconciling, p.ReconciliationId, p.VatReturnId
             }).ToList();
 
             var orderNos = rows.Where(r => r.PaymentTypeId == SalePaymentType && r.OurRef != null).Select(r => r.OurRef.Value).Distinct().ToList();
             var purchaseIds = rows.Where(r => r.PaymentTypeId == PurchasePaymentType && r.OurRef != null).Select(r => r.OurRef.Value).Distinct().ToList();
-            var orders = CurrentDataSource.Orders.Where(o => orderNos.Contains(o.OrderNo)).Select(o => new { o.OrderNo, Type = o.OrderType.Description, o.DateInvoiced }).ToList().ToDictionary(o => o.OrderNo);
-            var purchases = CurrentDataSource.Purchases.Where(o => purchaseIds.Contains(o.PurchaseId)).Select(o => new { o.PurchaseId, Type = o.PurchaseType.Description, o.DateInvoiced }).ToList().ToDictionary(o => o.PurchaseId);
+            var orders = CurrentDataSource.Orders.Where(o => orderNos.Contains(o.OrderNo)).Select(o => new { o.OrderNo, Type = o.OrderType.Description, o.DateInvoiced }).ToList()
+                .Select(o => new { o.OrderNo, o.Type, o.DateInvoiced, Totals = OrderTotaliser(CurrentDataSource, o.OrderNo) }).ToDictionary(o => o.OrderNo);
+            var purchases = CurrentDataSource.Purchases.Where(o => purchaseIds.Contains(o.PurchaseId)).Select(o => new { o.PurchaseId, Type = o.PurchaseType.Description, o.DateInvoiced, o.Tax, Lines = o.PurchaseDetails.Select(d => new { d.Qty, d.PriceEach, d.VatRate }) }).ToList()
+                .Select(o => new { o.PurchaseId, o.Type, o.DateInvoiced, Net = o.Lines.Sum(l => Math.Round((l.Qty ?? 0) * (l.PriceEach ?? 0), 2)), Tax = o.Tax ?? o.Lines.Sum(l => Math.Round((l.Qty ?? 0) * (l.PriceEach ?? 0) * (decimal)(l.VatRate ?? 0) / 100, 2)) }).ToDictionary(o => o.PurchaseId);
 
             string typeFilter = (PurchaseType ?? string.Empty).Trim();
             bool filterByType = typeFilter.Length > 0 && SectionPaymentType(typeFilter) == null;
@@ -111,8 +118,9 @@ namespace RenvaTra
             {
                 string type = r.PaymentType;
                 DateTime? invoiced = null;
-                if (r.OurRef != null && r.PaymentTypeId == SalePaymentType && orders.TryGetValue(r.OurRef.Value, out var order)) { type = order.Type; invoiced = order.DateInvoiced; }
-                if (r.OurRef != null && r.PaymentTypeId == PurchasePaymentType && purchases.TryGetValue(r.OurRef.Value, out var purchase)) { type = purchase.Type; invoiced = purchase.DateInvoiced; }
+                decimal tax = 0, paid = (r.MoneyIn ?? 0) - (r.MoneyOut ?? 0);
+                if (r.OurRef != null && r.PaymentTypeId == SalePaymentType && orders.TryGetValue(r.OurRef.Value, out var order)) { type = order.Type; invoiced = order.DateInvoiced; tax = PaymentTax(order.Totals.TaxTotal(), order.Totals.GrossTotal(), paid); }
+                if (r.OurRef != null && r.PaymentTypeId == PurchasePaymentType && purchases.TryGetValue(r.OurRef.Value, out var purchase)) { type = purchase.Type; invoiced = purchase.DateInvoiced; tax = PaymentTax(purchase.Tax, purchase.Net + purchase.Tax, paid); }
                 if (filterByType && !string.Equals(type, typeFilter, StringComparison.OrdinalIgnoreCase))
                     continue;
                 if (search.Length > 0 && !(Matches(r.OurRef?.ToString(), search) || Matches(r.Comments, search) || Matches(r.TransactionRef, search)))
@@ -122,11 +130,15 @@ namespace RenvaTra
                     PaymentId = r.PaymentId, Reconciled = r.Reconciled == true, PaymentDate = r.PaymentDate, OurRef = r.OurRef ?? 0, Comments = r.Comments,
                     Account = r.Account, MoneyIn = r.MoneyIn ?? 0, MoneyOut = r.MoneyOut ?? 0, TransactionRef = r.TransactionRef, PaymentMethod = r.PaymentMethod,
                     UserId = r.UserId, PurchaseType = type, Description = r.PaymentType, PaymentTypeId = r.PaymentTypeId ?? 0, PaymentAccountId = r.PaymentAccountId,
-                    PaymentMethodId = r.PaymentMethodId, ReconciledDate = r.ReconciledDate, InvoiceDate = invoiced
+                    PaymentMethodId = r.PaymentMethodId, ReconciledDate = r.ReconciledDate, InvoiceDate = invoiced, Tax = tax,
+                    Reconciling = r.Reconciling, ReconciliationId = r.ReconciliationId, VatReturnId = r.VatReturnId
                 });
             }
             return Helpers.Serialise(list.OrderBy(p => p.PaymentDate).ToList(), typeof(List<PaymentsView.PaymentsListView>));
         }
+
+        /// <summary>A payment's share of the tax of what it pays for (money out counts against it); a total of 0 counts as paid in full.</summary>
+        public static decimal PaymentTax(decimal tax, decimal gross, decimal paid) => Math.Round(gross == 0 ? tax : tax * paid / gross, 2, MidpointRounding.AwayFromZero);
 
         /// <summary>The payment type a cash book section stands for, or null for none.</summary>
         internal static int? SectionPaymentType(string section)

@@ -129,9 +129,13 @@ namespace RenvaTra
 
         private static int temporaryOrderDetailsId;
 
-        /// <summary>An id for an order line (allocation) not yet saved, unique while the server runs.</summary>
+        /// <summary>An id for an order line (allocation) not yet saved: below zero, so no saved line has it, and below every allocation held.</summary>
         [WebGet]
-        public int Order_GetNextTemporaryOrderDetailsId() => Interlocked.Increment(ref temporaryOrderDetailsId);
+        public int Order_GetNextTemporaryOrderDetailsId()
+        {
+            lock (typeof(RenvaTraService))
+                return temporaryOrderDetailsId = Math.Min(temporaryOrderDetailsId, CurrentDataSource.ProductsAllocatedToOrders.Min(a => (int?)a.OrderDetailsId) ?? 0) - 1;
+        }
 
         [WebGet]
         public string Order_Reseed(int NewIdentitySeed) => Reseed("Orders", NewIdentitySeed);
@@ -621,7 +625,7 @@ namespace RenvaTra
         /// <summary>
         /// Writes the order's changed lines (compressed JSON of OrderDetailsWriteDto): deleted lines go with their allocations
         /// and states, new lines (id 0 or below, parents before their components) are added, the others updated, and each
-        /// line's state quantities are stored. Answers each new line's id for the one the client gave it (JSON of List of
+        /// line's state quantities are stored; what is newly returned goes back into stock when the user said so. Answers each new line's id for the one the client gave it (JSON of List of
         /// OrderDetailsUpdatedDto).
         /// </summary>
         [WebGet]
@@ -675,6 +679,8 @@ namespace RenvaTra
                         if (state == null)
                             db.OrderDetailStates.Add(state = new OrderDetailState { OrderDetailId = line.OrderDetailsId, OrderDetailStateTypeId = stateQty.TypeId });
                         state.Qty = stateQty.Qty;
+                        if (stateQty.TypeId == (int)Pelviria.Shared.Orders.OrderDetailStates.Returned && sent.ReturnedItemsGoBackIntoStock && stateQty.QtyDelta != 0)
+                            db.Products.Where(p => p.SKU == sent.Sku).ToList().ForEach(p => p.StockLevel = (p.StockLevel ?? 0) + stateQty.QtyDelta);
                     }
                     db.SaveChanges();
                 }

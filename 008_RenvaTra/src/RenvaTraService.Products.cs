@@ -536,7 +536,7 @@ namespace RenvaTra
             }
         }
 
-        /// <summary>One image by name (XML of RawImage).</summary>
+        /// <summary>One image by name (XML of RawImage, of null for none).</summary>
         [WebGet]
         public string Products_GetImageByName(string name, int width, int height)
         {
@@ -544,7 +544,7 @@ namespace RenvaTra
             {
                 var sortOrder = db.ProductInfoImages.Where(i => i.ImageName == name).Select(i => i.SortOrder).FirstOrDefault();
                 var image = ReadImage(name, sortOrder, width, height);
-                return image == null ? null : Helpers.Serialise(image, typeof(RawImage));
+                return Helpers.Serialise(image, typeof(RawImage));
             }
         }
 
@@ -624,6 +624,18 @@ namespace RenvaTra
                 db.SaveChanges();
             }
             return null;
+        }
+
+        /// <summary>Puts every product on the default tax rate (the company has become VAT registered).</summary>
+        [WebGet]
+        public bool Products_UpdateDefaultTaxId(int DefaultTaxId)
+        {
+            using (var db = new PelviriaEntities())
+            {
+                db.Products.ToList().ForEach(p => p.TaxId = DefaultTaxId);
+                db.SaveChanges();
+            }
+            return true;
         }
 
         /// <summary>

@@ -93,13 +93,17 @@ namespace RenvaTra
                 return PurchaseList(db, SearchString, StatusId, SupplierId, Year, Paid).Count;
         }
 
-        /// <summary>The purchase's lines (compressed JSON of List of PurchaseDetailReadDto); the server keeps no link from purchase lines to order lines.</summary>
+        /// <summary>The purchase's lines with the order lines each is bought for (compressed JSON of List of PurchaseDetailReadDto).</summary>
         [WebGet]
         public string Purchase_GetPurchaseDetailsDto(int purchaseId)
         {
             using (var db = new PelviriaEntities())
             {
-                var lines = db.PurchaseDetails.Where(d => d.PurchaseId == purchaseId).OrderBy(d => d.PurchaseDetailsId).ToList();
+                var lines = db.PurchaseDetails.Where(d => d.PurchaseId == purchaseId).OrderBy(d => d.SortOrder).ThenBy(d => d.PurchaseDetailsId).ToList();
+                var lineIds = lines.Select(d => d.PurchaseDetailsId).ToList();
+                var links = (from l in db.PurchaseDetailDetails.Where(l => lineIds.Contains(l.PurchaseDetailsId))
+                             join od in db.OrderDetails on l.OrderDetailsId equals od.OrderDetailsId
+                             select new { l, od.OrderNo, od.StatusId, od.Order.Comments, od.Order.CustomerId, od.Order.Customer.Title, od.Order.Customer.Company, od.Order.Customer.FirstName, od.Order.Customer.Surname }).ToList();
                 var list = lines.Select((d, i) => new PurchaseDetailReadDto
                 {
                     Id = d.PurchaseDetailsId,
@@ -111,7 +115,13 @@ namespace RenvaTra
                     TaxRateId = d.VatId ?? 0,
                     PriceEach = d.PriceEach ?? 0.0m,
                     IsReceived = d.Received == true,
-                    SortOrder = i
+                    Comments = d.Comments,
+                    SortOrder = d.SortOrder ?? i,
+                    OrderDetails = links.Where(x => x.l.PurchaseDetailsId == d.PurchaseDetailsId).Select(x => new PurchaseDetailDetailsRead
+                    {
+                        OrderDetailsId = x.l.OrderDetailsId, OrderNo = x.OrderNo ?? 0, OrderComments = x.Comments, QtyRequired = x.l.QtyRequired, QtyReceived = x.l.QtyReceived,
+                        StatusId = x.StatusId ?? 0, CustomerId = x.CustomerId ?? 0, CustomerName = Customers.FormatCustomerName(x.Title, x.Company, x.FirstName, x.Surname)
+                    }).ToList()
                 }).ToList();
                 return new StringCompressor().CompressString(Helpers.SerialiseToJson(list));
             }
@@ -256,9 +266,10 @@ namespace RenvaTra
 
         /// <summary>
         /// Writes the purchase's changed lines (compressed JSON of PurchaseDetailsWriteDto): deleted lines go, new lines (id 0 or
-        /// below) are added, the others updated; a line for order lines takes the order number of the first; what a line has
-        /// newly received goes into its product's stock. Answers each new line's id for the one the client gave it (JSON of
-        /// List of PurchaseDetailsUpdatedDto).
+        /// below) are added, the others updated; a line for order lines takes the order number of the first and keeps each order
+        /// line's quantity required and received, the links sent as deleted go; what a line has newly received goes into its
+        /// product's stock, and what an order line has newly received is allocated to it and moves from on order to picking.
+        /// Answers each new line's id for the one the client gave it (JSON of List of PurchaseDetailsUpdatedDto).
         /// </summary>
         [WebGet]
         public string Purchase_UpdatePurchaseDetails(string serialisedPurchaseDetails)
@@ -268,11 +279,14 @@ namespace RenvaTra
             if (write == null) return Helpers.SerialiseToJson(updated);
             using (var db = new PelviriaEntities())
             {
+                var deletedLinks = (write.DeletedPurchaseDetailDetails ?? new List<PurchaseDetailDetailsWrite>()).Select(l => l.OrderDetailsId).ToList();
+                db.PurchaseDetailDetails.RemoveRange(db.PurchaseDetailDetails.Where(l => deletedLinks.Contains(l.OrderDetailsId) && db.PurchaseDetails.Any(d => d.PurchaseDetailsId == l.PurchaseDetailsId && d.PurchaseId == write.PurchaseNo)));
                 foreach (var sent in write.PurchaseDetails)
                 {
                     var line = sent.Id > 0 ? db.PurchaseDetails.FirstOrDefault(d => d.PurchaseDetailsId == sent.Id) : null;
                     if (sent.IsDeleted)
                     {
+                        if (line != null) db.PurchaseDetailDetails.RemoveRange(db.PurchaseDetailDetails.Where(l => l.PurchaseDetailsId == line.PurchaseDetailsId));
                         if (line != null) db.PurchaseDetails.Remove(line);
                         db.SaveChanges();
                         continue;
@@ -287,6 +301,8 @@ namespace RenvaTra
                     line.VatId = sent.TaxRateId;
                     line.VatRate = sent.TaxRate;
                     line.Received = sent.Qty > 0 && sent.ReceivedQty >= sent.Qty;
+                    line.Comments = sent.Comments;
+                    line.SortOrder = sent.SortOrder;
                     var forOrderLine = sent.PurchaseDetailDetails?.FirstOrDefault()?.OrderDetailsId;
                     if (forOrderLine != null)
                         line.OurOrderNo = db.OrderDetails.Where(od => od.OrderDetailsId == forOrderLine).Select(od => od.OrderNo).FirstOrDefault() ?? line.OurOrderNo;
@@ -296,10 +312,34 @@ namespace RenvaTra
                         if (product != null) product.StockLevel = (product.StockLevel ?? 0) + sent.ReceivedQtyDelta;
                     }
                     db.SaveChanges();
+                    foreach (var sentLink in sent.PurchaseDetailDetails ?? new List<PurchaseDetailDetailsWrite>())
+                    {
+                        var link = db.PurchaseDetailDetails.FirstOrDefault(l => l.PurchaseDetailsId == line.PurchaseDetailsId && l.OrderDetailsId == sentLink.OrderDetailsId)
+                                   ?? db.PurchaseDetailDetails.Add(new PurchaseDetailDetail { PurchaseDetailsId = line.PurchaseDetailsId, OrderDetailsId = sentLink.OrderDetailsId });
+                        link.QtyRequired = sentLink.QtyToOrder;
+                        link.QtyReceived = sentLink.QtyReceived;
+                        if (sentLink.QtyReceivedDelta != 0 && int.TryParse(sent.OurSku, out var linkSku))
+                            ReceiveForOrderLine(db, linkSku, sentLink.OrderDetailsId, sentLink.QtyReceivedDelta);
+                    }
+                    db.SaveChanges();
                     if (sent.Id <= 0) updated.Add(new PurchaseDetailsUpdatedDto { OriginalId = sent.Id, NewId = line.PurchaseDetailsId });
                 }
             }
             return Helpers.SerialiseToJson(updated);
+        }
+
+        /// <summary>Allocates what the order line has newly received (less when given back) to it and moves it from on order to picking.</summary>
+        private static void ReceiveForOrderLine(PelviriaEntities db, int sku, int orderDetailsId, int qty)
+        {
+            var allocation = db.ProductsAllocatedToOrders.FirstOrDefault(a => a.Sku == sku && a.OrderDetailsId == orderDetailsId)
+                             ?? db.ProductsAllocatedToOrders.Add(new ProductsAllocatedToOrder { Sku = sku, OrderDetailsId = orderDetailsId });
+            allocation.QtyAllocated += qty;
+            foreach (var move in new[] { (Type: (int)Pelviria.Shared.Orders.OrderDetailStates.OnOrder, Qty: -qty), (Type: (int)Pelviria.Shared.Orders.OrderDetailStates.Picking, Qty: qty) })
+            {
+                var state = db.OrderDetailStates.FirstOrDefault(st => st.OrderDetailId == orderDetailsId && st.OrderDetailStateTypeId == move.Type)
+                            ?? db.OrderDetailStates.Add(new OrderDetailState { OrderDetailId = orderDetailsId, OrderDetailStateTypeId = move.Type });
+                state.Qty = Math.Max(0, state.Qty + move.Qty);
+            }
         }
 
         [WebGet]

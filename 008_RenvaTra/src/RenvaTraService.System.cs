@@ -98,25 +98,21 @@ namespace RenvaTra
             }
         }
 
-        /// <summary>The Pelviria user signed in by the given Pelviria Cloud address: its name and stored password hash.</summary>
+        /// <summary>The Pelviria user signed in by the given Pelviria Cloud address: its name and stored password hash (XML of null for none).</summary>
         [WebGet]
         public string Connection_GetConnectionId(string connectionName, string connectionType)
         {
             CheckPrivateKey(connectionType);
             var user = CurrentDataSource.Users.FirstOrDefault(u => u.PelviriaCloudEmailAddress == connectionName && u.Active == true);
-            if (user == null)
-                return null;
-            return Helpers.Serialise(new IXTETOR.Security.UserCredentials { Username = user.UserName, HashedPassword = user.Password }, typeof(IXTETOR.Security.UserCredentials));
+            return Helpers.Serialise(user == null ? null : new IXTETOR.Security.UserCredentials { Username = user.UserName, HashedPassword = user.Password }, typeof(IXTETOR.Security.UserCredentials));
         }
 
-        /// <summary>The subscription expiry date cached for the website user, or null when none is cached.</summary>
+        /// <summary>The subscription expiry date cached for the website user (DateTime.MinValue when none is cached), in the invariant culture's sortable form.</summary>
         [WebGet]
         public string Connection_GetLastConnectionDate(string connectionName, string connectionType)
         {
             CheckPrivateKey(connectionType);
-            if (!Program.SubscriptionCache.UsernameExists(connectionName))
-                return null;
-            return Program.SubscriptionCache.GetExpiryDate(connectionName).ToString(CultureInfo.CurrentCulture);
+            return Program.SubscriptionCache.GetExpiryDate(connectionName).ToString("s", CultureInfo.InvariantCulture);
         }
 
         /// <summary>Caches the website user's subscription expiry date (its cached password hash is kept).</summary>

@@ -301,7 +301,8 @@ namespace IXTETOR {
             }
 
             /// <summary>
-            /// This is a plain holder with string fields; nothing in this class reads or writes it.
+            /// One queue item as the server's queue engine posts it to the channel's endpoint, with
+            /// the channel's private key.
             /// </summary>
             public class QueueItem
             {

@@ -25,8 +25,8 @@ namespace IXTETOR
         }
 
         /// <summary>
-        /// The stored date string is parsed with the current culture, so the reader must share the
-        /// writer's date format.
+        /// The server writes the cached date in the invariant culture's sortable form; a user with
+        /// none cached gets DateTime.MinValue.
         /// </summary>
         public static DateTime GetCachedSubscription(string userName, string pk, PelviriaEntities ctx = null)
         {
@@ -36,9 +36,7 @@ namespace IXTETOR
 
                 var cachedSubscription = ctx.Execute<string>(new Uri("Connection_GetLastConnectionDate?connectionName='" + EscapeLiteral(userName) + "'&connectionType='" + EscapeLiteral(pk) + "'", UriKind.Relative)).SingleOrDefault();
 
-                // A missing stored value gives null here, and DateTime.Parse throws on null, which
-                // then surfaces as a translated exception.
-                return DateTime.Parse(cachedSubscription, CultureInfo.CurrentCulture);
+                return DateTime.Parse(cachedSubscription, CultureInfo.InvariantCulture);
             }
             catch (Exception ex)
             {

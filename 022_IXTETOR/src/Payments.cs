@@ -603,9 +603,9 @@ namespace IXTETOR
           {
             return 0;
           }
-          // The server returns the balance as a string. Convert.ToDecimal uses the current culture
-          // to parse it. A null result gives 0.
-          return Convert.ToDecimal(ReturnValue);
+          // The server returns the balance as a string in the invariant culture. A null result
+          // gives 0.
+          return Convert.ToDecimal(ReturnValue, CultureInfo.InvariantCulture);
         }
         catch (Exception ex) { throw Exceptions.TranslatedException(ex); }
       }

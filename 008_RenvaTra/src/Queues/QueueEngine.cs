@@ -112,7 +112,7 @@ namespace RenvaTra.Queues
                     if (!string.IsNullOrEmpty(queue.HttpUsername))
                         client.DefaultRequestHeaders.Authorization = new AuthenticationHeaderValue("Basic",
                             Convert.ToBase64String(Encoding.UTF8.GetBytes(queue.HttpUsername + ":" + queue.HttpPassword)));
-                    var body = JsonConvert.SerializeObject(new { item.Entity, item.Value, item.Action, item.DateAdded });
+                    var body = JsonConvert.SerializeObject(new IXTETOR.ECommerce.Queues.QueueItem { EntityName = item.Entity, KeyValue = item.Value, Action = item.Action, PrivateKey = queue.PrivateKey, NotificationId = item.Id.ToString() });
                     var response = client.PostAsync(queue.EndpointUri, new StringContent(body, Encoding.UTF8, "application/json")).Result;
                     return response.IsSuccessStatusCode;
                 }
