@@ -98,8 +98,10 @@ namespace Pelviria.Uninstaller.ViewModels
             progressPage.ShowDialog();
 
             Feedback.Views.ViewFactory.FeedbackViewFactory fbFactory = new Feedback.Views.ViewFactory.FeedbackViewFactory();
-            var fb = (Window)fbFactory.GetFeedbackView((int)Pelviria.Feedback.AppLink.Enums.AppLinkType.Uninstallation);
-            fb.ShowDialog();
+            var fb = fbFactory.GetFeedbackView((int)Pelviria.Feedback.AppLink.Enums.AppLinkType.Uninstallation);
+            // Send closes the view with true; the message goes out before the main window closes.
+            if (fb.ShowDialog() == true)
+                System.Threading.Tasks.Task.Run(() => new Feedback.Classes.FeedbackWebServiceProxy().SendFeedback(fb.ViewModel.Feedback, fb.ViewModel.EmailAddress, 0, Shared.Feedback.Sources.Uninstall)).Wait();
             Application.Current?.MainWindow?.Close();
 
 
