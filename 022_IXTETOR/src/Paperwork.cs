@@ -487,6 +487,14 @@ namespace IXTETOR
                 public bool? PromptForQty { get; set; }
                 public bool? PreviewBeforePrint { get; set; }
                 public string PrePrintFormula { get; set; }
+                /// <summary>
+                /// The paperwork is an invoice (Reports.IsInvoice): printing it marks the record as invoiced.
+                /// </summary>
+                public bool IsInvoice { get; set; }
+                /// <summary>
+                /// What the entry prints for besides the record: the payment plan id of an instalment's entry; null otherwise.
+                /// </summary>
+                public int? Arg { get; set; }
             }
 
             /// <summary>
@@ -518,7 +526,8 @@ namespace IXTETOR
                             PrintQty = d.m.PrintQty,
                             PromptForQty = d.m.PromptForQty,
                             PreviewBeforePrint = d.m.PreviewBeforePrint,
-                            PrePrintFormula = d.m.PrePrintFormula
+                            PrePrintFormula = d.m.PrePrintFormula,
+                            IsInvoice = d.r.IsInvoice.GetValueOrDefault()
                         })
                         .OrderBy(p => p.SortOrder)
                         .ToList();
