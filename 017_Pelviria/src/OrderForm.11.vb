@@ -248,6 +248,9 @@ Partial Public Class OrderForm
     ''' </summary>
     Private Async Function CacheOrderDetailsAsync() As Task
         Await Task.Run(Sub() _taxList = IXTETOR.Tax.List(Nothing))
+        ' The order's lines, as the loyalty and discount rows are written into them; an order with no lines gets the
+        ' empty table of the same columns.
+        Await Task.Run(Sub() _dtOrderDetails = If(IXTETOR.Orders.OrderDetails.ListDataTable(OrderNo).ToDataTable(), New IXTETOR.Orders.OrderDetailsDataTable()))
     End Function
 
 End Class

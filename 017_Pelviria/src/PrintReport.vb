@@ -233,7 +233,7 @@ Public Class PrintReport
         'We need to handle the loading of the different tables
 
         Select Case CType(ReportInfo.ReportTypeId, IXTETOR.Paperwork.ReportTypes)
-            Case IXTETOR.Paperwork.ReportTypes.Order
+            Case IXTETOR.Paperwork.ReportTypes.CreditNote
                 Dim x As IXTETOR.PaperworkCache.Order.OrderProductsDataCache.OrderProductDataCache
                 For Each x In Globals.gPaperworkCache.OrderCache.ProductsTable.List
 
@@ -252,16 +252,16 @@ Public Class PrintReport
                     Next
 
                 Next
-            Case IXTETOR.Paperwork.ReportTypes.Customer
-                ' Customer statements add the details sections once, not once per row, all keyed
-                ' by ProductCache.SKU.
+            Case IXTETOR.Paperwork.ReportTypes.CustomerStatement
+                ' Product paperwork (stock labels) adds the details sections once, not once per
+                ' row, all keyed by the product's SKU.
                 For Each p In AllSections
                     If p.ReportSectionTypeId = 3 Then
                         DetailsSectionInfos.Insert(0, New SectionInfo(p, Globals.gPaperworkCache.ProductCache.SKU))
                     End If
                 Next
 
-            Case IXTETOR.Paperwork.ReportTypes.Purchase
+            Case IXTETOR.Paperwork.ReportTypes.PurchaseOrder
                 ' One set of details sections per purchase product row, keyed by
                 ' PurchaseDetailsId.
                 For Each x In Globals.gPaperworkCache.PurchaseCache.ProductsTable.List
@@ -272,7 +272,7 @@ Public Class PrintReport
                     Next
                 Next
 
-            Case IXTETOR.Paperwork.ReportTypes.Order
+            Case IXTETOR.Paperwork.ReportTypes.Invoice
                 Dim OrdersTable As IXTETOR.PaperworkCache.Customer.CustomerOrdersDataCache = gPaperworkCache.CustomerCache.OrdersTable
                 ' One set of details sections per customer order, keyed by OrderNo.
                 For Each c In OrdersTable.List

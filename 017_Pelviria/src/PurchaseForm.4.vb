@@ -480,7 +480,7 @@ Partial Public Class PurchaseForm
             ' the purchase number or the supplier ID is passed. Any other type throws, and the
             ' error is shown below.
             Select Case CInt(dataRow("ReportTypeId"))
-                Case IXTETOR.Paperwork.ReportTypes.Purchase
+                Case IXTETOR.Paperwork.ReportTypes.PurchaseOrderForm
                     'Purchase Order Forms can be printed for one purchase only
                     ids.Add(Me.PurchaseNo)
                 Case IXTETOR.Paperwork.ReportTypes.Purchase

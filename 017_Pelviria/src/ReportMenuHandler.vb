@@ -108,7 +108,7 @@ Public Class ReportMenuHandler
                                 fv = Globals.gPaperworkCache.OrderCache.MergeFieldValue(mf.FieldName, primaryKey)
                             Case IXTETOR.Paperwork.ReportTypes.Product
                                 fv = Globals.gPaperworkCache.ProductCache.MergeFieldValue(mf.FieldName, primaryKey)
-                            Case IXTETOR.Paperwork.ReportTypes.Purchase
+                            Case IXTETOR.Paperwork.ReportTypes.PurchaseOrder
                                 fv = Globals.gPaperworkCache.PurchaseCache.MergeFieldValue(mf.FieldName, primaryKey)
                             Case Else
                                 ' Report types other than these four throw here. The general

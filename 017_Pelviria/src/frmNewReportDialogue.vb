@@ -49,10 +49,10 @@ Public Class frmNewReportDialogue
 
     Private Sub PopulateReportTypes()
         ReportTypes.Add(New ReportTypeInfo(0, ""))
-        ReportTypes.Add(New ReportTypeInfo(IXTETOR.Paperwork.ReportTypes.Customer, "Customers"))
-        ReportTypes.Add(New ReportTypeInfo(IXTETOR.Paperwork.ReportTypes.Order, "Orders & Quotes"))
-        ReportTypes.Add(New ReportTypeInfo(IXTETOR.Paperwork.ReportTypes.Product, "Products"))
-        ReportTypes.Add(New ReportTypeInfo(IXTETOR.Paperwork.ReportTypes.Purchase, "Purchases"))
+        ReportTypes.Add(New ReportTypeInfo(IXTETOR.Paperwork.ReportTypes.Customers, "Customers"))
+        ReportTypes.Add(New ReportTypeInfo(IXTETOR.Paperwork.ReportTypes.OrdersAndInvoices, "Orders & Quotes"))
+        ReportTypes.Add(New ReportTypeInfo(IXTETOR.Paperwork.ReportTypes.Products, "Products"))
+        ReportTypes.Add(New ReportTypeInfo(IXTETOR.Paperwork.ReportTypes.PurchaseOrders, "Purchases"))
     End Sub
 
     Private Sub PopulatePaperSizes()

@@ -352,7 +352,7 @@ Partial Public Class frmPOSZeroTill
     ''' </summary>
     Private Sub AddItemToListBox(lv As ListView, ByVal dr As DataRow)
         Dim itm As ListViewItem
-        If dr(PropName(Of Integer)(Function() Payments(0).PaymentTypeId)) = IXTETOR.Payments.PaymentType.Transfer Then
+        If dr(PropName(Of Integer)(Function() Payments(0).PaymentTypeId)) = IXTETOR.Payments.PaymentType.Float Then
             itm = lv.Items.Add("Float")
             itm.ForeColor = Color.Black
         Else

@@ -278,7 +278,7 @@ Public Class frmPelviriaReportForm
             _FileName = DMSForm.RootFolderPath()
             Trace.TraceInformation($"AutoSaveReportToPDF() - Root DMS path: '{_FileName}'")
 
-            If ReportType = IXTETOR.Paperwork.ReportTypes.Customer Then
+            If ReportType = IXTETOR.Paperwork.ReportTypes.CustomerOrder Then
                 _FileName &= "\" & IXTETOR.Paperwork.Description(ReportId) & " " & IXTETOR.Customers.CustomerNo(PrimaryKeys(0)) & ".pdf"
             Else
                 _FileName &= "\" & IXTETOR.Paperwork.Description(ReportId) & " " & PrimaryKeys(0) & ".pdf"
@@ -363,9 +363,9 @@ Public Class frmPelviriaReportForm
             End If
 
             Select Case ReportType
-                Case IXTETOR.Paperwork.ReportTypes.Customer
+                Case IXTETOR.Paperwork.ReportTypes.CustomerOrder
                     _FileName &= "\" & IXTETOR.Paperwork.Description(ReportId) & " " & OrderNo & ".pdf"
-                Case IXTETOR.Paperwork.ReportTypes.Order
+                Case IXTETOR.Paperwork.ReportTypes.SupplierInvoice
                     _FileName &= "\" & IXTETOR.Paperwork.Description(ReportId) & " " & OrderNo & ".pdf"
             End Select
 
@@ -417,13 +417,13 @@ Public Class frmPelviriaReportForm
         Try
             Cursor = Cursors.WaitCursor
             Select Case ReportType
-                Case IXTETOR.Paperwork.ReportTypes.Customer
+                Case IXTETOR.Paperwork.ReportTypes.CustomerOrder
                     ' DMSForm is pointed at the record for this report before RootFolderPath is
                     ' read further down.
                     DMSForm.CustomerNo = IXTETOR.Customers.CustomerNo(PrimaryKeys.Item(0))
-                Case IXTETOR.Paperwork.ReportTypes.Order
+                Case IXTETOR.Paperwork.ReportTypes.SupplierInvoice
                     DMSForm.OrderNo = PrimaryKeys.Item(0)
-                Case IXTETOR.Paperwork.ReportTypes.Purchase
+                Case IXTETOR.Paperwork.ReportTypes.SupplierOrder
                     DMSForm.PurchaseNo = PrimaryKeys.Item(0)
             End Select
             Try
@@ -441,9 +441,9 @@ Public Class frmPelviriaReportForm
             ' for CustomerOrder, a purchase id for SupplierOrder, and an order id for every other
             ' type. Keep this mapping in step with the naming and DMSForm blocks.
             Select Case ReportType
-                Case IXTETOR.Paperwork.ReportTypes.Customer
+                Case IXTETOR.Paperwork.ReportTypes.CustomerOrder
                     oMsg.To = IXTETOR.Customers.Email(PrimaryKeys.Item(0))
-                Case IXTETOR.Paperwork.ReportTypes.Purchase
+                Case IXTETOR.Paperwork.ReportTypes.SupplierOrder
                     oMsg.To = IXTETOR.Suppliers.Email(IXTETOR.Purchases.SupplierId(PrimaryKeys.Item(0)))
                 Case Else 'Job Card and Orders
                     oMsg.To = IXTETOR.Customers.Email(IXTETOR.Orders.CustomerId(PrimaryKeys.Item(0)))
@@ -460,7 +460,7 @@ Public Class frmPelviriaReportForm
                 Dim description As String = IXTETOR.Paperwork.Description(ReportId)
 
                 Select Case ReportType
-                    Case IXTETOR.Paperwork.ReportTypes.Customer
+                    Case IXTETOR.Paperwork.ReportTypes.CustomerOrder
                         _FileName &= "\" & description & " " & IXTETOR.Customers.CustomerNo(PrimaryKeys(0)) & ".pdf"
                         oMsg.Subject = description & " " & IXTETOR.Customers.CustomerNo(PrimaryKeys(0))
                     Case Else
@@ -477,7 +477,7 @@ Public Class frmPelviriaReportForm
             Else
                 ' Just set the email subject.
                 Select Case ReportType
-                    Case IXTETOR.Paperwork.ReportTypes.Customer
+                    Case IXTETOR.Paperwork.ReportTypes.CustomerOrder
                         oMsg.Subject = IXTETOR.Paperwork.Description(ReportId) & " " & IXTETOR.Customers.CustomerNo(PrimaryKeys(0))
                     Case Else
                         oMsg.Subject = IXTETOR.Paperwork.Description(ReportId) & " " & PrimaryKeys(0)
@@ -554,7 +554,7 @@ Public Class frmPelviriaReportForm
     Private Sub SetupCustomText()
         FriendlyReportTypeName = IXTETOR.Paperwork.Description(ReportId)
 
-        If _ReportType = IXTETOR.Paperwork.ReportTypes.Customer Then
+        If _ReportType = IXTETOR.Paperwork.ReportTypes.CustomerOrder Then
             'We can append the customer number to the form text 
             Text = FriendlyReportTypeName & IIf(PrimaryKeys.Count = 1, " " & IXTETOR.Customers.CustomerNo(PrimaryKeys(0)), "s")
         Else

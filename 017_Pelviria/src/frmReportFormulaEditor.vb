@@ -89,7 +89,7 @@ Public Class frmReportFormulaEditor
 
             Select Case ReportType
 
-                Case IXTETOR.Paperwork.ReportTypes.Order
+                Case IXTETOR.Paperwork.ReportTypes.OrderSamePageStock
                     tnEntity = tvFieldExplorer.Nodes.Add("Order")
                     tnEntity.ImageIndex = 0
                     tnEntity.SelectedImageIndex = 0
@@ -98,7 +98,7 @@ Public Class frmReportFormulaEditor
                     tnGeneral.ImageIndex = 0
                     tnGeneral.SelectedImageIndex = 0
 
-                Case IXTETOR.Paperwork.ReportTypes.Product
+                Case IXTETOR.Paperwork.ReportTypes.ProductSamePageStock
                     tnEntity = tvFieldExplorer.Nodes.Add("Product")
                     tnEntity.ImageIndex = 0
                     tnEntity.SelectedImageIndex = 0
@@ -107,7 +107,7 @@ Public Class frmReportFormulaEditor
                     tnGeneral.ImageIndex = 0
                     tnGeneral.SelectedImageIndex = 0
 
-                Case IXTETOR.Paperwork.ReportTypes.Customer
+                Case IXTETOR.Paperwork.ReportTypes.CustomerSamePageStock
                     tnEntity = tvFieldExplorer.Nodes.Add("Customer")
                     tnEntity.ImageIndex = 0
                     tnEntity.SelectedImageIndex = 0
@@ -117,7 +117,7 @@ Public Class frmReportFormulaEditor
                     tnGeneral.SelectedImageIndex = 0
 
 
-                Case IXTETOR.Paperwork.ReportTypes.Purchase
+                Case IXTETOR.Paperwork.ReportTypes.PurchasesSamePageStock
                     tnEntity = tvFieldExplorer.Nodes.Add("Purchase")
                     tnEntity.ImageIndex = 0
                     tnEntity.SelectedImageIndex = 0

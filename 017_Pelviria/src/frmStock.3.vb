@@ -285,7 +285,7 @@ Partial Public Class frmStock
                                     ' Allocations count against stock only when stock control is
                                     ' neither ImportOnly nor Disabled. In those two modes the
                                     ' low-stock test uses the raw stock level.
-                                    If Not StockControlMode = cpc.StockControlModes.scmManual And Not StockControlMode = cpc.StockControlModes.scmManual Then
+                                    If Not StockControlMode = cpc.StockControlModes.ImportOnly And Not StockControlMode = cpc.StockControlModes.Disabled Then
                                         allocated = item.Allocated
                                     End If
 
@@ -410,7 +410,7 @@ Partial Public Class frmStock
                                 End If
 
                             Case "AllocFreeStock"
-                                If Not StockControlMode = cpc.StockControlModes.scmManual And Not StockControlMode = cpc.StockControlModes.scmManual Then
+                                If Not StockControlMode = cpc.StockControlModes.ImportOnly And Not StockControlMode = cpc.StockControlModes.Disabled Then
                                     Dim alloc As Integer = 0
                                     ' If reading Allocated fails, zero is used instead. With stock
                                     ' 12 and allocated 5 the cell reads "5/7", meaning allocated

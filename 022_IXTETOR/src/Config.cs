@@ -3255,6 +3255,10 @@ namespace IXTETOR
                 CustomerPurchasesReportListView = 21,
                 SalespersonPurchasesReportListView = 22,
                 ProductRelatedDocumentsPurchasesReportListView = 23,
+                CustomersFormOrderHistoryListView = 24,
+                // The customer screen's names for its two lists
+                Customers = CustomersFormMainListView,
+                OrderHistory = CustomersFormOrderHistoryListView,
 
             }
 
@@ -3805,7 +3809,10 @@ namespace IXTETOR
             {
                 scmManual = 1,
                 scmSemiAutomatic = 2,
-                scmAutomatic = 3
+                scmAutomatic = 3,
+                // Modes of other versions in which stock is not allocated; STOCK_ALLOCATION_MODE never gives them here.
+                ImportOnly = 4,
+                Disabled = 5
             }
 
             public static StockControlModes StockControlMode

@@ -20,11 +20,32 @@ namespace IXTETOR
         public enum ReportTypes
         {
             Customer = 1,
-            Order = 2,
-            Product = 3,
+            Product = 2,
+            Order = 3,
             Purchase = 4,
             Section = 5,
-            General = 6
+            General = 6,
+            // The names other screens give these types, each the type its caller prints: a statement lists the
+            // customer's invoices, product paperwork adds its details once for the product, order paperwork one
+            // row per line.
+            Customers = Customer,
+            CustomerOrder = Customer,
+            CustomerSamePageStock = Customer,
+            Invoice = Customer,
+            rtStatement = Customer,
+            Products = Product,
+            ProductSamePageStock = Product,
+            CustomerStatement = Product,
+            OrdersAndInvoices = Order,
+            OrderSamePageStock = Order,
+            CreditNote = Order,
+            SupplierInvoice = Order,
+            PurchaseOrders = Purchase,
+            PurchasesSamePageStock = Purchase,
+            PurchaseOrder = Purchase,
+            PurchaseOrderForm = Purchase,
+            PurchaseOrderReport = Purchase,
+            SupplierOrder = Purchase
         }
 
         /// <summary>

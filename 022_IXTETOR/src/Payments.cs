@@ -1156,7 +1156,9 @@ namespace IXTETOR
     {
       Sale = 1,
       Purchase = 2,
-      Transfer = 3
+      Transfer = 3,
+      // A till's float is put in as a transfer into the till (frmPOSEnterFloat), so the zero till shows it as the float.
+      Float = Transfer
     }
     #endregion
     #endregion

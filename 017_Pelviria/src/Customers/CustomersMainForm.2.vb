@@ -170,7 +170,7 @@ Partial Public Class CustomersMainForm
             Dim dr As DataRow = CType(CType(sender, ToolStripMenuItem).Tag, DataRow)
             reportType = CType(dr("ReportTypeId"), IXTETOR.Paperwork.ReportTypes)
 
-            If reportType = IXTETOR.Paperwork.ReportTypes.Customer Then
+            If reportType = IXTETOR.Paperwork.ReportTypes.rtStatement Then
                 Dim customerIds As New List(Of Integer)
 
                 For i As Integer = 0 To ListView1.SelectedIndices.Count - 1

@@ -8,6 +8,7 @@ Imports IXTETOR.db
 Imports IXTETOR.Users
 Imports IXTETOR.Suppliers
 Imports IXTETOR.Config
+Imports EnableForms = IXTETOR.Config.ListViews.ListViewIds
 Imports AquilaControls
 Imports Unity
 
@@ -196,7 +197,7 @@ Partial Public Class CustomersMainForm
     Private Sub InitialiseOrderHistoryColumns()
 
         'order history listiness can be customised
-        orderColumnsViewData = ListViews.ListColumns(gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.OrdersFormMainListView, Nothing)
+        orderColumnsViewData = ListViews.ListColumns(gCurrentUser.PelviriaUserId, EnableForms.OrderHistory, Nothing)
 
         If Not Helpers.ColumnVisibleByName(orderColumnsViewData, "status") Then
             Helpers.RemoveByText(lvCustomersOrders.Columns, "Status")
@@ -381,7 +382,7 @@ Partial Public Class CustomersMainForm
             ' The setting is saved first, then columns are reloaded, rebuilt and refilled in that
             ' order, so rows match the new headers.
             ListViews.UpdateColumnVisible(gCurrentUser.PelviriaUserId, CType(sender, ToolStripMenuItem).Tag, CType(sender, ToolStripMenuItem).Checked, Nothing)
-            _columns = ListViews.ListColumns(gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.CustomersFormMainListView, Nothing)
+            _columns = ListViews.ListColumns(gCurrentUser.PelviriaUserId, EnableForms.Customers, Nothing)
             CreateListViewColumns()
             ResetListView()
 
@@ -475,7 +476,7 @@ Partial Public Class CustomersMainForm
             Else
                 targetDisplayIndex = e.NewDisplayIndex
             End If
-            ListViews.UpdateColumnOrder(gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.CustomersFormMainListView, e.Header.Tag, targetDisplayIndex, Nothing)
+            ListViews.UpdateColumnOrder(gCurrentUser.PelviriaUserId, EnableForms.Customers, e.Header.Tag, targetDisplayIndex, Nothing)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)

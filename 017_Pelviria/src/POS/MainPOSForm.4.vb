@@ -208,13 +208,13 @@ Partial Public Class MainPOSForm
 
 #End Region
 
-    Private Sub TouchScreenButton_Click(sender As Object, e As EventArgs)
+    Private Sub TouchScreenButton_Click(sender As Object, e As EventArgs) Handles btnTouchScreen.Click
 
         ChangeClassicPosPanelVisibility(Not _classicPosPanelVisible)
 
     End Sub
 
-    Private Sub TouchScreenButton_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TouchScreenButton_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnTouchScreen.MouseUp
         ' Puts focus back on the SKU box after a touch button is used, so typed input goes there.
         txtSku.Focus()
     End Sub
