@@ -480,6 +480,7 @@ namespace BrisaTro.Classes
                 resourceExtractor.ExtractStringResourceToFolder(Properties.Resources.PaymentsReceivedByTill, "PaymentsReceivedByTill.xsl", this.ReportsXSLPath);
                 resourceExtractor.ExtractStringResourceToFolder(Properties.Resources.ProductsNeededForOrders, "ProductsNeededForOrders.xsl", this.ReportsXSLPath);
                 resourceExtractor.ExtractStringResourceToFolder(Properties.Resources.ProductsNeededForStock, "ProductsNeededForStock.xsl", this.ReportsXSLPath);
+                resourceExtractor.ExtractStringResourceToFolder(Properties.Resources.ProductsNeededBySupplier, "ProductsNeededBySupplier.xsl", this.ReportsXSLPath);
                 resourceExtractor.ExtractStringResourceToFolder(Properties.Resources.ProfitAndLoss, "ProfitAndLoss.xsl", this.ReportsXSLPath);
                 resourceExtractor.ExtractStringResourceToFolder(Properties.Resources.Purchases, "Purchases.xsl", this.ReportsXSLPath);
                 resourceExtractor.ExtractStringResourceToFolder(Properties.Resources.RetailPriceList, "RetailPriceList.xsl", this.ReportsXSLPath);

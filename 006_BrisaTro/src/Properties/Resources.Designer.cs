@@ -633,6 +633,15 @@ namespace BrisaTro.Properties {
         /// <summary>
         ///   Looks up a localized string.
         /// </summary>
+        internal static string ProductsNeededBySupplier {
+            get {
+                return ResourceManager.GetString("ProductsNeededBySupplier", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string.
+        /// </summary>
         internal static string ProductsNeededForOrders {
             get {
                 return ResourceManager.GetString("ProductsNeededForOrders", resourceCulture);
