@@ -275,6 +275,7 @@ Partial Public Class OptionsForm
         Me.TextBox9.Size = New System.Drawing.Size(303, 53)
         Me.TextBox9.TabIndex = 50
         Me.TextBox9.Text = "To use this service you will require an active internet connection and a valid Pos" &
+    "tcode Lookup PIN."
         Me.TextBox8.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TextBox8.Location = New System.Drawing.Point(95, 26)
         Me.TextBox8.Multiline = True
@@ -436,6 +437,8 @@ Partial Public Class OptionsForm
         Me.TextBox13.Size = New System.Drawing.Size(368, 68)
         Me.TextBox13.TabIndex = 52
         Me.TextBox13.Text = "In Pelviria you can create payment terms for customers and suppliers that exactly s" &
+    "uit your needs." & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Use " &
+    "the table below to create and edit payment terms. "
         Me.PelviriaHelpButton8.HelpTopicUrl = "http://www.pelviria.example/Help/options_finance_payment_terms"
         Me.PelviriaHelpButton8.Location = New System.Drawing.Point(451, 4)
         Me.PelviriaHelpButton8.Name = "PelviriaHelpButton8"
@@ -672,6 +675,8 @@ Partial Public Class OptionsForm
         Me.TextBox17.Size = New System.Drawing.Size(373, 56)
         Me.TextBox17.TabIndex = 55
         Me.TextBox17.Text = "You can assign a type to each order that you raise in Pelviria. Order types are use" &
+    "ful to help you track what type of things you are selling." & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Use the table below" &
+    " to create and edit order types. "
         Me.PelviriaHelpButton5.HelpTopicUrl = "http://www.pelviria.example/Help/options_orders_and_quotes_order_types_options"
         Me.PelviriaHelpButton5.Location = New System.Drawing.Point(451, 4)
         Me.PelviriaHelpButton5.Name = "PelviriaHelpButton5"
