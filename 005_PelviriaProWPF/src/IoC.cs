@@ -422,8 +422,9 @@ namespace Pelviria.Pro.WPF
 
             // IXTETOR.DAL
             Container.RegisterType<IStringCompressor,StringCompressor>();
-            // The namespace is written out in full so the interface binds to the IXTETOR.Web type.
-            Container.RegisterType<IXTETOR.Web.IPelviriaWebsiteSecurityProxy,PelviriaWebsiteSecurityProxy>();
+            // The namespace is written out in full so the interface binds to the IXTETOR.Web type. The vendor
+            // website's sign-in service is the stand-in's (stubs/Pelviria.WebsiteSignIn).
+            Container.RegisterType<IXTETOR.Web.IPelviriaWebsiteSecurityProxy,Pelviria.WebsiteSignIn>();
             Container.RegisterType<IRenvaTraConnectorDynamic,RenvaTraConnectorDynamic>();
 
             // ObservableCollection Hierarchies

@@ -334,11 +334,7 @@ Partial Public Class OptionsForm
 
 #Region " OrderTypes Custom Code "
 
-    ''' <summary>
-    ''' Without a Handles clause this runs only where it is attached with AddHandler; the same holds
-    ''' for the other OrderTypes handlers without one.
-    ''' </summary>
-    Private Sub dgvOrderTypes_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgvOrderTypes_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvOrderTypes.CellEndEdit
         dgvOrderTypes.Rows(e.RowIndex).ErrorText = String.Empty
     End Sub
 
@@ -379,7 +375,7 @@ Partial Public Class OptionsForm
 
     End Sub
 
-    Private Sub dgvOrderTypes_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+    Private Sub dgvOrderTypes_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgvOrderTypes.DataError
 
         'Stop anymore button clicks and keyboard events until messagebox has been sent and cleared
         e.Cancel = True
@@ -421,7 +417,7 @@ Partial Public Class OptionsForm
 
     End Sub
 
-    Private Sub dgvOrderTypes_UserDeletingRow(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs)
+    Private Sub dgvOrderTypes_UserDeletingRow(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvOrderTypes.UserDeletingRow
 
         Dim TypeId As Integer = CInt(dgvOrderTypes.SelectedRows(0).Cells("OrderTypeIdDataGridViewTextBoxColumn").Value)
 

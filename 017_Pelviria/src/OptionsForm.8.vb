@@ -118,7 +118,7 @@ Partial Public Class OptionsForm
         End If
     End Sub
 
-    Private Sub dgvOrderTypes_UserDeletingRow1(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvOrderTypes.UserDeletingRow
+    Private Sub dgvOrderTypes_UserDeletingRow1(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs)
         If e.Row.Cells("OrderTypeIdDataGridViewTextBoxColumn").Value = IXTETOR.Config.Orders.ShopSaleTypeId Then
             MessageBox.Show("You cannot delete this order type as it is the default order type for new sales raised via the POS or Orders & Quotes screen." & vbCrLf & vbCrLf & "However you can rename this order type if you wish.", "Cannot Delete Default Order Type", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             e.Cancel = True

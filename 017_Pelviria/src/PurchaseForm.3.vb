@@ -478,7 +478,7 @@ Partial Public Class PurchaseForm
         End Try
     End Sub
 
-    Private Sub btnSupplier_Click(sender As Object, e As EventArgs)
+    Private Sub btnSupplier_Click(sender As Object, e As EventArgs) Handles btnSupplier.Click
 
         If _supplier Is Nothing Then
             MessageBox.Show("No supplier has been selected for this purchase",

@@ -50,6 +50,7 @@ Partial Public Class frmMain
         ' WPF windows are not in Application.OpenForms, so they are closed separately before the
         ' Windows Forms loop.
         IoC.Container.Resolve(Of ViewFactory.IViewFactory)().CloseAllWpfWindows()
+        If ECommerceChannelManager IsNot Nothing AndAlso ECommerceChannelManager.IsLoaded Then ECommerceChannelManager.Close()
 
         'Unload all forms in reverse order, except for main form. Prevent any Report Designers
         'from kicking back and ensure they cleanup without prompting.
@@ -73,8 +74,14 @@ Partial Public Class frmMain
         ' so those windows still have the current user while they close.
         Users.Username = String.Empty
         Users.Password = String.Empty
+        RenvaTraConnector.credentials = Nothing
         gCurrentUser = Nothing
         Users.PelviriaProLoggedInUserId = 0
+        ' The signed-in user's singletons are built anew by the next login, on the server it connects to.
+        IoC.Container.RegisterType(Of Pelviria.User.IPelviriaUser, Pelviria.User.PelviriaUser)(New Lifetime.ContainerControlledLifetimeManager())
+        IoC.Container.RegisterType(Of Pelviria.User.IPermissionCache, Pelviria.User.PermissionCache)(New Lifetime.ContainerControlledLifetimeManager())
+        IoC.Container.RegisterType(Of Pelviria.User.IUserSettings, Pelviria.User.UserSettings)(New Lifetime.ContainerControlledLifetimeManager())
+        IoC.Container.RegisterType(Of Pelviria.User.IDialogueOptions, Pelviria.User.DialogueOptions)(New Lifetime.ContainerControlledLifetimeManager())
 
         tsbLogout.Enabled = False
         tsbLogin.Enabled = True

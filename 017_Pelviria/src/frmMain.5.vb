@@ -500,7 +500,8 @@ Partial Public Class frmMain
 
     Private Sub CommodityCodesToolStripMenuItem_Click(sender As Object, e As EventArgs) _
         Handles CommodityCodesToolStripMenuItem.Click
-        Dim factory = IoC.Container.Resolve(Of IViewFactory)().CreateProductCommodityCodesView(Handle)
+        Dim factory = IoC.Container.Resolve(Of IViewFactory)().CreateProductCommodityCodesView(0)
+        SetOwner(Me, factory)
         factory.ShowDialog()
     End Sub
 

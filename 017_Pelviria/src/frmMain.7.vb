@@ -244,6 +244,7 @@
 
             ' account menu
             AccountsToolStripMenuItem.Enabled = True
+            CheckAccountMenuAccess()
             ViewCashBookToolStripMenuItem.Enabled = True
             TransferMoneyToolStripMenuItem.Enabled = True
             ViewAccountsToolStripMenuItem.Enabled = True

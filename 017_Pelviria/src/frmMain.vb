@@ -59,7 +59,7 @@ Partial Public Class frmMain
 	''' ReadOnly allows this to be assigned only in its declaration or in a constructor. Any other
 	''' assignment is a compile error.
 	''' </summary>
-	Private ReadOnly _MagicWord As String
+	Private ReadOnly _MagicWord As String = ""
 	Private _logoffWarningShown As Boolean
 
 	' a global collection of jobs

@@ -27,7 +27,6 @@ namespace Pelviria.User
         public bool HasPermission(string mnemonic)
         {
             Validate();
-            // The permission cache keeps whatever it loaded for the first user id it saw.
             return _permissionCache.HasPermission(UserId, mnemonic);
         }
 

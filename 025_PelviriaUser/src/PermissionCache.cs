@@ -4,12 +4,13 @@ using IXTETOR.DAL.Interfaces;
 namespace Pelviria.User
 {
     /// <summary>
-    /// Holds one user's granted mnemonics, loaded on first use and never refreshed.
+    /// Holds one user's granted mnemonics, loaded on first use and again when another user asks.
     /// </summary>
     public class PermissionCache : IPermissionCache
     {
         private readonly IPermissionsDynamic _permissionsDynamic;
         private List<string> _permissionCache;
+        private int _userId;
 
         /// <summary>
         /// Constructor
@@ -28,6 +29,7 @@ namespace Pelviria.User
         {            
             // Replaces the list rather than appending, so a reload never duplicates entries.
             _permissionCache = new List<string>();
+            _userId = userId;
             _permissionCache.AddRange(_permissionsDynamic.GetPermissions(userId));
         }
 
@@ -39,9 +41,8 @@ namespace Pelviria.User
         /// <returns>true if the user is a been granted the permission; false otherwise</returns>
         public bool HasPermission(int userId, string mnemonic)
         {
-            // The first caller's userId decides which permissions are cached; later calls with
-            // another id still read the same list.
-            if (_permissionCache == null)
+            // Another user (the next one signed in after a logout) gets their own permissions.
+            if (_permissionCache == null || userId != _userId)
             {
                 LoadPermissions(userId);
             }

@@ -56,6 +56,48 @@ namespace Pelviria.Pro.WPF.Connections
       }
     }
 
+    public async Task DiscoverAsync(IProgress<int> progress, CancellationTokenSource cts)
+    {
+      if (ListenerThread != null)
+        TerminateListenerThread();
+
+      ClientListenerPort = Network.GetNextFreePort(CLIENT_LISTENER_PORT, Network.PortTypes.UDP);
+
+      ListenerThread = new Thread(ServerResponseListener);
+      ListenerThread.Start();
+
+      // Every interface's broadcast address is asked on each port of the servers' discovery range
+      var discoveryStartPort = Properties.Settings.Default.ClientDiscoveryStartIPPort;
+      var discoveryEndPort = Properties.Settings.Default.ClientDiscoveryEndIPPort;
+      var currentDiscoveryPort = discoveryStartPort;
+
+      await Task.Run(() =>
+      {
+        var addresses = Network.LocalBroadcastAddresses();
+
+        while (currentDiscoveryPort < discoveryEndPort)
+        {
+          foreach (var address in addresses)
+          {
+            if (cts.Token.IsCancellationRequested)
+              break;
+
+            var scanSocket = new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
+            var request = Encoding.ASCII.GetBytes("PelviriaClientDiscoveryRequest" + "|" + ClientListenerPort);
+            scanSocket.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Broadcast, 1);
+            scanSocket.SendTo(request, new IPEndPoint(address, currentDiscoveryPort));
+            scanSocket.Close();
+            Thread.Sleep(10);
+          }
+
+          currentDiscoveryPort++;
+          progress?.Report((int)Math.Round((decimal)(currentDiscoveryPort - discoveryStartPort) / (discoveryEndPort - discoveryStartPort) * 100));
+        }
+      }, cts.Token);
+
+      StartKillListenerThreadTimer();
+    }
+
     public Uri FirstActiveConnectionUri()
     {
       var conn = this

@@ -10,6 +10,10 @@ namespace Pelviria.Pro.WPF.Properties
         public static Settings Default { get; } = (Settings)Synchronized(new Settings());
 
         [ApplicationScopedSetting]
+        [DefaultSettingValue("5432")]
+        public int ClientDiscoveryStartIPPort => (int)this[nameof(ClientDiscoveryStartIPPort)];
+
+        [ApplicationScopedSetting]
         [DefaultSettingValue("5532")]
         public int ClientDiscoveryEndIPPort => (int)this[nameof(ClientDiscoveryEndIPPort)];
     }

@@ -50,6 +50,9 @@ namespace Pelviria.Pro.WPF.Security
                     MessageBox.Show("Invalid username / password", "Login Failed", MessageBoxButton.OK, MessageBoxImage.Error);
                     return;
                 }
+
+                // The shared server connector takes this user's credentials, as AutoLogin does.
+                user.ConfigureStaticIxtetorConnection(txtUsername.Text, txtPassword.Password, Connection);
             }
             catch(IXTETOR.Exceptions.IXTETORDataNotFoundException)
             {

@@ -208,7 +208,7 @@ Partial Public Class MainPOSForm
 
 #End Region
 
-    Private Sub TouchScreenButton_Click(sender As Object, e As EventArgs)
+    Private Sub TouchScreenButton_Click(sender As Object, e As EventArgs) Handles btnTouchScreen.Click
 
         ChangeClassicPosPanelVisibility(Not _classicPosPanelVisible)
 

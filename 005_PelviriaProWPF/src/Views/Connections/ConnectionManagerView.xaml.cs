@@ -67,6 +67,7 @@ namespace Pelviria.Pro.WPF.Views.Connections
             tbNoConnections.Visibility = Visibility.Hidden;
             var disc = new RemoteDiscoveryView(_conns);
             disc.ShowDialog();
+            new DiscoveryProgressView(_conns).ShowDialog();
             // Sorted after the dialog closes so any connections it added take their place in the
             // list.
             _conns.Sort();

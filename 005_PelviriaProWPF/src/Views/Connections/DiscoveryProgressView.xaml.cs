@@ -28,6 +28,8 @@ namespace Pelviria.Pro.WPF.Views.Connections
         private async void Window_Loaded(object sender, RoutedEventArgs e)
         {
             var progress = new Progress<int>(s => ProgressBar1.Value = s);
+            // The window closes when discovery ends, whether it finished or was cancelled.
+            await _conns.DiscoverAsync(progress, cts);
             Close();
         }
     }
