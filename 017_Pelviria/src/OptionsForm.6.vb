@@ -50,6 +50,42 @@ Partial Public Class OptionsForm
     ''' This runs on every repaint of a row, so the bold marker follows ddlDefaultCustomerType as
     ''' soon as the row is redrawn.
     ''' </summary>
+    Private Sub dgvCustomerTypes_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvCustomerTypes.CellEndEdit
+        ' Clears the row error set while the cell was edited, including when the user presses Esc.
+        dgvCustomerTypes.Rows.Item(e.RowIndex).ErrorText = String.Empty
+    End Sub
+
+    ''' <summary>
+    ''' A Customer Type must be unique (ignoring case) and not blank; a valid one reloads the
+    ''' default-type list so it shows the current set.
+    ''' </summary>
+    Private Sub dgvCustomerTypes_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgvCustomerTypes.CellValidating
+        If Not _Initialised Then Exit Sub
+        If dgvCustomerTypes.Columns(e.ColumnIndex).Name <> "CustomerType" Then Exit Sub
+
+        dgvCustomerTypes.Rows.Item(e.RowIndex).ErrorText = ""
+
+        For Each row As DataGridViewRow In dgvCustomerTypes.Rows
+            If row.Index <> e.RowIndex AndAlso Not row.IsNewRow AndAlso
+               row.Cells("CustomerType").Value.ToString.ToUpper = e.FormattedValue.ToString.ToUpper Then
+                dgvCustomerTypes.Rows.Item(e.RowIndex).ErrorText = "Customer Types must be unique."
+                MessageBox.Show("Customer Types must be unique." & ControlChars.CrLf & ControlChars.CrLf &
+                                "Click Ok then press [Esc] to cancel changes.",
+                                "Data Entry Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                e.Cancel = True
+                Exit Sub
+            End If
+        Next
+
+        If String.IsNullOrEmpty(e.FormattedValue) Then
+            dgvCustomerTypes.CancelEdit()
+            e.Cancel = True
+            Exit Sub
+        End If
+
+        RefreshCustomerTypesDefaultDataSet()
+    End Sub
+
     Private Sub dgvCustomerTypes_RowPostPaint(sender As Object, e As DataGridViewRowPostPaintEventArgs) Handles dgvCustomerTypes.RowPostPaint
 
         'Highlight default row

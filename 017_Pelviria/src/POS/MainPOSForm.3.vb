@@ -30,6 +30,16 @@ Partial Public Class MainPOSForm
         End Try
     End Sub
 
+    ''' <summary>While a warning shows, Timer1 runs and its warning pictures blink on each tick.</summary>
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) _
+        Handles Timer1.Tick
+        Dim show As Boolean = Not imgWarning.Visible
+        imgWarning.Visible = show
+        imgWarning2.Visible = show
+        imgWarning3.Visible = show
+        imgWarning4.Visible = show
+    End Sub
+
     Private Sub btnTotal_Click(sender As Object, e As EventArgs) _
         Handles btnTotal.Click
         If PanelDragged Then Exit Sub
@@ -472,6 +482,21 @@ Partial Public Class MainPOSForm
 
         txtSku.Focus()
 
+    End Sub
+
+    Private Sub SearchButton_Click(sender As Object, e As EventArgs) _
+        Handles btnSearch.Click
+        If PanelDragged Then Exit Sub
+
+
+        CancelWarning()
+        Try
+
+            ShowSearchForm()
+
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
     End Sub
 
     Private Sub SearchButton_MouseUp_1(sender As Object, e As MouseEventArgs) _

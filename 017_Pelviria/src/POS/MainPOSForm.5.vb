@@ -20,7 +20,7 @@ Partial Public Class MainPOSForm
     ''' Every shortcut sets _keyHandled. Any exception from a handler, including ones raised after
     ''' an Await, is caught below and shown as a warning rather than escaping the key event.
     ''' </summary>
-    Private Async Sub PosKeyDown(sender As Object, e As KeyEventArgs)
+    Private Async Sub PosKeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         Try
             Call CancelWarning()
@@ -288,6 +288,32 @@ Partial Public Class MainPOSForm
 
     End Sub
 
+
+    ''' <summary>
+    ''' A character the till did not take in KeyDown is typed into the stock code. A key KeyDown
+    ''' handled is skipped here; the flag covers that one key only.
+    ''' </summary>
+    Private Sub PosKeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
+        If _keyHandled Then
+            _keyHandled = False
+        Else
+            txtSku.Text &= e.KeyChar
+            txtSku.SelectionStart = txtSku.Text.Length
+        End If
+        e.Handled = True
+    End Sub
+
+    ''' <summary>The key help panel shows only while F1 is held.</summary>
+    Private Sub PosKeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+        Try
+            If e.KeyCode = Keys.F1 Then
+                e.Handled = True
+                HideHelp()
+            End If
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Process the plus and minus keys to modify the quantity of the selected product when they are pressed

@@ -2,6 +2,26 @@ Namespace POS
 Partial Public Class MainPOSForm
     Inherits System.Windows.Forms.Form
 
+    Private Sub MainPosForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' The touch layout's order items width saved when the till last closed.
+        If My.Settings.PosTouchOrderDetailsPanelWidth > 0 Then
+            OrderItemsElementHost.Width = My.Settings.PosTouchOrderDetailsPanelWidth
+        End If
+        ' The till opens on the classic layout; Shown switches to the touch buttons when the
+        ' options ask for them.
+        ChangeClassicPosPanelVisibility(True)
+    End Sub
+
+    Private Sub MainPosForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Errors are ignored so that clearing the sale or the pole display cannot stop the till
+        ' from closing.
+        Try
+            ClearDownOrder()
+            Globals.gPole.DisplayWelcome()
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Private Async Sub MainPosForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
             Dim showClock As Boolean
