@@ -453,7 +453,7 @@ Public Class frmCustomerDetails
                             ' stored as 2.
                             Dim difference As Integer = txtLoyaltyPoints.Text - _OriginalLoyaltyPoints
                             If difference > 0 Then IXTETOR.Discount.LoyaltyPoints.Add(CustomerNo, difference)
-                            If difference < 0 Then IXTETOR.Discount.LoyaltyPoints.Spend(CustomerNo, difference * -1)
+                            If difference < 0 Then IXTETOR.Discount.LoyaltyPoints.DeductPoints(CustomerNo, difference * -1)
                         End If
                     End If
                 End If
@@ -485,7 +485,7 @@ Public Class frmCustomerDetails
                             ' points, a negative one spends its absolute value.
                             Dim difference As Integer = txtLoyaltyPoints.Text - _OriginalLoyaltyPoints
                             If difference > 0 Then IXTETOR.Discount.LoyaltyPoints.Add(CustomerNo, difference)
-                            If difference < 0 Then IXTETOR.Discount.LoyaltyPoints.Spend(CustomerNo, difference * -1)
+                            If difference < 0 Then IXTETOR.Discount.LoyaltyPoints.DeductPoints(CustomerNo, difference * -1)
                         End If
                     End If
                 End If
@@ -930,7 +930,7 @@ Public Class frmCustomerDetails
             Dim CustomerNo As Integer = IXTETOR.Customers.CustomerNo(_CustomerId)
             Dim SpendToEarnPointsValue As Decimal = IXTETOR.Config.DiscountLoyaltyPointsEarnValue
 
-            Dim LoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.Points(CustomerNo)
+            Dim LoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(CustomerNo)
 
             _OriginalLoyaltyPoints = LoyaltyPoints
 
