@@ -35,7 +35,7 @@ Partial Public Class frmCustomers
             ' ReportsPrintMenu property names through PropName, and ReportTypeId picks the branch
             ' below.
             r = dr(PropName(Function() _ReportPrintMenu.ReportTypeId))
-            If r = ReportTypes.CustomerReports Then
+            If r = ReportTypes.Customer Then
                 Dim cc = New List(Of Integer)
                 For i As Integer = 0 To Me.ListView1.SelectedIndices.Count - 1
                     Dim Cust = ListviewCache(ListView1.SelectedIndices(i)).Tag
@@ -48,8 +48,8 @@ Partial Public Class frmCustomers
                     Else
                         ' CustomerId -1 marks the Shop Sale customer here and in EditCustomer.
                         If customerId <> -1 Then
-                            Dim CustomerNo = Customers.CustomerNo(customerId, Nothing)
-                            If Not Customers.InDebt(CustomerNo, Nothing) Then
+                            Dim CustomerNo = IXTETOR.Customers.CustomerNo(customerId, Nothing)
+                            If Not IXTETOR.Customers.InDebt(CustomerNo, Nothing) Then
                                 MessageBox.Show("This customer doesn't have any outstanding orders.", "Nothing to Display", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 Exit Sub
                             Else
@@ -61,7 +61,7 @@ Partial Public Class frmCustomers
                         End If
                     End If
                 Next
-                ReportMenuHandler.HandlePrintRequest(dr, cc, DocumentForm)
+                ReportMenuHandler.HandlePrintRequest(dr, cc, CType(dr("ReportId"), Integer), Nothing, DocumentForm)
             Else
                 str = "OnPrintMenuItemClick() has not been coded to work with report type " & dr(PropName(Function() _ReportPrintMenu.ReportTypeId)) & "."
                 ' Any other report type goes to the catch below, which shows the full exception
@@ -84,7 +84,7 @@ Partial Public Class frmCustomers
         ' Runs only once. The toolbar drop-down and the menu item both get the same
         ' "Customers.Print" entries.
         If tsdPrint.DropDownItems.Count <= 0 Then
-            PopulateMenu(tsdPrint, "Customers.Print", AddressOf OnPrintMenuItemClick)
+            PopulateMenu(tsdPrint, "Customers.Print", AddressOf OnPrintMenuItemClick, Nothing)
 			PopulateMenu(PrintToolStripMenuItem, "Customers.Print", AddressOf OnPrintMenuItemClick)
 		End If
     End Sub
@@ -156,7 +156,7 @@ Partial Public Class frmCustomers
 	Private Sub NewCustomer()
 		' With one or no customers stored, the starting customer number dialog opens before the
 		' details form.
-		If Customers.Count(Nothing) <= 1 Then
+		If IXTETOR.Customers.Count(Nothing) <= 1 Then
 			Dim x = New frmChangeCustomerNumber With {.CreateReason = frmChangeCustomerNumber.CreateReasons.fcrFirst}
 			x.ShowDialog()
 			x.Dispose()
@@ -171,7 +171,7 @@ Partial Public Class frmCustomers
 		End If
 		CustDetail.Dispose()
 		' _CustomerNo is set before GetCustomerOrders so the orders pane follows the new customer.
-		_CustomerNo = Customers.CustomerNo(CustDetail.CustomerId, Nothing)
+		_CustomerNo = IXTETOR.Customers.CustomerNo(CustDetail.CustomerId, Nothing)
 		ResetListView()
 		GetCustomerOrders()
 		GetCustomerNotes()
@@ -214,9 +214,9 @@ Partial Public Class frmCustomers
 			' One selected customer logs its CustomerNo. Several log only the count, with customer
 			' number 0.
 			If Me.ListView1.SelectedIndices.Count = 1 Then
-				History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted Customer", Global.IXTETOR.History.HistoryEventType.htInformation, DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo, Nothing)
+				IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted Customer", Global.IXTETOR.History.HistoryEventType.htInformation, DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo, Nothing)
 			Else
-				History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted " & Me.ListView1.SelectedIndices.Count & " customers", Global.IXTETOR.History.HistoryEventType.htInformation, 0, Nothing)
+				IXTETOR.History.CustomerEvent(gCurrentUser.PelviriaUserId, "Deleted " & Me.ListView1.SelectedIndices.Count & " customers", Global.IXTETOR.History.HistoryEventType.htInformation, 0, Nothing)
 			End If
 		Catch ex As Exception
 			' On an error the selection and list stay as they were, because the method leaves
@@ -255,7 +255,7 @@ Partial Public Class frmCustomers
 			' "Customer:1042".
 			Me.ListView1.DoDragDrop("Customer:" & DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo, DragDropEffects.Copy)
 
-			DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerId = Customers.MaxId(DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerId, Nothing)
+			DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerId = IXTETOR.Customers.MaxId(DirectCast(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerId, Nothing)
 		Catch ex As Exception
 			MsgBox("Could not drag customer to order." & vbCrLf & vbCrLf & ex.Message)
 		End Try
@@ -285,7 +285,7 @@ Partial Public Class frmCustomers
             End If
         Next
 
-        Dim frmX As New frmOrder
+        Dim frmX As New OrderForm
         With frmX
             ' The first column holds the order number. CInt throws if the text is not numeric.
             .OrderNo = CInt(lvis.Text)
@@ -364,7 +364,7 @@ Partial Public Class frmCustomers
         Dim n As Integer
         ' The count depends on the current search, relationship and type filters. It sets both the
         ' virtual list size and the status text, e.g. "Showing 250 customers".
-        n = Customers.VirtualListViewItemsCount(_SearchString, _RelationshipFilter, _TypeFilter, Nothing)
+        n = IXTETOR.Customers.VirtualListViewItemsCount(_SearchString, _RelationshipFilter, _TypeFilter, Nothing)
         Me.ListView1.VirtualListSize = n
         StatusBarPanel1.Text = "Showing " & n & " customers"
     End Sub

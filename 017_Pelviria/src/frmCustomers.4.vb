@@ -92,6 +92,7 @@ Partial Public Class frmCustomers
                 ' identified when the CustomerNo column is hidden.
                 Dim info As New CustomerInfo With {.CustomerId = a.CustomerId, .CustomerNo = a.CustomerNo}
                 lvi.Tag = info
+                _ColouringCustomer = a
                 ' The first visible column becomes the item's own text (column 0); every later
                 ' visible column is added as a subitem. Subitems follow the order of Columns, so
                 ' that order decides which header each value appears under.
@@ -707,6 +708,232 @@ Partial Public Class frmCustomers
             Populating = False
         End Try
 
+    End Sub
+
+#End Region
+
+#Region "Row colours, notes and order history"
+
+    ''' <summary>The customer whose row the cache is building; DoColouring colours that row's cells.</summary>
+    Private _ColouringCustomer As CustomersListViewData
+
+    Private Sub DoColouring(ByRef lvi As ListViewItem.ListViewSubItem)
+        ' On-stop customers are drawn in red. Other colours are left as they are.
+        If _ColouringCustomer IsNot Nothing AndAlso _ColouringCustomer.OnStop = True Then lvi.ForeColor = Color.Red
+    End Sub
+
+    Private Sub DoColouring(ByRef lvi As ListViewItem)
+        If _ColouringCustomer IsNot Nothing AndAlso _ColouringCustomer.OnStop = True Then lvi.ForeColor = Color.Red
+    End Sub
+
+    ''' <summary>The selected customer's row, or Nothing while nothing (or only a placeholder) is selected.</summary>
+    Private Function SelectedCustomer() As CustomerInfo
+        If ListviewCache Is Nothing OrElse ListView1.SelectedIndices.Count = 0 Then Return Nothing
+        Dim item As ListViewItem = Nothing
+        If Not ListviewCache.TryGetValue(ListView1.SelectedIndices(0), item) Then Return Nothing
+        Return TryCast(item.Tag, CustomerInfo)
+    End Function
+
+    ''' <summary>Shows the selected customer's notes; with no customer selected the notes box is emptied.</summary>
+    Private Sub GetCustomerNotes()
+        Try
+            Dim customer As CustomerInfo = SelectedCustomer()
+            If customer Is Nothing Then
+                txtNotes.Text = String.Empty
+            Else
+                txtNotes.Text = IXTETOR.Customers.Notes(customer.CustomerId, Nothing)
+            End If
+        Catch ex As Exception
+            txtNotes.Text = String.Empty
+        End Try
+    End Sub
+
+    ''' <summary>Lists the current customer's orders (number, date placed, comments) while the order history tab shows.</summary>
+    Private Sub GetCustomerOrders()
+        If Not pnBottom.Visible OrElse TabControl1.SelectedTab IsNot tpOrderHistory Then Exit Sub
+
+        lvCustomersOrders.Items.Clear()
+        If Not _CustomerNo.HasValue Then Exit Sub
+
+        Try
+            ' Rows alternate AliceBlue and White, starting with AliceBlue.
+            Dim blColor As Boolean = True
+            For Each order As Global.IXTETOR.Orders.OrderDataSummaryForCustomers In IXTETOR.Orders.SummaryList(_CustomerNo.Value, Nothing)
+                Dim lvi As New ListViewItem(CStr(order.OrderNo))
+                lvi.BackColor = If(blColor, Color.AliceBlue, Color.White)
+                blColor = Not blColor
+                lvi.SubItems.Add(If(order.DatePlaced Is Nothing, String.Empty, order.DatePlaced.Value.ToShortDateString))
+                lvi.SubItems.Add(order.Comments)
+                ' MakeOrderCopy copies the order number held in Tag.
+                lvi.Tag = order.OrderNo
+                lvCustomersOrders.Items.Add(lvi)
+            Next
+        Catch ex As Exception
+            MessageBox.Show("Error while fetching customers order history." & ControlChars.CrLf _
+                 & ControlChars.CrLf & ex.Message, "Could not get order history", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>Builds a header for each visible column and keeps every column for the column menu.</summary>
+    Private Sub CreateListViewColumns()
+        If Populating Then Return
+        Try
+            ListView1.Columns.Clear()
+            MenuItemsSortedList = New SortedList
+            For Each colx As ListViewColumnData In Columns
+                If colx.ColumnVisible Then
+                    ' Tag keeps the ColumnId that sorting, width and order changes use.
+                    ListView1.Columns.Add(colx.Text, colx.ColumnWidth, [Enum].Parse(GetType(HorizontalAlignment), colx.TextAlignType, True)).Tag = colx.ColumnId
+                End If
+                MenuItemsSortedList.Add(colx.ColumnId, New MenuValues With {.ColumnVisible = colx.ColumnVisible, .Name = colx.Name, .Text = colx.Text})
+            Next
+            If ListView1.Columns.Count = 0 Then
+                MessageBox.Show("You do not have any columns visible in this Window." & vbCrLf & vbCrLf &
+                                "Right click the Window to choose which columns you want to view.",
+                                "No Columns Visible", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>Shows or hides the column the menu item names, keeping at least one column.</summary>
+    Private Sub ShowHideColumnMenu_Click(sender As Object, e As EventArgs)
+        Try
+            Dim item As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
+            ' Checked already holds the requested state: hiding the last visible column is refused.
+            If ListView1.Columns.Count = 1 And Not item.Checked Then
+                MessageBox.Show("There must be at least one column in the customers window.", "Cannot Hide Column", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                item.Checked = True
+                Exit Sub
+            End If
+            IXTETOR.Config.ListViews.UpdateColumnVisible(gCurrentUser.PelviriaUserId, item.Tag, item.Checked, Nothing)
+            Columns = IXTETOR.Config.ListViews.ListColumns(gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.CustomersFormMainListView, Nothing)
+            CreateListViewColumns()
+            ResetListView()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Form and toolbar events"
+
+    Private Sub frmCustomers_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+            DocumentManagementEnabled = IXTETOR.Config.DocumentManagementEnabled
+            If Not DocumentManagementEnabled Then
+                ' Without document management there is no Documents tab.
+                TabControl1.TabPages.Remove(tpDocuments)
+            Else
+                DocumentForm = New frmDocumentBrowser
+                DocumentForm.TopLevel = False
+                DocumentForm.DocumentBrowserMode = frmDocumentBrowser.DocumentBrowserModes.dbmCustomers
+                tpDocuments.Controls.Add(DocumentForm)
+                DocumentForm.Dock = DockStyle.Fill
+                DocumentForm.Show()
+            End If
+
+            ' The info pane shows as it was last left.
+            tsbShowInfoPane.Checked = My.Settings.CustomerInfoPaneVisible
+            Splitter2.Visible = tsbShowInfoPane.Checked
+            pnBottom.Visible = tsbShowInfoPane.Checked
+            pnCustomerNotes.Width = My.Settings.CustomersViewNotesPaneWidth
+
+            ' The product history needs a selected customer.
+            tpHistory.Enabled = False
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>The list's columns and first rows load once the form is on screen.</summary>
+    Private Sub frmCustomers_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+        Try
+            Cursor = Cursors.WaitCursor
+            Columns = IXTETOR.Config.ListViews.ListColumns(gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.CustomersFormMainListView, Nothing)
+            CreateListViewColumns()
+            ResetListView()
+            TabControl1.SelectedTab = tpOrderHistory
+            tstxtSearch.Focus()
+            Initialised = True
+        Finally
+            UseWaitCursor = False
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
+    Private Sub ListView1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView1.SelectedIndexChanged
+        ' With nothing selected the panes are left as they are and the history tab is disabled.
+        If ListView1.SelectedIndices.Count = 0 Then
+            _CustomerNo = Nothing
+            tpHistory.Enabled = False
+            Return
+        End If
+        tpHistory.Enabled = True
+
+        ' Only a single selection changes the current customer.
+        If ListView1.SelectedIndices.Count = 1 Then
+            Dim customer As CustomerInfo = SelectedCustomer()
+            If customer IsNot Nothing Then _CustomerNo = customer.CustomerNo
+        End If
+
+        If tsbShowInfoPane.Checked Then
+            If TabControl1.SelectedTab Is tpOrderHistory Then GetCustomerOrders()
+            GetCustomerNotes()
+            If TabControl1.SelectedTab Is tpHistory Then UpdateProductHistory()
+            If TabControl1.SelectedTab Is tpDocuments AndAlso DocumentForm IsNot Nothing AndAlso _CustomerNo.HasValue Then
+                DocumentForm.CustomerNo = _CustomerNo.Value
+            End If
+        End If
+    End Sub
+
+    Private Sub tsbEdit_Click(sender As Object, e As EventArgs) Handles tsbEdit.Click
+        EditCustomer()
+    End Sub
+
+    Private Sub tsbAdd_Click(sender As Object, e As EventArgs) Handles tsbAdd.Click
+        NewCustomer()
+    End Sub
+
+    Private Sub tsbDelete_Click(sender As Object, e As EventArgs) Handles tsbDelete.Click
+        DeleteCustomer()
+    End Sub
+
+    ''' <summary>Clears the search box and its filter together and lists every customer again.</summary>
+    Private Sub tsbReset_Click(sender As Object, e As EventArgs) Handles tsbReset.Click
+        tstxtSearch.Text = ""
+        _SearchString = ""
+        ResetListView()
+        If ListView1.SelectedIndices.Count > 0 Then GetCustomerNotes()
+    End Sub
+
+    ''' <summary>Lists the customers matching the search box's text.</summary>
+    Private Sub tsbSearch_Click(sender As Object, e As EventArgs) Handles tsbSearch.Click
+        SearchCustomers()
+    End Sub
+
+    ''' <summary>Enter in the search box searches, without the beep.</summary>
+    Private Sub tstxtSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tstxtSearch.KeyPress
+        If e.KeyChar = Chr(13) Then
+            e.Handled = True
+            SearchCustomers()
+        End If
+    End Sub
+
+    Private Sub SearchCustomers()
+        ' The filter takes the text as typed, so the list matches what the box shows.
+        _SearchString = tstxtSearch.Text
+        Try
+            ResetListView()
+            If ListView1.SelectedIndices.Count > 0 Then GetCustomerNotes()
+        Catch ex As Exception
+            MessageBox.Show("Could not get customers" & ControlChars.CrLf _
+               & ControlChars.CrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Cursor = Cursors.Default
+        End Try
     End Sub
 
 #End Region

@@ -98,7 +98,7 @@ Partial Public Class frmCustomers
 
             ' Each header's Tag must hold the column's configuration id as an integer. If it
             ' doesn't, CInt throws and the message box reports it.
-            IXTETOR.Config.ListViews.UpdateColumnOrder(gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIdentifier.CustomersListView, CInt(e.Header.Tag), NewPosition, Nothing)
+            IXTETOR.Config.ListViews.UpdateColumnOrder(gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.CustomersFormMainListView, CInt(e.Header.Tag), NewPosition, Nothing)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -212,7 +212,7 @@ Partial Public Class frmCustomers
     Private Sub RaiseNewOrder()
 
         Dim dr As DialogResult
-        Dim frmO As frmOrder
+        Dim frmO As OrderForm
 
         If Not CheckVATStatusConfigured() Then Exit Sub
 
@@ -234,7 +234,7 @@ Partial Public Class frmCustomers
         End If
 
         'Get details of a new order to the screen
-        frmO = New frmOrder
+        frmO = New OrderForm
         frmO.FormCreateReason = Globals.FormCreateReasons.fcrNew
 
         ' Needs a selected row whose index is a key in ListviewCache. The cached item's Tag must

@@ -155,7 +155,7 @@ Partial Public Class frmCustomers
     Friend WithEvents ColumnHeader10 As ColumnHeader
     Friend WithEvents ColumnHeader11 As ColumnHeader
     Friend WithEvents ColumnHeader12 As ColumnHeader
-    Friend WithEvents lvCustomersOrders As ListView
+    Friend WithEvents lvCustomersOrders As System.Windows.Forms.ListView
     Friend WithEvents daGetCustomersOrders As SqlDataAdapter
     Friend WithEvents SqlSelectCommand3 As SqlCommand
 
