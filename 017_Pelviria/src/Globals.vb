@@ -39,6 +39,9 @@ Public Module Globals
         cPelviria = &H200
         cWobble = &H800
         cRich = &H2000
+        ' Builds the older POS and payment screens test for.
+        Aquarium = &H1000
+        EvletroBuilders = &H4000
     End Enum
 
     ''' <summary>

@@ -480,13 +480,13 @@ Public Class frmOrderPayment
 
             Dim _Finance As New Finance
             ' A deposit is recorded as entered, with no change worked out.
-            _Finance.InsertOrderPayment(_OrderNo, _TotalCash, _TotalCard, _TotalCheque, _TotalOther, gUserId)
+            _Finance.InsertOrderPayment(_OrderNo, _TotalCash, _TotalCard, _TotalCheque, _TotalOther, gCurrentUser.PelviriaUserId)
 
-            ' A non-empty frmOrder.OriginalList means the order was edited, so stock is adjusted
+            ' A non-empty frmPOSMain.OriginalList means the order was edited, so stock is adjusted
             ' by the difference from the current order lines instead of knocking off the whole
             ' order.
-            If frmOrder.OriginalList.Count > 0 Then
-                'Need to recalculate stock. Original list from modifed order is held in frmOrder.OriginalList
+            If frmPOSMain.OriginalList.Count > 0 Then
+                'Need to recalculate stock. Original list from modifed order is held in frmPOSMain.OriginalList
 
                 Dim _Current As New ArrayList
                 Dim _CurrentLineItem As frmPOSMain.LineItem
@@ -508,7 +508,7 @@ Public Class frmOrderPayment
                     _Current.Add(_CurrentLineItem)
                 Next
 
-                StockDiffUpdate(frmOrder.OriginalList, _Current)
+                StockDiffUpdate(frmPOSMain.OriginalList, _Current)
                 ' Runs whether or not StockDiffUpdate succeeded, since its result is not checked.
                 _Order.ChangeStockStatus(_OrderNo)
 
@@ -550,14 +550,14 @@ Public Class frmOrderPayment
             ' Change comes off the cash figure so the recorded payment equals Total. For example,
             ' Total £80.00 paid with £50.00 card and £40.00 cash gives £10.00 change, so £30.00
             ' cash is recorded.
-            _Finance.InsertOrderPayment(_OrderNo, _TotalCash - _Change, _TotalCard, _TotalCheque, _TotalOther, gUserId)
+            _Finance.InsertOrderPayment(_OrderNo, _TotalCash - _Change, _TotalCard, _TotalCheque, _TotalOther, gCurrentUser.PelviriaUserId)
 
             ' The order is closed before the stock adjustment below.
             _Order.CloseBackendOrder(_OrderNo)
             _Order.Dispose()
 
-            If frmOrder.OriginalList.Count > 0 Then
-                'Need to recalculate stock. Original list from modifed order is held in frmOrder.OriginalList
+            If frmPOSMain.OriginalList.Count > 0 Then
+                'Need to recalculate stock. Original list from modifed order is held in frmPOSMain.OriginalList
 
                 Dim _Current As New ArrayList
                 Dim _CurrentLineItem As frmPOSMain.LineItem
@@ -577,7 +577,7 @@ Public Class frmOrderPayment
                     _Current.Add(_CurrentLineItem)
                 Next
 
-                StockDiffUpdate(frmOrder.OriginalList, _Current)
+                StockDiffUpdate(frmPOSMain.OriginalList, _Current)
                 _Order.ChangeStockStatus(_OrderNo)
             Else
                 'if not, then stock has changed over time

@@ -344,7 +344,7 @@ Partial Public Class frmPOSMain
 					' steps back towards zero.
 					If CInt(Me.ListView1.SelectedItems(0).SubItems(2).Text) > 0 Then
 						Me.UpdateProduct(CInt(Me.ListView1.SelectedItems(0).Tag), -1)
-						If (Globals.gClient And gClients.EvletroBuilders) <> 0 Then
+						If (Globals.gClient And Clients.EvletroBuilders) <> 0 Then
 							DoWobbleYouInteralNote(Me.OrderNo, 1, Me.ListView1.SelectedItems(0).SubItems(1).Text)
 						End If
 					Else
@@ -413,7 +413,7 @@ Partial Public Class frmPOSMain
 
 			'Manage the returned product stock level...
 
-			If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.Disabled AndAlso IXTETOR.Products.StockControlEnabled(CInt(ListView1.SelectedItems(0).Text), Nothing) Then
+			If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.scmManual AndAlso IXTETOR.Products.StockControlEnabled(CInt(ListView1.SelectedItems(0).Text), Nothing) Then
 
 				' A negative quantity marks a line that was already returned.
 				Dim jDeliveredQty As Integer = CInt(ListView1.SelectedItems(0).SubItems(2).Text)
@@ -597,7 +597,7 @@ Partial Public Class frmPOSMain
 
             ' Stock is allocated to the line only in KeepForAnotherCustomer mode and only for
             ' allocatable products.
-            If IXTETOR.Config.Products.StockControlMode = IXTETOR.Config.Products.StockControlModes.KeepForAnotherCustomer Then
+            If IXTETOR.Config.Products.StockControlMode = IXTETOR.Config.Products.StockControlModes.scmSemiAutomatic Then
                 If IXTETOR.Products.Allocatable(CInt(SKU), Nothing) Then
                     Dim msg As String = GetAddItemStockError(CInt(SKU))
                     If msg <> String.Empty Then
@@ -752,5 +752,438 @@ Partial Public Class frmPOSMain
             ShowWarning(ex.Message)
         End Try
     End Sub
+
+#Region "Warnings, totals and the sale's lines"
+
+    ''' <summary>Shows a message in the warning bar; Timer1 blinks its pictures until the next key or button clears it.</summary>
+    Private Sub ShowWarning(ByVal message As String)
+        lblWarning.Text = message
+        tlpWarnings.Visible = True
+        Timer1.Enabled = True
+    End Sub
+
+    Private Sub CancelWarning()
+        Timer1.Enabled = False
+        tlpWarnings.Visible = False
+    End Sub
+
+    Private Sub CancelCancellableWarning()
+        Timer1.Enabled = False
+        tlpCancellableWarnings.Visible = False
+    End Sub
+
+    ''' <summary>While a warning shows, Timer1 runs and its warning pictures blink on each tick.</summary>
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        Dim show As Boolean = Not imgWarning.Visible
+        imgWarning.Visible = show
+        imgWarning2.Visible = show
+        imgWarning3.Visible = show
+        imgWarning4.Visible = show
+    End Sub
+
+    ''' <summary>The change stays on the pole until this single-shot timer puts the welcome text back.</summary>
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
+        Timer2.Enabled = False
+        Globals.gPole.DisplayWelcome()
+    End Sub
+
+    ''' <summary>The sale's total including VAT; 0 while no order is open.</summary>
+    Private Function GetCurrentTotal() As Decimal
+        If OrderNo = 0 Then Return 0D
+        Return IXTETOR.Orders.Total(OrderNo, Nothing)
+    End Function
+
+    ''' <summary>Shows the amount due; the discount, deposit and full total show only when the sale has them.</summary>
+    Private Sub RefreshTotals()
+        Dim total As Decimal = GetCurrentTotal()
+        Dim deposit As Decimal = If(OrderNo = 0, 0D, IXTETOR.Orders.Deposit(OrderNo, Nothing))
+        Dim discount As Decimal = If(OrderNo = 0, 0D, IXTETOR.Orders.Discount(OrderNo, Nothing))
+
+        lblTotalLabel.Text = "Total Due"
+        lblTotalLabel.ForeColor = Color.Lime
+        lblTotal.ForeColor = Color.Lime
+        lblTotal.Text = Format(total - deposit, "0.00")
+
+        lblDiscount.Text = Format(discount, "0.00")
+        lblDiscount.Visible = discount <> 0
+        lblDiscountLabel.Visible = discount <> 0
+
+        lblDeposit.Text = Format(deposit, "0.00")
+        lblTotalWithDeposit.Text = Format(total, "0.00")
+        lblDeposit.Visible = deposit <> 0
+        lblDepositLabel.Visible = deposit <> 0
+        lblTotalWithDeposit.Visible = deposit <> 0
+        lblTotalWithDepositLabel.Visible = deposit <> 0
+    End Sub
+
+    Private Sub RefreshOrderNumber()
+        lblOrderNumber.Text = If(OrderNo = 0, String.Empty, "Order No. " & OrderNo)
+    End Sub
+
+    ''' <summary>Shows the sale's customer; a trade account's sale is priced at trade margins.</summary>
+    Private Sub RefreshCustomer()
+        If CustNo <= 0 Then
+            lblCustomerName.Text = String.Empty
+            _TradeMode = False
+            Exit Sub
+        End If
+        Dim customer As IXTETOR.db.Customer = IXTETOR.Customers.Customer(CustNo, Nothing)
+        _TradeMode = If(customer.TradeAccount, False)
+        lblCustomerName.Text = "Customer: " & IXTETOR.Customers.FormatCustomerName(customer)
+    End Sub
+
+    ''' <summary>Clears the till for the next sale.</summary>
+    Private Sub ClearDownOrder()
+        CancelCancellableWarning()
+        OrderNo = 0
+        CustNo = -999
+        _TradeMode = False
+        _OrderHasBeenComitted = False
+        OriginalOrderTotal = 0D
+        OriginalList.Clear()
+        TextBox1.Text = String.Empty
+        RefreshOrderItems()
+        RefreshCustomer()
+        Try
+            Globals.gPole.DisplayWelcome()
+        Catch
+        End Try
+        ' Print stays usable only while a receipt from an earlier sale is held.
+        If gReceipt Is Nothing Then btnPrint.Enabled = False
+    End Sub
+
+    ''' <summary>The list keeps its own colours for the selected row, so the selection shows while the stock code box has focus.</summary>
+    Private Sub SetSelected(ByVal item As ListViewItem)
+        item.BackColor = SystemColors.Highlight
+        item.ForeColor = SystemColors.HighlightText
+    End Sub
+
+    ''' <summary>Puts a row back in the list's colours; a returned line (negative quantity) stays red.</summary>
+    Private Sub SetUnSelected(ByVal item As ListViewItem)
+        item.BackColor = ListView1.BackColor
+        item.ForeColor = If(Val(item.SubItems(2).Text) < 0, Color.Red, ListView1.ForeColor)
+    End Sub
+
+    ''' <summary>Colours the selected row and shows its comments in the notes box.</summary>
+    Private Sub ListView1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView1.SelectedIndexChanged
+        Try
+            For Each item As ListViewItem In ListView1.Items
+                If item.Selected Then SetSelected(item) Else SetUnSelected(item)
+            Next
+            If ListView1.SelectedItems.Count = 0 Then
+                TextBox1.Text = String.Empty
+            Else
+                TextBox1.Text = IXTETOR.Orders.OrderDetails.Comments(CInt(ListView1.SelectedItems(0).Tag), Nothing)
+            End If
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>With focus the list draws its own selection, so the selected row loses the kept colours.</summary>
+    Private Sub ListView1_GotFocus(sender As Object, e As EventArgs) Handles ListView1.GotFocus
+        For Each item As ListViewItem In ListView1.SelectedItems
+            SetUnSelected(item)
+        Next
+    End Sub
+
+    ''' <summary>Without focus the list hides its selection, so the selected row keeps its colours.</summary>
+    Private Sub ListView1_LostFocus(sender As Object, e As EventArgs) Handles ListView1.LostFocus
+        For Each item As ListViewItem In ListView1.SelectedItems
+            SetSelected(item)
+        Next
+    End Sub
+
+    ''' <summary>The description column takes the list's spare width, so the quantity and price columns stay under their headings, which keep to the right.</summary>
+    Private Sub frmPOSMain_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+        If ListView1 Is Nothing OrElse ListView1.Columns.Count < 5 Then Exit Sub
+        Dim others As Integer = ListView1.Columns(0).Width + ListView1.Columns(2).Width + ListView1.Columns(3).Width + ListView1.Columns(4).Width
+        If ListView1.ClientSize.Width - others > 0 Then ListView1.Columns(1).Width = ListView1.ClientSize.Width - others
+    End Sub
+
+#End Region
+
+#Region "Till operations"
+
+    Private Sub ShowFloat()
+        Dim mFrm As New frmPOSEnterFloat()
+        mFrm.ShowDialog()
+        mFrm.Dispose()
+    End Sub
+
+    ''' <summary>Edits the selected line's comments and serial number (the line's Spare).</summary>
+    Private Sub EditNotes()
+        Try
+            If ListView1.Items.Count = 0 Then
+                ShowWarning("No items in order")
+                Exit Sub
+            End If
+            If ListView1.SelectedItems.Count = 0 Then
+                ShowWarning("No item selected")
+                Exit Sub
+            End If
+
+            Dim orderDetailsId As Integer = CInt(ListView1.SelectedItems(0).Tag)
+            Dim mFrm As New frmPOSNoteEditor
+            mFrm.NoteText = IXTETOR.Orders.OrderDetails.Comments(orderDetailsId, Nothing)
+            mFrm.Spare = IXTETOR.Orders.OrderDetails.Spare(orderDetailsId, Nothing)
+            mFrm.ShowDialog()
+
+            IXTETOR.Orders.OrderDetails.UpdateComments(orderDetailsId, mFrm.NoteText, Nothing)
+            IXTETOR.Orders.OrderDetails.UpdateSpare(orderDetailsId, mFrm.Spare, Nothing)
+            TextBox1.Text = mFrm.NoteText
+            mFrm.Dispose()
+
+            RefreshOrderItems()
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>Sets the sale's customer; an open order takes the customer, its payment terms and its price band.</summary>
+    Private Sub PickCustomer()
+        Try
+            Dim mFrm As New frmPickCustomer()
+            If CustNo > 0 Then mFrm.CustomerId = CustNo
+            Dim res As DialogResult = mFrm.ShowDialog
+            If res = DialogResult.OK Then
+                CustNo = mFrm.CustomerId
+                RefreshCustomer()
+                If OrderNo > 0 Then
+                    IXTETOR.Orders.UpdateCustomerId(OrderNo, CustNo, Nothing)
+                    IXTETOR.Orders.UseDefaultPaymentTerms(OrderNo, Nothing)
+                    IXTETOR.Orders.OrderDetails.ChangePriceBand(OrderNo, _TradeMode, Nothing)
+                    SetCustomerRelationshipToActiveByCustomerId()
+                    RefreshOrderItems()
+                End If
+            End If
+            ' Abort from the picker means the chosen customer could not be found.
+            If res = DialogResult.Abort Then
+                ShowWarning("Customer could not be found - please pick another customer")
+            End If
+            mFrm.Dispose()
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>Reprices the selected line; users without the discount permission need another user to authorise it.</summary>
+    Private Sub DoDiscounts()
+        Try
+            If OrderNo = 0 OrElse ListView1.Items.Count = 0 Then
+                ShowWarning("No order has been loaded, or no items in order.")
+                Exit Sub
+            End If
+            If ListView1.SelectedItems.Count = 0 Then
+                ShowWarning("No item selected")
+                Exit Sub
+            End If
+
+            Dim permissionGranted As Boolean = IXTETOR.Users.Permissions.IsGranted(gCurrentUser.PelviriaUserId, "ALLOW_USER_GIVE_POS_DISCOUNTS")
+            If Not permissionGranted Then
+                Dim fPass As New frmGetAuthorisedUser
+                fPass.Permission = "ALLOW_USER_GIVE_POS_DISCOUNTS"
+                fPass.DescriptionOfAction = "give discounts"
+                permissionGranted = fPass.ShowDialog = DialogResult.OK
+            End If
+            If Not permissionGranted Then Exit Sub
+
+            Dim line As ListViewItem = ListView1.SelectedItems(0)
+            Dim mFrm As New frmDiscounts
+            mFrm.LineItemId = CInt(line.Tag)
+            mFrm.ItemDescription = line.SubItems(1).Text
+            mFrm.LineQuantity = CInt(line.SubItems(2).Text)
+            mFrm.SellPrice = CDec(line.SubItems(3).Text)
+            mFrm.SaleTotal = CDec(line.SubItems(4).Text)
+            ' The form works in prices including VAT, as the line's own price is stored.
+            If mFrm.ShowDialog = DialogResult.OK Then
+                IXTETOR.Orders.OrderDetails.UpdateLineItemPrice(CInt(line.Tag), mFrm.SellPrice, Nothing)
+            End If
+            mFrm.Dispose()
+            RefreshOrderItems()
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' With a sale open, keeps it (its lines are already saved) and clears the till; with none,
+    ''' asks for a saved order's number and loads it.
+    ''' </summary>
+    Private Sub LoadSaveOrder()
+        Try
+            If OrderNo > 0 Then
+                ClearDownOrder()
+                Exit Sub
+            End If
+
+            Dim loadNo As Integer
+            If Not Integer.TryParse(InputBox("Order number to load:", "Load Order"), loadNo) Then Exit Sub
+            If IXTETOR.Orders.Order(loadNo, Nothing) Is Nothing Then
+                ShowWarning("Order not found")
+                Exit Sub
+            End If
+
+            POSUpdateTotal(loadNo)
+            OriginalOrderTotal = GetCurrentTotal()
+            CheckForAllocatableStock()
+            ValidateOrderStockLevels()
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>Takes payment for the sale less any deposit; a paid sale clears the till and shows the change.</summary>
+    Private Sub TakePayment()
+        Try
+            If OrderNo = 0 Then
+                ShowWarning("No order loaded")
+                Exit Sub
+            End If
+            If ListView1.Items.Count = 0 Then
+                ShowWarning("Make sure there are products on this order before taking payment")
+                Exit Sub
+            End If
+
+            Dim total As Decimal = GetCurrentTotal()
+            Dim deposit As Decimal = IXTETOR.Orders.Deposit(OrderNo, Nothing)
+            Dim p As New frmPayment
+            p.Total = total - deposit
+            p.TotalDeposit = deposit
+            p.OrderNo = OrderNo
+            p.CustomerId = If(CustNo > 0, CustNo, 0)
+            p.OriginalOrderTotal = OriginalOrderTotal
+
+            ' A pole display failure does not stop the payment.
+            Try
+                Globals.gPole.WriteAmountAndTotalDue(total, total - deposit)
+            Catch
+            End Try
+
+            If p.ShowDialog() = DialogResult.OK Then
+                SetCustomerRelationshipToActiveByCustomerId()
+                ClearDownOrder()
+
+                lblTotal.Text = Format(p.ChangeAmount, "0.00")
+                lblTotal.ForeColor = Color.Yellow
+                lblTotalLabel.Text = "Change"
+                lblTotalLabel.ForeColor = Color.Yellow
+
+                Try
+                    Globals.gPole.DisplayChange(p.ChangeAmount)
+                    Timer2.Enabled = True
+                Catch
+                End Try
+            End If
+            p.Dispose()
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>Moves the whole cashback balance to the account the card terminal's cashback is banked in.</summary>
+    Private Sub DoCashBackTransfer()
+        Dim t = IXTETOR.Payments.Transfers.Add("End of day cashback transfer.", DateTime.Now, Nothing)
+        Dim cashBackAccount = IXTETOR.Config.Finance.CashBackAccountId
+        Dim cashBackBalance = IXTETOR.Payments.Accounts.Balance(cashBackAccount, Nothing)
+
+        ' Both rows carry the transfer's id in OurRef; the debit is recorded before the credit.
+        IXTETOR.Payments.Add(New IXTETOR.db.Payment With {
+            .PaymentDate = DateTime.Now, .PaymentAccountId = cashBackAccount, .TransactionRef = "",
+            .PaymentMethodId = 3, .UserId = gCurrentUser.PelviriaUserId, .PaymentTypeId = 3,
+            .OurRef = t.PaymentTransfersId, .Comments = "End of day cashback transfer from cashback account.",
+            .MoneyIn = 0, .MoneyOut = cashBackBalance}, Nothing)
+        IXTETOR.Payments.Add(New IXTETOR.db.Payment With {
+            .PaymentDate = DateTime.Now, .PaymentAccountId = IXTETOR.Config.Finance.PaymentSenseCashBackDestinationAccount, .TransactionRef = "",
+            .PaymentMethodId = 3, .UserId = gCurrentUser.PelviriaUserId, .PaymentTypeId = 3,
+            .OurRef = t.PaymentTransfersId, .Comments = "End of day cashback transfer to current account.",
+            .MoneyIn = cashBackBalance, .MoneyOut = 0}, Nothing)
+    End Sub
+
+    ''' <summary>Prints the card terminal's report on the receipt printer, pound signs in the receipt's currency character.</summary>
+    Public Sub PrintCardReport(sender As Object)
+        gReceipt = New ReceiptPrinter()
+        gReceipt.ReceiptType = ReceiptPrinter.ReceiptTypes.rtCardReceiptPlainText
+        gReceipt.CardReceiptMerchantCopyText = CardTerminal.ReportText.Replace("£", Chr(IXTETOR.Config.EPOS.ReceiptCurrencyChar))
+        gReceipt.Print(IXTETOR.Config.EPOS.ReceiptPrinterForcePreview, False)
+    End Sub
+
+    Private Sub pnButtons_MouseDown(sender As Object, e As MouseEventArgs) Handles pnButtons.MouseDown
+        PanStartPoint = New Point(e.X, e.Y)
+        ScrollStartPoint = pnButtons.AutoScrollPosition
+    End Sub
+
+    ''' <summary>Dragging the button strip scrolls it; the drag flag makes the buttons ignore the press that began it.</summary>
+    Private Sub pnButtons_MouseMove(sender As Object, e As MouseEventArgs) Handles pnButtons.MouseMove
+        If e.Button <> MouseButtons.Left Then Exit Sub
+        Dim newDeltaX As Integer = PanStartPoint.X - e.X
+        If newDeltaX = 0 Then Exit Sub
+        ' AutoScrollPosition reads back negative but is set with positive offsets.
+        pnButtons.AutoScrollPosition = New Point(newDeltaX - ScrollStartPoint.X, -ScrollStartPoint.Y)
+        PanelDragged = True
+        btnScrollLeft.Enabled = pnButtons.AutoScrollPosition.X <> 0
+        btnScrollRight.Enabled = pnButtons.DisplayRectangle.Right <> pnButtons.ClientRectangle.Width
+    End Sub
+
+#End Region
+
+#Region "Till buttons"
+
+    Private Sub btnTotal_Click(sender As Object, e As EventArgs) Handles btnTotal.Click
+        If PanelDragged Then Exit Sub
+        CancelWarning()
+        TakePayment()
+    End Sub
+
+    Private Sub btnLoadSaveOrder_Click(sender As Object, e As EventArgs) Handles btnLoadSaveOrder.Click
+        If PanelDragged Then Exit Sub
+        ' The sale counts as committed before it is kept or another is loaded.
+        _OrderHasBeenComitted = True
+        CancelWarning()
+        LoadSaveOrder()
+    End Sub
+
+    Private Sub btnCustomer_Click(sender As Object, e As EventArgs) Handles btnCustomer.Click
+        If PanelDragged Then Exit Sub
+        CancelWarning()
+        PickCustomer()
+    End Sub
+
+    Private Sub btnEditNotes_Click(sender As Object, e As EventArgs) Handles btnEditNotes.Click
+        If PanelDragged Then Exit Sub
+        CancelWarning()
+        EditNotes()
+    End Sub
+
+    Private Sub btnModifyOrder_Click(sender As Object, e As EventArgs) Handles btnModifyOrder.Click
+        If PanelDragged Then Exit Sub
+        CancelWarning()
+        DoDiscounts()
+    End Sub
+
+    Private Sub btnRefund_Click(sender As Object, e As EventArgs) Handles btnRefund.Click
+        If PanelDragged Then Exit Sub
+        CancelWarning()
+        DoReturn()
+    End Sub
+
+    ''' <summary>The Enter button adds the typed stock code, as the Enter key does.</summary>
+    Private Sub btnEnter_MouseDown(sender As Object, e As MouseEventArgs) Handles btnEnter.MouseDown
+        If PanelDragged Then Exit Sub
+        CancelWarning()
+        If txtSku.Text = String.Empty Then Exit Sub
+        AddItem(txtSku.Text)
+        txtSku.Clear()
+        RefreshOrderItems()
+    End Sub
+
+    ''' <summary>Each button hands focus back to the stock code box, so the next typed or scanned code lands there.</summary>
+    Private Sub TillButton_MouseUp(sender As Object, e As MouseEventArgs) _
+        Handles btnCustomer.MouseUp, btnEditNotes.MouseUp, btnEnter.MouseUp, btnLoadSaveOrder.MouseUp,
+                btnModifyOrder.MouseUp, btnRefund.MouseUp, btnSearch.MouseUp, btnTotal.MouseUp
+        txtSku.Focus()
+    End Sub
+
+#End Region
 
 End Class

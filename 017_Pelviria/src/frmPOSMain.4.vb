@@ -26,11 +26,6 @@ Partial Public Class frmPOSMain
     'This variables is set if the F2 Qty button is pressed, it ison the IDE for the button, not the form
     'it is used to control the display or related tips
 
-    ''' <summary>
-    ''' True while the button strip is being dragged.
-    ''' </summary>
-    Public Property PanelDragged As Boolean
-
 #Region "Button Scrolling"
 
 
@@ -232,7 +227,7 @@ Partial Public Class frmPOSMain
 
     Private Sub UpdateProduct(ByVal OrderDetailsId As Integer, ByVal Qty As Integer)
 
-        Dim StockControlModeIsNeverPreventSale As Boolean = IXTETOR.Config.Products.StockControlMode = IXTETOR.Config.Products.StockControlModes.Never_Prevent_Sale
+        Dim StockControlModeIsNeverPreventSale As Boolean = IXTETOR.Config.Products.StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic
         Dim ErrorText As String = String.Empty
         Dim CurrentRow As ListViewItem = Nothing
 
@@ -246,7 +241,7 @@ Partial Public Class frmPOSMain
 
         'If the Qty is less than zero it as been returned
         If CInt(CurrentRow.SubItems(2).Text) < 0 Then
-            If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.Disabled Then
+            If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.scmManual Then
 
                 Dim MoreTips As String = String.Empty
                 ' The tip appears only when the change did not come through the Qty button. The
@@ -278,7 +273,7 @@ Partial Public Class frmPOSMain
             End If
 
         Else
-            If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.Disabled Then
+            If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.scmManual Then
                 Dim StockHadAProblem As String = GetLineItemStockError(CurrentRow, Qty)
 
                 If StockHadAProblem <> String.Empty Then
@@ -372,7 +367,7 @@ Partial Public Class frmPOSMain
                 UpdateProduct(ListView1.SelectedItems(0).Tag, c.QtyDelta)
 
                 ' Bit test on the client flags, so other bits in gClient do not affect it.
-                If (Globals.gClient And Globals.EnumClients.Wobble) <> 0 Then
+                If (Globals.gClient And Globals.Clients.cWobble) <> 0 Then
                     ' Positive only when the quantity was reduced. Changing 5 to 3 writes a note
                     ' for 2 units, and increases write nothing.
                     Dim R As Integer = CInt(q - c.nudQty.Value)
@@ -448,7 +443,7 @@ Partial Public Class frmPOSMain
         ' for any stock controlled products
         ' If so, it will check if it can allocate stock to the order
 
-        If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.Never_Prevent_Sale Then Exit Sub
+        If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.scmAutomatic Then Exit Sub
 
         'Firstly work out if there is any available stock for any of the products in the order
         Dim AvailableStock As Boolean = False
@@ -466,7 +461,7 @@ Partial Public Class frmPOSMain
                 'Check if there are any undelivered items in this line
                 If UndeliveredProductsInThisLineItem > 0 Then
                     'Check if there are any products free to be allocated
-                    If IXTETOR.Products.FreeStockLevel(PID, Nothing) > 0 Then
+                    If IXTETOR.Products.StockControl.FreeStockLevel(PID, Nothing) > 0 Then
                         AvailableStock = True
                     End If
                 End If
@@ -486,7 +481,7 @@ Partial Public Class frmPOSMain
                         If StockRequiredForLineItem > 0 Then
                             ' Free stock is re-read for each line, after allocations for earlier
                             ' lines have already been written.
-                            Dim FreeStockLevel = IXTETOR.Products.FreeStockLevel(PID, Nothing)
+                            Dim FreeStockLevel = IXTETOR.Products.StockControl.FreeStockLevel(PID, Nothing)
                             Dim NewAllocatedStock As Integer = 0
 
                             ' New allocation is the existing allocation plus whichever is smaller,
@@ -511,7 +506,7 @@ Partial Public Class frmPOSMain
 
     Private Sub ValidateOrderStockLevels()
 
-        If IXTETOR.Config.Products.StockControlMode = IXTETOR.Config.Products.StockControlModes.Never_Prevent_Sale Then
+        If IXTETOR.Config.Products.StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
 
             Dim ErrorText As String = String.Empty
 
@@ -580,7 +575,7 @@ Partial Public Class frmPOSMain
         Allocated += StockLevelChange
 
         'Free = the number of items that can be allocated at this point in time
-        Dim Free As Integer = IXTETOR.Products.FreeStockLevel(PID, Nothing)
+        Dim Free As Integer = IXTETOR.Products.StockControl.FreeStockLevel(PID, Nothing)
 
         'Work out how many items are still free even when the movemnt is applied
         If Allocated <= Free Then

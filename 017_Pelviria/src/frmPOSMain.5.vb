@@ -55,7 +55,7 @@ Partial Public Class frmPOSMain
          ' These lookups run in parallel. Their results are only read after the WhenAll below.
          tasks.Add(Task.Run(Sub() tillBackingAccountBalance = IXTETOR.Payments.Accounts.Balance(aTillDestinationAccountId, Nothing)))
          tasks.Add(Task.Run(Sub() showTime = IXTETOR.Config.EPOS.ShowClock))
-         tasks.Add(Task.Run(Sub() OriginalOrderTotal = IXTETOR.Orders.Total(OrderNo, False, Nothing)))
+         tasks.Add(Task.Run(Sub() OriginalOrderTotal = IXTETOR.Orders.Total(OrderNo, Nothing)))
 
          ' UI set-up runs on the UI thread while the lookups are still running.
          ActiveControl = txtSku    ' Set focus
@@ -181,7 +181,7 @@ Partial Public Class frmPOSMain
       Next
 
       cumQty += 1             ' Allow for the item about to be added
-      Dim freeStock As Integer = IXTETOR.Products.FreeStockLevel(SKU, Nothing)       ' Includes QtyAllocated
+      Dim freeStock As Integer = IXTETOR.Products.StockControl.FreeStockLevel(SKU, Nothing)       ' Includes QtyAllocated
       If freeStock >= cumQty Then
          Return String.Empty
       End If

@@ -151,7 +151,7 @@ Public Class frmPayment
             If _CustomerId > 0 Then
                 _CustomerNo = IXTETOR.Customers.CustomerNo(_CustomerId, Nothing)
                 Dim PointsPerPound As Decimal = Config.DiscountLoyaltyPointsEarnValue
-                Dim TotalLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.Points(_CustomerNo, Nothing)
+                Dim TotalLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(_CustomerNo, Nothing)
                 ' Shows the points balance as money: 250 points at 0.01 shows 2.5. UpdateTotals
                 ' below reformats it to two decimals.
                 lblLoyaltyPointsValue.Text = TotalLoyaltyPoints * PointsPerPound
@@ -230,7 +230,7 @@ Public Class frmPayment
 
             IXTETOR.Customers.CustomerNo(_CustomerId, Nothing)
             Dim PointsPerPound As Decimal = Config.DiscountLoyaltyPointsEarnValue
-            Dim TotalLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.Points(_CustomerNo, Nothing)
+            Dim TotalLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(_CustomerNo, Nothing)
             lblLoyaltyPointsValue.Text = Format((TotalLoyaltyPoints * PointsPerPound) - _TotalLoyaltyPoints, "0.00")
         End If
 
@@ -270,7 +270,7 @@ Public Class frmPayment
                 Dim NewPoints As Integer = 0
                 'Per Product points
                 Dim ProductLoyaltyPoints As Integer = 0
-                Dim NewTotalSpent As Decimal = IXTETOR.Orders.Total(Me._OrderNo, False, Nothing)
+                Dim NewTotalSpent As Decimal = IXTETOR.Orders.Total(Me._OrderNo, Nothing)
                 ' Positive when the order is now smaller than OriginalOrderTotal, negative when
                 ' larger. The caller must set OriginalOrderTotal; left at 0 it makes every order
                 ' look larger than its original.
@@ -297,7 +297,7 @@ Public Class frmPayment
                     If ClawBackLoyaltyPoints < 0 Then
                         IXTETOR.Discount.LoyaltyPoints.Add(CustomerNo, ((ClawBackLoyaltyPoints * -1) * NewPointsPerPoundSpent) + ProductLoyaltyPoints, Nothing)
                     ElseIf ClawBackLoyaltyPoints > 0 Then
-                        IXTETOR.Discount.LoyaltyPoints.Spend(CustomerNo, (ClawBackLoyaltyPoints * NewPointsPerPoundSpent) + ProductLoyaltyPoints, Nothing)
+                        IXTETOR.Discount.LoyaltyPoints.DeductPoints(CustomerNo, (ClawBackLoyaltyPoints * NewPointsPerPoundSpent) + ProductLoyaltyPoints, Nothing)
                     Else
                         IXTETOR.Discount.LoyaltyPoints.Add(CustomerNo, NewPoints, Nothing)
                     End If
@@ -475,7 +475,7 @@ Public Class frmPayment
                 End If
             Next
 
-            gReceipt.Total = IXTETOR.Orders.Total(_OrderNo, False, Nothing)
+            gReceipt.Total = IXTETOR.Orders.Total(_OrderNo, Nothing)
             gReceipt.Deposit = IXTETOR.Orders.Deposit(_OrderNo, Nothing)
             ' PaymentTypes takes cheque before card, unlike the field order here. The
             ' loyalty-point tender is not passed.
@@ -781,7 +781,7 @@ Public Class frmPayment
                 If _Total > 0 Then
                     IXTETOR.Customers.CustomerNo(_CustomerId, Nothing)
                     Dim PointsPerPound As Decimal = Config.DiscountLoyaltyPointsEarnValue
-                    Dim TotalLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.Points(_CustomerNo, Nothing)
+                    Dim TotalLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(_CustomerNo, Nothing)
                     ' Points are valued in money and compared with the points tender. Example: 300
                     ' points at 0.01 is 3.00; tendering 5.00 gives -2.00 and the sale is refused.
                     Dim balanceCalc As Decimal = (TotalLoyaltyPoints * PointsPerPound) - _TotalLoyaltyPoints
@@ -802,7 +802,7 @@ Public Class frmPayment
                         Exit Function
                     End If
 
-                    IXTETOR.Discount.LoyaltyPoints.Discount(Me._OrderNo, Math.Round(_TotalLoyaltyPoints, 2, MidpointRounding.AwayFromZero), Nothing)
+                    IXTETOR.Discount.LoyaltyPoints.ApplyLoyaltyDiscountToOrder(Me._OrderNo, Math.Round(_TotalLoyaltyPoints, 2, MidpointRounding.AwayFromZero))
                 End If
             End If
 
@@ -845,13 +845,14 @@ Public Class frmPayment
                 CalculateLoyaltyPoints()
             End If
 
-            Dim UpdateStock As Boolean = IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.scOff
+            Dim UpdateStock As Boolean = IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.scmManual
 
             ' An up-front payment marks the order paid and leaves it open. Otherwise the order is
             ' closed, with stock updated unless stock control is off, and the third argument is
             ' true only when nothing went on account.
             If cbUpFrontPayment.Checked = False Then
-                IXTETOR.Orders.ClosePOSOrder(_OrderNo, UpdateStock, _TotalAccount = 0, Nothing)
+                IXTETOR.Orders.ClosePosOrder(_OrderNo, Nothing)
+                If _TotalAccount = 0 Then IXTETOR.Orders.UpdatePaid(_OrderNo, True, Nothing)
             Else
                 IXTETOR.Orders.UpdatePaid(_OrderNo, True, Nothing)
                 IXTETOR.Orders.UpdateDatePaid(_OrderNo, Now, Nothing)
@@ -955,7 +956,7 @@ Public Class frmPayment
                 If _Total > 0 Then
                     IXTETOR.Customers.CustomerNo(_CustomerId, Nothing)
                     Dim PointsPerPound As Decimal = Config.DiscountLoyaltyPointsEarnValue
-                    Dim TotalLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.Points(_CustomerNo, Nothing)
+                    Dim TotalLoyaltyPoints As Decimal = IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(_CustomerNo, Nothing)
 
                     If (TotalLoyaltyPoints * PointsPerPound) - _TotalLoyaltyPoints < 0 Then
                         MessageBox.Show("This customer doesn't have enough loyalty points to cover this transaction." & vbNewLine & vbNewLine &
@@ -972,7 +973,7 @@ Public Class frmPayment
                         Exit Function
                     End If
 
-                    IXTETOR.Discount.LoyaltyPoints.Discount(Me._OrderNo, Math.Round(_TotalLoyaltyPoints, 2, MidpointRounding.AwayFromZero), Nothing)
+                    IXTETOR.Discount.LoyaltyPoints.ApplyLoyaltyDiscountToOrder(Me._OrderNo, Math.Round(_TotalLoyaltyPoints, 2, MidpointRounding.AwayFromZero))
                 End If
             End If
 
@@ -1072,7 +1073,7 @@ Public Class frmPayment
             Dim selectedCardPaymentMethod As CardPaymentChoices
 
             ' The choice screen is called late-bound through CObj.
-            selectedCardPaymentMethod = CObj(New POS()).GetUserChoice
+            selectedCardPaymentMethod = CObj(New Pelviria.PaymentSense.POS()).GetUserChoice
 
             If selectedCardPaymentMethod = CardPaymentChoices.Unknown Then
                 Return False

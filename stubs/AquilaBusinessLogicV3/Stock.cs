@@ -16,6 +16,10 @@ namespace AquilaBusinessLogicV3
         public void UpdateItemPrice(int stockCode, decimal costPrice) =>
             Execute("UPDATE ITEMS SET COST_PRICE = @CostPrice, PRICE_CHANGE_DATE = @Today WHERE STOCK_CODE = @StockCode",
                     "@CostPrice", costPrice, "@Today", DateTime.Today, "@StockCode", stockCode);
+
+        /// <summary>Moves a product's stock on hand by a difference: positive puts stock back, negative takes it out.</summary>
+        public void UpdateStockDifference(int sku, int difference) =>
+            Execute("UPDATE ITEMS SET QTY_ON_HAND = QTY_ON_HAND + @Difference WHERE STOCK_CODE = @Sku", "@Difference", difference, "@Sku", sku);
     }
 
     public class Manufacturers : DataLayer
