@@ -861,7 +861,7 @@ Partial Public Class frmPOSMain
     ''' <summary>Puts a row back in the list's colours; a returned line (negative quantity) stays red.</summary>
     Private Sub SetUnSelected(ByVal item As ListViewItem)
         item.BackColor = ListView1.BackColor
-        item.ForeColor = If(Val(item.SubItems(2).Text) < 0, Color.Red, ListView1.ForeColor)
+        item.ForeColor = If(item.SubItems.Count > 2 AndAlso Val(item.SubItems(2).Text) < 0, Color.Red, ListView1.ForeColor)
     End Sub
 
     ''' <summary>Colours the selected row and shows its comments in the notes box.</summary>
