@@ -21,7 +21,7 @@ namespace RenvaTra
     /// </summary>
     public partial class RenvaTraService
     {
-        /// <summary>The order columns the Totaliser needs that the server's Order class does not carry.</summary>
+        /// <summary>The order columns the Totaliser needs.</summary>
         public class OrderTotalSettings
         {
             public int OrderNo { get; set; }
@@ -30,12 +30,13 @@ namespace RenvaTra
             public decimal? DiscountPercentageGross { get; set; }
         }
 
+        private static IQueryable<OrderTotalSettings> TotalSettings(IQueryable<Order> orders) =>
+            orders.Select(o => new OrderTotalSettings { OrderNo = o.OrderNo, TaxCalculationMethod = o.TaxCalculationMethod, DiscountFixedGross = o.DiscountFixedGross, DiscountPercentageGross = o.DiscountPercentageGross });
+
         /// <summary>A Totaliser over the order's lines (only those of taxId when given).</summary>
         private static Totaliser OrderTotaliser(PelviriaEntities db, int orderNo, int? taxId = null, bool withOrderDiscounts = true)
         {
-            var settings = db.Database.SqlQuery<OrderTotalSettings>(
-                "SELECT OrderNo, TaxCalculationMethod, DiscountFixedGross, DiscountPercentageGross FROM Orders WHERE OrderNo = @p0", orderNo).FirstOrDefault()
-                ?? new OrderTotalSettings();
+            var settings = TotalSettings(db.Orders.Where(o => o.OrderNo == orderNo)).FirstOrDefault() ?? new OrderTotalSettings();
             var lines = db.OrderDetails.Where(od => od.OrderNo == orderNo && (taxId == null || od.TaxId == taxId))
                 .Select(od => new OrderLine { UnitPrice = od.UnitPrice, Sku = od.Sku, Qty = od.Qty, TaxRate = od.TaxRate }).ToList();
             return Totaliser(settings, lines, withOrderDiscounts);
@@ -174,8 +175,7 @@ namespace RenvaTra
                 o.DueDate2, OrderType = o.OrderType.Description, o.DatePaid, o.DateInvoiced,
                 Lines = o.OrderDetails.Select(od => new OrderLine { UnitPrice = od.UnitPrice, Sku = od.Sku, Qty = od.Qty, TaxRate = od.TaxRate })
             }).ToList();
-            var settings = db.Database.SqlQuery<OrderTotalSettings>(
-                "SELECT OrderNo, TaxCalculationMethod, DiscountFixedGross, DiscountPercentageGross FROM Orders").ToDictionary(o => o.OrderNo);
+            var settings = TotalSettings(db.Orders).ToDictionary(o => o.OrderNo);
 
             return rows.Select(o =>
             {
@@ -305,10 +305,9 @@ namespace RenvaTra
             {
                 var order = NewPosOrder(customerId, useTradeMode);
                 order.RaisedBy = pelviriaUserId;
+                order.TaxCalculationMethod = (int)IXTETOR.Config.Finance.DefaultTaxCalculationMode;
                 db.Orders.Add(order);
                 db.SaveChanges();
-                db.Database.ExecuteSqlCommand("UPDATE Orders SET TaxCalculationMethod = @p0 WHERE OrderNo = @p1",
-                    (int)IXTETOR.Config.Finance.DefaultTaxCalculationMode, order.OrderNo);
                 return order.OrderNo;
             }
         }
@@ -374,8 +373,8 @@ namespace RenvaTra
         // ---- writing an order, reallocating stock ----
 
         /// <summary>
-        /// Saves the client's order (compressed JSON of its Order): the columns of the server's Order class, then those it does
-        /// not carry (discounts, loyalty points used, totals, tax calculation mode, payment plan, VAT return, auto purchase).
+        /// Saves the client's order (compressed JSON of its Order): every column of the server's Order class, those missing
+        /// from the JSON becoming null.
         /// </summary>
         [WebGet]
         public string Order_UpdateOrder(string serialisedOrder)
@@ -388,25 +387,10 @@ namespace RenvaTra
                 var order = db.Orders.Find(values.OrderNo) ?? throw new ArgumentException("No order " + values.OrderNo + ".");
                 db.Entry(order).CurrentValues.SetValues(values);
                 db.SaveChanges();
-                db.Database.ExecuteSqlCommand(
-                    "UPDATE Orders SET AutoPurchase = @p0, DiscountFixedGross = @p1, LoyaltyPointsUsedGrossTotal = @p2, LoyaltyPointsUsed = @p3, " +
-                    "DiscountPercentageGross = @p4, NetTotal = @p5, TaxTotal = @p6, GrossTotal = @p7, PaymentPlanId = @p8, TaxCalculationMethod = @p9, " +
-                    "VatReturnId = @p10 WHERE OrderNo = @p11",
-                    Column<bool?>(sent, "AutoPurchase"), Column<decimal?>(sent, "DiscountFixedGross"), Column<decimal?>(sent, "LoyaltyPointsUsedGrossTotal"),
-                    Column<decimal?>(sent, "LoyaltyPointsUsed"), Column<decimal?>(sent, "DiscountPercentageGross"), Column<decimal?>(sent, "NetTotal"),
-                    Column<decimal?>(sent, "TaxTotal"), Column<decimal?>(sent, "GrossTotal"), Column<int?>(sent, "PaymentPlanId"),
-                    Column<int?>(sent, "TaxCalculationMethod"), Column<int?>(sent, "VatReturnId"), order.OrderNo);
             }
             return null;
         }
 
-        /// <summary>A sent value as a SQL parameter value (DBNull where it is missing or null).</summary>
-        private static object Column<T>(Newtonsoft.Json.Linq.JObject sent, string name)
-        {
-            var token = sent[name];
-            object value = token == null || token.Type == Newtonsoft.Json.Linq.JTokenType.Null ? null : (object)token.ToObject<T>();
-            return value ?? DBNull.Value;
-        }
 
         /// <summary>The orders holding the SKU allocated, for reallocating it (compressed JSON of ReallocatorOrderItemsDto).</summary>
         [WebGet]

@@ -157,13 +157,17 @@ namespace RenvaTra
         [WebGet]
         public string Products_Reseed(int NewIdentitySeed) => Reseed("Products", NewIdentitySeed);
 
-        // ---- settings applied to every product (columns the server's Product class does not carry) ----
+        // ---- settings applied to every product ----
 
         [WebGet]
         public bool Products_UpdateAllProductsAutoPurchase(bool autoPurchasee)
         {
             using (var db = new PelviriaEntities())
-                db.Database.ExecuteSqlCommand("UPDATE Products SET AutoPurchase = @p0", autoPurchasee);
+            {
+                foreach (var product in db.Products)
+                    product.AutoPurchase = autoPurchasee;
+                db.SaveChanges();
+            }
             return true;
         }
 
@@ -171,7 +175,11 @@ namespace RenvaTra
         public bool Products_UpdateAllProductsCostPriceChangesSellPrice(bool costPriceChangesSellPrice)
         {
             using (var db = new PelviriaEntities())
-                db.Database.ExecuteSqlCommand("UPDATE Products SET CostPriceChangesSellPrice = @p0", costPriceChangesSellPrice);
+            {
+                foreach (var product in db.Products)
+                    product.CostPriceChangesSellPrice = costPriceChangesSellPrice;
+                db.SaveChanges();
+            }
             return true;
         }
 

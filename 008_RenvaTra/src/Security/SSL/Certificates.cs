@@ -103,9 +103,20 @@ namespace RenvaTra.Security.SSL
             store.Open(OpenFlags.ReadWrite);
             if (cert != null)
             {
-                cert = new X509Certificate2(cert.Export(X509ContentType.Pfx),
-                            (string)null, X509KeyStorageFlags.MachineKeySet | X509KeyStorageFlags.PersistKeySet);
-                cert.FriendlyName = "RenvaTra Encryption Certificate";
+                // An empty password, not none: a PFX exported without a password has no MAC, and Mono cannot read it back.
+                cert = new X509Certificate2(cert.Export(X509ContentType.Pfx, ""),
+                            "", X509KeyStorageFlags.MachineKeySet | X509KeyStorageFlags.PersistKeySet);
+                if (Type.GetType("Mono.Runtime") == null)
+                    cert.FriendlyName = "RenvaTra Encryption Certificate";
+                else
+                {
+                    // Mono's store keeps neither a friendly name nor the private key: the key goes to the machine key
+                    // container named by the thumbprint, where netsh finds it.
+                    var key = new System.Security.Cryptography.RSACryptoServiceProvider(new System.Security.Cryptography.CspParameters
+                        { KeyContainerName = cert.Thumbprint, Flags = System.Security.Cryptography.CspProviderFlags.UseMachineKeyStore });
+                    key.ImportParameters(((System.Security.Cryptography.RSA)cert.PrivateKey).ExportParameters(true));
+                    key.PersistKeyInCsp = true;
+                }
                 store.Add(cert);
             }
             store.Close();

@@ -1,0 +1,2082 @@
+-- RenvaTra's database, for MariaDB standing in for SQL Server LocalDB (see README): the tables of its EF model
+-- (Model/PelviriaModel.ssdl), then the rows the server and the client read by fixed id or name.
+-- Load it into an empty database: mysql <database> < Pelviria.sql
+
+-- Lookup rows keep their ids, 0 among them.
+SET SESSION sql_mode = CONCAT(@@sql_mode, ',NO_AUTO_VALUE_ON_ZERO');
+
+CREATE TABLE `Products` (
+  `SKU` INT NOT NULL AUTO_INCREMENT,
+  `AutoPurchase` TINYINT(1) NULL,
+  `AssemblyIdDefaultVersion` INT NULL,
+  `AssemblyUseSameSellPriceAllVersions` TINYINT(1) NULL,
+  `AutoUpdateCostPriceFromAssemblyEditor` TINYINT(1) NULL,
+  `CostPriceChangesSellPrice` TINYINT(1) NULL,
+  `CommodityCodeId` INT NULL,
+  `CountryOfOriginId` INT NULL,
+  `ShippingNotes` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  `CategoryId` INT NULL,
+  `SubcategoryId` INT NULL,
+  `OurStockCode` LONGTEXT NULL,
+  `EANCode` LONGTEXT NULL,
+  `ManufacturerStockCode` LONGTEXT NULL,
+  `SupplierStockCode` LONGTEXT NULL,
+  `ManufacturerId` INT NULL,
+  `CostPrice` DECIMAL(19,4) NULL,
+  `Markup` INT NULL,
+  `Comments` LONGTEXT NULL,
+  `StockLevel` INT NULL,
+  `Discontinued` TINYINT(1) NULL,
+  `PriceChangeDate` DATETIME NULL,
+  `MinStockLevel` INT NULL,
+  `ReorderQty` INT NULL,
+  `ReorderWhenLow` TINYINT(1) NOT NULL,
+  `SupplierId` INT NULL,
+  `RetailMargin` DOUBLE NULL,
+  `TradeMargin` DOUBLE NULL,
+  `TaxId` INT NULL,
+  `LastStockCheckDate` DATETIME NULL,
+  `Published` TINYINT(1) NULL,
+  `Allocatable` TINYINT(1) NULL,
+  `LoyaltyPoints` INT NULL,
+  `Weight` DOUBLE NULL,
+  `ItemTypeId` INT NOT NULL,
+  `LocationId` INT NULL,
+  `DiscontinueWhenDepleted` TINYINT(1) NULL,
+  `DateAddedToPelviria` DATETIME NULL,
+  `WebInfoPresent` TINYINT(1) NULL,
+  `x_SupplierName` LONGTEXT NULL,
+  `x_WebInfoPicChanged` TINYINT(1) NULL,
+  `Tags` LONGTEXT NULL,
+  `ConditionId` INT NULL,
+  `ConditionDescription` LONGTEXT NULL,
+  `UseSecondHandVat` TINYINT(1) NULL,
+  PRIMARY KEY (`SKU`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Manufacturers` (
+  `ManufacturerId` INT NOT NULL AUTO_INCREMENT,
+  `Name` LONGTEXT NULL,
+  PRIMARY KEY (`ManufacturerId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrderDetails` (
+  `OrderDetailsId` INT NOT NULL AUTO_INCREMENT,
+  `AssemblyId` INT NULL,
+  `AutoPurchase` TINYINT(1) NULL,
+  `SortOrder` INT NULL,
+  `Sku` INT NULL,
+  `Qty` FLOAT NULL,
+  `OrderNo` INT NULL,
+  `UnitPrice` DECIMAL(19,4) NULL,
+  `Comments` LONGTEXT NULL,
+  `BuyPrice` DECIMAL(19,4) NULL,
+  `TaxRate` DOUBLE NULL,
+  `TaxId` INT NULL,
+  `Spare` LONGTEXT NULL,
+  `LastModified` DATETIME NULL,
+  `ParentId` INT NULL,
+  `ExtParentId` INT NULL,
+  `ExtOrderDetailsId` INT NULL,
+  `StatusId` INT NULL,
+  PRIMARY KEY (`OrderDetailsId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Assemblies` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `SKU` INT NOT NULL,
+  `VersionNumber` INT NOT NULL,
+  `Description` LONGTEXT NULL,
+  `IsEnabled` TINYINT(1) NOT NULL,
+  `CostPrice` DECIMAL(19,4) NOT NULL,
+  `TradeMargin` DOUBLE NOT NULL,
+  `RetailMargin` DOUBLE NOT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Orders` (
+  `OrderNo` INT NOT NULL AUTO_INCREMENT,
+  `AutoPurchase` TINYINT(1) NULL,
+  `DiscountFixedGross` DECIMAL(19,4) NULL,
+  `LoyaltyPointsUsedGrossTotal` DECIMAL(19,4) NULL,
+  `LoyaltyPointsUsed` DECIMAL(19,4) NULL,
+  `DiscountPercentageGross` DECIMAL(19,4) NULL,
+  `NetTotal` DECIMAL(19,4) NULL,
+  `TaxTotal` DECIMAL(19,4) NULL,
+  `GrossTotal` DECIMAL(19,4) NULL,
+  `PaymentPlanId` INT NULL,
+  `TaxCalculationMethod` INT NULL,
+  `VatReturnId` INT NULL,
+  `CustomerId` INT NULL,
+  `DatePlaced` DATETIME NULL,
+  `StatusId` INT NULL,
+  `Paid` TINYINT(1) NULL,
+  `CustomerRef` LONGTEXT NULL,
+  `Invoiced` TINYINT(1) NULL,
+  `DateInvoiced` DATETIME NULL,
+  `Comments` LONGTEXT NULL,
+  `DateOrdered` DATETIME NULL,
+  `DatePaid` DATETIME NULL,
+  `PrivateComments` LONGTEXT NULL,
+  `DueDate` DATETIME NULL,
+  `DueTime` DATETIME NULL,
+  `Scheduled` TINYINT(1) NULL,
+  `Duration` DECIMAL(19,4) NULL,
+  `Priority` INT NULL,
+  `Recurring` TINYINT(1) NULL,
+  `RecurrTimePeriod` INT NULL,
+  `RaisedBy` INT NULL,
+  `UseTradeMargins` TINYINT(1) NULL,
+  `InterestFreeCredit` TINYINT(1) NULL,
+  `AssignedTo` INT NULL,
+  `DueDate2` DATETIME NULL,
+  `DueTime2` DATETIME NULL,
+  `DueDuration2` DECIMAL(19,4) NULL,
+  `OrderTypeId` INT NULL,
+  `LastModified` DATETIME NULL,
+  `PaymentTermsId` INT NULL,
+  `ExtOrderNo` LONGTEXT NULL,
+  PRIMARY KEY (`OrderNo`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Users` (
+  `UserId` INT NOT NULL AUTO_INCREMENT,
+  `UserName` LONGTEXT NULL,
+  `Password` LONGTEXT NULL,
+  `Active` TINYINT(1) NULL,
+  `LastLogon` DATETIME NULL,
+  `Email` LONGTEXT NULL,
+  `ReceiveAllInternalNotes` TINYINT(1) NULL,
+  `PelviriaCloudEmailAddress` LONGTEXT NULL,
+  `AllowPelviriaCloudAccess` TINYINT(1) NULL,
+  `PelviriaCloudPassword` LONGTEXT NULL,
+  PRIMARY KEY (`UserId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Purchases` (
+  `PurchaseId` INT NOT NULL AUTO_INCREMENT,
+  `PaymentPlanId` INT NULL,
+  `VatReturnId` INT NULL,
+  `DateCreated` DATETIME NOT NULL,
+  `DateOrdered` DATETIME NULL,
+  `DateReceived` DATETIME NULL,
+  `DateInvoiced` DATETIME NULL,
+  `DateRequired` DATETIME NULL,
+  `DateExpected` DATETIME NULL,
+  `DatePaymentDue` DATETIME NULL,
+  `DatePaid` DATETIME NULL,
+  `Paid` TINYINT(1) NULL,
+  `UserId` INT NOT NULL,
+  `Comments` LONGTEXT NULL,
+  `PurchaseStatusId` INT NULL,
+  `SupplierId` INT NULL,
+  `SupplierRef` LONGTEXT NULL,
+  `SupplierInvoiceNo` LONGTEXT NULL,
+  `PurchaseTypeId` INT NULL,
+  `PaymentTermsId` INT NULL,
+  `SerialNumbers` LONGTEXT NULL,
+  `Tax` DECIMAL(19,4) NULL,
+  `NotesToSupplier` LONGTEXT NULL,
+  PRIMARY KEY (`PurchaseId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentTerms` (
+  `PaymentTermsId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `PaymentDays` INT NOT NULL,
+  PRIMARY KEY (`PaymentTermsId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Customers` (
+  `CustomerId` INT NOT NULL AUTO_INCREMENT,
+  `CustomerNo` INT NULL,
+  `Title` LONGTEXT NULL,
+  `FirstName` LONGTEXT NULL,
+  `Surname` LONGTEXT NULL,
+  `Address1` LONGTEXT NULL,
+  `Address2` LONGTEXT NULL,
+  `Address3` LONGTEXT NULL,
+  `Town` LONGTEXT NULL,
+  `County` LONGTEXT NULL,
+  `Postcode` LONGTEXT NULL,
+  `Country` LONGTEXT NULL,
+  `WorkTel` LONGTEXT NULL,
+  `HomeTel` LONGTEXT NULL,
+  `MobileTel` LONGTEXT NULL,
+  `OtherTel` LONGTEXT NULL,
+  `Fax` LONGTEXT NULL,
+  `Email` LONGTEXT NULL,
+  `Notes` LONGTEXT NULL,
+  `SubscribeToNewsletter` TINYINT(1) NULL,
+  `JobTitle` LONGTEXT NULL,
+  `Department` LONGTEXT NULL,
+  `Company` LONGTEXT NULL,
+  `DelAddress1` LONGTEXT NULL,
+  `DelAddress2` LONGTEXT NULL,
+  `DelAddress3` LONGTEXT NULL,
+  `DelTown` LONGTEXT NULL,
+  `DelCounty` LONGTEXT NULL,
+  `DelPostcode` LONGTEXT NULL,
+  `DelTitle` LONGTEXT NULL,
+  `DelFirstname` LONGTEXT NULL,
+  `DelSurname` LONGTEXT NULL,
+  `DelJobTitle` LONGTEXT NULL,
+  `DelDepartment` LONGTEXT NULL,
+  `DelCompany` LONGTEXT NULL,
+  `DelTelephone` LONGTEXT NULL,
+  `DelEmail` LONGTEXT NULL,
+  `Active` TINYINT(1) NULL,
+  `DefaultPaymentTerms` INT NULL,
+  `TradeAccount` TINYINT(1) NULL,
+  `CreditLimit` DECIMAL(19,4) NULL,
+  `CustomerRelationshipId` INT NULL,
+  `CustomerTypeId` INT NULL,
+  `DelCountry` LONGTEXT NULL,
+  `ExtCustomerId` LONGTEXT NULL,
+  `x_CONTACT_NAME` LONGTEXT NULL,
+  `x_CONTACT_FAX` LONGTEXT NULL,
+  `x_HISTORY` LONGTEXT NULL,
+  `x_PAYMENT_TERMS` LONGTEXT NULL,
+  `x_WEB_ADDRESS` LONGTEXT NULL,
+  `x_CUSTOMER_NAME` LONGTEXT NULL,
+  `DiscountPercentage` DECIMAL(19,4) NULL,
+  `OnStop` TINYINT(1) NULL,
+  PRIMARY KEY (`CustomerId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `CustomerRelationships` (
+  `CustomerRelationshipId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`CustomerRelationshipId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `CustomerTypes` (
+  `CustomerTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`CustomerTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Suppliers` (
+  `SupplierId` INT NOT NULL AUTO_INCREMENT,
+  `Name` LONGTEXT NULL,
+  `Address1` LONGTEXT NULL,
+  `Address2` LONGTEXT NULL,
+  `Address3` LONGTEXT NULL,
+  `Town` LONGTEXT NULL,
+  `County` LONGTEXT NULL,
+  `Postcode` LONGTEXT NULL,
+  `Country` LONGTEXT NULL,
+  `TelNo` LONGTEXT NULL,
+  `FaxNo` LONGTEXT NULL,
+  `ContactName` LONGTEXT NULL,
+  `ContactTel` LONGTEXT NULL,
+  `ContactFax` LONGTEXT NULL,
+  `ContactEmail` LONGTEXT NULL,
+  `WebAddress` LONGTEXT NULL,
+  `AccountNo` LONGTEXT NULL,
+  `CreditAccount` TINYINT(1) NULL,
+  `Notes` LONGTEXT NULL,
+  `CreditLimit` DECIMAL(19,4) NULL,
+  `PaymentTermsId` INT NULL,
+  PRIMARY KEY (`SupplierId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PurchaseDetails` (
+  `PurchaseDetailsId` INT NOT NULL AUTO_INCREMENT,
+  `PurchaseId` INT NULL,
+  `Description` LONGTEXT NULL,
+  `OurSku` LONGTEXT NULL,
+  `OurOrderNo` INT NULL,
+  `SupplierSku` LONGTEXT NULL,
+  `Qty` INT NULL,
+  `PriceEach` DECIMAL(19,4) NULL,
+  `VatRate` DOUBLE NULL,
+  `VatId` INT NULL,
+  `Received` TINYINT(1) NULL,
+  PRIMARY KEY (`PurchaseDetailsId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PurchaseInternalNotes` (
+  `PurchaseInternalNotesId` INT NOT NULL AUTO_INCREMENT,
+  `Notes` LONGTEXT NULL,
+  `UserId` INT NOT NULL,
+  `DateAdded` DATETIME NOT NULL,
+  `PurchaseId` INT NULL,
+  PRIMARY KEY (`PurchaseInternalNotesId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PurchaseStatuses` (
+  `PurchaseStatusId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `ItemOrder` INT NOT NULL,
+  PRIMARY KEY (`PurchaseStatusId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PurchaseTypes` (
+  `PurchaseTypeId` INT NOT NULL AUTO_INCREMENT,
+  `IsVatable` TINYINT(1) NULL,
+  `Description` LONGTEXT NULL,
+  `PurchaseTypeCode` INT NOT NULL,
+  PRIMARY KEY (`PurchaseTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `JobHours` (
+  `JobHoursId` INT NOT NULL AUTO_INCREMENT,
+  `OrderNo` INT NULL,
+  `UserId` INT NULL,
+  `ClockOnTime` DATETIME NULL,
+  `ClockOffTime` DATETIME NULL,
+  PRIMARY KEY (`JobHoursId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ListViewUsersColumns` (
+  `UserId` INT NOT NULL,
+  `ColumnId` INT NOT NULL,
+  `ColumnVisible` TINYINT(1) NOT NULL,
+  `ColumnOrder` INT NOT NULL,
+  `ColumnWidth` INT NOT NULL,
+  PRIMARY KEY (`UserId`, `ColumnId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ListViewColumns` (
+  `ListViewColumnId` INT NOT NULL AUTO_INCREMENT,
+  `AggregationMethodId` INT NULL,
+  `AggregationMethodDescription` LONGTEXT NULL,
+  `DestinationViewId` INT NULL,
+  `Text` LONGTEXT NULL,
+  `TextAlignId` INT NOT NULL,
+  `DataTypeId` INT NOT NULL,
+  `Name` LONGTEXT NULL,
+  `ListViewId` INT NULL,
+  PRIMARY KEY (`ListViewColumnId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `DataTypes` (
+  `DataTypeId` INT NOT NULL AUTO_INCREMENT,
+  `DataTypeName` LONGTEXT NULL,
+  PRIMARY KEY (`DataTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportElements` (
+  `ReportElementId` INT NOT NULL AUTO_INCREMENT,
+  `ReportSectionId` INT NULL,
+  `Name` LONGTEXT NULL,
+  `Left` DOUBLE NULL,
+  `Top` DOUBLE NULL,
+  `Width` DOUBLE NULL,
+  `Height` DOUBLE NULL,
+  `Image` LONGBLOB NULL,
+  `Text` LONGTEXT NULL,
+  `Bold` TINYINT(1) NULL,
+  `Italic` TINYINT(1) NULL,
+  `Underline` TINYINT(1) NULL,
+  `FontName` LONGTEXT NULL,
+  `FontSize` DOUBLE NULL,
+  `FontColour` INT NULL,
+  `BackColour` INT NULL,
+  `Justify` INT NULL,
+  `ZOrder` INT NULL,
+  `MergeFieldName` LONGTEXT NULL,
+  `ReportElementTypeId` INT NULL,
+  `FormatString` LONGTEXT NULL,
+  `IsBarcode` TINYINT(1) NULL,
+  `DataTypeId` INT NULL,
+  `ReportTypeId` INT NULL,
+  `CanGrow` TINYINT(1) NULL,
+  `LeftBorderSize` DOUBLE NULL,
+  `LeftBorderStyle` INT NULL,
+  `LeftBorderColour` INT NULL,
+  `TopBorderSize` DOUBLE NULL,
+  `TopBorderStyle` INT NULL,
+  `TopBorderColour` INT NULL,
+  `RightBorderSize` DOUBLE NULL,
+  `RightBorderStyle` INT NULL,
+  `RightBorderColour` INT NULL,
+  `BottomBorderSize` DOUBLE NULL,
+  `BottomBorderStyle` INT NULL,
+  `BottomBorderColour` INT NULL,
+  `BorderRadius` DOUBLE NULL,
+  `ValueFormula` LONGTEXT NULL,
+  `HideFormula` LONGTEXT NULL,
+  PRIMARY KEY (`ReportElementId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportElementTypes` (
+  `ReportElementTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`ReportElementTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportSections` (
+  `ReportSectionId` INT NOT NULL AUTO_INCREMENT,
+  `HideFormula` LONGTEXT NULL,
+  `ReportSectionTypeId` INT NULL,
+  `ReportId` INT NULL,
+  `Height` DOUBLE NULL,
+  `TemplateSection` TINYINT(1) NULL,
+  `Visible` TINYINT(1) NULL,
+  `HideifBlank` TINYINT(1) NULL,
+  `SortOrder` INT NULL,
+  PRIMARY KEY (`ReportSectionId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Reports` (
+  `ReportId` INT NOT NULL AUTO_INCREMENT,
+  `IsInvoice` TINYINT(1) NULL,
+  `RenderDetailsHierarchy` TINYINT(1) NULL,
+  `ReportDescription` LONGTEXT NULL,
+  `ReportTypeId` INT NULL,
+  `DefaultPrinterName` LONGTEXT NULL,
+  `PageWidth` DOUBLE NULL,
+  `PageHeight` DOUBLE NULL,
+  `LeftMargin` DOUBLE NULL,
+  `RightMargin` DOUBLE NULL,
+  `TopMargin` DOUBLE NULL,
+  `BottomMargin` DOUBLE NULL,
+  `Landscape` TINYINT(1) NULL,
+  `Version` LONGTEXT NULL,
+  PRIMARY KEY (`ReportId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportsComputersPrinters` (
+  `ReportsComputersPrintersId` INT NOT NULL AUTO_INCREMENT,
+  `ReportId` INT NULL,
+  `ComputerId` INT NULL,
+  `PrinterName` LONGTEXT NULL,
+  PRIMARY KEY (`ReportsComputersPrintersId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Computers` (
+  `ComputerId` INT NOT NULL AUTO_INCREMENT,
+  `ComputerName` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  `LicenseKey` LONGTEXT NULL,
+  `IsTill` TINYINT(1) NULL,
+  `TillDestinationAccountId` INT NULL,
+  `TillFloatAccountId` INT NULL,
+  `TillLastCashedUpDate` DATETIME NULL,
+  `PostcodeLookupPIN` LONGTEXT NULL,
+  `Active` TINYINT(1) NULL,
+  PRIMARY KEY (`ComputerId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentAccounts` (
+  `PaymentAccountId` INT NOT NULL AUTO_INCREMENT,
+  `FeesProductSku` INT NULL,
+  `FeesProductTaxId` INT NULL,
+  `FeesPurchaseSupplierId` INT NULL,
+  `InterestOrderCustomerNo` INT NULL,
+  `InterestProductSku` INT NULL,
+  `InterestProductTaxId` INT NULL,
+  `Description` LONGTEXT NULL,
+  `Active` TINYINT(1) NOT NULL,
+  `AccountType` INT NULL,
+  `OpeningBalance` DECIMAL(19,4) NULL,
+  PRIMARY KEY (`PaymentAccountId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentAccountHumanTypes` (
+  `AccountHumanTypeId` INT NOT NULL AUTO_INCREMENT,
+  `HumanDescription` LONGTEXT NULL,
+  `AccountantAccountType` INT NULL,
+  `IsPhysicalAccount` TINYINT(1) NULL,
+  `ReadOnly` TINYINT(1) NULL,
+  PRIMARY KEY (`AccountHumanTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentAccountAccountantTypes` (
+  `AccountAccountantTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`AccountAccountantTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Payments` (
+  `PaymentId` INT NOT NULL AUTO_INCREMENT,
+  `ReconciliationId` INT NULL,
+  `Reconciling` TINYINT(1) NULL,
+  `VatReturnId` INT NULL,
+  `PaymentDate` DATETIME NOT NULL,
+  `PaymentAccountId` INT NOT NULL,
+  `TransactionRef` LONGTEXT NULL,
+  `PaymentMethodId` INT NOT NULL,
+  `UserId` INT NOT NULL,
+  `Reconciled` TINYINT(1) NULL,
+  `ReconciledDate` DATETIME NULL,
+  `PaymentTypeId` INT NULL,
+  `OurRef` INT NULL,
+  `Comments` LONGTEXT NULL,
+  `MoneyIn` DECIMAL(19,4) NULL,
+  `MoneyOut` DECIMAL(19,4) NULL,
+  PRIMARY KEY (`PaymentId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentMethods` (
+  `PaymentMethodsId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `PaymentMethodTypeId` INT NULL,
+  `Active` TINYINT(1) NULL,
+  PRIMARY KEY (`PaymentMethodsId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentMethodTypes` (
+  `PaymentMethodTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`PaymentMethodTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `TillPaymentAccountRoutings` (
+  `TillComputerId` INT NOT NULL,
+  `PaymentMethodTypeId` INT NOT NULL,
+  `DestPaymentAccountId` INT NOT NULL,
+  PRIMARY KEY (`TillComputerId`, `PaymentMethodTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentTypes` (
+  `PaymentTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`PaymentTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportsMenus` (
+  `ReportId` INT NOT NULL,
+  `MenuId` INT NOT NULL,
+  `SortOrder` INT NULL,
+  `DividerAfter` TINYINT(1) NULL,
+  `DividerBefore` TINYINT(1) NULL,
+  `FlyOutMenu` TINYINT(1) NULL,
+  `PrintQty` INT NULL,
+  `PromptForQty` TINYINT(1) NULL,
+  `PreviewBeforePrint` TINYINT(1) NULL,
+  `PrePrintFormula` LONGTEXT NULL,
+  PRIMARY KEY (`ReportId`, `MenuId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Menus` (
+  `MenuId` INT NOT NULL AUTO_INCREMENT,
+  `MenuName` LONGTEXT NULL,
+  `MenuDescription` LONGTEXT NULL,
+  PRIMARY KEY (`MenuId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportTypes` (
+  `ReportTypeId` INT NOT NULL AUTO_INCREMENT,
+  `ReportTypeDescription` LONGTEXT NULL,
+  PRIMARY KEY (`ReportTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportMergeFields` (
+  `ReportMergeFieldId` INT NOT NULL AUTO_INCREMENT,
+  `ReportTypeId` INT NULL,
+  `Description` LONGTEXT NULL,
+  `FieldName` LONGTEXT NULL,
+  `DataTypeId` INT NULL,
+  PRIMARY KEY (`ReportMergeFieldId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportSectionTypes` (
+  `ReportSectionTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`ReportSectionTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportFormatStrings` (
+  `FormatStringId` INT NOT NULL AUTO_INCREMENT,
+  `FormatString` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  `DataTypeId` INT NULL,
+  PRIMARY KEY (`FormatStringId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ListViews` (
+  `ListViewId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`ListViewId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `TextAlignTypes` (
+  `TextAlignTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`TextAlignTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Permissions` (
+  `PermissionId` INT NOT NULL AUTO_INCREMENT,
+  `Mnemonic` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  `CategoryId` INT NOT NULL,
+  PRIMARY KEY (`PermissionId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PermissionCategories` (
+  `CategoryId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`CategoryId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `UsersDialoguesDoNotPrompt` (
+  `UserId` INT NOT NULL,
+  `DialogueId` VARCHAR(191) NOT NULL,
+  PRIMARY KEY (`UserId`, `DialogueId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrderStatuses` (
+  `OrderStatusId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `OrderStatusTypeId` INT NOT NULL,
+  `System` TINYINT(1) NOT NULL,
+  `DefaultType` TINYINT(1) NOT NULL,
+  PRIMARY KEY (`OrderStatusId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrderStatusTypes` (
+  `OrderStatusTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`OrderStatusTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrderTypes` (
+  `OrderTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`OrderTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrderDetailStatus` (
+  `OrderDetailStatusId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `ItemOrder` INT NULL,
+  PRIMARY KEY (`OrderDetailStatusId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductsAllocatedToOrders` (
+  `Sku` INT NOT NULL,
+  `OrderDetailsId` INT NOT NULL,
+  `QtyAllocated` INT NOT NULL,
+  PRIMARY KEY (`Sku`, `OrderDetailsId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `TaxRates` (
+  `TaxId` INT NOT NULL AUTO_INCREMENT,
+  `Code` LONGTEXT NULL,
+  `Rate` DOUBLE NOT NULL,
+  `IsDefaultTaxCode` TINYINT(1) NOT NULL,
+  `TaxDescription` LONGTEXT NULL,
+  PRIMARY KEY (`TaxId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductCategories` (
+  `CategoryId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `SystemReserved` TINYINT(1) NULL,
+  `DefaultRetailMargin` DOUBLE NULL,
+  `DefaultTradeMargin` DOUBLE NULL,
+  `DefaultLoyaltyPoints` INT NULL,
+  `DefaultWeight` DOUBLE NULL,
+  `CategoryTypeId` INT NOT NULL,
+  PRIMARY KEY (`CategoryId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductCategoryTypes` (
+  `ProductCategoryTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`ProductCategoryTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductConditions` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `IsNewCondition` TINYINT(1) NOT NULL,
+  `Default` TINYINT(1) NOT NULL,
+  `SortOrder` INT NOT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductInfo` (
+  `ProductInfoId` INT NOT NULL AUTO_INCREMENT,
+  `Image` LONGBLOB NULL,
+  `Description` LONGTEXT NULL,
+  `SKU` INT NOT NULL,
+  PRIMARY KEY (`ProductInfoId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductLocations` (
+  `LocationId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`LocationId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductSubcategories` (
+  `SubCategoryId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `CategoryId` INT NULL,
+  `Published` TINYINT(1) NULL,
+  `DefaultRetailMargin` DOUBLE NULL,
+  `DefaultTradeMargin` DOUBLE NULL,
+  `DefaultLoyaltyPoints` INT NULL,
+  `DefaultWeight` DOUBLE NULL,
+  `CategoryTypeId` INT NOT NULL,
+  PRIMARY KEY (`SubCategoryId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductTypes` (
+  `TypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`TypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Config` (
+  `ConfigId` INT NOT NULL AUTO_INCREMENT,
+  `Mnemonic` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  `Value` LONGTEXT NULL,
+  PRIMARY KEY (`ConfigId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `KnowledgebaseCategories` (
+  `CategoryId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`CategoryId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `KnowledgebaseArticles` (
+  `ArticleId` INT NOT NULL AUTO_INCREMENT,
+  `CategoryId` INT NOT NULL,
+  `Title` LONGTEXT NULL,
+  `Keywords` LONGTEXT NULL,
+  `Content` LONGTEXT NULL,
+  `Private` TINYINT(1) NOT NULL,
+  `CreatedBy` LONGTEXT NULL,
+  `DateCreated` DATETIME NULL,
+  `DateLastModified` DATETIME NULL,
+  PRIMARY KEY (`ArticleId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentTransfers` (
+  `PaymentTransfersId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `TransferDate` DATETIME NOT NULL,
+  PRIMARY KEY (`PaymentTransfersId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Backups` (
+  `BackupId` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`BackupId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `BackupTypesLookups` (
+  `BackupTypeId` INT NOT NULL AUTO_INCREMENT,
+  `BackupType` LONGTEXT NULL,
+  PRIMARY KEY (`BackupTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Countries` (
+  `CountryId` INT NOT NULL AUTO_INCREMENT,
+  `CountryName` LONGTEXT NULL,
+  `ISO3166Code` LONGTEXT NULL,
+  `DeliveryRegionId` INT NOT NULL,
+  `Active` TINYINT(1) NOT NULL,
+  `CurrencyDescription` LONGTEXT NULL,
+  `ISO4217Code` LONGTEXT NULL,
+  `CurrencyUnicodeSymbol` LONGTEXT NULL,
+  `CurrencyWindows1252Symbol` LONGTEXT NULL,
+  `TaxName` LONGTEXT NULL,
+  PRIMARY KEY (`CountryId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Histories` (
+  `HistoryId` INT NOT NULL AUTO_INCREMENT,
+  `DateTime` DATETIME NOT NULL,
+  `UserId` INT NULL,
+  `EventTypeId` INT NOT NULL,
+  `Description` LONGTEXT NULL,
+  `OrderNo` INT NULL,
+  `ConfigId` INT NULL,
+  `CustomerId` INT NULL,
+  `ItemTypeId` INT NULL,
+  `StockId` INT NULL,
+  `JobHoursId` INT NULL,
+  `ManuId` INT NULL,
+  `OrderElementId` INT NULL,
+  `OrderPaymentsId` INT NULL,
+  `PermissionsId` INT NULL,
+  `SubItemTypeId` INT NULL,
+  `TaxId` INT NULL,
+  `KnowledgeBaseCategoryId` INT NULL,
+  `KnowledgeBaseId` INT NULL,
+  `SupplierId` INT NULL,
+  PRIMARY KEY (`HistoryId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `HistoryEventTypesLookups` (
+  `HistoryEventTypeId` INT NOT NULL AUTO_INCREMENT,
+  `HistoryEventType` LONGTEXT NULL,
+  PRIMARY KEY (`HistoryEventTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Licences` (
+  `MAC` VARCHAR(191) NOT NULL,
+  `String` LONGTEXT NULL,
+  PRIMARY KEY (`MAC`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Versions` (
+  `SchemaVersion` VARCHAR(191) NOT NULL,
+  `AppVersion` LONGTEXT NULL,
+  PRIMARY KEY (`SchemaVersion`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PelviriaTasks` (
+  `TaskId` INT NOT NULL AUTO_INCREMENT,
+  `TaskTypeId` INT NOT NULL,
+  `TaskScheduleTypeId` INT NOT NULL,
+  `Comment` LONGTEXT NULL,
+  `OurRef` INT NOT NULL,
+  `DateCreation` DATETIME NOT NULL,
+  `DateStart` DATETIME NOT NULL,
+  `DateNext` DATETIME NULL,
+  `Expires` LONGTEXT NULL,
+  `Interval` INT NULL,
+  `Skippable` TINYINT(1) NOT NULL,
+  `Active` TINYINT(1) NOT NULL,
+  PRIMARY KEY (`TaskId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `TaskScheduleDays` (
+  `TaskScheduleDayId` INT NOT NULL AUTO_INCREMENT,
+  `TaskId` INT NOT NULL,
+  `DayMonth` LONGTEXT NULL,
+  PRIMARY KEY (`TaskScheduleDayId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `TaskScheduleMonths` (
+  `TaskScheduleMonthId` INT NOT NULL AUTO_INCREMENT,
+  `TaskId` INT NOT NULL,
+  `Month` LONGTEXT NULL,
+  PRIMARY KEY (`TaskScheduleMonthId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `TaskScheduleTypesLookups` (
+  `TaskScheduleTypeId` INT NOT NULL AUTO_INCREMENT,
+  `ScheduleType` LONGTEXT NULL,
+  PRIMARY KEY (`TaskScheduleTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `TaskScheduleWeeks` (
+  `TaskScheduleWeekId` INT NOT NULL AUTO_INCREMENT,
+  `TaskId` INT NOT NULL,
+  `WeekDay` LONGTEXT NULL,
+  `WeekMonth` LONGTEXT NULL,
+  PRIMARY KEY (`TaskScheduleWeekId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `TaskTypesLookups` (
+  `TaskTypeId` INT NOT NULL AUTO_INCREMENT,
+  `TaskType` LONGTEXT NULL,
+  PRIMARY KEY (`TaskTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductImporterSettings` (
+  `ProductImporterSettingsId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `DefaultSupplier` INT NULL,
+  `DefaultCategory` INT NULL,
+  `DefaultSubcategory` INT NULL,
+  `DefaultManufacturer` INT NULL,
+  `DefaultTaxCode` INT NULL,
+  `OverwriteStockLevels` TINYINT(1) NULL,
+  `OnlyImportIfSKUMatchFound` TINYINT(1) NULL,
+  `RemoveQuotesFromDescriptions` TINYINT(1) NULL,
+  `RemoveRowsWithNoCostPrice` TINYINT(1) NULL,
+  `RemoveRowsWithNoMfrSKU` TINYINT(1) NULL,
+  `RemoveRowsWithNoSupplierSKU` TINYINT(1) NULL,
+  `AutoImportNewSuppliers` TINYINT(1) NULL,
+  `AutoImportNewCategories` TINYINT(1) NULL,
+  `AutoImportNewSubCategories` TINYINT(1) NULL,
+  `AutoImportNewManufacturers` TINYINT(1) NULL,
+  `AutoImportNewLocations` TINYINT(1) NULL,
+  `DefaultCostPrice` DOUBLE NULL,
+  `AllowZeroPrice` TINYINT(1) NULL,
+  PRIMARY KEY (`ProductImporterSettingsId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductImportMappings` (
+  `ProductImportMappingsId` INT NOT NULL AUTO_INCREMENT,
+  `ProductImportSettingsId` INT NOT NULL,
+  `ImportedColumnName` LONGTEXT NULL,
+  `PelviriaColumnName` LONGTEXT NULL,
+  PRIMARY KEY (`ProductImportMappingsId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportsPOSWhatToPrints` (
+  `ReportId` INT NOT NULL,
+  `ComputerName` VARCHAR(191) NOT NULL,
+  `DefaultPrinterName` LONGTEXT NULL,
+  `PrintQty` INT NULL,
+  PRIMARY KEY (`ReportId`, `ComputerName`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `LoyaltyCards` (
+  `LoyaltyCardNo` VARCHAR(191) NOT NULL,
+  `DateIssued` DATETIME NOT NULL,
+  `CustomerNo` INT NOT NULL,
+  PRIMARY KEY (`LoyaltyCardNo`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `EcommerceQueues` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `EndpointUri` LONGTEXT NULL,
+  `Enabled` TINYINT(1) NOT NULL,
+  `RetryDelaySeconds` INT NOT NULL,
+  `DelaySendMilliseconds` INT NOT NULL,
+  `HttpUsername` LONGTEXT NULL,
+  `HttpPassword` LONGTEXT NULL,
+  `PrivateKey` LONGTEXT NULL,
+  `SubscriptionTypeId` INT NULL,
+  `AutoRetryEnabled` TINYINT(1) NOT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `EcommerceEntityNames` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `EntityName` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `EcommerceQueueItems` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `QueueId` INT NOT NULL,
+  `DateAdded` DATETIME NOT NULL,
+  `Entity` LONGTEXT NULL,
+  `Value` LONGTEXT NULL,
+  `Status` LONGTEXT NULL,
+  `RetryCount` INT NOT NULL,
+  `Action` LONGTEXT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `LoyaltyPoints` (
+  `LoyaltyPointsId` INT NOT NULL AUTO_INCREMENT,
+  `CustomerNo` INT NOT NULL,
+  `Points` DOUBLE NOT NULL,
+  `Redeemed` DOUBLE NOT NULL,
+  `CreationDate` DATETIME NOT NULL,
+  `ExpiryDate` DATETIME NOT NULL,
+  PRIMARY KEY (`LoyaltyPointsId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `EmailQueues` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `Subject` LONGTEXT NULL,
+  `Recipients` LONGTEXT NULL,
+  `Body` LONGTEXT NULL,
+  `RetryCount` INT NOT NULL,
+  `LastTry` DATETIME NOT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductInfoImages` (
+  `ProductInfoImageId` INT NOT NULL AUTO_INCREMENT,
+  `ProductInfoId` INT NOT NULL,
+  `ImageName` LONGTEXT NULL,
+  `SortOrder` INT NULL,
+  PRIMARY KEY (`ProductInfoImageId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `BlobTransfers` (
+  `BlobId` INT NOT NULL AUTO_INCREMENT,
+  `Blob` LONGTEXT NULL,
+  PRIMARY KEY (`BlobId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Reconciliations` (
+  `ReconciliationId` INT NOT NULL AUTO_INCREMENT,
+  `PaymentAccountId` INT NULL,
+  `StatementDate` DATETIME NULL,
+  `BeginningBalance` DECIMAL(19,4) NULL,
+  `EndingBalance` DECIMAL(19,4) NULL,
+  `ReconciliationComplete` TINYINT(1) NULL,
+  `Comments` LONGTEXT NULL,
+  `InterestPaymentId` INT NULL,
+  `BankFeesPaymentId` INT NULL,
+  PRIMARY KEY (`ReconciliationId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Instalments` (
+  `InstalmentId` INT NOT NULL AUTO_INCREMENT,
+  `PaymentPlanId` INT NOT NULL,
+  `Description` LONGTEXT NULL,
+  `Net` DECIMAL(19,4) NULL,
+  `Vat` DECIMAL(19,4) NULL,
+  `Gross` DECIMAL(19,4) NULL,
+  `Comments` LONGTEXT NULL,
+  `Invoiced` TINYINT(1) NULL,
+  `DateInvoiced` DATETIME NULL,
+  `Paid` TINYINT(1) NULL,
+  `DatePaid` DATETIME NULL,
+  `VatReturnId` INT NULL,
+  PRIMARY KEY (`InstalmentId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PaymentPlans` (
+  `PaymentPlanId` INT NOT NULL AUTO_INCREMENT,
+  `OrderOrPurchaseNo` INT NOT NULL,
+  PRIMARY KEY (`PaymentPlanId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `VatReturns` (
+  `VatReturnId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `Comments` LONGTEXT NULL,
+  `StartDate` DATETIME NULL,
+  `EndDate` DATETIME NULL,
+  `DueDate` DATETIME NULL,
+  `SubmissionDate` DATETIME NULL,
+  `VatSchemeId` INT NULL,
+  `IsComplete` TINYINT(1) NULL,
+  `HMRCPeriodKey` LONGTEXT NULL,
+  `HMRCChargeRefNumber` LONGTEXT NULL,
+  `HMRCFormBundleNumber` LONGTEXT NULL,
+  `HMRCPaymentIndicator` LONGTEXT NULL,
+  `HMRCProcessingDate` DATETIME NULL,
+  `VatDueSales` DECIMAL(19,4) NULL,
+  `VatDueAcquisitions` DECIMAL(19,4) NULL,
+  `TotalVatDue` DECIMAL(19,4) NULL,
+  `VatReclaimedCurrentPeriod` DECIMAL(19,4) NULL,
+  `NetVatDue` DECIMAL(19,4) NULL,
+  `TotalValueSalesExVat` DECIMAL(19,4) NULL,
+  `TotalValuePurchasesExVat` DECIMAL(19,4) NULL,
+  `TotalValueGoodsSuppliedExVat` DECIMAL(19,4) NULL,
+  `TotalAcquisitionsExVat` DECIMAL(19,4) NULL,
+  `VatReturnCsvData` LONGTEXT NULL,
+  PRIMARY KEY (`VatReturnId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `VatSchemes` (
+  `VatSchemeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  `SortOrder` INT NULL,
+  PRIMARY KEY (`VatSchemeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `CreditControlActions` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ColumnAggregationMethods` (
+  `AggregationMethodId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`AggregationMethodId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `Views` (
+  `ViewId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`ViewId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `UserSettings` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `UserId` INT NOT NULL,
+  `PropertyName` LONGTEXT NULL,
+  `Value` LONGTEXT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ProductCommodityCodes` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `Code` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `AssembliesComponents` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `ParentAssemblyId` INT NOT NULL,
+  `ComponentSKU` INT NOT NULL,
+  `SubAssemblyId` INT NULL,
+  `Qty` INT NOT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PurchaseDetailDetails` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `VatAdjustments` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `VatReturnId` INT NOT NULL,
+  `Amount` DECIMAL(19,4) NOT NULL,
+  `Notes` LONGTEXT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrderDetailStates` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `OrderDetailId` INT NOT NULL,
+  `OrderDetailStateTypeId` INT NOT NULL,
+  `Qty` INT NOT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrderDetailStateTypes` (
+  `OrderDetailStateTypeId` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`OrderDetailStateTypeId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrderDetailStateTypeBases` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `Description` LONGTEXT NULL,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `PurchasesAssignedUsers` (
+  `PurchaseId` INT NOT NULL,
+  `UserId` INT NOT NULL,
+  PRIMARY KEY (`PurchaseId`, `UserId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `ReportTypesMenus` (
+  `ReportTypeId` INT NOT NULL,
+  `MenuId` INT NOT NULL,
+  PRIMARY KEY (`ReportTypeId`, `MenuId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `UsersPermissions` (
+  `PermissionId` INT NOT NULL,
+  `UserId` INT NOT NULL,
+  PRIMARY KEY (`PermissionId`, `UserId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `OrdersAssignedUsers` (
+  `OrderNo` INT NOT NULL,
+  `UserId` INT NOT NULL,
+  PRIMARY KEY (`OrderNo`, `UserId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE `EcommerceQueuesEntityNames` (
+  `QueueId` INT NOT NULL,
+  `EntityNameId` INT NOT NULL,
+  PRIMARY KEY (`QueueId`, `EntityNameId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+-- A row for every setting the server (Configuration) and the client (IXTETOR.Config) read or write; NULL where the
+-- question is not answered yet (the client asks), else the plain default of its type.
+INSERT INTO `Config` (`Mnemonic`, `Value`) VALUES
+('SYS_DB_SERF_RAD_BOOGIE', '0'),
+('BUG_REPORT_URL', ''),
+('COMPANY_NAME', 'Pelviria Test Company'),
+('COMPANY_START_YEAR', '2020'),
+('DOCUMENT_MANAGEMENT_ENABLED', 'False'),
+('DOCUMENT_MANAGEMENT_ENABLE_OUTLOOK', 'False'),
+('DOCUMENT_MANAGEMENT_ROOT_PATH', ''),
+('EMAIL_SENDER_DATABOT', ''),
+('HELP_USE_ONLINE', 'False'),
+('LABEL_PRINTER_BARCODE_FONT_NAME', ''),
+('LABEL_PRINTER_COMPANY_NAME', ''),
+('LABEL_PRINTER_NAME', ''),
+('LABEL_PRINTER_SHOW_MANUFACTURER', 'False'),
+('LOGIN_FORM_TEXT', ''),
+('ORDER_DISPLAY_ALTERNATE_PRINT_MENU', 'False'),
+('EPOS_NOTE_EDITOR_SPARE_FIELD_PRINT', 'False'),
+('ORDER_SCHEDULE_1_GROUP_BOX_NAME', ''),
+('ORDER_SCHEDULE_1_SHOW_DURATION', 'False'),
+('ORDER_SCHEDULE_1_SHOW_TIME', 'False'),
+('ORDER_SCHEDULE_2_ENABLED', 'False'),
+('ORDER_SCHEDULE_2_GROUP_BOX_NAME', ''),
+('ORDER_SCHEDULE_2_SHOW_DATE', 'False'),
+('ORDER_SCHEDULE_2_SHOW_DURATION', 'False'),
+('ORDER_SCHEDULE_2_SHOW_TIME', 'False'),
+('SYS_DB_PT_DEFAULT_ID', '1'),
+('PURCHASE_ENABLE_AUTO_PURCHASE', 'False'),
+('REPORTS_HEADER_TEXT', ''),
+('REPORTS_FOOTER_TEXT_1', ''),
+('REPORTS_FOOTER_TEXT_2', ''),
+('REPORTS_FOOTER_TEXT_3', ''),
+('REPORTS_HEADER_IMAGE_PATH', ''),
+('REPORTS_FOOTER_IMAGE_PATH', ''),
+('REPORTS_HORIZONTAL_LINE_COLOUR', ''),
+('REPORTS_LINE_ITEM_BG_COLOUR', ''),
+('REPORTS_LINE_ITEM_BORDER_STYLE', ''),
+('REPORTS_LINE_ITEM_BORDER_COLOUR', ''),
+('REPORTS_PATH', ''),
+('REPORTS_PRINT_DESPATCH_NUM_COPIES', '1'),
+('REPORTS_PRINT_INVOICE_NUM_COPIES', '1'),
+('REPORTS_PRINT_OUR_SKU', 'False'),
+('SYS_DB_SCHEMA_VERSION', '4.0'),
+('SCROLLING_MARQUEE_SHOW', 'False'),
+('SMTP_AUTHENTICATION', 'False'),
+('SMTP_SERVER_NAME', ''),
+('SMTP_USERNAME', ''),
+('SMTP_PASSWORD', ''),
+('SMTP_STARTTLS', 'False'),
+('SMTP_PORT', '25'),
+('SYS_DB_DEFAULT_COUNTRY_CODE', 'GB'),
+('SYS_DB_PS_CANCELED_ID', '1'),
+('SYS_DB_PS_IN_PROGRESS_ID', '2'),
+('SYS_DB_PS_ON_ORDER_ID', '3'),
+('SYS_DB_PS_RECEIVED_ID', '4'),
+('SYS_SRV_COMPANY_NAME', 'Pelviria Test Company'),
+('SYS_SRV_COMPANY_DESCRIPTION', NULL),
+('SYS_SRV_CALDARIA_INSTALLED', 'False'),
+('SYS_SRV_ECOMMERCE_ENABLED', 'False'),
+('SYS_SRV_SERVER_NAME', NULL),
+('SYS_SRV_WS_PK', ''),
+('SYS_SRV_WS_TIMEOUT', '0'),
+('SYS_SRV_TASK_SCHEDULER_ENABLED', 'False'),
+('SYS_SRV_TASK_SCHEDULER_INTERVAL', '0'),
+('SYS_SRV_TASK_SCHEDULER_TOLERANCE', '0'),
+('SYS_DB_OS_IN_PROGRESS_ID', '10'),
+('SYS_SRV_WS_IN_CUSTOMERS', ''),
+('SYS_SRV_WS_IN_ORDERS', ''),
+('SYS_SRV_WS_IN_PAYMENTS', ''),
+('SYS_SRV_WS_IN_PRODUCTS', ''),
+('SYS_SRV_WS_OUT_PRODUCTS', ''),
+('UPDATES_ENABLED', 'False'),
+('UPDATES_LAST_CHECK_DATE', NULL),
+('DISCOUNT_LOYALTY_POINTS_ENABLED', 'False'),
+('DISCOUNT_LOYALTY_POINTS_PRODUCT_DEFAULT', '0'),
+('DISCOUNT_LOYALTY_POINTS_PER_POUND_VALUE', '0'),
+('DISCOUNT_LOYALTY_POINTS_EXPIRY_DAYS', '0'),
+('BULK_INVOICING_DEFAULT_PAPERWORK_ID', '0'),
+('CUSTOMER_POSTCODE_LOOKUPS_PIN', ''),
+('CUSTOMER_POSTCODE_LOOKUPS_ENABLED', 'False'),
+('CUSTOMER_POSTCODE_LOOKUPS_USERNAME', ''),
+('CUSTOMER_POSTCODE_LOOKUPS_PASSWORD', ''),
+('CUSTOMER_ENVELOPE_FRONT_IMAGE_PATH', ''),
+('CUSTOMER_ENVELOPE_REAR_IMAGE_PATH', ''),
+('CUSTOMER_ENVELOPE_PRINT_REAR', 'False'),
+('CUSTOMER_ENVELOPE_PRINT_MAIL_LIST_ONLY', 'False'),
+('SYS_DB_CR_DEFAULT_RELATIONSHIP', '0'),
+('SYS_DB_CT_DEFAULT_TYPE', '1'),
+('CUSTOMER_NEXT_CUSTOMER_NUMBER', '1'),
+('CUSTOMER_URL_PREFIX', ''),
+('CUSTOMER_URL_SUFFIX', ''),
+('SYS_DB_CR_ACTIVE_RELATIONSHIP', '0'),
+('EPOS_RECEIPT_PRINTER_SHOW_PRODUCT_SKU', 'False'),
+('EPOS_ASK_USER_WHAT_TO_PRINT', 'False'),
+('SYS_DB_POS_DEFAULT_TILL_CASH_DEST_ACCT', '0'),
+('SYS_DB_POS_DEFAULT_TILL_CARD_DEST_ACCT', '0'),
+('SYS_DB_POS_DEFAULT_TILL_CHQ_DEST_ACCT', '0'),
+('SYS_DB_POS_DEFAULT_TILL_OTHER_DEST_ACCT', '0'),
+('SYS_DB_POS_DEFAULT_TILL_FLOAT_ACCT', '0'),
+('EPOS_NOTE_EDITOR_SHOW_SPARE_FIELD', 'False'),
+('EPOS_NOTE_EDITOR_SPARE_FIELD_NAME', ''),
+('EPOS_PAYMENT_FORM_OTHER_LABEL_TEXT', ''),
+('EPOS_PAYMENT_FORM_SHOW_OTHER', 'False'),
+('EPOS_POLE_AMOUNT_DUE_TEXT', ''),
+('EPOS_POLE_CHANGE_TEXT', ''),
+('EPOS_POLE_CHARACTERS_PER_LINE', '0'),
+('EPOS_POLE_COM_PORT', '0'),
+('EPOS_POLE_CURRENCY_CHAR', '£'),
+('EPOS_POLE_INIT_COMMAND', ''),
+('EPOS_POLE_LINE_COUNT', '0'),
+('EPOS_POLE_PRESENT', 'False'),
+('EPOS_POLE_TOTAL_TEXT', ''),
+('EPOS_POLE_WELCOME_MESSAGE', ''),
+('EPOS_PRINT_AUTO_PRINT_DELIVERY_LABEL', 'False'),
+('EPOS_PRINT_AUTO_PRINT_DELIVERY_LABEL_COPIES', '0'),
+('EPOS_PRINT_AUTO_PRINT_DELIVERY_LABEL_PRINTER', ''),
+('EPOS_PRINT_AUTO_PRINT_DELIVERY_NOTE', 'False'),
+('EPOS_PRINT_AUTO_PRINT_DELIVERY_NOTE_PRINTER', ''),
+('EPOS_PRINT_AUTO_PRINT_ESTIMATE', 'False'),
+('EPOS_PRINT_AUTO_PRINT_ESTIMATE_COPIES', '0'),
+('EPOS_PRINT_AUTO_PRINT_ESTIMATE_PRINTER', ''),
+('EPOS_PRINT_AUTO_PRINT_ESTIMATE_SANITISED', 'False'),
+('EPOS_PRINT_AUTO_PRINT_INVOICE', 'False'),
+('EPOS_PRINT_AUTO_PRINT_INVOICE_PRINTER', ''),
+('EPOS_PRINT_AUTO_PRINT_INVOICE_SANITISED', 'False'),
+('EPOS_PRINT_AUTO_PRINT_JOB_CARD', 'False'),
+('EPOS_PRINT_AUTO_PRINT_JOB_CARD_COPIES', '0'),
+('EPOS_PRINT_AUTO_PRINT_JOB_CARD_PRINTER', ''),
+('EPOS_PRINT_AUTO_PRINT_QUOTE', 'False'),
+('EPOS_PRINT_AUTO_PRINT_QUOTE_COPIES', '0'),
+('EPOS_PRINT_AUTO_PRINT_QUOTE_PRINTER', ''),
+('EPOS_PRINT_AUTO_PRINT_QUOTE_SANITISED', 'False'),
+('EPOS_PRINT_AUTO_PRINT_TILL_RECEIPT', 'False'),
+('EPOS_PRINT_AUTO_PRINT_Z_REPORT', 'False'),
+('EPOS_PRINT_ENABLE_ADVANCED', 'False'),
+('EPOS_RECEIPT_PRINTER_COL_WIDTH', '40'),
+('EPOS_RECEIPT_PRINTER_CURRENCY_CHAR', '£'),
+('EPOS_RECEIPT_FOOTER_1', ''),
+('EPOS_RECEIPT_FOOTER_2', ''),
+('EPOS_RECEIPT_FOOTER_3', ''),
+('EPOS_RECEIPT_FOOTER_4', ''),
+('EPOS_RECEIPT_FOOTER_5', ''),
+('EPOS_RECEIPT_FOOTER_6', ''),
+('EPOS_RECEIPT_FOOTER_NOTE_LINE_1', ''),
+('EPOS_RECEIPT_FOOTER_NOTE_LINE_2', ''),
+('EPOS_RECEIPT_HEADER_1', ''),
+('EPOS_RECEIPT_HEADER_2', ''),
+('EPOS_RECEIPT_HEADER_3', ''),
+('EPOS_RECEIPT_HEADER_4', ''),
+('EPOS_RECEIPT_HEADER_5', ''),
+('EPOS_RECEIPT_HEADER_6', ''),
+('EPOS_RECEIPT_PRINTER_CENTER_ALIGN_HEADER_TEXT', 'False'),
+('EPOS_RECEIPT_PRINTER_CENTER_ALIGN_FOOTER_TEXT', 'False'),
+('EPOS_RECEIPT_PRINTER_CENTER_ALIGN_NOTE_TEXT', 'False'),
+('EPOS_RECEIPT_PRINTER_DRIVER_TYPE_ESCPOS', 'False'),
+('EPOS_RECEIPT_PRINTER_FORCE_PRINT_PREVIEW', 'False'),
+('EPOS_RECEIPT_PRINTER_NAME', ''),
+('EPOS_RECEIPT_PRINTER_POST_PRINT_CODE', ''),
+('EPOS_RECEIPT_PRINTER_PRESENT', 'False'),
+('EPOS_RECEIPT_PRINT_INDIVIDUAL_LINE_ITEMS', 'False'),
+('EPOS_RECEIPT_PRINTER_PRINT_LOGO', 'False'),
+('EPOS_SHOW_STOCK_LEVELS', 'False'),
+('EPOS_SHOW_CLOCK', 'False'),
+('EPOS_SHOW_PRODUCT_BUTTONS', 'False'),
+('EPOS_TILL_OPEN_STRING', ''),
+('EPOS_RECEIPT_PRINTER_SHOW_PAYMENT_SUMMARY', 'False'),
+('FINANCE_DEFAULT_TAX_MODE', '0'),
+('FINANCE_PAYMENT_SENSE_ENABLED', 'False'),
+('FINANCE_PAYMENT_SENSE_HOST_ADDRESS', ''),
+('FINANCE_PAYMENT_SENSE_API_KEY', ''),
+('FINANCE_PAYMENT_SENSE_TERMINAL_ID', ''),
+('FINANCE_PAYMENT_SENSE_DEFAULT_ACCOUNT', '0'),
+('ACCOUNTS_ENABLED', 'False'),
+('FINANCE_CASHBACK_ACCOUNT_ID', '2'),
+('IS_VAT_REGISTERED', NULL),
+('FINANCE_REGIONAL_COUNTRY_ID', '1'),
+('FINANCE_REGIONAL_CURRENCY_UNICODE_SYMBOL', '£'),
+('FINANCE_REGIONAL_CURRENCY_ISO4217_CODE', 'GBP'),
+('FINANCE_REGIONAL_TAX_NAME', 'VAT'),
+('SYS_DB_FIN_TILL_HUMAN_ACCT_ID', '3'),
+('FINANCE_CREDIT_CONTROL_ENABLED', NULL),
+('FINANCE_CREDIT_NO_CREDIT_ACTION_ID', '1'),
+('FINANCE_CREDIT_INSUFFICIENT_CREDIT_ACTION_ID', '1'),
+('FINANCE_CREDIT_OVERDUE_CREDIT_ACTION_ID', '1'),
+('FINANCE_CREDIT_ON_STOP_CREDIT_ACTION_ID', '1'),
+('FINANCE_CREDIT_NO_CREDIT_ACTION_OVERRIDABLE', NULL),
+('FINANCE_CREDIT_INSUFFICIENT_ACTION_OVERRIDABLE', NULL),
+('FINANCE_CREDIT_OVERDUE_CREDIT_ACTION_OVERRIDABLE', NULL),
+('FINANCE_CREDIT_ON_STOP_CREDIT_ACTION_OVERRIDABLE', NULL),
+('SYS_DB_OT_SHOP_SALE_ID', '2'),
+('PRODUCT_INFO_IMAGES_USE_BLOBS', 'False'),
+('PRODUCT_INFO_IMAGE_RESIZE', 'False'),
+('PRODUCT_INFO_IMAGE_RESIZE_SAVE_JPG', 'False'),
+('STOCK_PUBLISH_LABEL', ''),
+('PRODUCT_INFO_IMAGE_RESIZE_BG_COLOUR', '0'),
+('PRODUCT_INFO_IMAGE_RESIZE_BORDER_PADDING', '0'),
+('PRODUCT_INFO_IMAGE_RESIZE_HEIGHT', 'False'),
+('PRODUCT_INFO_IMAGE_RESIZE_HEIGHT_SIZE', '0'),
+('PRODUCT_INFO_IMAGE_RESIZE_JPG_COMPRESSION', '0'),
+('PRODUCT_INFO_IMAGE_RESIZE_MAKE_SQUARE', 'False'),
+('PRODUCT_INFO_USE_INLINE_HTML_STYLES', 'False'),
+('PRODUCT_INFO_IMAGE_RESIZE_SQUARE_SIZE', '0'),
+('PRODUCT_INFO_IMAGE_RESIZE_WIDTH', 'False'),
+('PRODUCT_INFO_IMAGE_RESIZE_WIDTH_SIZE', '0'),
+('ASSY_BOM_ENABLED', 'False'),
+('ASSY_VERSIONS_USE_SAME_SELL_PRICE', 'False'),
+('PRODUCT_EDITOR_COST_PRICE_CHANGES_MARGIN', 'False'),
+('ASSY_AUTO_CALC_COST_PRICE', 'False'),
+('STOCK_ALLOCATION_MODE', 'manual'),
+('SYS_SRV_AUTHORISED_LOCAL', 'True'),
+('SYS_SRV_AUTHORISED_CLOUD', 'False'),
+('SYS_SRV_HIDDEN', 'False'),
+('SYS_SRV_PUBLIC_IP_PORT', '0'),
+('SYS_SRV_PUBLIC_IP', NULL),
+('SYS_SRV_SUB_CACHE_DATE', NULL),
+('PRODUCT_INFO_LOCAL_CSS', ''),
+('FINANCE_VAT_DEFAULT_SCHEME', '1'),
+('FINANCE_HMRC_AUTH_TOKEN', ''),
+('FINANCE_HMRC_REFRESH_TOKEN', ''),
+('FINANCE_HMRC_VAT_REG_NO', ''),
+('FINANCE_REC_DEFAULT_INTEREST_ORDER_TYPE_ID', '1'),
+('FINANCE_REC_DEFAULT_BANK_FEES_PURCHASE_TYPE_ID', '1'),
+('SYS_DB_LAST_SCHEMA_UPDATE', NULL),
+('SYS_SRV_GUID', NULL),
+('SYS_SRV_FIRST_RUN_DATE', NULL),
+('SYS_SRV_ROOT_PATH', NULL),
+('SYS_SRV_DISCOVERY_LISTENER_START_PORT', ''),
+('SYS_SRV_DISCOVERY_LISTENER_END_PORT', ''),
+('SYS_SRV_LOCAL_PREFERRED_IP_PORT', '0'),
+('SYS_SRV_CLOUD_REGISTRATION_INTERVAL', '15');
+
+-- The server's own user (Configuration.SystemUserPassword reads UserId -1; its password is set at the first start) and the
+-- administrator the README names (admin / pelviria, stored as IXTETOR.Users.MakeHash stores it).
+INSERT INTO `Users` (`UserId`, `UserName`, `Password`, `Active`, `ReceiveAllInternalNotes`, `AllowPelviriaCloudAccess`) VALUES
+(-1, 'system', NULL, 1, 0, 0),
+(1, 'admin', '172132153262451410038125702081142592283', 1, 0, 0);
+
+-- Permission categories (18 holds the paperwork permissions the report designer adds).
+INSERT INTO `PermissionCategories` (`CategoryId`, `Description`) VALUES
+(1, 'General'),
+(2, 'Customer list columns'),
+(3, 'Supplier list columns'),
+(4, 'Stock list columns'),
+(18, 'Paperwork');
+
+-- Every permission the client checks by mnemonic.
+INSERT INTO `Permissions` (`PermissionId`, `Mnemonic`, `Description`, `CategoryId`) VALUES
+(1, 'ACCESS_MANAGEMENT_REPORTS', 'Access management reports', 1),
+(2, 'ALLOW_ACCESS_ACCOUNTS', 'Allow access accounts', 1),
+(3, 'ALLOW_ACCESS_ADVANCED_PAYMENTS', 'Allow access advanced payments', 1),
+(4, 'ALLOW_ACCESS_CUSTOMERS', 'Allow access customers', 1),
+(5, 'ALLOW_ACCESS_END_OF_DAY_REPORT', 'Allow access end of day report', 1),
+(6, 'ALLOW_ACCESS_EPOS', 'Allow access epos', 1),
+(7, 'ALLOW_ACCESS_KNOWLEDGEBASE', 'Allow access knowledgebase', 1),
+(8, 'ALLOW_ACCESS_OPTIONS', 'Allow access options', 1),
+(9, 'ALLOW_ACCESS_OPTIONS_CUSTOMERS', 'Allow access options customers', 1),
+(10, 'ALLOW_ACCESS_OPTIONS_DEFAULT_MARGINS', 'Allow access options default margins', 1),
+(11, 'ALLOW_ACCESS_OPTIONS_DOCUMENT_MANAGEMENT', 'Allow access options document management', 1),
+(12, 'ALLOW_ACCESS_OPTIONS_EMAIL', 'Allow access options email', 1),
+(13, 'ALLOW_ACCESS_OPTIONS_EPOS', 'Allow access options epos', 1),
+(14, 'ALLOW_ACCESS_OPTIONS_FINANCE', 'Allow access options finance', 1),
+(15, 'ALLOW_ACCESS_OPTIONS_GENERAL', 'Allow access options general', 1),
+(16, 'ALLOW_ACCESS_OPTIONS_ORDER_STATUS', 'Allow access options order status', 1),
+(17, 'ALLOW_ACCESS_OPTIONS_ORDER_TYPES', 'Allow access options order types', 1),
+(18, 'ALLOW_ACCESS_OPTIONS_PRODUCTS', 'Allow access options products', 1),
+(19, 'ALLOW_ACCESS_OPTIONS_PURCHASING', 'Allow access options purchasing', 1),
+(20, 'ALLOW_ACCESS_OPTIONS_REPORTS', 'Allow access options reports', 1),
+(21, 'ALLOW_ACCESS_OPTIONS_TERMS', 'Allow access options terms', 1),
+(22, 'ALLOW_ACCESS_OPTIONS_VAT', 'Allow access options vat', 1),
+(23, 'ALLOW_ACCESS_ORDERS', 'Allow access orders', 1),
+(24, 'ALLOW_ACCESS_PURCHASING', 'Allow access purchasing', 1),
+(25, 'ALLOW_ACCESS_REPORTS_PRODUCTION', 'Allow access reports production', 1),
+(26, 'ALLOW_ACCESS_STOCK', 'Allow access stock', 1),
+(27, 'ALLOW_ACCESS_SUPPLIERS', 'Allow access suppliers', 1),
+(28, 'ALLOW_ACCESS_TASK_SCHEDULER', 'Allow access task scheduler', 1),
+(29, 'ALLOW_ACCESS_TASK_SCHEDULER_BACKUP_CREATE', 'Allow access task scheduler backup create', 1),
+(30, 'ALLOW_ACCESS_TASK_SCHEDULER_BACKUP_EDIT', 'Allow access task scheduler backup edit', 1),
+(31, 'ALLOW_ACCESS_TASK_SCHEDULER_ORDERS_CREATE', 'Allow access task scheduler orders create', 1),
+(32, 'ALLOW_ACCESS_TASK_SCHEDULER_ORDERS_EDIT', 'Allow access task scheduler orders edit', 1),
+(33, 'ALLOW_ACCESS_TASK_SCHEDULER_PURCHASES_CREATE', 'Allow access task scheduler purchases create', 1),
+(34, 'ALLOW_ACCESS_TASK_SCHEDULER_PURCHASES_EDIT', 'Allow access task scheduler purchases edit', 1),
+(35, 'ALLOW_COMPLETE_ORDER', 'Allow complete order', 1),
+(36, 'ALLOW_CUSTOMERS_COLUMN_ADDRESS_1', 'Allow customers column address 1', 2),
+(37, 'ALLOW_CUSTOMERS_COLUMN_ADDRESS_2', 'Allow customers column address 2', 2),
+(38, 'ALLOW_CUSTOMERS_COLUMN_ADDRESS_3', 'Allow customers column address 3', 2),
+(39, 'ALLOW_CUSTOMERS_COLUMN_AVAILABLE_BALANCE', 'Allow customers column available balance', 2),
+(40, 'ALLOW_CUSTOMERS_COLUMN_COMPANY_NAME', 'Allow customers column company name', 2),
+(41, 'ALLOW_CUSTOMERS_COLUMN_COUNTRY', 'Allow customers column country', 2),
+(42, 'ALLOW_CUSTOMERS_COLUMN_COUNTY', 'Allow customers column county', 2),
+(43, 'ALLOW_CUSTOMERS_COLUMN_CREDIT_LIMIT', 'Allow customers column credit limit', 2),
+(44, 'ALLOW_CUSTOMERS_COLUMN_DEL_ADDRESS_1', 'Allow customers column del address 1', 2),
+(45, 'ALLOW_CUSTOMERS_COLUMN_DEL_ADDRESS_2', 'Allow customers column del address 2', 2),
+(46, 'ALLOW_CUSTOMERS_COLUMN_DEL_ADDRESS_3', 'Allow customers column del address 3', 2),
+(47, 'ALLOW_CUSTOMERS_COLUMN_DEL_COMPANY', 'Allow customers column del company', 2),
+(48, 'ALLOW_CUSTOMERS_COLUMN_DEL_COUNTRY', 'Allow customers column del country', 2),
+(49, 'ALLOW_CUSTOMERS_COLUMN_DEL_COUNTY', 'Allow customers column del county', 2),
+(50, 'ALLOW_CUSTOMERS_COLUMN_DEL_DEPARTMENT', 'Allow customers column del department', 2),
+(51, 'ALLOW_CUSTOMERS_COLUMN_DEL_EMAIL', 'Allow customers column del email', 2),
+(52, 'ALLOW_CUSTOMERS_COLUMN_DEL_FIRST_NAME', 'Allow customers column del first name', 2),
+(53, 'ALLOW_CUSTOMERS_COLUMN_DEL_JOB_TITLE', 'Allow customers column del job title', 2),
+(54, 'ALLOW_CUSTOMERS_COLUMN_DEL_POSTCODE', 'Allow customers column del postcode', 2),
+(55, 'ALLOW_CUSTOMERS_COLUMN_DEL_SURNAME', 'Allow customers column del surname', 2),
+(56, 'ALLOW_CUSTOMERS_COLUMN_DEL_TELEPHONE', 'Allow customers column del telephone', 2),
+(57, 'ALLOW_CUSTOMERS_COLUMN_DEL_TITLE', 'Allow customers column del title', 2),
+(58, 'ALLOW_CUSTOMERS_COLUMN_DEL_TOWN', 'Allow customers column del town', 2),
+(59, 'ALLOW_CUSTOMERS_COLUMN_DEPARTMENT', 'Allow customers column department', 2),
+(60, 'ALLOW_CUSTOMERS_COLUMN_EMAIL', 'Allow customers column email', 2),
+(61, 'ALLOW_CUSTOMERS_COLUMN_FAX', 'Allow customers column fax', 2),
+(62, 'ALLOW_CUSTOMERS_COLUMN_FIRST_NAME', 'Allow customers column first name', 2),
+(63, 'ALLOW_CUSTOMERS_COLUMN_HOME_TEL', 'Allow customers column home tel', 2),
+(64, 'ALLOW_CUSTOMERS_COLUMN_JOB_TITLE', 'Allow customers column job title', 2),
+(65, 'ALLOW_CUSTOMERS_COLUMN_MOBILE', 'Allow customers column mobile', 2),
+(66, 'ALLOW_CUSTOMERS_COLUMN_NEWSLETTER', 'Allow customers column newsletter', 2),
+(67, 'ALLOW_CUSTOMERS_COLUMN_NO', 'Allow customers column no', 2),
+(68, 'ALLOW_CUSTOMERS_COLUMN_NOTES', 'Allow customers column notes', 2),
+(69, 'ALLOW_CUSTOMERS_COLUMN_ON_STOP', 'Allow customers column on stop', 2),
+(70, 'ALLOW_CUSTOMERS_COLUMN_OTHER_TEL', 'Allow customers column other tel', 2),
+(71, 'ALLOW_CUSTOMERS_COLUMN_PAYMENT_TERMS', 'Allow customers column payment terms', 2),
+(72, 'ALLOW_CUSTOMERS_COLUMN_PERCENTAGE_DISCOUNT', 'Allow customers column percentage discount', 2),
+(73, 'ALLOW_CUSTOMERS_COLUMN_POSTCODE', 'Allow customers column postcode', 2),
+(74, 'ALLOW_CUSTOMERS_COLUMN_RELATIONSHIP', 'Allow customers column relationship', 2),
+(75, 'ALLOW_CUSTOMERS_COLUMN_SURNAME', 'Allow customers column surname', 2),
+(76, 'ALLOW_CUSTOMERS_COLUMN_TITLE', 'Allow customers column title', 2),
+(77, 'ALLOW_CUSTOMERS_COLUMN_TOTAL_SPEND', 'Allow customers column total spend', 2),
+(78, 'ALLOW_CUSTOMERS_COLUMN_TOWN', 'Allow customers column town', 2),
+(79, 'ALLOW_CUSTOMERS_COLUMN_TRADE_ACCOUNT', 'Allow customers column trade account', 2),
+(80, 'ALLOW_CUSTOMERS_COLUMN_TYPE', 'Allow customers column type', 2),
+(81, 'ALLOW_CUSTOMERS_COLUMN_WORK_TEL', 'Allow customers column work tel', 2),
+(82, 'ALLOW_EDIT_MANUFACTURERS', 'Allow edit manufacturers', 1),
+(83, 'ALLOW_EDIT_PRODUCT_LOCATIONS', 'Allow edit product locations', 1),
+(84, 'ALLOW_EXPORT_ALL_TRANSACTIONS', 'Allow export all transactions', 1),
+(85, 'ALLOW_EXPORT_CUSTOMER', 'Allow export customer', 1),
+(86, 'ALLOW_EXPORT_PRODUCTS', 'Allow export products', 1),
+(87, 'ALLOW_EXPORT_PURCHASES', 'Allow export purchases', 1),
+(88, 'ALLOW_EXPORT_SALES', 'Allow export sales', 1),
+(89, 'ALLOW_IMPORT_CUSTOMER', 'Allow import customer', 1),
+(90, 'ALLOW_IMPORT_PRODUCTS', 'Allow import products', 1),
+(91, 'ALLOW_KNOWLEDGEBASE_DELETE', 'Allow knowledgebase delete', 1),
+(92, 'ALLOW_MODIFY_CUSTOMER_ACCOUNT', 'Allow modify customer account', 1),
+(93, 'ALLOW_ORDERS_COLUMN_COMMENTS', 'Allow orders column comments', 4),
+(94, 'ALLOW_ORDERS_COLUMN_COMPANY', 'Allow orders column company', 4),
+(95, 'ALLOW_ORDERS_COLUMN_CUSTOMER_REF', 'Allow orders column customer ref', 4),
+(96, 'ALLOW_ORDERS_COLUMN_DATE_DUE', 'Allow orders column date due', 4),
+(97, 'ALLOW_ORDERS_COLUMN_DATE_INVOICED', 'Allow orders column date invoiced', 4),
+(98, 'ALLOW_ORDERS_COLUMN_DATE_ORDERED', 'Allow orders column date ordered', 4),
+(99, 'ALLOW_ORDERS_COLUMN_DATE_PAID', 'Allow orders column date paid', 4),
+(100, 'ALLOW_ORDERS_COLUMN_DATE_RAISED', 'Allow orders column date raised', 4),
+(101, 'ALLOW_ORDERS_COLUMN_DURATION', 'Allow orders column duration', 4),
+(102, 'ALLOW_ORDERS_COLUMN_FIRSTNAME', 'Allow orders column firstname', 4),
+(103, 'ALLOW_ORDERS_COLUMN_GROSS_VALUE', 'Allow orders column gross value', 4),
+(104, 'ALLOW_ORDERS_COLUMN_INVOICED', 'Allow orders column invoiced', 4),
+(105, 'ALLOW_ORDERS_COLUMN_NET_VALUE', 'Allow orders column net value', 4),
+(106, 'ALLOW_ORDERS_COLUMN_ORDER_NO', 'Allow orders column order no', 4),
+(107, 'ALLOW_ORDERS_COLUMN_ORDER_TYPE', 'Allow orders column order type', 4),
+(108, 'ALLOW_ORDERS_COLUMN_PAID', 'Allow orders column paid', 4),
+(109, 'ALLOW_ORDERS_COLUMN_SCHEDULED', 'Allow orders column scheduled', 4),
+(110, 'ALLOW_ORDERS_COLUMN_STATUS', 'Allow orders column status', 4),
+(111, 'ALLOW_ORDERS_COLUMN_SURNAME', 'Allow orders column surname', 4),
+(112, 'ALLOW_ORDERS_COLUMN_TIME_DUE', 'Allow orders column time due', 4),
+(113, 'ALLOW_ORDERS_COLUMN_VAT_VALUE', 'Allow orders column vat value', 4),
+(114, 'ALLOW_POS_USER_DO_RETURN', 'Allow pos user do return', 1),
+(115, 'ALLOW_PRODUCTS_COLUMN_ALLOC_FREE', 'Allow products column alloc free', 4),
+(116, 'ALLOW_PRODUCTS_COLUMN_CATEGORY', 'Allow products column category', 4),
+(117, 'ALLOW_PRODUCTS_COLUMN_CONDITION', 'Allow products column condition', 4),
+(118, 'ALLOW_PRODUCTS_COLUMN_CONDITION_NOTES', 'Allow products column condition notes', 4),
+(119, 'ALLOW_PRODUCTS_COLUMN_COST_PRICE', 'Allow products column cost price', 4),
+(120, 'ALLOW_PRODUCTS_COLUMN_DESCRIPTION', 'Allow products column description', 4),
+(121, 'ALLOW_PRODUCTS_COLUMN_EAN', 'Allow products column ean', 4),
+(122, 'ALLOW_PRODUCTS_COLUMN_INC_VAT_PRICE', 'Allow products column inc vat price', 4),
+(123, 'ALLOW_PRODUCTS_COLUMN_INFO', 'Allow products column info', 4),
+(124, 'ALLOW_PRODUCTS_COLUMN_LAST_PRICED', 'Allow products column last priced', 4),
+(125, 'ALLOW_PRODUCTS_COLUMN_LAST_STOCK_CHECK', 'Allow products column last stock check', 4),
+(126, 'ALLOW_PRODUCTS_COLUMN_LOCATION', 'Allow products column location', 4),
+(127, 'ALLOW_PRODUCTS_COLUMN_LOYALTY_POINTS', 'Allow products column loyalty points', 4),
+(128, 'ALLOW_PRODUCTS_COLUMN_MANUFACTURER', 'Allow products column manufacturer', 4),
+(129, 'ALLOW_PRODUCTS_COLUMN_MANUFACTURER_SKU', 'Allow products column manufacturer sku', 4),
+(130, 'ALLOW_PRODUCTS_COLUMN_MIN_STOCK_LEVEL', 'Allow products column min stock level', 4),
+(131, 'ALLOW_PRODUCTS_COLUMN_NOTES', 'Allow products column notes', 4),
+(132, 'ALLOW_PRODUCTS_COLUMN_ON_HAND', 'Allow products column on hand', 4),
+(133, 'ALLOW_PRODUCTS_COLUMN_OUR_SKU', 'Allow products column our sku', 4),
+(134, 'ALLOW_PRODUCTS_COLUMN_PUBLISHED', 'Allow products column published', 4),
+(135, 'ALLOW_PRODUCTS_COLUMN_REORDER_QTY', 'Allow products column reorder qty', 4),
+(136, 'ALLOW_PRODUCTS_COLUMN_REORDER_WHEN_LOW', 'Allow products column reorder when low', 4),
+(137, 'ALLOW_PRODUCTS_COLUMN_RETAIL_MARGIN', 'Allow products column retail margin', 4),
+(138, 'ALLOW_PRODUCTS_COLUMN_RETAIL_PRICE', 'Allow products column retail price', 4),
+(139, 'ALLOW_PRODUCTS_COLUMN_SKU', 'Allow products column sku', 4),
+(140, 'ALLOW_PRODUCTS_COLUMN_SUBCATEGORY', 'Allow products column subcategory', 4),
+(141, 'ALLOW_PRODUCTS_COLUMN_SUPPLIER', 'Allow products column supplier', 4),
+(142, 'ALLOW_PRODUCTS_COLUMN_SUPPLIER_SKU', 'Allow products column supplier sku', 4),
+(143, 'ALLOW_PRODUCTS_COLUMN_TAGS', 'Allow products column tags', 4),
+(144, 'ALLOW_PRODUCTS_COLUMN_TRADE_MARGIN', 'Allow products column trade margin', 4),
+(145, 'ALLOW_PRODUCTS_COLUMN_TRADE_PRICE', 'Allow products column trade price', 4),
+(146, 'ALLOW_PRODUCTS_COLUMN_WEIGHT', 'Allow products column weight', 4),
+(147, 'ALLOW_PRODUCTS_EDIT_CHANNEL_MANAGER', 'Allow products edit channel manager', 1),
+(148, 'ALLOW_PRODUCTS_VIEW_CHANNEL_MANAGER', 'Allow products view channel manager', 1),
+(149, 'ALLOW_PURCHASES_COLUMN_COMMENTS', 'Allow purchases column comments', 4),
+(150, 'ALLOW_PURCHASES_COLUMN_DATE_CREATED', 'Allow purchases column date created', 4),
+(151, 'ALLOW_PURCHASES_COLUMN_DATE_EXPECTED', 'Allow purchases column date expected', 4),
+(152, 'ALLOW_PURCHASES_COLUMN_DATE_INVOICED', 'Allow purchases column date invoiced', 4),
+(153, 'ALLOW_PURCHASES_COLUMN_DATE_ORDERED', 'Allow purchases column date ordered', 4),
+(154, 'ALLOW_PURCHASES_COLUMN_DATE_PAID', 'Allow purchases column date paid', 4),
+(155, 'ALLOW_PURCHASES_COLUMN_DATE_PAYMENT_DUE', 'Allow purchases column date payment due', 4),
+(156, 'ALLOW_PURCHASES_COLUMN_DATE_RECEIVED', 'Allow purchases column date received', 4),
+(157, 'ALLOW_PURCHASES_COLUMN_DATE_REQUIRED', 'Allow purchases column date required', 4),
+(158, 'ALLOW_PURCHASES_COLUMN_GROSS_VALUE', 'Allow purchases column gross value', 4),
+(159, 'ALLOW_PURCHASES_COLUMN_NET_VALUE', 'Allow purchases column net value', 4),
+(160, 'ALLOW_PURCHASES_COLUMN_NOTES_TO_SUPPLIER', 'Allow purchases column notes to supplier', 4),
+(161, 'ALLOW_PURCHASES_COLUMN_PAID', 'Allow purchases column paid', 4),
+(162, 'ALLOW_PURCHASES_COLUMN_PAYMENT_TERMS', 'Allow purchases column payment terms', 4),
+(163, 'ALLOW_PURCHASES_COLUMN_PURCHASE_NO', 'Allow purchases column purchase no', 4),
+(164, 'ALLOW_PURCHASES_COLUMN_PURCHASE_TYPE', 'Allow purchases column purchase type', 4),
+(165, 'ALLOW_PURCHASES_COLUMN_STATUS', 'Allow purchases column status', 4),
+(166, 'ALLOW_PURCHASES_COLUMN_SUPPLIER', 'Allow purchases column supplier', 4),
+(167, 'ALLOW_PURCHASES_COLUMN_SUPPLIER_INVOICE_NO', 'Allow purchases column supplier invoice no', 4),
+(168, 'ALLOW_PURCHASES_COLUMN_SUPPLIER_REF', 'Allow purchases column supplier ref', 4),
+(169, 'ALLOW_PURCHASES_COLUMN_VAT_VALUE', 'Allow purchases column vat value', 4),
+(170, 'ALLOW_RECEIVE_PURCHASE', 'Allow receive purchase', 1),
+(171, 'ALLOW_RUN_PRICE_CHECKER', 'Allow run price checker', 1),
+(172, 'ALLOW_SECURITY_EDIT_SERVER', 'Allow security edit server', 1),
+(173, 'ALLOW_STOCK_EDIT', 'Allow stock edit', 1),
+(174, 'ALLOW_UPLOAD_WEB_UPDATES', 'Allow upload web updates', 1),
+(175, 'ALLOW_USER_CREATE_ORDER_PAYMENT_PLAN', 'Allow user create order payment plan', 1),
+(176, 'ALLOW_USER_CREATE_PURCHASE_PAYMENT_PLAN', 'Allow user create purchase payment plan', 1),
+(177, 'ALLOW_USER_DEBUG', 'Allow user debug', 1),
+(178, 'ALLOW_USER_DONT_ASK_AGAIN', 'Allow user dont ask again', 1),
+(179, 'ALLOW_USER_DO_BACKUPS', 'Allow user do backups', 1),
+(180, 'ALLOW_USER_DO_RESTORES', 'Allow user do restores', 1),
+(181, 'ALLOW_USER_EDIT_REPORTS', 'Allow user edit reports', 1),
+(182, 'ALLOW_USER_EDIT_REPORT_DATA', 'Allow user edit report data', 1),
+(183, 'ALLOW_USER_GIVE_ORDER_DISCOUNTS', 'Allow user give order discounts', 1),
+(184, 'ALLOW_USER_GIVE_POS_DISCOUNTS', 'Allow user give pos discounts', 1),
+(185, 'ALLOW_USER_HISTORY', 'Allow user history', 1),
+(186, 'ALLOW_USER_MANAGEMENT', 'Allow user management', 1),
+(187, 'ALLOW_USER_OPEN_TILL', 'Allow user open till', 1),
+(188, 'ALLOW_USER_OVERRIDE_CREDIT_CONTROL_WARNING', 'Allow user override credit control warning', 1),
+(189, 'ALLOW_USER_SET_ORDER_INVOICED', 'Allow user set order invoiced', 1),
+(190, 'ALLOW_USER_VIEW_EDIT_VAT_ADJUSTMENTS', 'Allow user view edit vat adjustments', 1),
+(191, 'ALLOW_USER_VIEW_EDIT_VAT_RETURN', 'Allow user view edit vat return', 1);
+
+-- The administrator holds every permission.
+INSERT INTO `UsersPermissions` (`PermissionId`, `UserId`) VALUES
+(1, 1),
+(2, 1),
+(3, 1),
+(4, 1),
+(5, 1),
+(6, 1),
+(7, 1),
+(8, 1),
+(9, 1),
+(10, 1),
+(11, 1),
+(12, 1),
+(13, 1),
+(14, 1),
+(15, 1),
+(16, 1),
+(17, 1),
+(18, 1),
+(19, 1),
+(20, 1),
+(21, 1),
+(22, 1),
+(23, 1),
+(24, 1),
+(25, 1),
+(26, 1),
+(27, 1),
+(28, 1),
+(29, 1),
+(30, 1),
+(31, 1),
+(32, 1),
+(33, 1),
+(34, 1),
+(35, 1),
+(36, 1),
+(37, 1),
+(38, 1),
+(39, 1),
+(40, 1),
+(41, 1),
+(42, 1),
+(43, 1),
+(44, 1),
+(45, 1),
+(46, 1),
+(47, 1),
+(48, 1),
+(49, 1),
+(50, 1),
+(51, 1),
+(52, 1),
+(53, 1),
+(54, 1),
+(55, 1),
+(56, 1),
+(57, 1),
+(58, 1),
+(59, 1),
+(60, 1),
+(61, 1),
+(62, 1),
+(63, 1),
+(64, 1),
+(65, 1),
+(66, 1),
+(67, 1),
+(68, 1),
+(69, 1),
+(70, 1),
+(71, 1),
+(72, 1),
+(73, 1),
+(74, 1),
+(75, 1),
+(76, 1),
+(77, 1),
+(78, 1),
+(79, 1),
+(80, 1),
+(81, 1),
+(82, 1),
+(83, 1),
+(84, 1),
+(85, 1),
+(86, 1),
+(87, 1),
+(88, 1),
+(89, 1),
+(90, 1),
+(91, 1),
+(92, 1),
+(93, 1),
+(94, 1),
+(95, 1),
+(96, 1),
+(97, 1),
+(98, 1),
+(99, 1),
+(100, 1),
+(101, 1),
+(102, 1),
+(103, 1),
+(104, 1),
+(105, 1),
+(106, 1),
+(107, 1),
+(108, 1),
+(109, 1),
+(110, 1),
+(111, 1),
+(112, 1),
+(113, 1),
+(114, 1),
+(115, 1),
+(116, 1),
+(117, 1),
+(118, 1),
+(119, 1),
+(120, 1),
+(121, 1),
+(122, 1),
+(123, 1),
+(124, 1),
+(125, 1),
+(126, 1),
+(127, 1),
+(128, 1),
+(129, 1),
+(130, 1),
+(131, 1),
+(132, 1),
+(133, 1),
+(134, 1),
+(135, 1),
+(136, 1),
+(137, 1),
+(138, 1),
+(139, 1),
+(140, 1),
+(141, 1),
+(142, 1),
+(143, 1),
+(144, 1),
+(145, 1),
+(146, 1),
+(147, 1),
+(148, 1),
+(149, 1),
+(150, 1),
+(151, 1),
+(152, 1),
+(153, 1),
+(154, 1),
+(155, 1),
+(156, 1),
+(157, 1),
+(158, 1),
+(159, 1),
+(160, 1),
+(161, 1),
+(162, 1),
+(163, 1),
+(164, 1),
+(165, 1),
+(166, 1),
+(167, 1),
+(168, 1),
+(169, 1),
+(170, 1),
+(171, 1),
+(172, 1),
+(173, 1),
+(174, 1),
+(175, 1),
+(176, 1),
+(177, 1),
+(178, 1),
+(179, 1),
+(180, 1),
+(181, 1),
+(182, 1),
+(183, 1),
+(184, 1),
+(185, 1),
+(186, 1),
+(187, 1),
+(188, 1),
+(189, 1),
+(190, 1),
+(191, 1);
+
+-- Order status types (IXTETOR.Orders.Statuses.StatusTypes).
+INSERT INTO `OrderStatusTypes` (`OrderStatusTypeId`, `Description`) VALUES
+(1, 'Quote'),
+(2, 'Active'),
+(3, 'Inactive'),
+(4, 'Complete');
+
+-- The system's reserved order statuses (SystemReservedStatuses).
+INSERT INTO `OrderStatuses` (`OrderStatusId`, `Description`, `OrderStatusTypeId`, `System`, `DefaultType`) VALUES
+(1, 'Delivery', 2, 1, 0),
+(2, 'Awaiting Parts', 2, 1, 0),
+(6, 'Complete', 4, 1, 1),
+(7, 'Quote Completed', 4, 1, 0),
+(9, 'Cancelled', 3, 1, 1),
+(10, 'In Progress', 2, 1, 0),
+(11, 'New Order', 2, 1, 1),
+(13, 'Quote In Progress', 1, 1, 1);
+
+-- Order types (SYS_DB_OT_SHOP_SALE_ID names the shop sale).
+INSERT INTO `OrderTypes` (`OrderTypeId`, `Description`) VALUES
+(1, 'Order'),
+(2, 'Shop Sale');
+
+-- Order line statuses (Pelviria.Shared.OrderDetailStatus).
+INSERT INTO `OrderDetailStatus` (`OrderDetailStatusId`, `Description`, `ItemOrder`) VALUES
+(1, 'Picking', 1),
+(3, 'On Order', 3),
+(4, 'Waiting To Go', 4),
+(5, 'Delivered', 5),
+(6, 'Purchasing', 6),
+(7, 'Returned', 7),
+(8, 'Waiting For Parts', 8),
+(9, 'Assembling', 9),
+(10, 'Fulfilled', 10),
+(11, 'Various', 11),
+(12, 'Kitted', 12);
+
+-- Order line state types (Pelviria.Shared.OrderDetailStates).
+INSERT INTO `OrderDetailStateTypes` (`OrderDetailStateTypeId`, `Description`) VALUES
+(1, 'Purchasing'),
+(2, 'On Order'),
+(3, 'Waiting For Parts'),
+(4, 'Picking'),
+(5, 'Assembling'),
+(6, 'Waiting To Go'),
+(7, 'Delivered'),
+(8, 'Fulfilled'),
+(9, 'Returned'),
+(10, 'Kitted');
+
+-- The same states as bases.
+INSERT INTO `OrderDetailStateTypeBases` (`Id`, `Description`) VALUES
+(1, 'Purchasing'),
+(2, 'On Order'),
+(3, 'Waiting For Parts'),
+(4, 'Picking'),
+(5, 'Assembling'),
+(6, 'Waiting To Go'),
+(7, 'Delivered'),
+(8, 'Fulfilled'),
+(9, 'Returned'),
+(10, 'Kitted');
+
+-- Purchase statuses (IXTETOR.Purchases.Status, SYS_DB_PS_*_ID).
+INSERT INTO `PurchaseStatuses` (`PurchaseStatusId`, `Description`, `ItemOrder`) VALUES
+(1, 'Cancelled', 1),
+(2, 'In Progress', 2),
+(3, 'On Order', 3),
+(4, 'Received', 4);
+
+-- Purchase types (SYS_DB_PT_DEFAULT_ID names the default).
+INSERT INTO `PurchaseTypes` (`PurchaseTypeId`, `IsVatable`, `Description`, `PurchaseTypeCode`) VALUES
+(1, 1, 'Stock', 1),
+(2, 1, 'Expenses', 2);
+
+-- Payment types (IXTETOR.Enums.Payment.PaymentTypeLookup).
+INSERT INTO `PaymentTypes` (`PaymentTypeId`, `Description`) VALUES
+(1, 'Customer Payment'),
+(2, 'Supplier Payment'),
+(3, 'Transfer');
+
+-- Payment method types (IXTETOR.Payments.PaymentMethodTypes).
+INSERT INTO `PaymentMethodTypes` (`PaymentMethodTypeId`, `Description`) VALUES
+(1, 'Cash'),
+(2, 'Card'),
+(3, 'Cheque'),
+(4, 'Other');
+
+-- Payment methods (IXTETOR.Enums.Payment.PaymentMethodLookup).
+INSERT INTO `PaymentMethods` (`PaymentMethodsId`, `Description`, `PaymentMethodTypeId`, `Active`) VALUES
+(1, 'Cash', 1, 1),
+(2, 'Cheque', 3, 1),
+(3, 'Internal Account Transfer', 4, 1),
+(7, 'Card', 2, 1),
+(8, 'Other', 4, 1);
+
+-- Accountant's account types.
+INSERT INTO `PaymentAccountAccountantTypes` (`AccountAccountantTypeId`, `Description`) VALUES
+(1, 'Asset'),
+(2, 'Liability');
+
+-- Account types (3 the tills' type, SYS_DB_FIN_TILL_HUMAN_ACCT_ID; 4 System, PaymentAccount.AccountTypes.System).
+INSERT INTO `PaymentAccountHumanTypes` (`AccountHumanTypeId`, `HumanDescription`, `AccountantAccountType`, `IsPhysicalAccount`, `ReadOnly`) VALUES
+(1, 'Bank Account', 1, 1, 0),
+(2, 'Cash', 1, 1, 0),
+(3, 'Till', 1, 1, 1),
+(4, 'System', 1, 0, 1);
+
+-- Payment accounts (2 takes cashback, FINANCE_CASHBACK_ACCOUNT_ID).
+INSERT INTO `PaymentAccounts` (`PaymentAccountId`, `Description`, `Active`, `AccountType`, `OpeningBalance`) VALUES
+(1, 'Bank Account', 1, 1, 0),
+(2, 'Cash', 1, 2, 0);
+
+-- Tax rates.
+INSERT INTO `TaxRates` (`TaxId`, `Code`, `Rate`, `IsDefaultTaxCode`, `TaxDescription`) VALUES
+(1, 'S', 20.0, 1, 'Standard'),
+(2, 'Z', 0.0, 0, 'Zero rated'),
+(3, 'E', 0.0, 0, 'Exempt');
+
+-- VAT schemes (FINANCE_VAT_DEFAULT_SCHEME).
+INSERT INTO `VatSchemes` (`VatSchemeId`, `Description`, `SortOrder`) VALUES
+(1, 'Standard', 1);
+
+-- The company's country (FINANCE_REGIONAL_COUNTRY_ID).
+INSERT INTO `Countries` (`CountryId`, `CountryName`, `ISO3166Code`, `DeliveryRegionId`, `Active`, `CurrencyDescription`, `ISO4217Code`, `CurrencyUnicodeSymbol`, `CurrencyWindows1252Symbol`, `TaxName`) VALUES
+(1, 'United Kingdom', 'GB', 1, 1, 'Pound Sterling', 'GBP', '£', '£', 'VAT');
+
+-- Customer types (SYS_DB_CT_DEFAULT_TYPE names the default).
+INSERT INTO `CustomerTypes` (`CustomerTypeId`, `Description`) VALUES
+(1, 'Retail'),
+(2, 'Trade');
+
+-- Product types (every product needs one).
+INSERT INTO `ProductTypes` (`TypeId`, `Description`) VALUES
+(1, 'Stock Item'),
+(2, 'Service');
+
+-- Product category types (the category tree reads type 1).
+INSERT INTO `ProductCategoryTypes` (`ProductCategoryTypeId`, `Description`) VALUES
+(1, 'Products');
+
+-- Credit control actions (Pelviria.Shared.CreditControl.Actions).
+INSERT INTO `CreditControlActions` (`Id`, `Description`) VALUES
+(1, 'No warning, allow all payments'),
+(2, 'Warn, allow all payment options'),
+(3, 'Warn, prevent on account payment'),
+(4, 'Warn, prevent all payment options');
+
+-- Paperwork report types (IXTETOR.Paperwork.ReportTypes).
+INSERT INTO `ReportTypes` (`ReportTypeId`, `ReportTypeDescription`) VALUES
+(1, 'Customer'),
+(2, 'Order'),
+(3, 'Product'),
+(4, 'Purchase'),
+(5, 'Section'),
+(6, 'General');
+
+-- Paperwork section types.
+INSERT INTO `ReportSectionTypes` (`ReportSectionTypeId`, `Description`) VALUES
+(1, 'Document Header'),
+(2, 'Page Header'),
+(3, 'Details'),
+(4, 'Document Footer'),
+(5, 'Page Footer');
+
+-- Paperwork element types.
+INSERT INTO `ReportElementTypes` (`ReportElementTypeId`, `Description`) VALUES
+(0, 'Unknown'),
+(1, 'Text Box'),
+(2, 'Picture'),
+(3, 'Merge Field'),
+(4, 'Line'),
+(5, 'Box');
+
+-- Data types (IXTETOR.Paperwork.DataTypes).
+INSERT INTO `DataTypes` (`DataTypeId`, `DataTypeName`) VALUES
+(0, 'Unknown'),
+(1, 'Whole Number'),
+(2, 'Text'),
+(3, 'Date'),
+(4, 'Currency'),
+(5, 'Bool'),
+(6, 'Decimal'),
+(7, 'Percentage'),
+(8, 'Number'),
+(9, 'Multiline Text'),
+(10, 'Lookup Code'),
+(11, 'Check Box'),
+(12, 'Formula');
+
+-- Column alignments.
+INSERT INTO `TextAlignTypes` (`TextAlignTypeId`, `Description`) VALUES
+(1, 'Left'),
+(2, 'Right'),
+(3, 'Centre');
+
+-- List views (IXTETOR.Config.ListViews.ListViewIds).
+INSERT INTO `ListViews` (`ListViewId`, `Description`) VALUES
+(1, 'Stock Form Main List View'),
+(2, 'Order Form Main Data Grid'),
+(3, 'Orders Form Main List View'),
+(4, 'Purchases Form Main List View'),
+(5, 'Customers Form Main List View'),
+(6, 'Customers Form Produc Report List View'),
+(7, 'Customer Details Form Produc Report List View'),
+(8, 'Products Form Produc Report List View'),
+(9, 'Product Details Form Produc Report List View'),
+(10, 'Suppliers Form Produc Report List View'),
+(11, 'Supplier Details Form Product Report List View'),
+(12, 'Orders View Purchases Report List View'),
+(13, 'Order Details View Purchases Report List View'),
+(14, 'Products View Purchases Report List View'),
+(15, 'Product Details View Purchases Report List View'),
+(16, 'Suppliers View Purchases Report List View'),
+(17, 'Supplier Details View Purchases Report List View'),
+(18, 'Order Sales Report List View'),
+(19, 'Salesperson Sales Report List View'),
+(20, 'Product Related Documents Sales Report List View'),
+(21, 'Customer Purchases Report List View'),
+(22, 'Salesperson Purchases Report List View'),
+(23, 'Product Related Documents Purchases Report List View');
+
+-- The list columns the code reads by id (38 the order lines' serial number, ListViewUserColumnIds).
+INSERT INTO `ListViewColumns` (`ListViewColumnId`, `ListViewId`, `Name`, `Text`, `TextAlignId`, `DataTypeId`) VALUES
+(38, 2, 'colSerialNumber', 'Serial No', 1, 2),
+(53, 3, 'colNet', 'Net', 2, 4),
+(57, 3, 'colTax', 'Tax', 2, 4),
+(58, 3, 'colGross', 'Gross', 2, 4),
+(75, 4, 'colDatesRequired', 'Required', 1, 3),
+(76, 4, 'colDatesExpected', 'Expected', 1, 3),
+(77, 4, 'colNet', 'Net', 2, 4),
+(78, 4, 'colTax', 'Tax', 2, 4),
+(79, 4, 'colGross', 'Gross', 2, 4);
+
+-- Column aggregation methods (Pelviria.Shared.ListViews.AggregationMethods).
+INSERT INTO `ColumnAggregationMethods` (`AggregationMethodId`, `Description`) VALUES
+(1, 'Average'),
+(2, 'Count'),
+(3, 'First Element'),
+(4, 'Last Element'),
+(5, 'Max'),
+(6, 'Min'),
+(7, 'Sum'),
+(8, 'Average With Caption'),
+(9, 'Average No Caption'),
+(10, 'Count With Caption'),
+(11, 'Count No Caption');
+
+-- Views (Pelviria.Shared.View.Views).
+INSERT INTO `Views` (`ViewId`, `Description`) VALUES
+(1, 'ProductDetails'),
+(2, 'CustomerDetails'),
+(3, 'SupplierDetails'),
+(4, 'OrderDetails'),
+(5, 'PaymentDetails'),
+(6, 'Products'),
+(7, 'Customers'),
+(8, 'Suppliers'),
+(9, 'Orders'),
+(10, 'Purchases'),
+(11, 'PurchaseDetails');
+
+-- History event types (IXTETOR.History.HistoryEventType).
+INSERT INTO `HistoryEventTypesLookups` (`HistoryEventTypeId`, `HistoryEventType`) VALUES
+(0, 'Information'),
+(1, 'Warning'),
+(2, 'Error'),
+(3, 'Security');
+
+-- Scheduled task types (IXTETOR.Tasks.TaskTypeLookup).
+INSERT INTO `TaskTypesLookups` (`TaskTypeId`, `TaskType`) VALUES
+(1, 'Backup'),
+(2, 'Repeat Orders'),
+(3, 'Repeat Purchases');
+
+-- Task schedule types (IXTETOR.Tasks.TaskScheduleTypeLookup).
+INSERT INTO `TaskScheduleTypesLookups` (`TaskScheduleTypeId`, `ScheduleType`) VALUES
+(1, 'Daily'),
+(2, 'Weekly'),
+(3, 'Monthly'),
+(4, 'Yearly');
