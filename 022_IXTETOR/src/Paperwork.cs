@@ -20,11 +20,32 @@ namespace IXTETOR
         public enum ReportTypes
         {
             Customer = 1,
-            Order = 2,
-            Product = 3,
+            Product = 2,
+            Order = 3,
             Purchase = 4,
             Section = 5,
-            General = 6
+            General = 6,
+            // The names other screens give these types, each the type its caller prints: a statement lists the
+            // customer's invoices, product paperwork adds its details once for the product, order paperwork one
+            // row per line.
+            Customers = Customer,
+            CustomerOrder = Customer,
+            CustomerSamePageStock = Customer,
+            Invoice = Customer,
+            rtStatement = Customer,
+            Products = Product,
+            ProductSamePageStock = Product,
+            CustomerStatement = Product,
+            OrdersAndInvoices = Order,
+            OrderSamePageStock = Order,
+            CreditNote = Order,
+            SupplierInvoice = Order,
+            PurchaseOrders = Purchase,
+            PurchasesSamePageStock = Purchase,
+            PurchaseOrder = Purchase,
+            PurchaseOrderForm = Purchase,
+            PurchaseOrderReport = Purchase,
+            SupplierOrder = Purchase
         }
 
         /// <summary>
@@ -487,6 +508,14 @@ namespace IXTETOR
                 public bool? PromptForQty { get; set; }
                 public bool? PreviewBeforePrint { get; set; }
                 public string PrePrintFormula { get; set; }
+                /// <summary>
+                /// The paperwork is an invoice (Reports.IsInvoice): printing it marks the record as invoiced.
+                /// </summary>
+                public bool IsInvoice { get; set; }
+                /// <summary>
+                /// What the entry prints for besides the record: the payment plan id of an instalment's entry; null otherwise.
+                /// </summary>
+                public int? Arg { get; set; }
             }
 
             /// <summary>
@@ -518,7 +547,8 @@ namespace IXTETOR
                             PrintQty = d.m.PrintQty,
                             PromptForQty = d.m.PromptForQty,
                             PreviewBeforePrint = d.m.PreviewBeforePrint,
-                            PrePrintFormula = d.m.PrePrintFormula
+                            PrePrintFormula = d.m.PrePrintFormula,
+                            IsInvoice = d.r.IsInvoice.GetValueOrDefault()
                         })
                         .OrderBy(p => p.SortOrder)
                         .ToList();
