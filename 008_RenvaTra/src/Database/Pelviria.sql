@@ -294,6 +294,8 @@ CREATE TABLE `PurchaseDetails` (
   `VatRate` DOUBLE NULL,
   `VatId` INT NULL,
   `Received` TINYINT(1) NULL,
+  `Comments` LONGTEXT NULL,
+  `SortOrder` INT NULL,
   PRIMARY KEY (`PurchaseDetailsId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
@@ -1104,6 +1106,10 @@ CREATE TABLE `AssembliesComponents` (
 
 CREATE TABLE `PurchaseDetailDetails` (
   `Id` INT NOT NULL AUTO_INCREMENT,
+  `PurchaseDetailsId` INT NOT NULL,
+  `OrderDetailsId` INT NOT NULL,
+  `QtyRequired` INT NOT NULL,
+  `QtyReceived` INT NOT NULL,
   PRIMARY KEY (`Id`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
