@@ -1,7 +1,8 @@
 // Stand-in for the WCF Data Services 5.x server (Microsoft.Data.Services), written from its callers:
 // DataServiceHost, the host of a DataService<T>. It keeps the WCF host's description, credentials and
 // endpoints, and on Open serves the endpoint's address with HttpListener: HTTPS when the WebHttpBinding asks
-// for transport security, Basic credentials checked by the custom user name validator when it asks for them.
+// for transport security (with the certificate netsh bound to the port), Basic credentials checked by the custom
+// user name validator when it asks for them.
 using System.Collections.Generic;
 using System.IdentityModel.Selectors;
 using System.Net;
@@ -58,8 +59,27 @@ namespace System.Data.Services
                 Listener.Prefixes.Add($"{address.Scheme}://{host}:{address.Port}{path}");
             }
             Listener.AuthenticationSchemes = basic ? AuthenticationSchemes.Basic : AuthenticationSchemes.Anonymous;
+            foreach (var address in addresses)
+                if (address.Scheme == Uri.UriSchemeHttps)
+                    AwaitCertificateBinding(address.Port);
             Listener.Start();
             Task.Run(() => Listen());
+        }
+
+        /// <summary>
+        /// Mono's HttpListener serves HTTPS on a port with the certificate bound to it (<ApplicationData>/.mono/httplistener/
+        /// PORT.cer and PORT.pvk), read once when it starts listening; the binding is made by a netsh process the server
+        /// starts without waiting for it, so the listener waits for it a while, as http.sys takes a binding when it comes.
+        /// </summary>
+        private static void AwaitCertificateBinding(int port)
+        {
+            string folder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), ".mono", "httplistener");
+            for (int waited = 0; waited < 15000; waited += 100)
+            {
+                if (IO.File.Exists(IO.Path.Combine(folder, port + ".cer")) && IO.File.Exists(IO.Path.Combine(folder, port + ".pvk")))
+                    return;
+                Threading.Thread.Sleep(100);
+            }
         }
 
         private void Listen()
