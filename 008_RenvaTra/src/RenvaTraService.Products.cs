@@ -41,7 +41,7 @@ namespace RenvaTra
                 return db.ProductsAllocatedToOrders.Where(a => a.Sku == SKU && a.OrderDetailsId == OrderDetailsId).Sum(a => (int?)a.QtyAllocated) ?? 0;
         }
 
-        /// <summary>The stock not allocated to orders; ExcludeOrderNo (when not 0) leaves that order's allocations out.</summary>
+        /// <summary>The stock not allocated to orders or to lines not yet saved; ExcludeOrderNo (when not 0) leaves that order's allocations out.</summary>
         [WebGet]
         public int Products_FreeStockLevel(int SKU, int ExcludeOrderNo)
         {
@@ -53,7 +53,7 @@ namespace RenvaTra
         {
             int stock = db.Products.Where(p => p.SKU == sku).Select(p => p.StockLevel).FirstOrDefault() ?? 0;
             int allocated = db.ProductsAllocatedToOrders
-                .Where(a => a.Sku == sku && (excludeOrderNo == 0 || a.OrderDetails.OrderNo != excludeOrderNo))
+                .Where(a => a.Sku == sku && (excludeOrderNo == 0 || !db.OrderDetails.Any(od => od.OrderDetailsId == a.OrderDetailsId && od.OrderNo == excludeOrderNo)))
                 .Sum(a => (int?)a.QtyAllocated) ?? 0;
             return stock - allocated;
         }
