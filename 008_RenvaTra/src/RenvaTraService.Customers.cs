@@ -41,7 +41,7 @@ namespace RenvaTra
             {
                 OrderNo = o.OrderNo,
                 Total = o.Details.Sum(od => IXTETOR.Maths.RoundedIncTaxPrice(od.UnitPrice, od.TaxRate, od.Qty ?? 0)),
-                Paid = o.Payments.Sum(p => (p.MoneyIn ?? 0.0m) - (p.MoneyOut ?? 0.0m)),
+                Paid = o.Payments.AsEnumerable().Sum(p => (p.MoneyIn ?? 0.0m) - (p.MoneyOut ?? 0.0m)),
                 DueDate = o.DateInvoiced.Value.AddDays(o.PaymentDays)
             }).ToList();
         }

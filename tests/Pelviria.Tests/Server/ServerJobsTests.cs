@@ -35,6 +35,64 @@ namespace Pelviria.Tests
                 DateAddedToPelviria = DateTime.Now
             });
 
+        private int NewCustomer(string surname, decimal creditLimit) =>
+            X.Customers.Add(new Db.Customer { FirstName = "Ann", Surname = surname, Company = "Co " + Run, Active = true, CreditLimit = creditLimit, DefaultPaymentTerms = 1 });
+
+        /// <summary>An order of the customer with the lines the order line editor writes (quantity, price, tax rate 1).</summary>
+        private int NewOrder(int customerId, params (int sku, int qty, decimal price)[] lines)
+        {
+            int orderNo = X.Orders.Add(1);
+            var ctx = Ctx();
+            var order = X.Orders.Order(orderNo, ctx);
+            order.CustomerId = customerId;
+            X.Orders.Update(order, ctx);
+            var write = new OrderDetailsWriteDto { OrderNo = orderNo };
+            int id = 0;
+            foreach (var l in lines)
+                write.OrderDetails.Add(new OrderDetailsWrite { Id = --id, Sku = l.sku, Qty = l.qty, PriceEach = l.price, TaxRateId = 1, SelectedOrderDetailStatusId = 1 });
+            new X.DAL.OrdersDynamic(new X.classes.Compression.StringCompressor()).UpdateOrderDetails(write);
+            return orderNo;
+        }
+
+        private static int Pay(int orderNo, decimal moneyIn, decimal moneyOut, int paymentType = 1, bool reconciled = false, bool reconciling = false, int? reconciliationId = null) =>
+            new X.DAL.PaymentsDynamic().AddPayment(1, "T" + orderNo, 1, 1, reconciled, paymentType, orderNo, "paid", moneyIn, moneyOut, reconciling, reconciliationId, DateTime.Now);
+
+        [Fact]
+        public void Customers()
+        {
+            int first = NewCustomer("Smith " + Run, 500m);
+            int second = NewCustomer("Jones " + Run, 0m);
+            Assert.Equal(2, X.Customers.VirtualListViewItemsCount(Run, "", ""));
+            Assert.Equal(new[] { first, second }.OrderBy(i => i), X.Customers.VirtualListViewData(0, 10, Run, "", "", 0, 0).Select(c => c.CustomerId).OrderBy(i => i));
+            Assert.Equal(0, X.Customers.VirtualListViewItemsCount("nobody " + Run, "", ""));
+
+            var ctx = Ctx();
+            var customer = X.Customers.Customer(first, ctx);
+            customer.Surname = "Smyth " + Run;
+            X.Customers.Update(customer, ctx);
+            int customerNo = X.Customers.CustomerNo(first);
+            Assert.Equal("Smyth " + Run, X.Customers.Customer(first).Surname);
+
+            int sku = NewProduct("Debt " + Run, 10m, 10);
+            int orderNo = NewOrder(first, (sku, 2, 50m));
+            var order = X.Orders.Order(orderNo, ctx);
+            order.Invoiced = true;
+            order.DateInvoiced = DateTime.Now.AddDays(-90);
+            X.Orders.Update(order, ctx);
+            Pay(orderNo, 20m, 0m);
+            Pay(orderNo, 0m, 35m, 2);
+            Assert.Equal(100m, X.Customers.Debt(customerNo));
+            Assert.Equal(100m, X.Customers.OverdueDebt(customerNo));
+            Assert.Equal(400m, X.Customers.CustomerBalance(customerNo));
+            Assert.Equal(0m, X.Customers.Debt(X.Customers.CustomerNo(second)));
+
+            X.Config.DiscountLoyaltyPointsExpiryDays = 365;
+            X.Discount.LoyaltyPoints.Add(customerNo, 10m);
+            X.Discount.LoyaltyPoints.DeductPoints(customerNo, 4m);
+            Assert.Equal(6m, X.Discount.LoyaltyPoints.AvailableLoyaltyPoints(customerNo));
+            Assert.Equal(0m, X.Discount.LoyaltyPoints.AvailableLoyaltyPoints(-12345));
+        }
+
         [Fact]
         public void Products()
         {
