@@ -13,7 +13,7 @@ namespace RenvaTra
     /// </summary>
     public partial class RenvaTraService
     {
-        /// <summary>One unpaid invoiced order: its lines' total with tax, what was paid against it and when it falls due.</summary>
+        /// <summary>One unpaid invoiced order: its total with tax after its discounts, what was paid against it and when it falls due.</summary>
         public class OwedOrder
         {
             public int OrderNo;
@@ -34,13 +34,12 @@ namespace RenvaTra
                     o.OrderNo,
                     o.DateInvoiced,
                     PaymentDays = (int?)o.PaymentTerm.PaymentDays ?? 0,
-                    Details = o.OrderDetails.Select(od => new { od.UnitPrice, od.TaxRate, od.Qty }),
                     Payments = db.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == SalePaymentType).Select(p => new { p.MoneyIn, p.MoneyOut })
                 }).ToList();
             return orders.Select(o => new OwedOrder
             {
                 OrderNo = o.OrderNo,
-                Total = o.Details.Sum(od => IXTETOR.Maths.RoundedIncTaxPrice(od.UnitPrice, od.TaxRate, od.Qty ?? 0)),
+                Total = OrderTotaliser(db, o.OrderNo).GrossTotal(),
                 Paid = o.Payments.AsEnumerable().Sum(p => (p.MoneyIn ?? 0.0m) - (p.MoneyOut ?? 0.0m)),
                 DueDate = o.DateInvoiced.Value.AddDays(o.PaymentDays)
             }).ToList();

@@ -94,6 +94,58 @@ namespace Pelviria.Tests
         }
 
         [Fact]
+        public void OrdersAndJobs()
+        {
+            var orders = new X.DAL.OrdersDynamic(new X.classes.Compression.StringCompressor());
+            int customer = NewCustomer("Order " + Run, 0m);
+            int widget = NewProduct("OWidget " + Run, 10m, 10), gadget = NewProduct("OGadget " + Run, 5m, 10);
+            int orderNo = NewOrder(customer, (widget, 2, 50m), (gadget, 1, 20m));
+            var ctx = Ctx();
+            var order = X.Orders.Order(orderNo, ctx);
+            order.Comments = "Job " + Run;
+            order.DiscountPercentageGross = 10m;
+            X.Orders.Update(order, ctx);
+
+            // 120 net, 24 tax, 144 gross; 10% off the gross leaves 129.60 with the tax cut in proportion.
+            Assert.Equal(144m, X.Orders.Total(orderNo));
+            Assert.Equal(129.60m, X.Orders.GrossTotalLessDiscounts(orderNo));
+            Assert.Equal(14.40m, X.Orders.Discount(orderNo));
+            Assert.Equal(21.60m, X.Orders.TaxAmounts(orderNo).Sum(t => t.TaxAmount));
+
+            // The widget line: 2 picked, then 1 delivered and 1 returned into stock.
+            var lines = orders.GetOrderDetailsDtoByOrderNo(orderNo);
+            var widgetLine = lines.Single(l => l.Sku == widget);
+            var write = new OrderDetailsWriteDto { OrderNo = orderNo };
+            var line = new OrderDetailsWrite { Id = widgetLine.Id, Sku = widget, Qty = 2, PriceEach = 50m, TaxRateId = 1, SelectedOrderDetailStatusId = 11, ReturnedItemsGoBackIntoStock = true };
+            line.StateQtys.Add(new OrderDetailsStateQtysWrite { TypeId = 7, Qty = 1, QtyDelta = 1 });
+            line.StateQtys.Add(new OrderDetailsStateQtysWrite { TypeId = 9, Qty = 1, QtyDelta = 1 });
+            write.OrderDetails.Add(line);
+            orders.UpdateOrderDetails(write);
+            var states = orders.GetOrderDetailsDtoByOrderNo(orderNo).Single(l => l.Sku == widget).StateQtyCollection;
+            Assert.Equal(1, states.Single(st => st.Id == 7).Qty);
+            Assert.Equal(1, states.Single(st => st.Id == 9).Qty);
+            Assert.Equal(11, X.Products.StockLevel(widget));
+
+            int temporary = orders.GetNextTemporaryOrderDetailsId();
+            Assert.True(temporary < 0 && orders.GetNextTemporaryOrderDetailsId() < temporary);
+
+            Pay(orderNo, 129.60m, 0m);
+            order = X.Orders.Order(orderNo, ctx);
+            order.Invoiced = true;
+            order.DateInvoiced = DateTime.Now;
+            X.Orders.Update(order, ctx);
+            Assert.Equal(0m, X.Customers.Debt(X.Customers.CustomerNo(customer)));
+
+            Assert.Equal(1, X.Orders.VirtualListViewItemsCount("Job " + Run, null, true, null, null));
+            Assert.Equal(orderNo, X.Orders.VirtualListViewData(0, 10, "Job " + Run, null, null, null, null, 0, 0, 1).Single().OrderNo);
+            Assert.Equal(0, X.Orders.VirtualListViewItemsCount("Job " + Run, null, false, null, null));
+
+            int repeat = X.Orders.Copy(orderNo, 1);
+            Assert.NotEqual(orderNo, repeat);
+            Assert.Equal(new[] { gadget, widget }.OrderBy(x => x), orders.GetOrderDetailsDtoByOrderNo(repeat).Select(l => l.Sku).OrderBy(x => x));
+        }
+
+        [Fact]
         public void Products()
         {
             int category = X.Products.Categories.Add("Cat " + Run, 40, 20);
