@@ -146,6 +146,31 @@ namespace Pelviria.Tests
         }
 
         [Fact]
+        public void PointOfSale()
+        {
+            string till = "Till " + Run;
+            int computerId = X.Computers.Add(new Db.Computer { ComputerName = till, IsTill = true, Active = true, TillDestinationAccountId = 2, TillLastCashedUpDate = DateTime.Now.AddHours(-1) });
+            var ctx = Ctx();
+            ctx.AddToTillPaymentAccountRoutings(new Db.TillPaymentAccountRouting { TillComputerId = computerId, PaymentMethodTypeId = 1, DestPaymentAccountId = 2 });
+            ctx.SaveChanges();
+
+            int sku = NewProduct("Pos " + Run, 10m, 4);
+            int orderNo = X.Orders.AddPosOrder(1, -1, false);
+            X.Orders.OrderDetails.Add(sku, orderNo, true, false);
+            X.Orders.OrderDetails.Add(sku, orderNo, true, false);
+            var lines = X.Orders.OrderDetails.List(orderNo);
+            Assert.Equal(2, lines.Sum(l => l.Qty ?? 0));
+            decimal due = X.Orders.GrossTotalLessDiscounts(orderNo);
+            Assert.Equal(48m, due);
+            new X.DAL.PaymentsDynamic().AddPayment(2, "", 1, 1, false, 1, orderNo, "POS", due, 0m, false, null, DateTime.Now);
+
+            Assert.Equal(48m, X.Payments.Accounts.TillTakings(till).Single(t => t.PaymentMethodTypeId == 1).Takings);
+            X.Payments.Accounts.UpdateLastCashedUpDate(till, DateTime.Now.AddSeconds(1));
+            Assert.Equal(0m, X.Payments.Accounts.TillTakings(till).Single(t => t.PaymentMethodTypeId == 1).Takings);
+            Assert.Null(X.Payments.Accounts.TillTakings("no till " + Run));
+        }
+
+        [Fact]
         public void Products()
         {
             int category = X.Products.Categories.Add("Cat " + Run, 40, 20);
