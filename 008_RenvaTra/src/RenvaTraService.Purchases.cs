@@ -281,6 +281,7 @@ namespace RenvaTra
             {
                 var deletedLinks = (write.DeletedPurchaseDetailDetails ?? new List<PurchaseDetailDetailsWrite>()).Select(l => l.OrderDetailsId).ToList();
                 db.PurchaseDetailDetails.RemoveRange(db.PurchaseDetailDetails.Where(l => deletedLinks.Contains(l.OrderDetailsId) && db.PurchaseDetails.Any(d => d.PurchaseDetailsId == l.PurchaseDetailsId && d.PurchaseId == write.PurchaseNo)));
+                db.SaveChanges();
                 foreach (var sent in write.PurchaseDetails)
                 {
                     var line = sent.Id > 0 ? db.PurchaseDetails.FirstOrDefault(d => d.PurchaseDetailsId == sent.Id) : null;

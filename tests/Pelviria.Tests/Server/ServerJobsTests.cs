@@ -171,6 +171,51 @@ namespace Pelviria.Tests
         }
 
         [Fact]
+        public void Purchases()
+        {
+            var purchases = new X.DAL.PurchasesDynamic(new X.classes.Compression.StringCompressor());
+            var orders = new X.DAL.OrdersDynamic(new X.classes.Compression.StringCompressor());
+            var ctx = Ctx();
+            var supplier = new Db.Supplier { Name = "Supplier " + Run };
+            ctx.AddToSuppliers(supplier);
+            ctx.SaveChanges();
+            int forOrder = NewProduct("PBolt " + Run, 10m, 0), forStock = NewProduct("PNut " + Run, 4m, 1);
+            int orderNo = NewOrder(NewCustomer("Purchase " + Run, 0m), (forOrder, 3, 30m));
+            int orderLine = orders.GetOrderDetailsDtoByOrderNo(orderNo).Single().Id;
+            int purchaseNo = X.Purchases.Add(new Db.Purchase { DateCreated = DateTime.Now, PurchaseStatusId = 1, SupplierId = supplier.SupplierId, UserId = 1, Comments = "Buy " + Run });
+
+            var write = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo, StatusId = 1 };
+            write.PurchaseDetails.Add(new PurchaseDetailsWrite
+            {
+                Id = -1, Description = "Bolts", OurSku = forOrder.ToString(), Qty = 3, ReceivedQty = 2, ReceivedQtyDelta = 2, TaxRateId = 1, TaxRate = 20, PriceEach = 10m,
+                Comments = "for the job", SortOrder = 10,
+                PurchaseDetailDetails = new List<PurchaseDetailDetailsWrite> { new PurchaseDetailDetailsWrite { OrderDetailsId = orderLine, QtyToOrder = 3, QtyReceived = 2, QtyReceivedDelta = 2 } }
+            });
+            write.PurchaseDetails.Add(new PurchaseDetailsWrite { Id = -2, Description = "Nuts", OurSku = forStock.ToString(), Qty = 5, ReceivedQty = 5, ReceivedQtyDelta = 5, TaxRateId = 1, TaxRate = 20, PriceEach = 4m, SortOrder = 20 });
+            var saved = purchases.UpdatePurchaseDetails(write);
+            Assert.Equal(new[] { -1, -2 }, saved.Select(x => x.OriginalId));
+
+            var read = purchases.GetPurchaseDetailsDto(purchaseNo);
+            Assert.Equal(new[] { "Bolts", "Nuts" }, read.Select(l => l.Description));
+            Assert.Equal("for the job", read[0].Comments);
+            var link = read[0].OrderDetails.Single();
+            Assert.Equal((orderNo, 3, 2), (link.OrderNo, link.QtyRequired, link.QtyReceived));
+            Assert.Empty(read[1].OrderDetails);
+            Assert.Equal(2, X.Products.StockLevel(forOrder));
+            Assert.Equal(6, X.Products.StockLevel(forStock));
+            Assert.Equal(2, new X.DAL.ProductsDynamic().AllocatedStockLevel(forOrder, orderLine));
+            Assert.Equal(2, orders.GetOrderDetailsDtoByOrderNo(orderNo).Single().StateQtyCollection.Single(st => st.Id == 4).Qty);
+            Assert.Equal(10m, X.Purchases.Tax(purchaseNo));
+            Assert.Equal(1, X.Purchases.VirtualListViewItemsCount("Buy " + Run, null, null, null, null));
+
+            var unlink = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo, StatusId = 1 };
+            unlink.DeletedPurchaseDetailDetails.Add(new PurchaseDetailDetailsWrite { OrderDetailsId = orderLine });
+            purchases.UpdatePurchaseDetails(unlink);
+            Assert.Empty(purchases.GetPurchaseDetailsDto(purchaseNo)[0].OrderDetails);
+            Assert.Empty(purchases.GetPurchaseDetailsDto(-1));
+        }
+
+        [Fact]
         public void Products()
         {
             int category = X.Products.Categories.Add("Cat " + Run, 40, 20);
