@@ -149,9 +149,12 @@ namespace Pelviria.Tests
         public void PointOfSale()
         {
             string till = "Till " + Run;
-            int computerId = X.Computers.Add(new Db.Computer { ComputerName = till, IsTill = true, Active = true, TillDestinationAccountId = 2, TillLastCashedUpDate = DateTime.Now.AddHours(-1) });
             var ctx = Ctx();
-            ctx.AddToTillPaymentAccountRoutings(new Db.TillPaymentAccountRouting { TillComputerId = computerId, PaymentMethodTypeId = 1, DestPaymentAccountId = 2 });
+            var drawer = new Db.PaymentAccount { Description = "Drawer " + Run, Active = true, OpeningBalance = 0m };
+            ctx.AddToPaymentAccounts(drawer);
+            ctx.SaveChanges();
+            int computerId = X.Computers.Add(new Db.Computer { ComputerName = till, IsTill = true, Active = true, TillDestinationAccountId = drawer.PaymentAccountId, TillLastCashedUpDate = DateTime.Now.AddHours(-1) });
+            ctx.AddToTillPaymentAccountRoutings(new Db.TillPaymentAccountRouting { TillComputerId = computerId, PaymentMethodTypeId = 1, DestPaymentAccountId = drawer.PaymentAccountId });
             ctx.SaveChanges();
 
             int sku = NewProduct("Pos " + Run, 10m, 4);
@@ -162,7 +165,7 @@ namespace Pelviria.Tests
             Assert.Equal(2, lines.Sum(l => l.Qty ?? 0));
             decimal due = X.Orders.GrossTotalLessDiscounts(orderNo);
             Assert.Equal(48m, due);
-            new X.DAL.PaymentsDynamic().AddPayment(2, "", 1, 1, false, 1, orderNo, "POS", due, 0m, false, null, DateTime.Now);
+            new X.DAL.PaymentsDynamic().AddPayment(drawer.PaymentAccountId, "", 1, 1, false, 1, orderNo, "POS", due, 0m, false, null, DateTime.Now);
 
             Assert.Equal(48m, X.Payments.Accounts.TillTakings(till).Single(t => t.PaymentMethodTypeId == 1).Takings);
             X.Payments.Accounts.UpdateLastCashedUpDate(till, DateTime.Now.AddSeconds(1));
@@ -182,9 +185,9 @@ namespace Pelviria.Tests
             int forOrder = NewProduct("PBolt " + Run, 10m, 0), forStock = NewProduct("PNut " + Run, 4m, 1);
             int orderNo = NewOrder(NewCustomer("Purchase " + Run, 0m), (forOrder, 3, 30m));
             int orderLine = orders.GetOrderDetailsDtoByOrderNo(orderNo).Single().Id;
-            int purchaseNo = X.Purchases.Add(new Db.Purchase { DateCreated = DateTime.Now, PurchaseStatusId = 1, SupplierId = supplier.SupplierId, UserId = 1, Comments = "Buy " + Run });
+            int purchaseNo = X.Purchases.Add(new Db.Purchase { DateCreated = DateTime.Now, PurchaseStatusId = 2, SupplierId = supplier.SupplierId, UserId = 1, Comments = "Buy " + Run });
 
-            var write = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo, StatusId = 1 };
+            var write = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo, StatusId = 2 };
             write.PurchaseDetails.Add(new PurchaseDetailsWrite
             {
                 Id = -1, Description = "Bolts", OurSku = forOrder.ToString(), Qty = 3, ReceivedQty = 2, ReceivedQtyDelta = 2, TaxRateId = 1, TaxRate = 20, PriceEach = 10m,
@@ -208,11 +211,61 @@ namespace Pelviria.Tests
             Assert.Equal(10m, X.Purchases.Tax(purchaseNo));
             Assert.Equal(1, X.Purchases.VirtualListViewItemsCount("Buy " + Run, null, null, null, null));
 
-            var unlink = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo, StatusId = 1 };
+            var unlink = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo, StatusId = 2 };
             unlink.DeletedPurchaseDetailDetails.Add(new PurchaseDetailDetailsWrite { OrderDetailsId = orderLine });
             purchases.UpdatePurchaseDetails(unlink);
             Assert.Empty(purchases.GetPurchaseDetailsDto(purchaseNo)[0].OrderDetails);
             Assert.Empty(purchases.GetPurchaseDetailsDto(-1));
+        }
+
+        [Fact]
+        public void Finance()
+        {
+            var ctx = Ctx();
+            var account = new Db.PaymentAccount { Description = "Acc " + Run, Active = true, OpeningBalance = 100m };
+            ctx.AddToPaymentAccounts(account);
+            ctx.SaveChanges();
+            int sku = NewProduct("Fin " + Run, 10m, 10);
+            int orderNo = NewOrder(NewCustomer("Finance " + Run, 0m), (sku, 2, 50m));
+            var order = X.Orders.Order(orderNo, ctx);
+            order.Invoiced = true;
+            order.DateInvoiced = new DateTime(2001, 1, 15);
+            X.Orders.Update(order, ctx);
+
+            // Cash book and reconciliation: one payment being reconciled, one of a completed reconciliation.
+            var payments = new X.DAL.PaymentsDynamic();
+            int reconciling = payments.AddPayment(account.PaymentAccountId, "R1", 1, 1, true, 1, orderNo, "part", 60m, 0m, true, 9001, DateTime.Now);
+            int done = payments.AddPayment(account.PaymentAccountId, "R0", 1, 1, true, 3, 0, "fee", 0m, 25m, false, 9000, DateTime.Now);
+            var open = payments.List("", account.Description, "", true, true, null, "", "", DateTime.Today.AddDays(-1), DateTime.Today.AddDays(1));
+            Assert.Equal(reconciling, open.Single().PaymentId);
+            Assert.Equal(10m, open.Single().Tax);
+            Assert.Equal(9001, open.Single().ReconciliationId);
+            Assert.Equal(done, payments.List("", account.Description, "", null, null, 9000, "", "", DateTime.Today.AddDays(-1), DateTime.Today.AddDays(1)).Single().PaymentId);
+            Assert.Empty(payments.List("", "no account " + Run, "", null, null, null, "", "", DateTime.Today.AddDays(-1), DateTime.Today.AddDays(1)));
+
+            Assert.Equal(135m, X.Payments.Accounts.Balance(account.PaymentAccountId));
+            X.Payments.Transfers.Transfer(10m, account.PaymentAccountId, 2, "move " + Run, "TR", DateTime.Now, 1, 1);
+            Assert.Equal(125m, X.Payments.Accounts.Balance(account.PaymentAccountId));
+            Assert.Equal(125m, X.Payments.Accounts.Summary().Single(a => a.PaymentAccountId == account.PaymentAccountId).Balance);
+
+            // A VAT return of January 2001: the order's 20 of VAT, a purchase's 10 reclaimed.
+            int purchaseNo = X.Purchases.Add(new Db.Purchase { DateCreated = new DateTime(2001, 1, 20), DateInvoiced = new DateTime(2001, 1, 20), PurchaseStatusId = 4, UserId = 1, Comments = "Vat " + Run });
+            var write = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo };
+            write.PurchaseDetails.Add(new PurchaseDetailsWrite { Id = -1, Description = "Stock", OurSku = sku.ToString(), Qty = 5, TaxRateId = 1, TaxRate = 20, PriceEach = 10m });
+            new X.DAL.PurchasesDynamic(new X.classes.Compression.StringCompressor()).UpdatePurchaseDetails(write);
+            var vatReturn = new Db.VatReturn { Description = "Jan 2001 " + Run, StartDate = new DateTime(2001, 1, 1), EndDate = new DateTime(2001, 1, 31), IsComplete = false };
+            ctx.AddToVatReturns(vatReturn);
+            ctx.SaveChanges();
+            var tax = new X.DAL.TaxDynamic(new X.classes.Compression.StringCompressor());
+            tax.GenerateVatReturn(vatReturn.VatReturnId);
+            Assert.Equal(2, tax.GetVatReturnData(vatReturn.VatReturnId).Count);
+            tax.CompleteVatReturn(vatReturn.VatReturnId);
+            var generated = Ctx().VatReturns.Where(r => r.VatReturnId == vatReturn.VatReturnId).Single();
+            Assert.Equal((20m, 10m, 10m, true), (generated.VatDueSales, generated.VatReclaimedCurrentPeriod, generated.NetVatDue, generated.IsComplete == true));
+
+            var sales = X.Export.Sales.List(null, new DateTime(2001, 1, 1), new DateTime(2001, 1, 31), X.Export.Sales.DateType.DateInvoiced, false);
+            Assert.Equal("100.00", sales.Single(x => x.OrderNo == orderNo.ToString()).Net);
+            Assert.Contains(X.Export.Purchases.List(null, new DateTime(2001, 1, 1), new DateTime(2001, 1, 31), X.Export.Purchases.DateType.DateInvoiced, false), x => x.PurchaseNo == purchaseNo.ToString());
         }
 
         [Fact]
