@@ -269,6 +269,30 @@ namespace Pelviria.Tests
         }
 
         [Fact]
+        public void Reports()
+        {
+            int sku = NewProduct("Rep " + Run, 10m, 3);
+            int orderNo = NewOrder(NewCustomer("Report " + Run, 0m), (sku, 1, 30m));
+            var ctx = Ctx();
+            var order = X.Orders.Order(orderNo, ctx);
+            order.Invoiced = true;
+            order.DateInvoiced = order.DateOrdered = new DateTime(2002, 2, 2);
+            X.Orders.Update(order, ctx);
+            DateTime start = new DateTime(2002, 2, 1), end = new DateTime(2002, 2, 28);
+
+            foreach (var group in typeof(X.Reports).GetNestedTypes().Where(t => t.GetMethod("XML") != null))
+            {
+                var xml = (string)group.GetMethod("XML").Invoke(null, group.GetMethod("XML").GetParameters()
+                    .Select(p => p.ParameterType == typeof(DateTime) ? (object)(p.Name == "StartDate" ? start : end) : p.ParameterType == typeof(int) ? (object)0 : null).ToArray());
+                Assert.True(System.Xml.Linq.XDocument.Parse(xml).Root.Name == "Report", group.Name);
+            }
+            var sales = System.Xml.Linq.XDocument.Parse(X.Reports.Sales.XML(start, end));
+            Assert.Contains(sales.Descendants(), e => e.Value == orderNo.ToString());
+            Assert.Contains("<html", X.Reports.Sales.HTML(start, end), StringComparison.OrdinalIgnoreCase);
+            Assert.Contains("<html", X.Reports.StockTake.HTML(), StringComparison.OrdinalIgnoreCase);
+        }
+
+        [Fact]
         public void Products()
         {
             int category = X.Products.Categories.Add("Cat " + Run, 40, 20);
