@@ -293,6 +293,30 @@ namespace Pelviria.Tests
         }
 
         [Fact]
+        public void SystemJobs()
+        {
+            int user = X.Users.Add(new Db.User { UserName = "u" + Run, Password = X.Users.MakeHash("pw"), Active = true });
+            Assert.Equal(user, X.Users.Authenticate("u" + Run, X.Users.MakeHash("pw")));
+            Assert.Equal(0, X.Users.Authenticate("u" + Run, X.Users.MakeHash("wrong")));
+
+            X.Users.Permissions.Grant(user, "ALLOW_POS_USER_DO_RETURN");
+            Assert.True(X.Users.Permissions.IsGrantedUnCached(user, "ALLOW_POS_USER_DO_RETURN"));
+            X.Users.Permissions.Revoke(user, "ALLOW_POS_USER_DO_RETURN");
+            Assert.False(X.Users.Permissions.IsGrantedUnCached(user, "ALLOW_POS_USER_DO_RETURN"));
+
+            X.Users.Permissions.DefaultColumnPermissions(user, false);
+            var ctx = Ctx();
+            Assert.Equal(ctx.ListViewColumns.Count(), ctx.ListViewUsersColumns.Where(c => c.UserId == user).Count());
+
+            X.History.SecurityEvent(user, "Signed in " + Run, X.History.HistoryEventType.htSecurity, null);
+            Assert.Contains(X.History.List(), h => h.Description == "Signed in " + Run && h.UserName == "u" + Run);
+
+            Assert.False(string.IsNullOrEmpty(X.VersionControl.GetServerVersion()));
+            Assert.Equal(Server.Guid, X.Connections.DiscoverServerConnectionData(Ctx()).Result.GUID);
+            Assert.Equal(Pelviria.Shared.Feedback.Sources.OnPremTrial, new X.DAL.ConfigDynamic().ServerLicenseStatus());
+        }
+
+        [Fact]
         public void Products()
         {
             int category = X.Products.Categories.Add("Cat " + Run, 40, 20);
