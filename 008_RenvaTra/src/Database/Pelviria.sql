@@ -2087,3 +2087,7 @@ INSERT INTO `TaskScheduleTypesLookups` (`TaskScheduleTypeId`, `ScheduleType`) VA
 (2, 'Weekly'),
 (3, 'Monthly'),
 (4, 'Yearly');
+
+-- The entity sets an eCommerce channel can subscribe to (the channel editor lists them).
+INSERT INTO `EcommerceEntityNames` (`Id`, `EntityName`, `Description`) VALUES
+(1, 'Products', 'Products');

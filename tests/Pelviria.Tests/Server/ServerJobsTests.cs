@@ -3,6 +3,8 @@ using System.Collections.Generic;
 using System.Linq;
 using IXTETOR.Data.Orders;
 using IXTETOR.Data.Purchases;
+using Pelviria.Tests.Ebay;
+using Pelviria.Tests.PaymentSense;
 using Xunit;
 using Db = IXTETOR.db;
 using X = IXTETOR;
@@ -314,6 +316,98 @@ namespace Pelviria.Tests
             Assert.False(string.IsNullOrEmpty(X.VersionControl.GetServerVersion()));
             Assert.Equal(Server.Guid, X.Connections.DiscoverServerConnectionData(Ctx()).Result.GUID);
             Assert.Equal(Pelviria.Shared.Feedback.Sources.OnPremTrial, new X.DAL.ConfigDynamic().ServerLicenseStatus());
+        }
+
+        /// <summary>An SMTP server on 127.0.0.1 that takes every message and keeps what it was sent.</summary>
+        private sealed class SmtpListener : IDisposable
+        {
+            private readonly System.Net.Sockets.TcpListener Listener = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            public readonly System.Collections.Concurrent.ConcurrentQueue<string> Messages = new System.Collections.Concurrent.ConcurrentQueue<string>();
+            public int Port => ((System.Net.IPEndPoint)Listener.LocalEndpoint).Port;
+
+            public SmtpListener()
+            {
+                Listener.Start();
+                System.Threading.Tasks.Task.Run(() =>
+                {
+                    while (true)
+                    {
+                        System.Net.Sockets.TcpClient client;
+                        try { client = Listener.AcceptTcpClient(); } catch (Exception) { return; }
+                        using (client)
+                        using (var stream = client.GetStream())
+                        using (var reader = new System.IO.StreamReader(stream))
+                        using (var writer = new System.IO.StreamWriter(stream) { AutoFlush = true, NewLine = "\r\n" })
+                        {
+                            writer.WriteLine("220 localhost");
+                            string line, data = null;
+                            while ((line = reader.ReadLine()) != null)
+                            {
+                                if (data != null)
+                                {
+                                    if (line == ".") { Messages.Enqueue(data); data = null; writer.WriteLine("250 OK"); }
+                                    else data += line + "\n";
+                                }
+                                else if (line.StartsWith("DATA", StringComparison.OrdinalIgnoreCase)) { data = ""; writer.WriteLine("354 go on"); }
+                                else if (line.StartsWith("QUIT", StringComparison.OrdinalIgnoreCase)) { writer.WriteLine("221 bye"); break; }
+                                else writer.WriteLine("250 OK");
+                            }
+                        }
+                    }
+                });
+            }
+
+            public void Dispose() => Listener.Stop();
+        }
+
+        private static bool Eventually(Func<bool> done)
+        {
+            for (int i = 0; i < 600 && !done(); i++) System.Threading.Thread.Sleep(100);
+            return done();
+        }
+
+        [Fact]
+        public void ServerWorkers()
+        {
+            // A queued email goes out through the SMTP server the settings name.
+            using (var smtp = new SmtpListener())
+            {
+                X.Config.SetConfigValue("SMTP_SERVER_NAME", "127.0.0.1");
+                X.Config.SetConfigValue("SMTP_PORT", smtp.Port.ToString());
+                X.Config.SetConfigValue("EMAIL_SENDER_DATABOT", "databot@example.com");
+                X.Email.Queue("Your job is ready " + Run, "Job " + Run, new List<string> { "ann@example.com" });
+                Assert.True(Eventually(() => smtp.Messages.Any(m => m.Contains("Your job is ready " + Run))));
+                Assert.True(Eventually(() => !Ctx().EmailQueues.ToList().Any(e => e.Subject == "Job " + Run)));
+            }
+
+            // A changed product is queued for the channel and the queue item goes to the channel's endpoint with its key,
+            // from which 026's eBay link revises the listing's stock.
+            var posted = new System.Collections.Concurrent.ConcurrentQueue<string>();
+            using (var endpoint = new FakeTerminalHost((request, body) => { posted.Enqueue(body); return (200, ""); }))
+            {
+                var ctx = Ctx();
+                var queue = new Db.EcommerceQueue { Description = "Shop " + Run, EndpointUri = endpoint.BaseAddress + "api/Ebay", Enabled = true, RetryDelaySeconds = 1, PrivateKey = "key " + Run, HttpUsername = "shop", HttpPassword = "pw" };
+                X.ECommerce.Queues.Add(queue, ctx);
+                X.ECommerce.Queues.SetEntityNames(queue, X.ECommerce.ECommerceEntityNames.List(ctx).Where(e => e.EntityName == "Products").ToList(), ctx);
+                int sku = NewProduct("Listed " + Run, 5m, 3);
+                var productCtx = Ctx();
+                var product = X.Products.Product(sku, productCtx);
+                product.StockLevel = 7;
+                X.Products.Update(product, productCtx);
+
+                Assert.True(Eventually(() => posted.Any(b => b.Contains("\"KeyValue\":\"" + sku + "\""))));
+                var item = Newtonsoft.Json.Linq.JObject.Parse(posted.First(b => b.Contains("\"KeyValue\":\"" + sku + "\"")));
+                Assert.Equal(("Products", "key " + Run), ((string)item["EntityName"], (string)item["PrivateKey"]));
+                X.ECommerce.Queues.Delete(queue.Id);
+
+                using (var ebay = new FakeTradingApi((call, request) => call == "GetItem"
+                           ? FakeTradingApi.Success($"<Item><SKU>{sku}</SKU><SellingStatus><ListingStatus>Active</ListingStatus></SellingStatus></Item>") : FakeTradingApi.Success()))
+                {
+                    new Pelviria.Ebay.Ebay("TOKEN", ebay.Url, ebay.Url).UpdateStockLevel((int)item["KeyValue"], X.Products.StockLevel((int)item["KeyValue"]));
+                    var revise = ebay.Sent("ReviseInventoryStatus").Single().Descendants().First(e => e.Name.LocalName == "InventoryStatus");
+                    Assert.Equal((sku.ToString(), "7"), (revise.Elements().First(e => e.Name.LocalName == "SKU").Value, revise.Elements().First(e => e.Name.LocalName == "Quantity").Value));
+                }
+            }
         }
 
         [Fact]
