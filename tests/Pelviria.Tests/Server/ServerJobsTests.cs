@@ -380,6 +380,22 @@ namespace Pelviria.Tests
                 Assert.True(Eventually(() => !Ctx().EmailQueues.ToList().Any(e => e.Subject == "Job " + Run)));
             }
 
+            // A repeat order task that is due runs: the order is copied.
+            int repeated = NewOrder(NewCustomer("Repeat " + Run, 0m), (NewProduct("Rpt " + Run, 1m, 1), 1, 5m));
+            var orderCtx = Ctx();
+            var original = X.Orders.Order(repeated, orderCtx);
+            original.Comments = "Monthly service " + Run;
+            X.Orders.Update(original, orderCtx);
+            X.Config.SetConfigValue("SYS_SRV_TASK_SCHEDULER_ENABLED", "True");
+            X.Tasks.Add(new Db.PelviriaTask
+            {
+                TaskTypeId = (int)X.Tasks.TaskTypeLookup.RepeatOrders, TaskScheduleTypeId = (int)X.Tasks.TaskScheduleTypeLookup.Daily, Comment = "Repeat " + Run,
+                OurRef = repeated, DateCreation = DateTime.Now, DateStart = DateTime.Now.AddMinutes(-1), DateNext = DateTime.Now.AddMinutes(-1), Expires = "Never", Interval = 1, Active = true
+            }, null, null, null, null);
+            Assert.True(Eventually(() => Ctx().Orders.Where(o => o.Comments == "(Repeat Order) - Monthly service " + Run).ToList().Count == 1));
+            Assert.True(Eventually(() => Ctx().PelviriaTasks.Where(t => t.Comment == "Repeat " + Run).Single().DateNext > DateTime.Now));
+            X.Config.SetConfigValue("SYS_SRV_TASK_SCHEDULER_ENABLED", "False");
+
             // A changed product is queued for the channel and the queue item goes to the channel's endpoint with its key,
             // from which 026's eBay link revises the listing's stock.
             var posted = new System.Collections.Concurrent.ConcurrentQueue<string>();
