@@ -316,6 +316,24 @@ namespace Pelviria.Tests
             Assert.False(string.IsNullOrEmpty(X.VersionControl.GetServerVersion()));
             Assert.Equal(Server.Guid, X.Connections.DiscoverServerConnectionData(Ctx()).Result.GUID);
             Assert.Equal(Pelviria.Shared.Feedback.Sources.OnPremTrial, new X.DAL.ConfigDynamic().ServerLicenseStatus());
+
+            // Cloud discovery: the server, authorised for cloud access, registers itself and its users' cloud addresses with
+            // the discovery service, which lists it to a client signing in with such an address.
+            string registry = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "discovery-" + Run + ".json");
+            global::System.Environment.SetEnvironmentVariable("PELVIRIA_DISCOVERY_FILE", registry);
+            try
+            {
+                X.Users.Add(new Db.User { UserName = "c" + Run, Password = X.Users.MakeHash("pw"), Active = true, PelviriaCloudEmailAddress = "cloud" + Run + "@example.com", AllowPelviriaCloudAccess = true });
+                X.Connections.ConfirmServerRestore(true, true, Ctx());
+                Assert.True(Eventually(() => global::Pelviria.CloudDiscoveryServerProxy.GetServers("cloud" + Run + "@example.com").Any(s => s.GUID == Server.Guid)));
+                Assert.Empty(global::Pelviria.CloudDiscoveryServerProxy.GetServers("nobody" + Run + "@example.com"));
+            }
+            finally
+            {
+                X.Connections.ConfirmServerRestore(true, false, Ctx());
+                global::System.Environment.SetEnvironmentVariable("PELVIRIA_DISCOVERY_FILE", null);
+                System.IO.File.Delete(registry);
+            }
         }
 
         /// <summary>An SMTP server on 127.0.0.1 that takes every message and keeps what it was sent.</summary>
