@@ -472,6 +472,13 @@ namespace Pelviria.Tests
             Assert.Equal(3, products.FreeStockLevel(first));
             Assert.Equal("5", products.GetStockLevel(first));
             Assert.Null(products.GetImageByName("missing " + Run + ".png", 10, 10));
+
+            // Becoming VAT registered puts the products on the default rate.
+            var zeroRated = X.Products.Product(second, ctx);
+            zeroRated.TaxId = 2;
+            X.Products.Update(zeroRated, ctx);
+            X.Products.UpdateDefaultTaxId(1);
+            Assert.Equal(1, X.Products.TaxId(second));
         }
     }
 }
