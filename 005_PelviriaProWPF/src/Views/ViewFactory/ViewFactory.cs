@@ -775,7 +775,7 @@ namespace Pelviria.Pro.WPF.Views.ViewFactory
 			var productSalesReportingVm = new ProductSalesReportViewModel(productVm.Product.SKU, Pelviria.Shared.View.Views.Product, assemblyUser, reportAdapter, this, validator, productSalesReportingListExportActionFactory);
 
 			var purchaseReportAdapter = IoC.Container.Resolve<IReportViewModelDataAdapter<PurchasesReportViewModel>>();
-			var viewPurchasesReportingVm = new PurchasesReportViewModel(productVm.Product.SKU, Pelviria.Shared.View.Views.Product, assemblyUser, purchaseReportAdapter, this, validator, productSalesReportingListExportActionFactory);
+			var viewPurchasesReportingVm = new PurchasesReportViewModel(productVm.Product.SKU, Pelviria.Shared.View.Views.ProductPurchases, assemblyUser, purchaseReportAdapter, this, validator, productSalesReportingListExportActionFactory);
 
 			// All children are registered before ResetHasChangesForAllChildren, so the reset
 			// covers every child that is listed here.
