@@ -45,6 +45,7 @@ namespace Pelviria.Pro.WPF.Views.Products
 
             GetViewModel().Disposing -= ViewModelOnDisposing;
             GetViewModel().Disposing += ViewModelOnDisposing;
+            GetViewModel().UserControlLoadedCommand.Execute(null);
         }
 
         private ProductInfoViewModel GetViewModel()
