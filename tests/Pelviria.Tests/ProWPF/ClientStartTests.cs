@@ -16,6 +16,9 @@ namespace Pelviria.Tests
     /// The client's start without WPF: the signed-in user's permissions after a logout, and the LAN discovery
     /// request the client sends, taken by the server's discovery listener on the loopback address only.
     /// </summary>
+    // The discovery listener logs where the server's paths point, which other server tests set: run alone.
+    [CollectionDefinition(nameof(ClientStartTests), DisableParallelization = true)]
+    [Collection(nameof(ClientStartTests))]
     public class ClientStartTests
     {
         [Fact]
@@ -44,9 +47,9 @@ namespace Pelviria.Tests
             // (and logged) but not answered.
             var server = typeof(RenvaTra.Configuration).Assembly;
             var logPath = server.GetType("RenvaTra.Program").GetField("LogPath");
-            var ownLog = logPath.GetValue(null) == null;
-            if (ownLog)
-                logPath.SetValue(null, Path.Combine(Path.GetTempPath(), "pelviria-client-start-" + Guid.NewGuid().ToString("N")));
+            // a log of its own, so that no earlier run's lines count
+            var serverLog = logPath.GetValue(null);
+            logPath.SetValue(null, Path.Combine(Path.GetTempPath(), "pelviria-client-start-" + Guid.NewGuid().ToString("N")));
             var log = (string) logPath.GetValue(null) + "\\RenvaTra.log";
             var listenerType = server.GetType("Pelviria.Networking.NetworkListener");
             var listener = Activator.CreateInstance(listenerType, 48123);
@@ -64,7 +67,8 @@ namespace Pelviria.Tests
                         catch (IOException) { return false; }
                     }
 
-                    for (var attempt = 0; attempt < 50 && !Taken(); attempt++)
+                    var taken = false;
+                    for (var attempt = 0; attempt < 50 && !(taken = Taken()); attempt++)
                     {
                         // every port of the servers' discovery range, as the client asks it, on the loopback address
                         for (var port = 5432; port < 5532; port++)
@@ -72,19 +76,16 @@ namespace Pelviria.Tests
                         Thread.Sleep(200);
                     }
 
-                    Assert.True(Taken());
+                    Assert.True(taken);
                     Assert.Equal(0, client.Available);
                 }
             }
             finally
             {
                 listenerType.GetMethod("Terminate").Invoke(listener, null);
-                if (ownLog)
-                {
-                    Thread.Sleep(100);
-                    try { Directory.Delete((string) logPath.GetValue(null), true); } catch (IOException) { }
-                    logPath.SetValue(null, null);
-                }
+                Thread.Sleep(100);
+                try { Directory.Delete((string) logPath.GetValue(null), true); } catch (IOException) { }
+                logPath.SetValue(null, serverLog);
             }
         }
     }
