@@ -77,6 +77,31 @@ Public Module Globals
 
     Public gPole As PoleDisplay
 
+    ' The V3 settings the older report, label, price checker and web upload screens read.
+    Public Cfg As New AquilaBusinessLogicV3.Config
+
+    ' The logon the Crystal report screens give their report tables: the database of the V3 settings' connection.
+    Public ReadOnly Property CRYSTAL_DB_SERVER As String
+        Get
+            Return New SqlClient.SqlConnectionStringBuilder(Cfg.PelviriaConnectionString).DataSource
+        End Get
+    End Property
+    Public ReadOnly Property CRYSTAL_DB_LOGIN_NAME As String
+        Get
+            Return New SqlClient.SqlConnectionStringBuilder(Cfg.PelviriaConnectionString).UserID
+        End Get
+    End Property
+    Public ReadOnly Property CRYSTAL_DB_PASSWORD As String
+        Get
+            Return New SqlClient.SqlConnectionStringBuilder(Cfg.PelviriaConnectionString).Password
+        End Get
+    End Property
+    Public ReadOnly Property CRYSTAL_DB_NAME As String
+        Get
+            Return New SqlClient.SqlConnectionStringBuilder(Cfg.PelviriaConnectionString).InitialCatalog
+        End Get
+    End Property
+
     'Security permissions constants
     Public Const PERMISSIONS_MANAGE_USERS_ID As Integer = 2
 

@@ -525,8 +525,8 @@ Public Class frmBulkStatements
         Try
             ' The temp email folder is deleted recursively on close. Failures, such as a file
             ' still in use, are ignored so closing is never blocked.
-            If IO.Directory.Exists(Environment.GetEnvironmentVariable("TEMP") & "\PelviriaTemp\Email") Then
-                IO.Directory.Delete(Environment.GetEnvironmentVariable("TEMP") & "\PelviriaTemp\Email", True)
+            If IO.Directory.Exists(System.Environment.GetEnvironmentVariable("TEMP") & "\PelviriaTemp\Email") Then
+                IO.Directory.Delete(System.Environment.GetEnvironmentVariable("TEMP") & "\PelviriaTemp\Email", True)
             End If
         Catch ex As Exception
         End Try

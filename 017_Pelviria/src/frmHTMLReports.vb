@@ -58,11 +58,11 @@ Public Class frmHTMLReports
                     Me.Text = "Sales Report"
                     _html = Sales.HTML(_StartDate, _EndDate, Nothing)
 
-                Case ReportTypeLookup.ProductCategory
+                Case ReportTypeLookup.SalesByProductCategory
                     Me.Text = "Sales by Product Category Report"
                     _html = SalesByProductCategory.HTML(_StartDate, _EndDate, Nothing)
 
-                Case ReportTypeLookup.Supplier
+                Case ReportTypeLookup.SalesBySupplier
                     Me.Text = "Sales by Supplier Report"
                     _html = SalesBySupplier.HTML(_StartDate, _EndDate, Nothing)
 
@@ -92,7 +92,7 @@ Public Class frmHTMLReports
 
                 ' The Z report reuses the PaymentsReceived generator here and in both export
                 ' methods. Only the window title differs.
-                Case ReportTypeLookup.ZReport
+                Case ReportTypeLookup.EndOfDayZ
                     Me.Text = "End of Day Z Report"
                     _html = PaymentsReceived.HTML(_StartDate, _EndDate, Nothing)
 
@@ -122,7 +122,7 @@ Public Class frmHTMLReports
 
                 Case ReportTypeLookup.ActiveJobsList
                     Me.Text = "Active Jobs List"
-                    _html = ActiveJobsList.HTML(Nothing)
+                    _html = IXTETOR.Reports.ActiveJobsList.HTML(Nothing)
 
                 Case ReportTypeLookup.ProductsNeededForStock
                     Me.Text = "Products Needed for Stock"
@@ -285,7 +285,7 @@ Public Class frmHTMLReports
                     End Select
 
 
-                Case IXTETOR.Reports.ReportTypeLookup.ProductCategory
+                Case IXTETOR.Reports.ReportTypeLookup.SalesByProductCategory
                     Select Case FileFormat
                         Case IXTETOR.Reports.StringFormats.HTML
                             StringResult = IXTETOR.Reports.SalesByProductCategory.HTML(_StartDate, _EndDate, Nothing)
@@ -295,7 +295,7 @@ Public Class frmHTMLReports
                     End Select
 
 
-                Case IXTETOR.Reports.ReportTypeLookup.Supplier
+                Case IXTETOR.Reports.ReportTypeLookup.SalesBySupplier
                     Select Case FileFormat
                         Case IXTETOR.Reports.StringFormats.HTML
                             StringResult = IXTETOR.Reports.SalesBySupplier.HTML(_StartDate, _EndDate, Nothing)
@@ -345,7 +345,7 @@ Public Class frmHTMLReports
                     End Select
 
 
-                Case IXTETOR.Reports.ReportTypeLookup.ZReport
+                Case IXTETOR.Reports.ReportTypeLookup.EndOfDayZ
                     Select Case FileFormat
                         Case IXTETOR.Reports.StringFormats.HTML
                             StringResult = IXTETOR.Reports.PaymentsReceived.HTML(_StartDate, _EndDate, Nothing)
@@ -502,7 +502,7 @@ Public Class frmHTMLReports
                     End Select
 
 
-                Case IXTETOR.Reports.ReportTypeLookup.ProductCategory
+                Case IXTETOR.Reports.ReportTypeLookup.SalesByProductCategory
                     Select Case FileFormat
                         Case IXTETOR.Reports.ByteArrayFormats.PDF
                             ByteResult = IXTETOR.Reports.SalesByProductCategory.PDF(_StartDate, _EndDate, Nothing)
@@ -510,7 +510,7 @@ Public Class frmHTMLReports
                     End Select
 
 
-                Case IXTETOR.Reports.ReportTypeLookup.Supplier
+                Case IXTETOR.Reports.ReportTypeLookup.SalesBySupplier
                     Select Case FileFormat
                         Case IXTETOR.Reports.ByteArrayFormats.PDF
                             ByteResult = IXTETOR.Reports.SalesBySupplier.PDF(_StartDate, _EndDate, Nothing)
@@ -550,7 +550,7 @@ Public Class frmHTMLReports
                     End Select
 
 
-                Case IXTETOR.Reports.ReportTypeLookup.ZReport
+                Case IXTETOR.Reports.ReportTypeLookup.EndOfDayZ
                     Select Case FileFormat
                         Case IXTETOR.Reports.ByteArrayFormats.PDF
                             ByteResult = IXTETOR.Reports.PaymentsReceived.PDF(_StartDate, _EndDate, Nothing)

@@ -88,7 +88,7 @@ Partial Public Class frmQuoteReport
         If IO.File.Exists(Cfg.ReportsHeaderImagePath) Then
             dv.Value = Cfg.ReportsHeaderImagePath
         Else
-            dv.Value = Environment.CurrentDirectory & "\images\PelviriaReportHeader.jpg"
+            dv.Value = System.Environment.CurrentDirectory & "\images\PelviriaReportHeader.jpg"
         End If
         pfd = pfds("@HeaderImagePath")
         pvs = pfd.CurrentValues
@@ -101,7 +101,7 @@ Partial Public Class frmQuoteReport
         If IO.File.Exists(Cfg.ReportsFooterImagePath) Then
             dv.Value = Cfg.ReportsFooterImagePath
         Else
-            dv.Value = Environment.CurrentDirectory & "\images\PelviriaReportFooter.jpg"
+            dv.Value = System.Environment.CurrentDirectory & "\images\PelviriaReportFooter.jpg"
         End If
         pfd = pfds("@FooterImagePath")
         pvs = pfd.CurrentValues

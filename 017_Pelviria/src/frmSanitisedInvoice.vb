@@ -67,7 +67,7 @@ Public Class frmSanitisedInvoice
         If IO.File.Exists(Globals.Cfg.ReportsHeaderImagePath) Then
             parval.Value = Globals.Cfg.ReportsHeaderImagePath
         Else
-            parval.Value = Environment.CurrentDirectory & "\images\PelviriaReportHeader.jpg"
+            parval.Value = System.Environment.CurrentDirectory & "\images\PelviriaReportHeader.jpg"
         End If
         parfld = parflds.Item("@HeaderImagePath")
         values = parfld.CurrentValues
@@ -84,7 +84,7 @@ Public Class frmSanitisedInvoice
         If IO.File.Exists(Globals.Cfg.ReportsFooterImagePath) Then
             parval.Value = Globals.Cfg.ReportsFooterImagePath
         Else
-            parval.Value = Environment.CurrentDirectory & "\images\PelviriaReportFooter.jpg"
+            parval.Value = System.Environment.CurrentDirectory & "\images\PelviriaReportFooter.jpg"
         End If
         parfld = parflds.Item("@FooterImagePath")
         values = parfld.CurrentValues
