@@ -9,7 +9,7 @@ Partial Class frmManufacturerEdit
         MyBase.Dispose(disposing)
     End Sub
 
-    Friend WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
+    Public WithEvents PelviriaHelpButton1 As AquilaControls.PelviriaHelpButton
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer

@@ -239,7 +239,7 @@ Public Class frmBulkStatements
                             ' The literal "ReportId" and "PrintQty" must match the
                             ' ReportsPrintMenu property names, since the row came from ToDataTable
                             ' of that type.
-                            Dim r As New frmPelviriaReportForm(CustomerIds, Report("ReportId"), Report("PrintQty"), False, False, Nothing, _DocumentForm)
+                            Dim r As New frmPelviriaReportForm(CustomerIds, Report("ReportId"), Nothing, Report("PrintQty"), False, False, Nothing, _DocumentForm)
                             r.SaveReportToPDFForBulkInvoicer()
                         End If
                     End If
@@ -279,7 +279,7 @@ Public Class frmBulkStatements
                             ' ReportTypeId.Value throws when the report has no type. The per-row
                             ' Catch then logs it against this customer.
                             Dim ReportType As Integer = IXTETOR.Paperwork.Report(Report("ReportId"), Nothing).ReportTypeId.Value
-                            With New frmPelviriaReportForm(CustomerIds, Report("ReportId"), Report("PrintQty"), False, False, Nothing, _DocumentForm)
+                            With New frmPelviriaReportForm(CustomerIds, Report("ReportId"), Nothing, Report("PrintQty"), False, False, Nothing, _DocumentForm)
                                 .ReportType = ReportType
                                 .AttachReportViaOutlookForBulkInvoicer(OrderNo)
                             End With
@@ -313,7 +313,7 @@ Public Class frmBulkStatements
                                 Dim ReportType As Integer = IXTETOR.Paperwork.Report(Report(PropName(Function() _ReportPrintMenu.ReportId)), Nothing).ReportTypeId.Value
                                 Dim SrIds As New List(Of Integer)
                                 SrIds.Add(IXTETOR.Customers.ActiveId(OrderNo, Nothing))
-                                With New frmPelviriaReportForm(SrIds, Report(PropName(Function() _ReportPrintMenu.ReportId)), Report(PropName(Function() _ReportPrintMenu.PrintQty)), False, False, _InvoicePrinter, Nothing)
+                                With New frmPelviriaReportForm(SrIds, Report(PropName(Function() _ReportPrintMenu.ReportId)), Nothing, Report(PropName(Function() _ReportPrintMenu.PrintQty)), False, False, _InvoicePrinter, Nothing)
                                     .ReportType = ReportType
                                     ' Show is non-modal, so the loop opens one report form per
                                     ' customer without waiting for any of them.

@@ -170,7 +170,7 @@ Public Class frmCashbook
     ''' while _Initialised is False.
     ''' </summary>
     Private Sub InitialisePaymentAccounts()
-        PaymentAccounts = Accounts.List(True, Nothing)
+        PaymentAccounts = IXTETOR.Payments.Accounts.List(True, Nothing)
         'add blank row
         Dim oBlank As New db.PaymentAccount
         oBlank.Active = True
@@ -873,7 +873,7 @@ Public Class frmCashbook
                     Try
                         Me.Cursor = Cursors.WaitCursor
 
-                        Dim oForm As New frmOrder
+                        Dim oForm As New OrderForm
                         oForm.OrderNo = DataGridView1.Rows(RowIndex).Cells("OurRef").Value
                         oForm.FormCreateReason = FormCreateReasons.fcrEdit
                         oForm.MdiParent = Me.ParentForm
@@ -903,7 +903,7 @@ Public Class frmCashbook
                     Try
                         Me.Cursor = Cursors.WaitCursor
 
-                        Dim oForm As New frmPurchase
+                        Dim oForm As New PurchaseForm
                         oForm.PurchaseNo = DataGridView1.Rows(RowIndex).Cells("OurRef").Value
                         oForm.reason = FormCreateReasons.fcrEdit
                         oForm.MdiParent = Me.ParentForm
@@ -1281,7 +1281,7 @@ Public Class frmCashbook
                 If RowToBeDeleted <> -1 Then
                     Dim r As DataGridViewRow = DataGridView1.Rows(RowToBeDeleted)
 
-                    If r.Cells("PaymentTypeId").Value = IXTETOR.Payments.PaymentType.Invoice Then
+                    If r.Cells("PaymentTypeId").Value = IXTETOR.Payments.PaymentType.Sale Then
                         'an order
                         Dim MoneyIn As Decimal = 0
                         Dim MoneyOut As Decimal = 0
@@ -1298,7 +1298,7 @@ Public Class frmCashbook
                         Dim Points_Off_WithDraw As Decimal = IXTETOR.Config.DiscountLoyaltyPointsPerPoundValue
                         Dim TotalPayment As Decimal = (MoneyIn + MoneyOut) * Points_Off_WithDraw
 
-                        IXTETOR.Discount.LoyaltyPoints.Spend(CustNo, TotalPayment, Nothing)
+                        IXTETOR.Discount.LoyaltyPoints.DeductPoints(CustNo, TotalPayment, Nothing)
 
                     End If
 

@@ -3,6 +3,7 @@ Imports IXTETOR.Users
 Imports IXTETOR.Users.Permissions
 Imports IXTETOR.db
 Imports IXTETOR.Config
+Imports Pelviria.CloudDiscoveryServerProxy
 
 ''' <summary>
 ''' Add/edit dialog for one login. Set FormCreateReason, and UserId when editing, before the form
@@ -264,7 +265,7 @@ Public Class frmUserDetails
                     UpdateUsersPermissions()
 
                     ' Log the user creation...
-                    Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "User (" & txtUsername.Text.TrimStart.TrimEnd & ") Added")
+                    Global.IXTETOR.History.SecurityEvent(gCurrentUser.PelviriaUserId, "User (" & txtUsername.Text.TrimStart.TrimEnd & ") Added", Global.IXTETOR.History.HistoryEventType.htSecurity, Nothing)
 
                     ' Populate the users default column permissions...
                     DefaultColumnPermissions(UserId, True)

@@ -50,7 +50,7 @@ Public Class frmVATOptions
 
         TaxRates = IXTETOR.Tax.List(Nothing)
 
-        dtTaxRates = TaxRates.ToDataTable(Of IXTETOR.db.TaxRate)()
+        dtTaxRates = ToDataTable(Of IXTETOR.db.TaxRate)(TaxRates)
 
         DataGridView1.AutoGenerateColumns = False
         DataGridView1.DataSource = dtTaxRates
