@@ -1,6 +1,15 @@
+Imports Unity
+
 Public Class frmKB
     Private _TitleSearch As String = ""
     Private ctx As IXTETOR.db.PelviriaEntities
+
+    ' The article and category editors (Pelviria.WinForms), made where the program makes them; each saves its own changes.
+    Private ReadOnly Property KBEditors As Pro.WPF.Views.ViewFactory.IViewFactory
+        Get
+            Return Pro.WPF.IoC.Container.Resolve(Of Pro.WPF.Views.ViewFactory.IViewFactory)()
+        End Get
+    End Property
 
     Private Sub frmKB_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         Try
@@ -192,21 +201,9 @@ Public Class frmKB
             Exit Sub
         End If
         Try
-            Dim ctx As IXTETOR.db.PelviriaEntities = IXTETOR.RenvaTraConnector.ContextWithTracking(Nothing)
-            Dim Article = IXTETOR.Knowledgebase.Articles.Article(CInt(TreeView1.SelectedNode.Tag), ctx)
-            Dim frmEdit As New frmKBEdit
-            frmEdit.Reason = frmKBEdit.Reasons.rsnEdit
-            frmEdit.Content = Article.Content
-            frmEdit.Keywords = Article.Keywords
-            frmEdit.Title = Article.Title
-            frmEdit.CategoryId = CType(TreeView1.SelectedNode.Parent.Tag, Integer)
+            Dim frmEdit As frmKBEdit = KBEditors.CreateKnowledgebaseArticleEditView(CInt(TreeView1.SelectedNode.Tag), CType(TreeView1.SelectedNode.Parent.Tag, Integer))
             If frmEdit.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Article.CategoryId = frmEdit.CategoryId
-                Article.Content = frmEdit.Content
-                Article.DateLastModified = Now
-                Article.Keywords = frmEdit.Keywords
-                Article.Title = frmEdit.Title
-                IXTETOR.Knowledgebase.Articles.Update(Article, ctx)
+                Dim Article = frmEdit.Article
                 TreeView1.SelectedNode.Text = Article.Title
                 ShowArticle(Article.ArticleId)
                 BuildTreeView()
@@ -236,29 +233,15 @@ Public Class frmKB
 
     Private Sub AddArticle()
         Try
-            Dim frmEdit As New frmKBEdit
-            frmEdit.Reason = frmKBEdit.Reasons.rsnNew
+            Dim CategoryId As Integer
             If TreeView1.SelectedNode.ImageIndex = 0 Then
-                frmEdit.CategoryId = CType(TreeView1.SelectedNode.Name, Integer)
-                frmEdit.Category = TreeView1.SelectedNode.Text
-                frmEdit.cbCategory.SelectedValue = TreeView1.SelectedNode.Name
+                CategoryId = CType(TreeView1.SelectedNode.Name, Integer)
             ElseIf TreeView1.SelectedNode.ImageIndex = 1 Then
-                frmEdit.CategoryId = CType(TreeView1.SelectedNode.Parent.Name, Integer)
-                frmEdit.Category = TreeView1.SelectedNode.Parent.Text
-                frmEdit.cbCategory.SelectedValue = TreeView1.SelectedNode.Parent.Name
+                CategoryId = CType(TreeView1.SelectedNode.Parent.Name, Integer)
             End If
+            Dim frmEdit As frmKBEdit = KBEditors.CreateKnowledgebaseArticleEditView(0, CategoryId)
             If frmEdit.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim NewArticle As New IXTETOR.db.KnowledgebaseArticle With {
-                    .CategoryId = frmEdit.CategoryId,
-                    .Content = frmEdit.Content,
-                    .Private = True,
-                    .DateCreated = Now,
-                    .CreatedBy = My.User.Name,
-                    .Keywords = frmEdit.Keywords,
-                    .Title = frmEdit.Title
-                    }
-                IXTETOR.Knowledgebase.Articles.Add(NewArticle, Nothing)
-                Dim Id As Integer = NewArticle.ArticleId
+                Dim Id As Integer = frmEdit.Article.ArticleId
                 ShowArticle(Id)
                 ResetSearch()
                 BuildTreeView()
@@ -323,8 +306,7 @@ Public Class frmKB
     End Sub
 
     Private Sub AddCategory()
-        Dim frmCat As New frmKBAddCategory
-        frmCat.Reason = frmKBAddCategory.Reasons.rsnNew
+        Dim frmCat As frmKBAddCategory = KBEditors.CreateKnowledgebaseCategoryEditView(0)
         If frmCat.ShowDialog = Windows.Forms.DialogResult.OK Then
             BuildTreeView()
         End If
@@ -351,10 +333,7 @@ Public Class frmKB
     End Sub
 
     Private Sub EditCategory()
-        Dim frmCat As New frmKBAddCategory
-        frmCat.Reason = frmKBAddCategory.Reasons.rsnEdit
-        frmCat.Category = TreeView1.SelectedNode.Text
-        frmCat.CategoryId = CType(TreeView1.SelectedNode.Name, Integer)
+        Dim frmCat As frmKBAddCategory = KBEditors.CreateKnowledgebaseCategoryEditView(CType(TreeView1.SelectedNode.Name, Integer))
         If frmCat.ShowDialog = Windows.Forms.DialogResult.OK Then
             BuildTreeView()
         End If
