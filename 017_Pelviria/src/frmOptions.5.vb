@@ -1,6 +1,7 @@
 Imports IXTETOR
 Imports IXTETOR.Common
 Imports IXTETOR.db
+Imports Config = IXTETOR.Config
 Imports Pelviria.My.Resources
 Imports Pelviria.PaymentSense
 Imports Pelviria.PaymentSense.Common

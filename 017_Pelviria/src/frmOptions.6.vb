@@ -1,6 +1,7 @@
 Imports System.Data.Entity.Core
 Imports IXTETOR
 Imports IXTETOR.db
+Imports Config = IXTETOR.Config
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 
 Partial Public Class frmOptions

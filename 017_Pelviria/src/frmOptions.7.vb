@@ -245,7 +245,7 @@ Partial Public Class frmOptions
                 Dim newPaymentTermsData As DataTable = dtPaymentTerms.GetChanges()
                 ' Wait rethrows a failed save wrapped in an AggregateException, which the Catch
                 ' below handles.
-                System.Threading.Tasks.Task.Run(Sub() IXTETOR.Payments.Terms.SavePaymentTerms(newPaymentTermsData)).Wait()
+                System.Threading.Tasks.Task.Run(Sub() IXTETOR.Payments.Terms.Update(newPaymentTermsData)).Wait()
                 ' This runs only after the save returned. If the save throws, the changes stay
                 ' pending in dtPaymentTerms and are sent again on the next commit.
                 dtPaymentTerms.AcceptChanges()
