@@ -1950,8 +1950,8 @@ INSERT INTO `CreditControlActions` (`Id`, `Description`) VALUES
 -- Paperwork report types (IXTETOR.Paperwork.ReportTypes).
 INSERT INTO `ReportTypes` (`ReportTypeId`, `ReportTypeDescription`) VALUES
 (1, 'Customer'),
-(2, 'Order'),
-(3, 'Product'),
+(2, 'Product'),
+(3, 'Order'),
 (4, 'Purchase'),
 (5, 'Section'),
 (6, 'General');
@@ -2019,9 +2019,11 @@ INSERT INTO `ListViews` (`ListViewId`, `Description`) VALUES
 (20, 'Product Related Documents Sales Report List View'),
 (21, 'Customer Purchases Report List View'),
 (22, 'Salesperson Purchases Report List View'),
-(23, 'Product Related Documents Purchases Report List View');
+(23, 'Product Related Documents Purchases Report List View'),
+(24, 'Customers Form Order History List View');
 
 -- The list columns the code reads by id (38 the order lines' serial number, ListViewUserColumnIds).
+-- 80-85: the customer screen's order history (CustomersMainForm reads them by text).
 INSERT INTO `ListViewColumns` (`ListViewColumnId`, `ListViewId`, `Name`, `Text`, `TextAlignId`, `DataTypeId`) VALUES
 (38, 2, 'colSerialNumber', 'Serial No', 1, 2),
 (53, 3, 'colNet', 'Net', 2, 4),
@@ -2031,7 +2033,13 @@ INSERT INTO `ListViewColumns` (`ListViewColumnId`, `ListViewId`, `Name`, `Text`,
 (76, 4, 'colDatesExpected', 'Expected', 1, 3),
 (77, 4, 'colNet', 'Net', 2, 4),
 (78, 4, 'colTax', 'Tax', 2, 4),
-(79, 4, 'colGross', 'Gross', 2, 4);
+(79, 4, 'colGross', 'Gross', 2, 4),
+(80, 24, 'colStatus', 'Status', 1, 2),
+(81, 24, 'colInvoiced', 'Invoiced', 1, 5),
+(82, 24, 'colPaid', 'Paid', 1, 5),
+(83, 24, 'colNet', 'Net', 2, 4),
+(84, 24, 'colVat', 'Vat', 2, 4),
+(85, 24, 'colGross', 'Gross', 2, 4);
 
 -- Column aggregation methods (Pelviria.Shared.ListViews.AggregationMethods).
 INSERT INTO `ColumnAggregationMethods` (`AggregationMethodId`, `Description`) VALUES
