@@ -147,7 +147,7 @@ Partial Public Class frmPurchase
         Try
 
 
-            PaymentsReceived = IXTETOR.Payments.PaymentsReceivedList(_PurchaseNo, IXTETOR.Payments.PaymentType.PurchasePayment, Nothing)
+            PaymentsReceived = IXTETOR.Payments.PaymentsReceivedList(_PurchaseNo, IXTETOR.Payments.PaymentType.Purchase, Nothing)
 
             ' This instance only supplies property names to PropName. It is never shown.
             Dim listViewModel As New IXTETOR.Payments.PaymentsReceivedListView

@@ -221,7 +221,7 @@ Partial Public Class frmPurchase
 
     Private Sub HandleChangesAffectingPayments()
         Try
-            Dim PaymentCount As Integer = IXTETOR.Payments.Count(_PurchaseNo, EnumTransactionType.Purchase)
+            Dim PaymentCount As Integer = IXTETOR.Payments.Count(_PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
             If PaymentCount = 0 Then Exit Sub
 
             ' Builds the singular or plural phrase, for example "There are 3 payments in the
@@ -234,7 +234,7 @@ Partial Public Class frmPurchase
                 'Prompt & Delete payments if necessary
                 If MessageBox.Show("You have unmarked this purchase as paid." & vbCrLf & vbCrLf & _
                                    "There" & InvoiceString & "in the cashbook related to this purchase. Would you like to delete the payments for this purchase from the cashbook?", "Delete Payments?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-                    IXTETOR.Payments.Delete(_PurchaseNo, EnumTransactionType.Purchase)
+                    IXTETOR.Payments.Delete(_PurchaseNo, Global.IXTETOR.Payments.PaymentType.Purchase)
                     ' The finance window is reloaded only if it is open, so it does not keep
                     ' listing deleted payments.
                     If Globals.FinanceForm Is Nothing = False AndAlso Globals.FinanceForm.IsDisposed = False Then

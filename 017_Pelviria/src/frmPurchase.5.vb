@@ -1,4 +1,4 @@
-Imports IXTETOR = PelviriaDataAccess
+Imports IXTETOR
 
 Partial Public Class frmPurchase
     Inherits System.Windows.Forms.Form

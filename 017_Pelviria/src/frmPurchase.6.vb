@@ -501,13 +501,13 @@ Partial Public Class frmPurchase
 
     Private Sub dgvPayments_KeyUp(sender As Object, e As KeyEventArgs) Handles dgvPayments.KeyUp
 
-        If e.KeyCode = Keys.Delete Then
+        If e.KeyCode = Windows.Forms.Keys.Delete Then
             If Me.dgvPayments.SelectedRows.Count > 0 Then
                 ' Any answer other than No deletes. Only the first selected row is removed,
                 ' straight from the database rather than on form save, and the list is then
                 ' reloaded.
                 If MessageBox.Show("Are you sure you want to delete the selected transaction?", "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.No Then
-                    Payments.Delete(CInt(Me.dgvPayments.SelectedRows(0).Cells("PaymentId").Value), Nothing)
+                    Payments.Delete(CInt(Me.dgvPayments.SelectedRows(0).Cells("PaymentId").Value))
                     Me.PopulatePaymentHistory()
                 End If
             End If
@@ -611,7 +611,7 @@ Partial Public Class frmPurchase
 
             selectedSku = CStr(Me.DataGrid1.Rows(Me.DataGrid1.SelectedCells(0).RowIndex).Cells("OurSku").Value)
 
-            ProductEditResults = frmStock.ShowProductEditForm(CInt(selectedSku), _
+            frmStock.ShowProductEditForm(CInt(selectedSku), _
                                                               Globals.FormCreateReasons.fcrEdit, _
                                                               False, _
                                                               0, _
@@ -619,6 +619,8 @@ Partial Public Class frmPurchase
                                                               Me, _
                                                               True, _
                                                               bReceived)
+            ' The editor saves the product itself; the row rereads it, cost price included.
+            ProductEditResults = New frmStock.ProductEditFormResults With {.PriceChanged = True}
 
             If Not ProductEditResults Is Nothing Then
                 UpdateProductRow(CInt(selectedSku), CType(Me.DataGrid1.Rows(Me.DataGrid1.SelectedCells(0).RowIndex).DataBoundItem, DataRowView), ProductEditResults)
@@ -706,7 +708,7 @@ Partial Public Class frmPurchase
     End Sub
 
     Private Sub PopulatePrintMenu()
-        PopulateMenu(Me.tsddbPrint, "PurchaseDetails.Print", AddressOf OnPrintMenuItemClick)
+        PopulateMenu(Me.tsddbPrint, "PurchaseDetails.Print", AddressOf OnPrintMenuItemClick, Nothing)
     End Sub
 
 End Class

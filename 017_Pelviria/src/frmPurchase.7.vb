@@ -46,7 +46,7 @@ Partial Public Class frmPurchase
             Select Case reportType
                 Case IXTETOR.Paperwork.ReportTypes.PurchaseOrderReport
                     purchaseIdList.Add(PurchaseNo)
-                Case IXTETOR.Paperwork.ReportTypes.PurchaseInvoiceReport
+                Case IXTETOR.Paperwork.ReportTypes.Purchase
                     ' The invoice report gets the supplier id in the same list that the order
                     ' report uses for the purchase number.
                     purchaseIdList.Add(Supplier.SupplierId)
@@ -55,7 +55,7 @@ Partial Public Class frmPurchase
                     Throw New Exception("OnPrintMenuItemClick() has not been coded to work with report type " & drRowView(PropName(Of Integer)(Function() ReportMenuPrint.ReportTypeId)) & ".")
             End Select
 
-            Pelviria.ReportMenuHandler.HandlePrintRequest(drRowView, purchaseIdList, DocumentForm)
+            Pelviria.ReportMenuHandler.HandlePrintRequest(drRowView, purchaseIdList, drRowView("ReportId"), Nothing, DocumentForm)
 
         Catch ex As Exception
 

@@ -12,7 +12,6 @@ Partial Public Class frmPurchase
 #End Region
 
 #Region "Delegates"
-    Private Delegate Sub TabInitialiser()
 
 #End Region
 
@@ -80,12 +79,44 @@ Partial Public Class frmPurchase
             ' A fresh tracking context is created before the tasks start so both cache into it.
             PurchaseContext = IXTETOR.RenvaTraConnector.ContextWithTracking()
             lTasks.Add(Task.Run(AddressOf CachePurchaseDetails))
-            lTasks.Add(Task.Run(AddressOf CacheproductAttributeTypes))
         End If
 
         Await Task.WhenAll(lTasks)
 
     End Function
+
+    ''' <summary>
+    ''' The lines of the purchase being edited, read through the tracking context.
+    ''' </summary>
+    Private Sub CachePurchaseDetails()
+        dtPurchaseDetails = IXTETOR.Purchases.PurchaseDetails.ListDataTable(_PurchaseNo, PurchaseContext)
+    End Sub
+
+    ''' <summary>
+    ''' The settings the totals and the pay button read, and, when editing, the purchase itself
+    ''' through the tracking context the save updates it in.
+    ''' </summary>
+    Private Sub CachePurchase()
+        AccountsEnabled = IXTETOR.Config.Finance.AccountsEnabled
+        CurrencyString = IXTETOR.Config.Finance.RegionCurrencySymbol
+        If _Reason = FormCreateReasons.fcrEdit Then Purchase = IXTETOR.Purchases.Purchase(_PurchaseNo, PurchaseContext)
+    End Sub
+
+    Private Sub CacheAllPurchaseStatuses()
+        PurchaseStatuses = IXTETOR.Purchases.Statuses.List(Nothing)
+    End Sub
+
+    Private Sub CacheAllPurchaseTypes()
+        PurchaseTypes = IXTETOR.Purchases.Types.List(Nothing)
+    End Sub
+
+    Private Sub CacheAllPaymentTerms()
+        PaymentTerms = IXTETOR.Payments.Terms.List(Nothing)
+    End Sub
+
+    Private Sub CacheAllTaxes()
+        TaxRates = IXTETOR.Tax.List(Nothing)
+    End Sub
 
     Private Async Sub frmPurchase_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
 
@@ -101,11 +132,10 @@ Partial Public Class frmPurchase
             Dim lCachePaymentTermsTask = Task.Run(AddressOf CacheAllPaymentTerms)
             Dim lCacheTaxTask = Task.Run(AddressOf CacheAllTaxes)
             Dim lCachePurchaseTask = Task.Run(AddressOf CachePurchase)
-            Dim lCacheProductAttributesTask = Task.Run(AddressOf CacheproductAttributeTypes)
 
             InitaliseScreenScaling()
 
-            Await Task.WhenAll(lCachePurchaseTask, lCacheProductAttributesTask)
+            Await Task.WhenAll(lCachePurchaseTask)
 
             InitaliseAccounts()
 
