@@ -34,7 +34,7 @@ Partial Public Class frmOrder
                 'Quote -> Order
                 'Prompt to see whether they want us to allocate stock across the order where possible
                 If MessageBox.Show("You have changed this order from a quote to an active status." _
-                    & Environment.NewLine & Environment.NewLine & "Would you like to allocate available stock to this order now?",
+                    & System.Environment.NewLine & System.Environment.NewLine & "Would you like to allocate available stock to this order now?",
                     "Allocate Stock",
                     MessageBoxButtons.YesNo,
                     MessageBoxIcon.Question) = DialogResult.No Then
@@ -47,7 +47,7 @@ Partial Public Class frmOrder
                 'Paused Order -> Order
                 'Prompt to see whether they want us to allocate stock across the order where possible
                 If MessageBox.Show("You have changed this order from an inactive order status to an active status." _
-                    & Environment.NewLine & Environment.NewLine & "Would you like to allocate available stock to this order now?",
+                    & System.Environment.NewLine & System.Environment.NewLine & "Would you like to allocate available stock to this order now?",
                     "Allocate Stock",
                     MessageBoxButtons.YesNo,
                     MessageBoxIcon.Question) = DialogResult.No Then
@@ -59,7 +59,7 @@ Partial Public Class frmOrder
                 'Order -> Quote
                 'Prompt to see whether they want us to deallocate stock across the order where possible
                 If MessageBox.Show("You have changed this order from an active status to a quote." _
-                    & Environment.NewLine & Environment.NewLine & "Would you like to deallocate stock from this order now?",
+                    & System.Environment.NewLine & System.Environment.NewLine & "Would you like to deallocate stock from this order now?",
                     "Deallocate Stock",
                     MessageBoxButtons.YesNo,
                     MessageBoxIcon.Question) = DialogResult.No Then
@@ -71,7 +71,7 @@ Partial Public Class frmOrder
                 'Order -> Inactive
                 'Prompt to see whether they want us to deallocate stock across the order where possible
                 If MessageBox.Show("You have changed this order from an active status to an inactive order status." _
-                    & Environment.NewLine & Environment.NewLine & "Would you like to deallocate stock from this order now?",
+                    & System.Environment.NewLine & System.Environment.NewLine & "Would you like to deallocate stock from this order now?",
                     "Deallocate Stock",
                     MessageBoxButtons.YesNo,
                     MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -287,9 +287,8 @@ Partial Public Class frmOrder
             MessageBox.Show("No product selected", "View Product Allocations", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
-        Dim frmViewStockAlloc As New frmViewStockAllocations
+        Dim frmViewStockAlloc As New frmViewStockAllocations(DataGrid1.SelectedRows(0).Cells("StockCode").Value, Unity.UnityContainerExtensions.Resolve(Of MessageBus.IMessageBus)(Pro.WPF.IoC.Container))
         frmViewStockAlloc.MdiParent = frmMain
-        frmViewStockAlloc.SKU = DataGrid1.SelectedRows(0).Cells("StockCode").Value
         frmViewStockAlloc.Show()
     End Sub
 
@@ -339,7 +338,9 @@ Partial Public Class frmOrder
 
             SKU = DataGrid1.SelectedRows.Item(0).Cells(0).Value
 
-            Dim Results As frmStock.ProductEditFormResults = frmStock.ShowProductEditForm(SKU, FormCreateReasons.fcrEdit, False, 0, 0, Me, True, StatusesAllowEdit)
+            frmStock.ShowProductEditForm(SKU, FormCreateReasons.fcrEdit, False, 0, 0, Me, True, StatusesAllowEdit)
+            ' The editor saves the product itself; the row rereads it, prices included.
+            Dim Results As New frmStock.ProductEditFormResults With {.PriceChanged = True}
             If Results IsNot Nothing Then
                 UpdateProductRow(SKU, DataGrid1.Rows(DataGrid1.SelectedCells(0).RowIndex).DataBoundItem, Results)
 
@@ -481,7 +482,7 @@ Partial Public Class frmOrder
         If gReceipt Is Nothing Then
             Exit Sub
         End If
-        gReceipt.Print(IXTETOR.Config.EPOS.ReceiptPrinterForcePreview)
+        gReceipt.Print(IXTETOR.Config.EPOS.ReceiptPrinterForcePreview, False)
     End Sub
 
     Private Sub FlashCommentsTextBox()
@@ -515,7 +516,7 @@ Partial Public Class frmOrder
         End If
         ' The existing discount is removed before the new amount is passed on, so the order never
         ' carries two discounts.
-        IXTETOR.Discount.Delete(_OrderNo)
+        IXTETOR.Discount.DeleteHiddenLoyaltyPointsProducts(_OrderNo)
         IXTETOR.Discount.LoyaltyPoints.Add(_CustomerNo, frmDED.DiscountAmount)
         ' Lines are reloaded from the database, which replaces any unsaved grid edits. The form is
         ' then re-initialised with _Initialised False so handlers such as ddlPaymentTerms restore
@@ -572,7 +573,7 @@ Partial Public Class frmOrder
                 Dim LoyaltyPointsUseRatio As Decimal = IXTETOR.Config.DiscountLoyaltyPointsPerPoundValue()
                 Dim LoyaltyPointsDeduction As Integer = Convert.ToInt32((MoneyPrev + MoneyCarried) * LoyaltyPointsUseRatio)
                 ' Points are spent before the payment is deleted.
-                IXTETOR.Discount.LoyaltyPoints.Spend(_CustomerNo, LoyaltyPointsDeduction)
+                IXTETOR.Discount.LoyaltyPoints.DeductPoints(_CustomerNo, LoyaltyPointsDeduction)
                 IXTETOR.Payments.Delete(dgvPayments.Rows(dgvPayments.SelectedCells(0).RowIndex).Cells("PaymentId").Value)
                 PopulatePaymentHistory()
             Catch ex As Exception

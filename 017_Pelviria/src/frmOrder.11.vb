@@ -25,10 +25,10 @@ Partial Public Class frmOrder
     ''' </summary>
     Private Async Function CacheConfigValuesAsync() As Task
 
-        Dim CurrencySymbol = Task.Run(Sub() CurrencyString = Config.Finance.RegionCurrencySymbol)
-        Dim TaxName = Task.Run(Sub() RegionCurrencyTaxName = Config.Finance.RegionCurrencyTaxName)
-        Dim StockControl = Task.Run(Sub() StockControlMode = Config.Products.StockControlMode)
-        Dim VatRegistration = Task.Run(Sub() IsVatRegistered = Config.Finance.IsVATRegistered)
+        Dim CurrencySymbol = Task.Run(Sub() CurrencyString = IXTETOR.Config.Finance.RegionCurrencySymbol)
+        Dim TaxName = Task.Run(Sub() RegionCurrencyTaxName = IXTETOR.Config.Finance.RegionCurrencyTaxName)
+        Dim StockControl = Task.Run(Sub() StockControlMode = IXTETOR.Config.Products.StockControlMode)
+        Dim VatRegistration = Task.Run(Sub() IsVatRegistered = IXTETOR.Config.Finance.IsVATRegistered)
 
         Await Task.WhenAll(CurrencySymbol, TaxName, StockControl, VatRegistration)
 
@@ -44,10 +44,10 @@ Partial Public Class frmOrder
         Dim CachePaymentTerms = Task.Run(Sub() PaymentTerms = Payments.Terms.List)
         ' This writes StockControlMode, which CacheConfigValuesAsync also sets from the same
         ' source.
-        Dim CacheStockControlMode = Task.Run(Sub() StockControlMode = Config.Products.StockControlMode)
+        Dim CacheStockControlMode = Task.Run(Sub() StockControlMode = IXTETOR.Config.Products.StockControlMode)
         Dim IsComplete = Task.Run(Sub() IsOrderComplete = Orders.IsComplete(_OrderNo))
         Dim CheckInvoiced = Task.Run(Sub() IsOrderInvoiced = Orders.Invoiced(_OrderNo))
-        Dim OrderValue = Task.Run(Sub() OriginalOrderTotal = Orders.Total(_OrderNo, False))
+        Dim OrderValue = Task.Run(Sub() OriginalOrderTotal = Orders.Total(_OrderNo))
         Dim OrderDeposit = Task.Run(Sub() OriginalAmountPaid = Orders.Deposit(_OrderNo))
 
         Await Task.WhenAll(CacheOrderTypes, CacheOrderStatus, CachePaymentTerms, CacheStockControlMode, IsComplete, CheckInvoiced, OrderValue, OrderDeposit)
@@ -71,7 +71,7 @@ Partial Public Class frmOrder
 
         Dim CacheElementsStatuses = Task.Run(Sub() OrderElementsStatuses = Orders.OrderDetails.StatusesList)
         Dim CacheTaxesList = Task.Run(Sub() TaxList = Tax.List)
-        Dim CacheColumns = Task.Run(Sub() Columns = Config.ListViews.ListColumns(Globals.gCurrentUser.PelviriaUserId, ListViewTypeEnum.Order))
+        Dim CacheColumns = Task.Run(Sub() Columns = IXTETOR.Config.ListViews.ListColumns(Globals.gCurrentUser.PelviriaUserId, IXTETOR.Config.ListViews.ListViewIds.OrderFormMainDataGrid))
         tasks.AddRange({CacheElementsStatuses, CacheTaxesList, CacheColumns})
 
         Await Task.WhenAll(tasks)

@@ -37,7 +37,7 @@ Partial Public Class frmOrder
 
                             'First Save results for any changes we have made
                             'Then close the window saving any changes.
-                            Await SaveResults(SaveMode.Ok)
+                            Await SaveResults(DataSaveReasons.dsrOk)
                             ' Clearing the flag stops the Closing handler from asking to save a
                             ' second time.
                             _QuestionCloseAction = False
@@ -99,7 +99,7 @@ Partial Public Class frmOrder
                         IXTETOR.Performance.AddEvent("Order Apply Changes", "HandleDocumentManagementChanges")
 
                         'First Save results for any changes we have made
-                        Dim success As Boolean = Await SaveResults(SaveMode.ApplyChanges)
+                        Dim success As Boolean = Await SaveResults(DataSaveReasons.dsrApply)
 
                         If success = True Then
 
@@ -212,7 +212,7 @@ Partial Public Class frmOrder
 
                                 'First Save results for any changes we have made
                                 'Then close the window saving any changes.
-                                Await SaveResults(SaveMode.Close)
+                                Await SaveResults(DataSaveReasons.dsrClose)
                                 _QuestionCloseAction = False
                                 Me.Close()
 
@@ -272,7 +272,7 @@ Partial Public Class frmOrder
 
                             'First Save results for any changes we have made
                             'Then close the window saving any changes.
-                            Await SaveResults(SaveMode.Close)
+                            Await SaveResults(DataSaveReasons.dsrClose)
                             _QuestionCloseAction = False
 
                         End If
@@ -355,7 +355,7 @@ Partial Public Class frmOrder
 
                     ' Refreshes the stored total so the next payment dialog starts from current
                     ' figures.
-                    OriginalOrderTotal = IXTETOR.Orders.Total(OrderNo, False, Nothing)
+                    OriginalOrderTotal = IXTETOR.Orders.Total(OrderNo, Nothing)
 
                 End If
 

@@ -1,7 +1,6 @@
 Partial Public Class frmOrder
     Inherits System.Windows.Forms.Form
 
-    Private FormCreateReason As Globals.FormCreateReasons
 
     Private Enum DataSaveReasons As Integer
         dsrUnknown = 0

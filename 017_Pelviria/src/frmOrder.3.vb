@@ -127,7 +127,7 @@ Partial Public Class frmOrder
             Dim reportEntity As New db.Report
             Dim listOfParameters As List(Of Integer) = New List(Of Integer)
             Select Case CType(selectedReport(PropName(Of Nullable(Of Integer))(Function() reportEntity.ReportTypeId)), ReportTypes)
-                Case ReportTypes.Statement
+                Case ReportTypes.Customer
                     'Statements only support customer_no not order_no. Check that this order is actually being invoiced
                     'against a customer and not a stock sale.
                     If selectedReport(PropName(Of String)(Function() reportEntity.ReportDescription)) = "Statement" Then
@@ -160,7 +160,7 @@ Partial Public Class frmOrder
                 InitialiseDMS()
             End If
 
-            ReportMenuHandler.HandlePrintRequest(selectedReport, listOfParameters, DocumentForm)
+            ReportMenuHandler.HandlePrintRequest(selectedReport, listOfParameters, selectedReport("ReportId"), Nothing, DocumentForm)
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -171,7 +171,7 @@ Partial Public Class frmOrder
         End Try
     End Sub
     Private Sub PopulatePrintMenu()
-        Globals.PopulateMenu(tsddbPrint, "OrderDetails.Print", AddressOf Me.OnPrintMenuItemClick)
+        Globals.PopulateMenu(tsddbPrint, "OrderDetails.Print", AddressOf Me.OnPrintMenuItemClick, Nothing)
     End Sub
 
     Private Sub frmOrder_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
@@ -278,7 +278,7 @@ Partial Public Class frmOrder
         End If
     End Sub
     Private Sub InitialiseStockControl()
-        If StockControlMode = StockControlModes.scmOnHandAndFree Then
+        If StockControlMode = StockControlModes.scmAutomatic Then
             tsbRefreshStockLevels.ToolTipText = "Refresh Free/On Hand stock levels"
             tsbViewAllocations.Visible = True
         Else
@@ -357,7 +357,7 @@ Partial Public Class frmOrder
     End Sub
     Private Sub PopulatePaymentHistory()
         Try
-            _PaymentsReceived = IXTETOR.Payments.PaymentsReceivedList(OrderNo, IXTETOR.Payments.PaymentType.CustomerPayment)
+            _PaymentsReceived = IXTETOR.Payments.PaymentsReceivedList(OrderNo, IXTETOR.Payments.PaymentType.Sale)
 
             dgvPayments.AutoGenerateColumns = False
             dgvPayments.DataSource = _PaymentsReceived

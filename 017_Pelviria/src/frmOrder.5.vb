@@ -79,7 +79,7 @@ Partial Public Class frmOrder
                     ' StockLevel only outside it. StockControlMode is nullable, so when it is
                     ' Nothing both comparisons yield Nothing, and If treats that as False. With no
                     ' mode set, none of the three stock columns is added.
-                    If tmpColumn.ColumnVisible = True And StockControlMode = IXTETOR.Config.Products.StockControlModes.Advanced Then
+                    If tmpColumn.ColumnVisible = True And StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
                         ' This column sets no DataPropertyName, so it is not bound to
                         ' dtOrderDetails. Edits to it are handled in DataGrid1_CellValueChanged
                         ' through AllocationValueChanged.
@@ -95,7 +95,7 @@ Partial Public Class frmOrder
 
                     End If
                 Case "Free"
-                    If tmpColumn.ColumnVisible = True And StockControlMode = IXTETOR.Config.Products.StockControlModes.Advanced Then
+                    If tmpColumn.ColumnVisible = True And StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
                         Dim clnFree As New DataGridViewTextBoxColumn
                         clnFree.Name = tmpColumn.Name
                         clnFree.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -107,7 +107,7 @@ Partial Public Class frmOrder
                         DataGrid1.Columns.Add(clnFree)
                     End If
                 Case "StockLevel"
-                    If tmpColumn.ColumnVisible = True And StockControlMode <> IXTETOR.Config.Products.StockControlModes.Advanced Then
+                    If tmpColumn.ColumnVisible = True And StockControlMode <> IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
                         Dim clnStockLevel As New DataGridViewTextBoxColumn
                         clnStockLevel.Name = tmpColumn.Name
                         clnStockLevel.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -332,9 +332,6 @@ Partial Public Class frmOrder
     End Sub
 
 
-    Private Property dgvTaxCombo As Windows.Forms.DataGridViewComboBoxEditingControl
-    Private Property dgvStatusCombo As Windows.Forms.DataGridViewComboBoxEditingControl
-    Private Property dgvText As Windows.Forms.DataGridViewTextBoxEditingControl
 
     Private Sub ItemVatChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try

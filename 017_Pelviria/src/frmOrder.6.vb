@@ -285,7 +285,7 @@ Partial Public Class frmOrder
                 Exit Sub
             End If
 
-            Dim frmCustomer As New frmCustomerDetails
+            Dim frmCustomer As New Customers.CustomerDetailsForm
             With frmCustomer
                 .CustomerId = _CustomerId
                 .reason = Globals.FormCreateReasons.fcrEdit
@@ -326,21 +326,21 @@ Partial Public Class frmOrder
         ' Returns the appropriate FulfillmentStatus for this Product element given this products's details and stock levels etc.
 
         If Product.StockLevel Is Nothing Then
-            Return Globals.FulfillmentStatuses.fs_PleaseOrder
+            Return IXTETOR.Orders.OrderDetails.OrderDetailStatuses.Purchasing
         End If
 
         If Product.StockLevel = 0 Then
-            Return Globals.FulfillmentStatuses.fs_PleaseOrder
+            Return IXTETOR.Orders.OrderDetails.OrderDetailStatuses.Purchasing
         End If
 
-        If StockControlMode = IXTETOR.Config.Products.StockControlModes.cmFollowProduct Then
+        If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
 
             'Stock control is on using the product's rules.
 
 
             If Not Product.Allocatable Then
                 ' Allocatable checkbox not set - so always set to 'To Fulfill' regardless of stock levels.
-                Return Globals.FulfillmentStatuses.fs_ToFulfil
+                Return IXTETOR.Orders.OrderDetails.OrderDetailStatuses.Picking
             Else
                 ' Allocatable checkbox is set - so compare stock level (or free stock if stock control mode is HQ/branches)
                 Dim FreeStockLevel = IXTETOR.Products.StockControl.FreeStockLevel(Product.SKU, _OrderNo, Nothing)
@@ -354,12 +354,12 @@ Partial Public Class frmOrder
 
                     'Set to 'Please order' because there is no stock available to allocate.
 
-                    Return Globals.FulfillmentStatuses.fs_PleaseOrder
+                    Return IXTETOR.Orders.OrderDetails.OrderDetailStatuses.Purchasing
 
                 Else
 
                     'There IS stock available, so set to 'To Fulfill'
-                    Return Globals.FulfillmentStatuses.fs_ToFulfil
+                    Return IXTETOR.Orders.OrderDetails.OrderDetailStatuses.Picking
                 End If
 
 
@@ -367,7 +367,7 @@ Partial Public Class frmOrder
         Else
 
             'Stock control is turned off, so no need to check stock level or alter allocated status
-            Return Globals.FulfillmentStatuses.fs_ToFulfil
+            Return IXTETOR.Orders.OrderDetails.OrderDetailStatuses.Picking
         End If
     End Function
 

@@ -4,7 +4,7 @@ Imports PelviriaPro = Pelviria.Pro.WPF
 Partial Public Class frmOrder
     Inherits System.Windows.Forms.Form
 
-    Private Sub dtDate_CloseUp(sender As Object, e As System.EventArgs)
+    Private Sub dtDate_CloseUp(sender As Object, e As System.EventArgs) Handles dtDate.CloseUp
 
         ' Now.Date is midnight today, so any time today counts as not in the past. This is only a
         ' warning; the date is kept.
@@ -53,7 +53,7 @@ Partial Public Class frmOrder
 
             IXTETOR.Orders.OrderDetails.Update(dtOrderDetails, OrderNo)
 
-            If StockControlMode = IXTETOR.Config.Products.StockControlModes.Automatic Then
+            If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
                 CommitAllocations()
             End If
 
@@ -142,7 +142,7 @@ Partial Public Class frmOrder
                 Exit Sub
             End If
 
-            Dim customerPickerForm As New PelviriaPro.Customers.CustomerPicker
+            Dim customerPickerForm As New Pro.WPF.Views.Customers.CustomerPicker
             customerPickerForm.ShowDialog()
 
             ' The WPF DialogResult is a nullable Boolean. Nothing or False means the picker closed
@@ -196,7 +196,7 @@ Partial Public Class frmOrder
 
         End If
 
-        Dim frmCusts = New frmCustomerDetails()
+        Dim frmCusts = New Customers.CustomerDetailsForm()
 
         frmCusts.CustomerId = _CustomerId
         frmCusts.reason = FormCreateReasons.fcrEdit
@@ -544,7 +544,7 @@ Partial Public Class frmOrder
             Else
                 ' This branch runs for every status change that reaches here, not only for
                 ' inactive targets. Allocations are only updated in Automatic stock control mode.
-                If StockControlMode = IXTETOR.Config.Products.StockControlModes.Automatic Then
+                If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
                     If (AnyStockLeftToAllocate()) Or newOrderStatus = 9 Then
                         UpdateAllocationsOnOrderStatusChange(CInt(cbxStatus.SelectedValue))
                     End If
@@ -671,7 +671,7 @@ Partial Public Class frmOrder
                 ' Whatever is left after the deposit counts as outstanding. For example, a total
                 ' of 120.00 with a deposit of 100.00 leaves 20.00, so the user is asked to
                 ' confirm.
-                If IXTETOR.Orders.Total(_OrderNo, False) - IXTETOR.Orders.Deposit(_OrderNo) <> 0 Then
+                If IXTETOR.Orders.Total(_OrderNo) - IXTETOR.Orders.Deposit(_OrderNo) <> 0 Then
                     If MessageBox.Show("You have set this order as PAID, but Not all payments have been made." & vbCrLf &
                                         vbCrLf & "Do you want to set this order as PAID anyway?", "Not all payments made",
                                        MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then

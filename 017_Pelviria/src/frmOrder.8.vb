@@ -103,7 +103,7 @@ Partial Public Class frmOrder
         'Now we have got all the available info, we reset the tax rate
         'Column datasource to allow users to change the tax rate.
         For Each Row As DataRow In dtOrderDetails.Rows
-            Row.Item("TaxRate") = Tax.Rate(Row.Item("TaxId"), Nothing).Rate
+            Row.Item("TaxRate") = IXTETOR.Tax.Rate(Row.Item("TaxId"), Nothing).Rate
         Next
 
     End Sub
@@ -111,8 +111,8 @@ Partial Public Class frmOrder
     Private Sub UpdateOrderElementsToDefaultTaxCode()
 
         ' The default is read once, so every row gets the same rate and ID.
-        Dim DefaultRate As Decimal = Tax.DefaultRate(Nothing)
-        Dim DefaultTaxId As Integer = Tax.Default(Nothing)
+        Dim DefaultRate As Decimal = IXTETOR.Tax.DefaultRate(Nothing)
+        Dim DefaultTaxId As Integer = IXTETOR.Tax.Default(Nothing)
 
         'There are no entries which are rated as 'non-VAT-Registered'
         'so we can set all entries in the table to the user's
@@ -258,7 +258,7 @@ Partial Public Class frmOrder
                 'It is coming from delivered, so it would have already been deducted from stock
                 'We need to ask the user if they want to increase the stock level of this item
                 'Only do this if free stock is being monitored
-                If StockControlMode <> StockControlModes.None AndAlso ProductsViewModel.IsProductAllocatable(FromControl.Index) Then
+                If StockControlMode <> StockControlModes.scmManual AndAlso ProductsViewModel.IsProductAllocatable(FromControl.Index) Then
                     Dim response As DialogResult
 
                     response = MessageBox.Show("You are setting this product to be 'Returned'." & ControlChars.NewLine & ControlChars.NewLine &
@@ -278,7 +278,7 @@ Partial Public Class frmOrder
                             ' The quantity is still positive at this point, so stock rises by the
                             ' line quantity. For example, quantity 4 adds 4 to stock, and the cell
                             ' then becomes -4 below.
-                            UpdateStockLevel(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value, True, Nothing)
+                            IXTETOR.Products.UpdateStockLevel(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value, True, Nothing)
                             _StockLevelChanges.Add(New OrderDetailsProductsViewModel.StockLevelChange(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value))
 
                         Case Windows.Forms.DialogResult.No
@@ -351,7 +351,7 @@ Partial Public Class frmOrder
                 'This message should never appear, as the combo cells e.g. status, tax
                 'will remain un-editable until the allocations value has been set to have been met
                 'The editing control is where the UI handles all this.
-                If StockControlMode = StockControlModes.AutoAllocate AndAlso
+                If StockControlMode = StockControlModes.scmAutomatic AndAlso
                     ProductsViewModel.IsProductAllocatable(FromControl.Index) AndAlso
                     Not FromControl.Cells("Quantity").Value.ToString = DataGrid1.Rows(CurrentRow).Cells("Allocated").Value.ToString Then
 
@@ -364,7 +364,7 @@ Partial Public Class frmOrder
 
                 Else
 
-                    If StockControlMode <> StockControlModes.None AndAlso ProductsViewModel.IsProductAllocatable(FromControl.Index) Then
+                    If StockControlMode <> StockControlModes.scmManual AndAlso ProductsViewModel.IsProductAllocatable(FromControl.Index) Then
                         Dim response As DialogResult
                         response = MessageBox.Show(
                             "Are you sure you want to move this product to delivered?" & ControlChars.NewLine & ControlChars.NewLine &
@@ -383,7 +383,7 @@ Partial Public Class frmOrder
                                 ' The quantity is negated so the stock level falls. For example,
                                 ' quantity 4 changes stock by -4. The status is written only after
                                 ' the stock change, then allocations and free stock are refreshed.
-                                UpdateStockLevel(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value * -1, True, Nothing)
+                                IXTETOR.Products.UpdateStockLevel(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value * -1, True, Nothing)
                                 _StockLevelChanges.Add(New OrderDetailsProductsViewModel.StockLevelChange(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value * -1))
                                 FromControl.Cells("StatusId").Value = ToStatus
                                 AllocationValueChanged(FromControl)
@@ -400,7 +400,7 @@ Partial Public Class frmOrder
         'This status flow is not one that changes the stock level.
         'However, this DOES need to execute for 'Delivered->Anything Else flows
 
-        If StockControlMode <> StockControlModes.None AndAlso
+        If StockControlMode <> StockControlModes.scmManual AndAlso
             IsOrderDetailStatusInState(DELIVEREDSTATUS, DELIVEREDSTATUS, FromControl, ToControl, MatchPattern.FromNotTo) AndAlso
             ProductsViewModel.IsProductAllocatable(FromControl.Index) Then
 
@@ -422,7 +422,7 @@ Partial Public Class frmOrder
                 Case Else
 
                     'User change status of a 'Delivered' product to anything else.
-                    UpdateStockLevel(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value, True, Nothing)
+                    IXTETOR.Products.UpdateStockLevel(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value, True, Nothing)
                     ' A positive quantity is recorded here because the product is going back into
                     ' stock.
                     _StockLevelChanges.Add(New OrderDetailsProductsViewModel.StockLevelChange(FromControl.Cells("StockCode").Value, FromControl.Cells("Quantity").Value))
@@ -501,7 +501,7 @@ Partial Public Class frmOrder
         UpdateTotalColumn(DataGrid1.Rows(e.RowIndex))
 
         ' Allocation runs only for rows already saved, not for those added or deleted since load.
-        If StockControlMode = StockControlModes.AutoAllocate AndAlso
+        If StockControlMode = StockControlModes.scmAutomatic AndAlso
             Not (dtOrderDetails.Rows(e.RowIndex).RowState = DataRowState.Added Or
                  dtOrderDetails.Rows(e.RowIndex).RowState = DataRowState.Deleted) Then
 
@@ -541,7 +541,7 @@ Partial Public Class frmOrder
     Private Sub AllocationValueChanged(ByVal ChangedRow As DataGridViewRow)
 
         'Go through and refresh all rows that have this particular element number allocated.
-        If StockControlMode Is Nothing OrElse StockControlMode.Value = StockControlModes.AutoAllocate Then
+        If StockControlMode Is Nothing OrElse StockControlMode.Value = StockControlModes.scmAutomatic Then
             Dim ChangedElementNumber As Integer = ChangedRow.Cells("StockCode").Value
 
             For Each Row As DataGridViewRow In DataGrid1.Rows

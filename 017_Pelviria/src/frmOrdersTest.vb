@@ -102,7 +102,7 @@ Public Class frmOrdersTest
 
         If e.Button Is tbbAdd Then
             Dim f As New frmOrder
-            f.reason = frmOrder.FormCreateReason.rsnNew
+            f.FormCreateReason = FormCreateReasons.fcrNew
             ' The order form opens inside the same MDI parent as this list.
             f.MdiParent = Me.MdiParent
             f.Show()
@@ -116,7 +116,7 @@ Public Class frmOrdersTest
             End If
             Dim f As New frmOrder
             f.OrderNo = CInt(ListView1.SelectedItems(0).Text)
-            f.reason = frmOrder.FormCreateReason.rsnEdit
+            f.FormCreateReason = FormCreateReasons.fcrEdit
             f.MdiParent = Me.MdiParent
             f.Show()
         End If
@@ -164,7 +164,7 @@ Public Class frmOrdersTest
 
         Dim f As New frmOrder
         f.OrderNo = CInt(ListView1.SelectedItems(0).Text)
-        f.reason = frmOrder.FormCreateReason.rsnEdit
+        f.FormCreateReason = FormCreateReasons.fcrEdit
         f.MdiParent = Me.MdiParent
         f.Show()
     End Sub
