@@ -355,7 +355,7 @@ Partial Public Class frmPurchase
                                     ' treated as a different row. A row compared with itself never
                                     ' matches because its price equals its own. So True means two
                                     ' live rows share OurSku but differ in PriceEach.
-                                    If (IXTETOR.Helpers.IsDBNull(OtherRow.Item("PurchaseDetailsId", DataRowVersion.Current)) OrElse ThisRow.PurchaseDetailsId <> OtherRow.PurchaseDetailsId) _
+                                    If (IXTETOR.Helpers.IsDBNull(OtherRow.Item("PurchaseDetailsId", DataRowVersion.Current)) OrElse IXTETOR.Helpers.IsDBNull(ThisRow.Item("PurchaseDetailsId", DataRowVersion.Current)) OrElse ThisRow.PurchaseDetailsId <> OtherRow.PurchaseDetailsId) _
                                     AndAlso ThisRow.OurSku = OtherRow.OurSku _
                                     AndAlso ThisRow.PriceEach <> OtherRow.PriceEach Then
                                         Return True
