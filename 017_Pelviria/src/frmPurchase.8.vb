@@ -76,7 +76,7 @@ Partial Public Class frmPurchase
         Dim lTasks As New List(Of Task)
 
         If _Reason = FormCreateReasons.fcrEdit Then
-            ' A fresh tracking context is created before the tasks start so both cache into it.
+            ' A fresh tracking context is created before the task starts so it caches into it.
             PurchaseContext = IXTETOR.RenvaTraConnector.ContextWithTracking()
             lTasks.Add(Task.Run(AddressOf CachePurchaseDetails))
         End If
@@ -86,20 +86,20 @@ Partial Public Class frmPurchase
     End Function
 
     ''' <summary>
-    ''' The lines of the purchase being edited, read through the tracking context.
+    ''' The purchase being edited and its lines, read one after the other through the tracking
+    ''' context the save updates them in.
     ''' </summary>
     Private Sub CachePurchaseDetails()
+        Purchase = IXTETOR.Purchases.Purchase(_PurchaseNo, PurchaseContext)
         dtPurchaseDetails = IXTETOR.Purchases.PurchaseDetails.ListDataTable(_PurchaseNo, PurchaseContext)
     End Sub
 
     ''' <summary>
-    ''' The settings the totals and the pay button read, and, when editing, the purchase itself
-    ''' through the tracking context the save updates it in.
+    ''' The settings the totals and the pay button read.
     ''' </summary>
     Private Sub CachePurchase()
         AccountsEnabled = IXTETOR.Config.Finance.AccountsEnabled
         CurrencyString = IXTETOR.Config.Finance.RegionCurrencySymbol
-        If _Reason = FormCreateReasons.fcrEdit Then Purchase = IXTETOR.Purchases.Purchase(_PurchaseNo, PurchaseContext)
     End Sub
 
     Private Sub CacheAllPurchaseStatuses()
