@@ -1228,8 +1228,8 @@ INSERT INTO `Config` (`Mnemonic`, `Value`) VALUES
 ('SYS_SRV_SERVER_NAME', NULL),
 ('SYS_SRV_WS_PK', ''),
 ('SYS_SRV_WS_TIMEOUT', '0'),
-('SYS_SRV_TASK_SCHEDULER_ENABLED', 'False'),
-('SYS_SRV_TASK_SCHEDULER_INTERVAL', '0'),
+('SYS_SRV_TASK_SCHEDULER_ENABLED', 'True'),
+('SYS_SRV_TASK_SCHEDULER_INTERVAL', '1'),
 ('SYS_SRV_TASK_SCHEDULER_TOLERANCE', '0'),
 ('SYS_DB_OS_IN_PROGRESS_ID', '10'),
 ('SYS_SRV_WS_IN_CUSTOMERS', ''),
@@ -1252,19 +1252,19 @@ INSERT INTO `Config` (`Mnemonic`, `Value`) VALUES
 ('CUSTOMER_ENVELOPE_REAR_IMAGE_PATH', ''),
 ('CUSTOMER_ENVELOPE_PRINT_REAR', 'False'),
 ('CUSTOMER_ENVELOPE_PRINT_MAIL_LIST_ONLY', 'False'),
-('SYS_DB_CR_DEFAULT_RELATIONSHIP', '0'),
+('SYS_DB_CR_DEFAULT_RELATIONSHIP', '1'),
 ('SYS_DB_CT_DEFAULT_TYPE', '1'),
 ('CUSTOMER_NEXT_CUSTOMER_NUMBER', '1'),
 ('CUSTOMER_URL_PREFIX', ''),
 ('CUSTOMER_URL_SUFFIX', ''),
-('SYS_DB_CR_ACTIVE_RELATIONSHIP', '0'),
+('SYS_DB_CR_ACTIVE_RELATIONSHIP', '1'),
 ('EPOS_RECEIPT_PRINTER_SHOW_PRODUCT_SKU', 'False'),
 ('EPOS_ASK_USER_WHAT_TO_PRINT', 'False'),
-('SYS_DB_POS_DEFAULT_TILL_CASH_DEST_ACCT', '0'),
-('SYS_DB_POS_DEFAULT_TILL_CARD_DEST_ACCT', '0'),
-('SYS_DB_POS_DEFAULT_TILL_CHQ_DEST_ACCT', '0'),
-('SYS_DB_POS_DEFAULT_TILL_OTHER_DEST_ACCT', '0'),
-('SYS_DB_POS_DEFAULT_TILL_FLOAT_ACCT', '0'),
+('SYS_DB_POS_DEFAULT_TILL_CASH_DEST_ACCT', '2'),
+('SYS_DB_POS_DEFAULT_TILL_CARD_DEST_ACCT', '1'),
+('SYS_DB_POS_DEFAULT_TILL_CHQ_DEST_ACCT', '1'),
+('SYS_DB_POS_DEFAULT_TILL_OTHER_DEST_ACCT', '1'),
+('SYS_DB_POS_DEFAULT_TILL_FLOAT_ACCT', '2'),
 ('EPOS_NOTE_EDITOR_SHOW_SPARE_FIELD', 'False'),
 ('EPOS_NOTE_EDITOR_SPARE_FIELD_NAME', ''),
 ('EPOS_PAYMENT_FORM_OTHER_LABEL_TEXT', ''),
@@ -1398,10 +1398,10 @@ INSERT INTO `Config` (`Mnemonic`, `Value`) VALUES
 ('SYS_SRV_CLOUD_REGISTRATION_INTERVAL', '15');
 
 -- The server's own user (Configuration.SystemUserPassword reads UserId -1; its password is set at the first start) and the
--- administrator the README names (admin / pelviria, stored as IXTETOR.Users.MakeHash stores it).
+-- administrator the README names (Administrator / pelviria, stored as IXTETOR.Users.MakeHash stores it).
 INSERT INTO `Users` (`UserId`, `UserName`, `Password`, `Active`, `ReceiveAllInternalNotes`, `AllowPelviriaCloudAccess`) VALUES
 (-1, 'system', NULL, 1, 0, 0),
-(1, 'admin', '172132153262451410038125702081142592283', 1, 0, 0);
+(1, 'Administrator', '172132153262451410038125702081142592283', 1, 0, 0);
 
 -- Permission categories (18 holds the paperwork permissions the report designer adds).
 INSERT INTO `PermissionCategories` (`CategoryId`, `Description`) VALUES
@@ -1907,7 +1907,7 @@ INSERT INTO `PaymentAccountHumanTypes` (`AccountHumanTypeId`, `HumanDescription`
 (3, 'Till', 1, 1, 1),
 (4, 'System', 1, 0, 1);
 
--- Payment accounts (2 takes cashback, FINANCE_CASHBACK_ACCOUNT_ID).
+-- Payment accounts (2 takes cashback, FINANCE_CASHBACK_ACCOUNT_ID; the tills' default accounts, SYS_DB_POS_DEFAULT_TILL_*).
 INSERT INTO `PaymentAccounts` (`PaymentAccountId`, `Description`, `Active`, `AccountType`, `OpeningBalance`) VALUES
 (1, 'Bank Account', 1, 1, 0),
 (2, 'Cash', 1, 2, 0);
@@ -1930,6 +1930,10 @@ INSERT INTO `Countries` (`CountryId`, `CountryName`, `ISO3166Code`, `DeliveryReg
 INSERT INTO `CustomerTypes` (`CustomerTypeId`, `Description`) VALUES
 (1, 'Retail'),
 (2, 'Trade');
+
+-- Customer relationships (SYS_DB_CR_DEFAULT_RELATIONSHIP, SYS_DB_CR_ACTIVE_RELATIONSHIP).
+INSERT INTO `CustomerRelationships` (`CustomerRelationshipId`, `Description`) VALUES
+(1, 'Customer');
 
 -- Product types (every product needs one).
 INSERT INTO `ProductTypes` (`TypeId`, `Description`) VALUES
@@ -1988,6 +1992,13 @@ INSERT INTO `DataTypes` (`DataTypeId`, `DataTypeName`) VALUES
 (10, 'Lookup Code'),
 (11, 'Check Box'),
 (12, 'Formula');
+
+-- The paperwork menus the client reads by name (IXTETOR.Paperwork.Menus.List).
+INSERT INTO `Menus` (`MenuId`, `MenuName`, `MenuDescription`) VALUES
+(1, 'Customers.Print', 'Customer paperwork'),
+(2, 'OrderDetails.Print', 'Order paperwork'),
+(3, 'Products.Print', 'Product paperwork'),
+(4, 'PurchaseDetails.Print', 'Purchase paperwork');
 
 -- Column alignments.
 INSERT INTO `TextAlignTypes` (`TextAlignTypeId`, `Description`) VALUES

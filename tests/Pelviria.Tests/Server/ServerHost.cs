@@ -28,7 +28,7 @@ namespace Pelviria.Tests
         public const string ConnectionVariable = "PELVIRIA_DB_CONNECTION";
 
         /// <summary>The administrator the database script seeds (README).</summary>
-        public const string AdminUser = "admin";
+        public const string AdminUser = "Administrator";
         public const string AdminPassword = "pelviria";
 
         private static readonly Type Program = typeof(Configuration).Assembly.GetType("RenvaTra.Program", true);
