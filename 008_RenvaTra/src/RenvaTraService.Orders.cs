@@ -391,7 +391,6 @@ namespace RenvaTra
             return null;
         }
 
-
         /// <summary>The orders holding the SKU allocated, for reallocating it (compressed JSON of ReallocatorOrderItemsDto).</summary>
         [WebGet]
         public string Order_GetReallocatorOrderItemsDto(int sku)

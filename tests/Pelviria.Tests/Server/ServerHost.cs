@@ -35,12 +35,14 @@ namespace Pelviria.Tests
 
         public int Port { get; }
 
+        private readonly string OriginalConnection;
+
         /// <summary>The server's GUID, whose middle characters the client sends as its identification token.</summary>
         public string Guid => Configuration.GUID;
 
         public ServerHost()
         {
-            UseConnection(System.Environment.GetEnvironmentVariable(ConnectionVariable));
+            OriginalConnection = UseConnection(System.Environment.GetEnvironmentVariable(ConnectionVariable));
             // netsh (the stand-in next to RenvaTra.exe) is found on PATH, as Mono looks for it.
             System.Environment.SetEnvironmentVariable("PATH", AppDomain.CurrentDomain.BaseDirectory + System.IO.Path.PathSeparator + System.Environment.GetEnvironmentVariable("PATH"));
 
@@ -65,7 +67,11 @@ namespace Pelviria.Tests
             RenvaTraConnector.SetCredentials(username, password, Licensing.GetServerGuidMiddleCharacters(Guid));
         }
 
-        public void Dispose() => Call("Stop");
+        public void Dispose()
+        {
+            Call("Stop");
+            UseConnection(OriginalConnection);
+        }
 
         private static void Call(string method, params object[] args) =>
             Program.GetMethod(method, BindingFlags.Static | BindingFlags.NonPublic | BindingFlags.Public).Invoke(null, args);
@@ -79,18 +85,23 @@ namespace Pelviria.Tests
             return port;
         }
 
-        /// <summary>Replaces the provider connection string of PelviriaEntities in this test run's configuration file.</summary>
-        private static void UseConnection(string providerConnection)
+        /// <summary>
+        /// Replaces the provider connection string of PelviriaEntities in this test run's configuration file (until Dispose
+        /// puts it back); the one it replaced.
+        /// </summary>
+        private static string UseConnection(string providerConnection)
         {
             if (string.IsNullOrEmpty(providerConnection))
-                return;
+                return null;
             var file = new ExeConfigurationFileMap { ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile };
             var config = ConfigurationManager.OpenMappedExeConfiguration(file, ConfigurationUserLevel.None);
             var entry = config.ConnectionStrings.ConnectionStrings["PelviriaEntities"];
             int at = entry.ConnectionString.IndexOf("provider connection string=", StringComparison.Ordinal);
+            string original = entry.ConnectionString.Substring(at + "provider connection string=".Length).Trim('"');
             entry.ConnectionString = entry.ConnectionString.Substring(0, at) + "provider connection string=\"" + providerConnection + "\"";
             config.Save();
             ConfigurationManager.RefreshSection("connectionStrings");
+            return original;
         }
     }
 }
