@@ -31,5 +31,17 @@ namespace Pelviria.Tests
                 cause = cause.InnerException;
             Assert.Equal(401, ((DataServiceClientException)cause)?.StatusCode);
         }
+
+        /// <summary>A setting the client writes (an update of its seeded row, found by key on the server) reads back.</summary>
+        [Fact]
+        public void ClientWritesSeededSetting()
+        {
+            Server.UseAsClient(ServerHost.AdminUser, ServerHost.AdminPassword);
+            string name = "Company " + Guid.NewGuid().ToString("N");
+
+            global::IXTETOR.Config.SetConfigValue("COMPANY_NAME", name, null);
+
+            Assert.Equal(name, global::IXTETOR.Config.GetConfigValue("COMPANY_NAME"));
+        }
     }
 }
