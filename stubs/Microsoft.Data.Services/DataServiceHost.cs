@@ -76,8 +76,12 @@ namespace System.Data.Services
             string folder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), ".mono", "httplistener");
             for (int waited = 0; waited < 15000; waited += 100)
             {
-                if (IO.File.Exists(IO.Path.Combine(folder, port + ".cer")) && IO.File.Exists(IO.Path.Combine(folder, port + ".pvk")))
+                var key = new IO.FileInfo(IO.Path.Combine(folder, port + ".pvk"));
+                if (IO.File.Exists(IO.Path.Combine(folder, port + ".cer")) && key.Exists && key.Length > 0)
+                {
+                    Threading.Thread.Sleep(500); // the key file is written after it appears: let netsh finish it
                     return;
+                }
                 Threading.Thread.Sleep(100);
             }
         }
