@@ -28,6 +28,11 @@ namespace RenvaTra.ReportEngine
                 {
                     try
                     {
+                        // Payments are matched to the purchase through OurRef, and only rows with
+                        // PaymentTypeId 2 are taken; read apart (MySQL has no column of a query two levels out).
+                        var payments = (from p in db.Payments
+                                        where p.OurRef != null && p.PaymentTypeId == 2
+                                        select new { p.OurRef, p.MoneyIn, p.MoneyOut }).ToList();
                         // A supplier is kept only if at least one purchase is not cancelled, not
                         // paid and has an invoice date. Suppliers with nothing outstanding produce
                         // no row at all.
@@ -77,18 +82,7 @@ namespace RenvaTra.ReportEngine
                                                                                pd.PriceEach,
                                                                                pd.VatRate,
                                                                                Qty = pd.Qty ?? 0
-                                                                           }).ToList(),
-                                                         Payment = (from p in db.Payments
-                                                                    where p.OurRef == purchase.PurchaseId && p.PaymentTypeId == 2
-                                                                    select new
-                                                                    {
-                                                                        // Payments are matched to the purchase through
-                                                                        // OurRef, and only rows with PaymentTypeId 2 are
-                                                                        // taken.
-                                                                        p.OurRef,
-                                                                        p.MoneyIn,
-                                                                        p.MoneyOut
-                                                                    }).ToList()
+                                                                           }).ToList()
                                                      }).ToList()
                                     }).ToList();
                         // Element names come from nameof on the Instances fields. Renaming a
@@ -115,7 +109,7 @@ namespace RenvaTra.ReportEngine
                                                 new XElement(nameof(PurchaseDetail.VatRate), pi.VatRate),
                                                 new XElement(nameof(PurchaseDetail.Qty), pi.Qty)
                                             ),
-                                        from p in pu.Payment
+                                        from p in payments where p.OurRef == pu.PurchaseNo
                                             select new XElement(nameof(Payment),
                                                 new XElement(nameof(Payment.OurRef), p.OurRef),
                                                 new XElement(nameof(Payment.MoneyIn), p.MoneyIn),

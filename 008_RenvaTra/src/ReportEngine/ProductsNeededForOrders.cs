@@ -126,14 +126,15 @@ namespace RenvaTra.ReportEngine
                             od.Order.DatePlaced,
                             OrderComments = od.Order.Comments,
                             QtyRequired = (int)(od.Qty ?? 0),
-                            QtyAllocated = od.ProductsAllocatedToOrders.Sum(a => (int?)a.QtyAllocated) ?? 0,
-                            ProductAllocated = od.Product.ProductsAllocatedToOrders
-                                .Where(a => a.OrderDetails.Order.OrderStatus.OrderStatusType.OrderStatusTypeId == active)
-                                .Sum(a => (int?)a.QtyAllocated) ?? 0
+                            QtyAllocated = od.ProductsAllocatedToOrders.Sum(a => (int?)a.QtyAllocated) ?? 0
                         })
                         .ToList()
                         .Where(l => l.QtyRequired > l.QtyAllocated)
                         .ToList();
+                    // each product's allocations to active orders, read apart (MySQL has no column of a query two levels out)
+                    var productAllocated = context.ProductsAllocatedToOrders
+                        .Where(a => a.OrderDetails.Order.OrderStatus.OrderStatusType.OrderStatusTypeId == active)
+                        .GroupBy(a => a.Sku).Select(g => new { Sku = g.Key, Qty = g.Sum(a => a.QtyAllocated) }).ToList();
 
                     return new XElement(typeof(Report).Name,
                         from product in lines.GroupBy(l => l.Sku)
@@ -162,7 +163,7 @@ namespace RenvaTra.ReportEngine
                                 new XElement(pn(() => Body.Row.Order.QtyOutstanding), l.QtyRequired - l.QtyAllocated),
                                 new XElement(pn(() => Body.Row.Order.QtyAvailable), l.StockLevel),
                                 new XElement(pn(() => Body.Row.Order.QtyAllocated), l.QtyAllocated),
-                                new XElement(pn(() => Body.Row.Order.QtyFree), l.StockLevel - l.ProductAllocated))));
+                                new XElement(pn(() => Body.Row.Order.QtyFree), l.StockLevel - productAllocated.Where(a => a.Sku == l.Sku).Sum(a => a.Qty)))));
                 }
             }
         }
