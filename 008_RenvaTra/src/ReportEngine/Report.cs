@@ -299,17 +299,18 @@ namespace RenvaTra.ReportEngine
         }
 
         /// <summary>
-        /// The payments against orders made in the range, as the payment reports read them: one Row per
-        /// payment holding the order's Customer and the Payment (its PaymentType is the payment method's
-        /// type, e.g. Cash or Card). With byTill only payments taken at a till are given, each Row naming
-        /// the till in GroupName: the till whose routing sends that method type to the payment's account.
+        /// The customer payments against orders made in the range (a supplier payment with the same number
+        /// is none of them), as the payment reports read them: one Row per payment holding the order's
+        /// Customer and the Payment (its PaymentType is the payment method's type, e.g. Cash or Card). With
+        /// byTill only payments taken at a till are given, each Row naming the till in GroupName: the till
+        /// whose routing sends that method type to the payment's account.
         /// </summary>
         protected static XElement PaymentRows(DateTime start, DateTime end, bool byTill)
         {
             using (var db = new PelviriaEntities())
             {
                 var payments = (from p in db.Payments
-                                where p.PaymentDate >= start && p.PaymentDate <= end && p.OurRef != null
+                                where p.PaymentDate >= start && p.PaymentDate <= end && p.OurRef != null && p.PaymentTypeId == 1
                                 join o in db.Orders on p.OurRef equals (int?)o.OrderNo
                                 select new
                                 {

@@ -55,18 +55,22 @@ namespace Pelviria.Tests
             var nut = NewProduct("Nut", 4m, 2, 0);
             var customer = Add(ctx, "Customers", new Db.Customer { FirstName = "Ann", Surname = "Report " + Run, Active = true, CreditLimit = 500m });
             DateTime now = DateTime.Now;
-            Db.Order NewOrder(Db.Product product, int qty, decimal price)
+            Db.OrderDetail NewOrder(Db.Product product, int qty, decimal price)
             {
                 var order = Add(ctx, "Orders", new Db.Order { CustomerId = customer.CustomerId, StatusId = 11, OrderTypeId = 1, DatePlaced = now, DateOrdered = now, Invoiced = true, DateInvoiced = now, Paid = false, Comments = "Job " + Run });
-                Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = product.SKU, Qty = qty, UnitPrice = price, TaxRate = 20, TaxId = 1, StatusId = 1 });
-                return order;
+                return Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = product.SKU, Qty = qty, UnitPrice = price, TaxRate = 20, TaxId = 1, StatusId = 1 });
             }
             var first = NewOrder(bolt, 5, 20m);   // 120.00 with tax
             var second = NewOrder(nut, 1, 10m);   // 12.00 with tax
-            Add(ctx, "Payments", new Db.Payment { PaymentDate = now, PaymentAccountId = 2, PaymentMethodId = 1, UserId = 1, PaymentTypeId = 1, OurRef = first.OrderNo, MoneyIn = 30m, MoneyOut = 0m });
+            Add(ctx, "ProductsAllocatedToOrders", new Db.ProductsAllocatedToOrder { Sku = bolt.SKU, OrderDetailsId = first.OrderDetailsId, QtyAllocated = 1 });
+            Add(ctx, "Payments", new Db.Payment { PaymentDate = now, PaymentAccountId = 2, PaymentMethodId = 1, UserId = 1, PaymentTypeId = 1, OurRef = first.OrderNo.Value, MoneyIn = 30m, MoneyOut = 0m });
             var purchase = Add(ctx, "Purchases", new Db.Purchase { DateCreated = now, DateOrdered = now, DateInvoiced = now, Paid = false, UserId = 1, PurchaseStatusId = 2, PurchaseTypeId = 1, SupplierId = supplier.SupplierId });
             Add(ctx, "PurchaseDetails", new Db.PurchaseDetail { PurchaseId = purchase.PurchaseId, Description = "Bolts", OurSku = bolt.SKU.ToString(), Qty = 4, PriceEach = 10m, VatRate = 20 });
             Add(ctx, "PurchaseDetails", new Db.PurchaseDetail { PurchaseId = purchase.PurchaseId, Description = "Nuts", OurSku = nut.SKU.ToString(), Qty = 5, PriceEach = 2m, VatRate = 20 });
+            Add(ctx, "Payments", new Db.Payment { PaymentDate = now, PaymentAccountId = 1, PaymentMethodId = 1, UserId = 1, PaymentTypeId = 2, OurRef = purchase.PurchaseId, MoneyIn = 0m, MoneyOut = 20m });
+            // a supplier payment with one of the orders' numbers (another purchase's) pays nothing on that order
+            int other = first.OrderNo != purchase.PurchaseId ? first.OrderNo.Value : second.OrderNo.Value;
+            Add(ctx, "Payments", new Db.Payment { PaymentDate = now, PaymentAccountId = 1, PaymentMethodId = 1, UserId = 1, PaymentTypeId = 2, OurRef = other, MoneyIn = 0m, MoneyOut = 5m });
             DateTime from = now.AddDays(-1), to = now.AddDays(1);
 
             // each report group as XML, HTML and PDF
@@ -103,11 +107,12 @@ namespace Pelviria.Tests
 
             Assert.Equal(2, Rows(xml["ActiveJobsList"], "Comments", "Job " + Run).Length);
             Assert.Equal(102m, Value(xml["AgedDebtors"], "CustomerName", "Ann Report " + Run, "TotalOwed"));
-            Assert.Equal(60m, Value(xml["AgedCreditors"], "Name", supplier.Name, "TotalOwed"));
+            Assert.Equal(40m, Value(xml["AgedCreditors"], "Name", supplier.Name, "TotalOwed"));
             Assert.Equal(new[] { 120m, 12m }, Rows(xml["Sales"], "CustomerName", "Ann Report " + Run).Select(r => (decimal)r.Element("IncTaxPrice")));
             Assert.Equal(30m, Value(xml["PaymentsReceived"], "CustomerName", "Ann Report " + Run, "AmountReceived"));
             Assert.Equal(60m, Value(xml["Purchases"], "SupplierName", supplier.Name, "IncTaxPrice"));
-            Assert.Equal(3m, Value(xml["ProductsNeededForOrders"], "ProductDescription", bolt.Description, "QtyFree"));
+            // 5 bolts ordered, 1 of the 3 in stock allocated to the order
+            Assert.Equal((4m, 2m), (Value(xml["ProductsNeededForOrders"], "ProductDescription", bolt.Description, "QtyOutstanding"), Value(xml["ProductsNeededForOrders"], "ProductDescription", bolt.Description, "QtyFree")));
             Assert.Equal(new[] { bolt.Description }, XElement.Parse(xml["ProductsNeededBySupplier"]).Descendants("ProductDescription").Select(d => d.Value));
             Assert.Equal(38m, Value(xml["TotalValueOfStock"], "ProductCategory", "Fixings " + Run, "CostValue"));
             Assert.Equal(24m, Value(xml["RetailPriceList"], "ProductDescription", bolt.Description, "IncTaxPrice"));
