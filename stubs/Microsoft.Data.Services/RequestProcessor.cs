@@ -200,7 +200,7 @@ namespace System.Data.Services
         }
 
         private object FirstOrNotFound(IQueryable query) =>
-            query.Cast<object>().AsEnumerable().FirstOrDefault() ?? throw new DataServiceException(404, "Resource not found.");
+            ((IEnumerable)query).Cast<object>().FirstOrDefault() ?? throw new DataServiceException(404, "Resource not found.");
 
         private void SaveChanges() => DataSource.GetType().GetMethod("SaveChanges", Type.EmptyTypes).Invoke(DataSource, null);
 

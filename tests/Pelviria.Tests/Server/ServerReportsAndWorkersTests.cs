@@ -1,6 +1,13 @@
 using System;
+using System.Collections.Concurrent;
+using System.Collections.Generic;
+using System.IO;
 using System.Linq;
+using System.Net;
+using System.Net.Sockets;
 using System.Text;
+using System.Threading;
+using System.Threading.Tasks;
 using System.Xml.Linq;
 using Xunit;
 using Db = IXTETOR.db;
@@ -120,6 +127,101 @@ namespace Pelviria.Tests
             Assert.Equal(2, Rows(xml["StockTake"], "SupplierName", supplier.Name).Length);
             // a supplier that doesn't exist: no products
             Assert.Empty(XElement.Parse(Reports.ProductsNeededBySupplier.XML(-1)).Descendants("Row"));
+        }
+
+        /// <summary>Reads until done says the value has come, for at most a minute (the workers wake every 10 seconds).</summary>
+        private static T Poll<T>(Func<T> read, Func<T, bool> done)
+        {
+            var until = DateTime.Now.AddSeconds(60);
+            T value = read();
+            while (!done(value) && DateTime.Now < until)
+            {
+                Thread.Sleep(1000);
+                value = read();
+            }
+            return value;
+        }
+
+        /// <summary>An SMTP server of the test's own on loopback: keeps each message's recipients and text.</summary>
+        private sealed class SmtpListener : IDisposable
+        {
+            private readonly TcpListener Listener = new TcpListener(IPAddress.Loopback, 0);
+            public readonly ConcurrentQueue<(List<string> To, string Text)> Messages = new ConcurrentQueue<(List<string>, string)>();
+            public int Port => ((IPEndPoint)Listener.LocalEndpoint).Port;
+
+            public SmtpListener()
+            {
+                Listener.Start();
+                Task.Run(() =>
+                {
+                    try
+                    {
+                        while (true)
+                            using (var client = Listener.AcceptTcpClient())
+                                Serve(new StreamReader(client.GetStream(), Encoding.ASCII), new StreamWriter(client.GetStream(), Encoding.ASCII) { AutoFlush = true, NewLine = "\r\n" });
+                    }
+                    catch (Exception)
+                    {
+                        // stopped
+                    }
+                });
+            }
+
+            private void Serve(StreamReader reader, StreamWriter writer)
+            {
+                var to = new List<string>();
+                writer.WriteLine("220 localhost");
+                for (string line = reader.ReadLine(); line != null; line = reader.ReadLine())
+                {
+                    string verb = line.Split(' ')[0].ToUpperInvariant();
+                    if (verb == "RCPT")
+                        to.Add(line.Substring(line.IndexOf('<') + 1).TrimEnd('>'));
+                    if (verb == "DATA")
+                    {
+                        writer.WriteLine("354 go ahead");
+                        var text = new StringBuilder();
+                        for (line = reader.ReadLine(); line != null && line != "."; line = reader.ReadLine())
+                            text.AppendLine(line);
+                        Messages.Enqueue((to, text.ToString()));
+                    }
+                    if (verb == "QUIT")
+                    {
+                        writer.WriteLine("221 bye");
+                        return;
+                    }
+                    writer.WriteLine("250 OK");
+                }
+            }
+
+            public void Dispose() => Listener.Stop();
+        }
+
+        [Fact]
+        public void QueuedEmailGoesOutThroughTheSmtpServerTheSettingsName()
+        {
+            using (var smtp = new SmtpListener())
+            {
+                X.Config.SetConfigValue("EMAIL_SENDER_DATABOT", "databot@example.com");
+                X.Config.SetConfigValue("SMTP_PORT", smtp.Port.ToString());
+                X.Config.SetConfigValue("SMTP_SERVER_NAME", "127.0.0.1");
+                try
+                {
+                    X.Email.Queue("Your order is ready " + Run, "Order " + Run, new List<string> { "ann@example.com", "bob@example.com" });
+                    X.Email.Queue("Nobody " + Run, "Nobody " + Run, new List<string>());   // no recipients: nothing queued
+
+                    var sent = Poll(() => smtp.Messages.ToArray(), m => m.Length > 0);
+                    var message = Assert.Single(sent);
+                    Assert.Equal(new[] { "ann@example.com", "bob@example.com" }, message.To);
+                    Assert.Contains("Subject: Order " + Run, message.Text);
+                    Assert.Contains("Your order is ready " + Run, message.Text);
+                    // a sent email leaves the queue
+                    Assert.Empty(Poll(() => Ctx().EmailQueues.ToList().Where(e => e.Subject.EndsWith(Run)).ToList(), q => q.Count == 0));
+                }
+                finally
+                {
+                    X.Config.SetConfigValue("SMTP_SERVER_NAME", "");
+                }
+            }
         }
     }
 }
