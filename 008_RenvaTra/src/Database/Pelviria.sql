@@ -1913,11 +1913,25 @@ INSERT INTO `PaymentAccounts` (`PaymentAccountId`, `Description`, `Active`, `Acc
 (1, 'Bank Account', 1, 1, 0),
 (2, 'Cash', 1, 2, 0);
 
+-- Payment terms (the lowest id is the default, Payments.Terms.Default; customer imports name 1).
+INSERT INTO `PaymentTerms` (`PaymentTermsId`, `Description`, `PaymentDays`) VALUES
+(1, '30 Days', 30);
+
 -- Tax rates.
 INSERT INTO `TaxRates` (`TaxId`, `Code`, `Rate`, `IsDefaultTaxCode`, `TaxDescription`) VALUES
 (1, 'S', 20.0, 1, 'Standard'),
 (2, 'Z', 0.0, 0, 'Zero rated'),
 (3, 'E', 0.0, 0, 'Exempt');
+
+-- The entity sets an e-commerce channel can be notified of (the queue engine matches the entity set's name; the channel
+-- editor lists the descriptions).
+INSERT INTO `EcommerceEntityNames` (`Id`, `EntityName`, `Description`) VALUES
+(1, 'Products', 'Products'),
+(2, 'ProductInfo', 'Product Info'),
+(3, 'ProductInfoImages', 'Product Info Images'),
+(4, 'ProductCategories', 'Product Categories'),
+(5, 'ProductSubcategories', 'Product Subcategories'),
+(6, 'TaxRates', 'Tax Rates');
 
 -- VAT schemes (FINANCE_VAT_DEFAULT_SCHEME).
 INSERT INTO `VatSchemes` (`VatSchemeId`, `Description`, `SortOrder`) VALUES

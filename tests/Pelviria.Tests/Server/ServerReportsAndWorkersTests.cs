@@ -223,5 +223,95 @@ namespace Pelviria.Tests
                 }
             }
         }
+
+        [Fact]
+        public void RepeatOrderTaskRunsWhenDue()
+        {
+            var ctx = Ctx();
+            int customer = X.Customers.Add(new Db.Customer { FirstName = "Ann", Surname = "Repeat " + Run, Active = true });
+            var order = Add(ctx, "Orders", new Db.Order { CustomerId = customer, StatusId = 11, OrderTypeId = 1, DatePlaced = DateTime.Now, Comments = "Monthly " + Run });
+            foreach (int qty in new[] { 2, 3 })
+            {
+                var product = Add(ctx, "Products", new Db.Product { Description = "Service " + qty + " " + Run, CostPrice = 5m, RetailMargin = 50, TaxId = 1, Discontinued = false, ItemTypeId = 2 });
+                Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = product.SKU, Qty = qty, UnitPrice = 10m, TaxRate = 20, TaxId = 1, StatusId = 1, Comments = "Service " + qty });
+            }
+            DateTime due = DateTime.Now.AddMinutes(-1);
+            Db.PelviriaTask Task(int ourRef) => new Db.PelviriaTask
+            {
+                TaskTypeId = (int)X.Tasks.TaskTypeLookup.RepeatOrders, TaskScheduleTypeId = (int)X.Tasks.TaskScheduleTypeLookup.Daily, Interval = 1, OurRef = ourRef,
+                Comment = "Repeat " + Run, DateCreation = due, DateStart = due, DateNext = due, Expires = "Never", Skippable = false, Active = true
+            };
+            int task = X.Tasks.Add(Task(order.OrderNo), "", "", "", "");
+            int unknown = X.Tasks.Add(Task(-1), "", "", "", "");   // an order that doesn't exist: nothing to repeat
+
+            // the scheduler runs each task once and moves it on to the next day
+            Assert.All(new[] { task, unknown }, t => Assert.True(Poll(() => X.Tasks.Task(t).DateNext, d => d > DateTime.Now) > DateTime.Now));
+            var repeat = Ctx().Orders.Where(o => o.CustomerId == customer && o.OrderNo != order.OrderNo).ToList();
+            Assert.Equal("(Repeat Order) - Monthly " + Run, Assert.Single(repeat).Comments);
+            Assert.Equal(new[] { ("Service 2", 2f), ("Service 3", 3f) }, Ctx().OrderDetails.Where(d => d.OrderNo == repeat[0].OrderNo).ToList().Select(d => (d.Comments, d.Qty.Value)).OrderBy(c => c.Comments));
+            Assert.Equal(due.AddDays(1).Date, X.Tasks.Task(task).DateNext.Value.Date);
+        }
+
+        [Fact]
+        public void ChangedProductIsQueuedAndSentToTheChannel()
+        {
+            var listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
+            listener.Stop();
+            var posted = new ConcurrentQueue<string>();
+            using (var endpoint = new HttpListener())
+            {
+                endpoint.Prefixes.Add($"http://127.0.0.1:{port}/");
+                endpoint.Start();
+                Task.Run(() =>
+                {
+                    while (endpoint.IsListening)
+                    {
+                        try
+                        {
+                            var call = endpoint.GetContext();
+                            using (var body = new StreamReader(call.Request.InputStream))
+                                posted.Enqueue(body.ReadToEnd());
+                            call.Response.StatusCode = 200;
+                            call.Response.Close();
+                        }
+                        catch (Exception)
+                        {
+                            // stopped
+                        }
+                    }
+                });
+
+                var ctx = Ctx();
+                var bolt = Add(ctx, "Products", new Db.Product { Description = "Bolt " + Run, CostPrice = 10m, StockLevel = 3, TaxId = 1, Published = true, Discontinued = false, ItemTypeId = 1 });
+                var nut = Add(ctx, "Products", new Db.Product { Description = "Nut " + Run, CostPrice = 4m, StockLevel = 2, TaxId = 1, Published = true, Discontinued = false, ItemTypeId = 1 });
+                var queue = new Db.EcommerceQueue { Description = "Shop " + Run, EndpointUri = $"http://127.0.0.1:{port}/api/Ebay", Enabled = true, RetryDelaySeconds = 15, AutoRetryEnabled = true };
+                int queueId = X.ECommerce.Queues.Add(queue, ctx);
+                try
+                {
+                    X.ECommerce.Queues.SetEntityNames(queue, X.ECommerce.ECommerceEntityNames.List(ctx).Where(n => n.EntityName == "Products").ToList(), ctx);
+                    Assert.Equal(new[] { "Products" }, X.ECommerce.ECommerceEntityNames.ActiveEntityNames(queueId));
+
+                    var product = X.Products.Product(bolt.SKU, ctx);
+                    product.StockLevel = 7;
+                    X.Products.Update(product, ctx);
+                    X.ECommerce.RepublishProduct(nut.SKU);
+                    X.ECommerce.RepublishProduct(-1);   // no such product: nothing queued
+
+                    string[] Sent(int sku) => posted.Where(b => b.Contains("\"Products\"") && b.Contains("\"" + sku + "\"")).ToArray();
+                    Poll(() => Sent(bolt.SKU).Length + Sent(nut.SKU).Length, n => n >= 3);
+                    Assert.Contains("\"Modified\"", Assert.Single(Sent(bolt.SKU)));
+                    Assert.Equal(new[] { "\"Deleted\"", "\"Added\"" }, Sent(nut.SKU).Select(b => b.Contains("\"Deleted\"") ? "\"Deleted\"" : b.Contains("\"Added\"") ? "\"Added\"" : b));
+                    Assert.DoesNotContain(posted, b => b.Contains("\"-1\""));
+                    // what was sent leaves the queue
+                    Assert.Empty(Poll(() => X.ECommerce.Queues.QueueItems.List(queueId), items => items.Count == 0));
+                }
+                finally
+                {
+                    X.ECommerce.Queues.SafeDelete(queueId);
+                }
+            }
+        }
     }
 }
