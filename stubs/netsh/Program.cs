@@ -41,7 +41,14 @@ namespace Netsh
             }
             catch (Exception e)
             {
-                Console.WriteLine("SSL Certificate add failed, Error: " + e.Message);
+                try
+                {
+                    Console.WriteLine("SSL Certificate add failed, Error: " + e.Message);
+                }
+                catch (IOException)
+                {
+                    // the caller no longer reads the output (RenvaTra's BindToPort starts netsh and never reads it)
+                }
                 return 1;
             }
         }
