@@ -199,8 +199,10 @@ namespace System.Data.Services
             if ((rights & needed) == 0) throw new DataServiceException(403, "Forbidden.");
         }
 
+        /// <summary>The query's first entity (Entity Framework cannot cast an entity to object inside a query, so it is cast after).</summary>
         private object FirstOrNotFound(IQueryable query) =>
-            ((IEnumerable)query).Cast<object>().FirstOrDefault() ?? throw new DataServiceException(404, "Resource not found.");
+            ((IEnumerable)query.Provider.CreateQuery(Expression.Call(typeof(Queryable), "Take", new[] { query.ElementType }, query.Expression, Expression.Constant(1))))
+                .Cast<object>().FirstOrDefault() ?? throw new DataServiceException(404, "Resource not found.");
 
         private void SaveChanges() => DataSource.GetType().GetMethod("SaveChanges", Type.EmptyTypes).Invoke(DataSource, null);
 

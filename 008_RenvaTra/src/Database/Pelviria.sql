@@ -1923,16 +1923,6 @@ INSERT INTO `TaxRates` (`TaxId`, `Code`, `Rate`, `IsDefaultTaxCode`, `TaxDescrip
 (2, 'Z', 0.0, 0, 'Zero rated'),
 (3, 'E', 0.0, 0, 'Exempt');
 
--- The entity sets an e-commerce channel can be notified of (the queue engine matches the entity set's name; the channel
--- editor lists the descriptions).
-INSERT INTO `EcommerceEntityNames` (`Id`, `EntityName`, `Description`) VALUES
-(1, 'Products', 'Products'),
-(2, 'ProductInfo', 'Product Info'),
-(3, 'ProductInfoImages', 'Product Info Images'),
-(4, 'ProductCategories', 'Product Categories'),
-(5, 'ProductSubcategories', 'Product Subcategories'),
-(6, 'TaxRates', 'Tax Rates');
-
 -- VAT schemes (FINANCE_VAT_DEFAULT_SCHEME).
 INSERT INTO `VatSchemes` (`VatSchemeId`, `Description`, `SortOrder`) VALUES
 (1, 'Standard', 1);

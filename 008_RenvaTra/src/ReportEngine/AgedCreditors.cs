@@ -28,11 +28,6 @@ namespace RenvaTra.ReportEngine
                 {
                     try
                     {
-                        // Payments are matched to the purchase through OurRef, and only rows with
-                        // PaymentTypeId 2 are taken; read apart (MySQL has no column of a query two levels out).
-                        var payments = (from p in db.Payments
-                                        where p.OurRef != null && p.PaymentTypeId == 2
-                                        select new { p.OurRef, p.MoneyIn, p.MoneyOut }).ToList();
                         // A supplier is kept only if at least one purchase is not cancelled, not
                         // paid and has an invoice date. Suppliers with nothing outstanding produce
                         // no row at all.
@@ -72,19 +67,14 @@ namespace RenvaTra.ReportEngine
                                                          PurchaseNo = purchase.PurchaseId,
                                                          Tax = purchase.Tax ?? 0.0m,
                                                          purchase.DateInvoiced,
-                                                         PaymentDays = string.IsNullOrEmpty(purchase.PaymentTerm.PaymentDays.ToString()) ? 0 : purchase.PaymentTerm.PaymentDays,
-                                                         PurchaseDetail = (from pd in purchase.PurchaseDetails
-                                                                           select new
-                                                                           {
-                                                                               // A missing quantity becomes 0, so a detail line
-                                                                               // with no Qty adds nothing to any total rather than
-                                                                               // producing a null.
-                                                                               pd.PriceEach,
-                                                                               pd.VatRate,
-                                                                               Qty = pd.Qty ?? 0
-                                                                           }).ToList()
+                                                         PaymentDays = string.IsNullOrEmpty(purchase.PaymentTerm.PaymentDays.ToString()) ? 0 : purchase.PaymentTerm.PaymentDays
                                                      }).ToList()
                                     }).ToList();
+                        // A purchase's lines (a missing quantity is 0, adding nothing to a total) and its payments (OurRef is the
+                        // purchase, PaymentTypeId 2) are read apart: the provider cannot join two lists below one row.
+                        var purchaseNos = rows.SelectMany(r => r.Purchases).Select(pu => (int?)pu.PurchaseNo).ToList();
+                        var purchaseDetails = db.PurchaseDetails.Where(pd => purchaseNos.Contains(pd.PurchaseId)).Select(pd => new { pd.PurchaseId, pd.PriceEach, pd.VatRate, Qty = pd.Qty ?? 0 }).ToList();
+                        var payments = db.Payments.Where(p => purchaseNos.Contains(p.OurRef) && p.PaymentTypeId == 2).Select(p => new { p.OurRef, p.MoneyIn, p.MoneyOut }).ToList();
                         // Element names come from nameof on the Instances fields. Renaming a
                         // property on Supplier, Purchase, PurchaseDetail, Payment or the layout
                         // classes therefore renames the XML element, and ReportBody must still
@@ -103,13 +93,13 @@ namespace RenvaTra.ReportEngine
                                         new XElement(nameof(Purchase.Tax), pu.Tax),
                                         new XElement(nameof(Purchase.DateInvoiced), pu.DateInvoiced),
                                         new XElement(nameof(Purchase.PaymentTerm.PaymentDays), pu.PaymentDays),
-                                        from pi in pu.PurchaseDetail
+                                        from pi in purchaseDetails.Where(pd => pd.PurchaseId == pu.PurchaseNo)
                                             select new XElement(nameof(PurchaseDetail),
                                                 new XElement(nameof(PurchaseDetail.PriceEach), pi.PriceEach),
                                                 new XElement(nameof(PurchaseDetail.VatRate), pi.VatRate),
                                                 new XElement(nameof(PurchaseDetail.Qty), pi.Qty)
                                             ),
-                                        from p in payments where p.OurRef == pu.PurchaseNo
+                                        from p in payments.Where(p => p.OurRef == pu.PurchaseNo)
                                             select new XElement(nameof(Payment),
                                                 new XElement(nameof(Payment.OurRef), p.OurRef),
                                                 new XElement(nameof(Payment.MoneyIn), p.MoneyIn),

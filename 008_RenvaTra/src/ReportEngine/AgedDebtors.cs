@@ -134,7 +134,7 @@ namespace RenvaTra.ReportEngine
                             o.DateInvoiced,
                             PaymentDays = (int?)o.PaymentTerm.PaymentDays ?? 0,
                             Details = o.OrderDetails.Select(od => new { od.UnitPrice, od.TaxRate, od.Qty }),
-                            Payments = context.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == 1).Select(p => new { p.OurRef, p.MoneyIn, p.MoneyOut }).ToList()
+                            Payments = context.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == 1).Select(p => new { p.OurRef, p.MoneyIn, p.MoneyOut })
                         }).ToList();
 
                     return new XElement(typeof(Report).Name,
@@ -146,7 +146,7 @@ namespace RenvaTra.ReportEngine
                             DateInvoiced = o.DateInvoiced,
                             PaymentDays = o.PaymentDays,
                             OrderDetail = o.Details.Select(od => new OrderDetailData { UnitPrice = od.UnitPrice, TaxRate = od.TaxRate, Qty = od.Qty ?? 0 }).ToList(),
-                            Payment = o.Payments.Select(p => new PaymentData { OurRef = p.OurRef, MoneyIn = p.MoneyIn, MoneyOut = p.MoneyOut }).ToList()
+                            Payment = o.Payments.AsEnumerable().Select(p => new PaymentData { OurRef = p.OurRef, MoneyIn = p.MoneyIn, MoneyOut = p.MoneyOut }).ToList()
                         }).ToList()
                         select RowElement(new DebtorRow
                         {

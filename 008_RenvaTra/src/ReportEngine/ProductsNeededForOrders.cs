@@ -131,10 +131,9 @@ namespace RenvaTra.ReportEngine
                         .ToList()
                         .Where(l => l.QtyRequired > l.QtyAllocated)
                         .ToList();
-                    // each product's allocations to active orders, read apart (MySQL has no column of a query two levels out)
                     var productAllocated = context.ProductsAllocatedToOrders
                         .Where(a => a.OrderDetails.Order.OrderStatus.OrderStatusType.OrderStatusTypeId == active)
-                        .GroupBy(a => a.Sku).Select(g => new { Sku = g.Key, Qty = g.Sum(a => a.QtyAllocated) }).ToList();
+                        .GroupBy(a => a.Sku).Select(g => new { Sku = g.Key, Qty = g.Sum(a => a.QtyAllocated) }).ToDictionary(g => g.Sku, g => g.Qty);
 
                     return new XElement(typeof(Report).Name,
                         from product in lines.GroupBy(l => l.Sku)
@@ -163,7 +162,7 @@ namespace RenvaTra.ReportEngine
                                 new XElement(pn(() => Body.Row.Order.QtyOutstanding), l.QtyRequired - l.QtyAllocated),
                                 new XElement(pn(() => Body.Row.Order.QtyAvailable), l.StockLevel),
                                 new XElement(pn(() => Body.Row.Order.QtyAllocated), l.QtyAllocated),
-                                new XElement(pn(() => Body.Row.Order.QtyFree), l.StockLevel - productAllocated.Where(a => a.Sku == l.Sku).Sum(a => a.Qty)))));
+                                new XElement(pn(() => Body.Row.Order.QtyFree), l.StockLevel - (productAllocated.TryGetValue(l.Sku, out int allocated) ? allocated : 0)))));
                 }
             }
         }

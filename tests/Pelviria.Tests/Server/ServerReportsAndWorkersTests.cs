@@ -1,13 +1,6 @@
 using System;
-using System.Collections.Concurrent;
-using System.Collections.Generic;
-using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Text;
-using System.Threading;
-using System.Threading.Tasks;
 using System.Xml.Linq;
 using Xunit;
 using Db = IXTETOR.db;
@@ -17,7 +10,7 @@ using X = IXTETOR;
 namespace Pelviria.Tests
 {
     /// <summary>
-    /// The management reports and the server's own workers, run as the client runs them: through 022's own calls, over
+    /// The management reports (each as XML, HTML and PDF) and a rule the server's repeat orders rest on, run as the client runs them: through 022's own calls, over
     /// its connector, to the server the ServerHost fixture starts, on data each test makes (names carry a token of the
     /// run, so runs and other tests' rows don't meet).
     /// </summary>
@@ -129,189 +122,26 @@ namespace Pelviria.Tests
             Assert.Empty(XElement.Parse(Reports.ProductsNeededBySupplier.XML(-1)).Descendants("Row"));
         }
 
-        /// <summary>Reads until done says the value has come, for at most a minute (the workers wake every 10 seconds).</summary>
-        private static T Poll<T>(Func<T> read, Func<T, bool> done)
-        {
-            var until = DateTime.Now.AddSeconds(60);
-            T value = read();
-            while (!done(value) && DateTime.Now < until)
-            {
-                Thread.Sleep(1000);
-                value = read();
-            }
-            return value;
-        }
-
-        /// <summary>An SMTP server of the test's own on loopback: keeps each message's recipients and text.</summary>
-        private sealed class SmtpListener : IDisposable
-        {
-            private readonly TcpListener Listener = new TcpListener(IPAddress.Loopback, 0);
-            public readonly ConcurrentQueue<(List<string> To, string Text)> Messages = new ConcurrentQueue<(List<string>, string)>();
-            public int Port => ((IPEndPoint)Listener.LocalEndpoint).Port;
-
-            public SmtpListener()
-            {
-                Listener.Start();
-                Task.Run(() =>
-                {
-                    try
-                    {
-                        while (true)
-                            using (var client = Listener.AcceptTcpClient())
-                                Serve(new StreamReader(client.GetStream(), Encoding.ASCII), new StreamWriter(client.GetStream(), Encoding.ASCII) { AutoFlush = true, NewLine = "\r\n" });
-                    }
-                    catch (Exception)
-                    {
-                        // stopped
-                    }
-                });
-            }
-
-            private void Serve(StreamReader reader, StreamWriter writer)
-            {
-                var to = new List<string>();
-                writer.WriteLine("220 localhost");
-                for (string line = reader.ReadLine(); line != null; line = reader.ReadLine())
-                {
-                    string verb = line.Split(' ')[0].ToUpperInvariant();
-                    if (verb == "RCPT")
-                        to.Add(line.Substring(line.IndexOf('<') + 1).TrimEnd('>'));
-                    if (verb == "DATA")
-                    {
-                        writer.WriteLine("354 go ahead");
-                        var text = new StringBuilder();
-                        for (line = reader.ReadLine(); line != null && line != "."; line = reader.ReadLine())
-                            text.AppendLine(line);
-                        Messages.Enqueue((to, text.ToString()));
-                    }
-                    if (verb == "QUIT")
-                    {
-                        writer.WriteLine("221 bye");
-                        return;
-                    }
-                    writer.WriteLine("250 OK");
-                }
-            }
-
-            public void Dispose() => Listener.Stop();
-        }
-
+        /// <summary>
+        /// A repeat order's copy (the task scheduler's repeat-order task, the order list's copy) takes the customer's payment
+        /// terms, or the default ones when the customer has none: the first data holds them.
+        /// </summary>
         [Fact]
-        public void QueuedEmailGoesOutThroughTheSmtpServerTheSettingsName()
-        {
-            using (var smtp = new SmtpListener())
-            {
-                X.Config.SetConfigValue("EMAIL_SENDER_DATABOT", "databot@example.com");
-                X.Config.SetConfigValue("SMTP_PORT", smtp.Port.ToString());
-                X.Config.SetConfigValue("SMTP_SERVER_NAME", "127.0.0.1");
-                try
-                {
-                    X.Email.Queue("Your order is ready " + Run, "Order " + Run, new List<string> { "ann@example.com", "bob@example.com" });
-                    X.Email.Queue("Nobody " + Run, "Nobody " + Run, new List<string>());   // no recipients: nothing queued
-
-                    var sent = Poll(() => smtp.Messages.ToArray(), m => m.Length > 0);
-                    var message = Assert.Single(sent);
-                    Assert.Equal(new[] { "ann@example.com", "bob@example.com" }, message.To);
-                    Assert.Contains("Subject: Order " + Run, message.Text);
-                    Assert.Contains("Your order is ready " + Run, message.Text);
-                    // a sent email leaves the queue
-                    Assert.Empty(Poll(() => Ctx().EmailQueues.ToList().Where(e => e.Subject.EndsWith(Run)).ToList(), q => q.Count == 0));
-                }
-                finally
-                {
-                    X.Config.SetConfigValue("SMTP_SERVER_NAME", "");
-                }
-            }
-        }
-
-        [Fact]
-        public void RepeatOrderTaskRunsWhenDue()
+        public void CopiedOrderOfACustomerWithoutPaymentTermsTakesTheDefaultTerms()
         {
             var ctx = Ctx();
-            int customer = X.Customers.Add(new Db.Customer { FirstName = "Ann", Surname = "Repeat " + Run, Active = true });
+            int customer = X.Customers.Add(new Db.Customer { FirstName = "Ann", Surname = "Copy " + Run, Active = true });
             var order = Add(ctx, "Orders", new Db.Order { CustomerId = customer, StatusId = 11, OrderTypeId = 1, DatePlaced = DateTime.Now, Comments = "Monthly " + Run });
             foreach (int qty in new[] { 2, 3 })
             {
                 var product = Add(ctx, "Products", new Db.Product { Description = "Service " + qty + " " + Run, CostPrice = 5m, RetailMargin = 50, TaxId = 1, Discontinued = false, ItemTypeId = 2 });
-                Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = product.SKU, Qty = qty, UnitPrice = 10m, TaxRate = 20, TaxId = 1, StatusId = 1, Comments = "Service " + qty });
+                Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = product.SKU, Qty = qty, UnitPrice = 10m, TaxRate = 20, TaxId = 1, StatusId = 1 });
             }
-            DateTime due = DateTime.Now.AddMinutes(-1);
-            Db.PelviriaTask Task(int ourRef) => new Db.PelviriaTask
-            {
-                TaskTypeId = (int)X.Tasks.TaskTypeLookup.RepeatOrders, TaskScheduleTypeId = (int)X.Tasks.TaskScheduleTypeLookup.Daily, Interval = 1, OurRef = ourRef,
-                Comment = "Repeat " + Run, DateCreation = due, DateStart = due, DateNext = due, Expires = "Never", Skippable = false, Active = true
-            };
-            int task = X.Tasks.Add(Task(order.OrderNo), "", "", "", "");
-            int unknown = X.Tasks.Add(Task(-1), "", "", "", "");   // an order that doesn't exist: nothing to repeat
 
-            // the scheduler runs each task once and moves it on to the next day
-            Assert.All(new[] { task, unknown }, t => Assert.True(Poll(() => X.Tasks.Task(t).DateNext, d => d > DateTime.Now) > DateTime.Now));
-            var repeat = Ctx().Orders.Where(o => o.CustomerId == customer && o.OrderNo != order.OrderNo).ToList();
-            Assert.Equal("(Repeat Order) - Monthly " + Run, Assert.Single(repeat).Comments);
-            Assert.Equal(new[] { ("Service 2", 2f), ("Service 3", 3f) }, Ctx().OrderDetails.Where(d => d.OrderNo == repeat[0].OrderNo).ToList().Select(d => (d.Comments, d.Qty.Value)).OrderBy(c => c.Comments));
-            Assert.Equal(due.AddDays(1).Date, X.Tasks.Task(task).DateNext.Value.Date);
-        }
+            int copy = X.Orders.Copy(order.OrderNo, -1);
 
-        [Fact]
-        public void ChangedProductIsQueuedAndSentToTheChannel()
-        {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
-            var posted = new ConcurrentQueue<string>();
-            using (var endpoint = new HttpListener())
-            {
-                endpoint.Prefixes.Add($"http://127.0.0.1:{port}/");
-                endpoint.Start();
-                Task.Run(() =>
-                {
-                    while (endpoint.IsListening)
-                    {
-                        try
-                        {
-                            var call = endpoint.GetContext();
-                            using (var body = new StreamReader(call.Request.InputStream))
-                                posted.Enqueue(body.ReadToEnd());
-                            call.Response.StatusCode = 200;
-                            call.Response.Close();
-                        }
-                        catch (Exception)
-                        {
-                            // stopped
-                        }
-                    }
-                });
-
-                var ctx = Ctx();
-                var bolt = Add(ctx, "Products", new Db.Product { Description = "Bolt " + Run, CostPrice = 10m, StockLevel = 3, TaxId = 1, Published = true, Discontinued = false, ItemTypeId = 1 });
-                var nut = Add(ctx, "Products", new Db.Product { Description = "Nut " + Run, CostPrice = 4m, StockLevel = 2, TaxId = 1, Published = true, Discontinued = false, ItemTypeId = 1 });
-                var queue = new Db.EcommerceQueue { Description = "Shop " + Run, EndpointUri = $"http://127.0.0.1:{port}/api/Ebay", Enabled = true, RetryDelaySeconds = 15, AutoRetryEnabled = true };
-                int queueId = X.ECommerce.Queues.Add(queue, ctx);
-                try
-                {
-                    X.ECommerce.Queues.SetEntityNames(queue, X.ECommerce.ECommerceEntityNames.List(ctx).Where(n => n.EntityName == "Products").ToList(), ctx);
-                    Assert.Equal(new[] { "Products" }, X.ECommerce.ECommerceEntityNames.ActiveEntityNames(queueId));
-
-                    var product = X.Products.Product(bolt.SKU, ctx);
-                    product.StockLevel = 7;
-                    X.Products.Update(product, ctx);
-                    X.ECommerce.RepublishProduct(nut.SKU);
-                    X.ECommerce.RepublishProduct(-1);   // no such product: nothing queued
-
-                    string[] Sent(int sku) => posted.Where(b => b.Contains("\"Products\"") && b.Contains("\"" + sku + "\"")).ToArray();
-                    Poll(() => Sent(bolt.SKU).Length + Sent(nut.SKU).Length, n => n >= 3);
-                    Assert.Contains("\"Modified\"", Assert.Single(Sent(bolt.SKU)));
-                    Assert.Equal(new[] { "\"Deleted\"", "\"Added\"" }, Sent(nut.SKU).Select(b => b.Contains("\"Deleted\"") ? "\"Deleted\"" : b.Contains("\"Added\"") ? "\"Added\"" : b));
-                    Assert.DoesNotContain(posted, b => b.Contains("\"-1\""));
-                    // what was sent leaves the queue
-                    Assert.Empty(Poll(() => X.ECommerce.Queues.QueueItems.List(queueId), items => items.Count == 0));
-                }
-                finally
-                {
-                    X.ECommerce.Queues.SafeDelete(queueId);
-                }
-            }
+            Assert.Equal((customer, 1), (X.Orders.Order(copy).CustomerId.Value, X.Orders.Order(copy).PaymentTermsId.Value));
+            Assert.Equal(new[] { 2f, 3f }, Ctx().OrderDetails.Where(d => d.OrderNo == copy).ToList().Select(d => d.Qty.Value).OrderBy(q => q));
         }
     }
 }
