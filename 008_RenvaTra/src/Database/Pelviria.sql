@@ -1919,6 +1919,10 @@ INSERT INTO `PaymentAccounts` (`PaymentAccountId`, `Description`, `Active`, `Acc
 (1, 'Bank Account', 1, 1, 0),
 (2, 'Cash', 1, 2, 0);
 
+-- Payment terms (the lowest id is the default, Payments.Terms.Default; customer imports name 1).
+INSERT INTO `PaymentTerms` (`PaymentTermsId`, `Description`, `PaymentDays`) VALUES
+(1, '30 Days', 30);
+
 -- Tax rates.
 INSERT INTO `TaxRates` (`TaxId`, `Code`, `Rate`, `IsDefaultTaxCode`, `TaxDescription`) VALUES
 (1, 'S', 20.0, 1, 'Standard'),
