@@ -1,6 +1,9 @@
 Imports System.Windows.Forms
 Imports Pelviria
 
+' Mono loads the forms' referenced assemblies (some of them WPF, which it lacks) one test class at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Forms build their controls from their own resources: image lists, pictures, icons and texts.
 ''' </summary>
