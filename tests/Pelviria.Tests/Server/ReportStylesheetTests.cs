@@ -4,7 +4,6 @@ using System.Linq;
 using System.Reflection;
 using System.Runtime.Serialization;
 using System.Xml.Linq;
-using PdfSharp.Fonts;
 using PdfSharp.Pdf.IO;
 using RenvaTra.ReportEngine;
 using Xunit;
@@ -27,20 +26,6 @@ namespace Pelviria.Tests
         {
             // the server's folder, as Program's start sets it
             typeof(Report).Assembly.GetType("RenvaTra.Program").GetMethod("InitialisePaths", BindingFlags.Static | BindingFlags.NonPublic).Invoke(null, null);
-        }
-
-        /// <summary>
-        /// PDFsharp's GDI+ build reads a font's bytes through Windows GDI, which Mono lacks; this gives it
-        /// the machine's own TrueType files (DejaVu Sans where installed) for every family the report asks for.
-        /// </summary>
-        private class MachineFonts : IFontResolver
-        {
-            private static readonly string[] Files = Directory.Exists("/usr/share/fonts") ? Directory.GetFiles("/usr/share/fonts", "*.ttf", SearchOption.AllDirectories) : new string[0];
-
-            public FontResolverInfo ResolveTypeface(string familyName, bool isBold, bool isItalic) => new FontResolverInfo(isBold ? "DejaVuSans-Bold.ttf" : "DejaVuSans.ttf");
-
-            public byte[] GetFont(string faceName) =>
-                File.ReadAllBytes(Array.Find(Files, f => Path.GetFileName(f) == faceName) ?? Array.Find(Files, f => true));
         }
 
         private static T Build<T>(ReportTypeLookup type, XElement header, XElement body) where T : Report
@@ -79,8 +64,8 @@ namespace Pelviria.Tests
             Assert.DoesNotContain("|CSSSTYLE|", html);
             Assert.Contains("border-collapse", html);
 
-            if (Type.GetType("Mono.Runtime") != null && GlobalFontSettings.FontResolver == null)
-                GlobalFontSettings.FontResolver = new MachineFonts();
+            // the server's own font stand-in (its App.config makes it with the first database context; no context here)
+            new PdfSharpOnMono.MachineFonts();
             byte[] pdf = report.SaveAs(ByteArrayFormats.PDF);
             using (var document = PdfReader.Open(new MemoryStream(pdf), PdfDocumentOpenMode.Import))
                 Assert.True(document.PageCount > 0);
