@@ -60,6 +60,7 @@ namespace RenvaTra
     {
         public string Comments { get; set; }
         public Nullable<int> SortOrder { get; set; }
+        public Nullable<int> ReceivedQty { get; set; }
     }
 
     public partial class Purchase

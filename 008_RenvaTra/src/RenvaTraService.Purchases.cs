@@ -111,7 +111,7 @@ namespace RenvaTra
                     OurSku = d.OurSku,
                     SupplierSku = d.SupplierSku,
                     Qty = d.Qty ?? 0,
-                    ReceivedQty = d.Received == true ? d.Qty ?? 0 : 0,
+                    ReceivedQty = d.ReceivedQty ?? (d.Received == true ? d.Qty ?? 0 : 0),
                     TaxRateId = d.VatId ?? 0,
                     PriceEach = d.PriceEach ?? 0.0m,
                     IsReceived = d.Received == true,
@@ -281,6 +281,8 @@ namespace RenvaTra
             {
                 var deletedLinks = (write.DeletedPurchaseDetailDetails ?? new List<PurchaseDetailDetailsWrite>()).Select(l => l.OrderDetailsId).ToList();
                 db.PurchaseDetailDetails.RemoveRange(db.PurchaseDetailDetails.Where(l => deletedLinks.Contains(l.OrderDetailsId) && db.PurchaseDetails.Any(d => d.PurchaseDetailsId == l.PurchaseDetailsId && d.PurchaseId == write.PurchaseNo)));
+                var purchase = db.Purchases.FirstOrDefault(p => p.PurchaseId == write.PurchaseNo);
+                if (purchase != null && write.StatusId > 0) purchase.PurchaseStatusId = write.StatusId;
                 db.SaveChanges();
                 foreach (var sent in write.PurchaseDetails)
                 {
@@ -302,6 +304,7 @@ namespace RenvaTra
                     line.VatId = sent.TaxRateId;
                     line.VatRate = sent.TaxRate;
                     line.Received = sent.Qty > 0 && sent.ReceivedQty >= sent.Qty;
+                    line.ReceivedQty = sent.ReceivedQty;
                     line.Comments = sent.Comments;
                     line.SortOrder = sent.SortOrder;
                     var forOrderLine = sent.PurchaseDetailDetails?.FirstOrDefault()?.OrderDetailsId;

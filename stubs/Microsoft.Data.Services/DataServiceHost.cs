@@ -17,6 +17,7 @@ namespace System.Data.Services
         private readonly Type ServiceType;
         private readonly List<ServiceEndpoint> Endpoints = new List<ServiceEndpoint>();
         private HttpListener Listener;
+        private bool Basic;
 
         private readonly Uri[] BaseAddresses;
 
@@ -58,7 +59,9 @@ namespace System.Data.Services
                 string path = address.AbsolutePath.EndsWith("/") ? address.AbsolutePath : address.AbsolutePath + "/";
                 Listener.Prefixes.Add($"{address.Scheme}://{host}:{address.Port}{path}");
             }
-            Listener.AuthenticationSchemes = basic ? AuthenticationSchemes.Basic : AuthenticationSchemes.Anonymous;
+            // The host answers the Basic challenge itself (Serve): Mono's HttpListener, when it does, loses requests that come
+            // on two connections at once.
+            Basic = basic;
             foreach (var address in addresses)
                 if (address.Scheme == Uri.UriSchemeHttps)
                     AwaitCertificateBinding(address.Port);
@@ -107,7 +110,7 @@ namespace System.Data.Services
         {
             try
             {
-                if (Listener.AuthenticationSchemes == AuthenticationSchemes.Basic && !Authenticated(context))
+                if (Basic && !Authenticated(context))
                 {
                     context.Response.StatusCode = 401;
                     context.Response.AddHeader("WWW-Authenticate", "Basic realm=\"\"");
@@ -142,11 +145,25 @@ namespace System.Data.Services
             return "/";
         }
 
-        /// <summary>Basic credentials are handed to the custom validator, which throws to refuse them.</summary>
+        /// <summary>Basic credentials (the Authorization header) are handed to the custom validator, which throws to refuse them.</summary>
         private bool Authenticated(HttpListenerContext context)
         {
-            if (!(context.User?.Identity is HttpListenerBasicIdentity identity))
+            string header = context.Request.Headers["Authorization"];
+            if (header == null || !header.StartsWith("Basic ", StringComparison.OrdinalIgnoreCase))
                 return false;
+            string pair;
+            try
+            {
+                pair = Text.Encoding.UTF8.GetString(Convert.FromBase64String(header.Substring(6).Trim()));
+            }
+            catch (FormatException)
+            {
+                return false;
+            }
+            int colon = pair.IndexOf(':');
+            if (colon < 0)
+                return false;
+            string name = pair.Substring(0, colon), password = pair.Substring(colon + 1);
             UserNamePasswordValidator validator = Credentials.UserNameAuthentication.UserNamePasswordValidationMode == System.ServiceModel.Security.UserNamePasswordValidationMode.Custom
                 ? Credentials.UserNameAuthentication.CustomUserNamePasswordValidator
                 : null;
@@ -154,7 +171,7 @@ namespace System.Data.Services
                 return true;
             try
             {
-                validator.Validate(identity.Name, identity.Password);
+                validator.Validate(name, password);
                 return true;
             }
             catch (Exception)

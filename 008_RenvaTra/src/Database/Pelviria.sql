@@ -296,6 +296,7 @@ CREATE TABLE `PurchaseDetails` (
   `Received` TINYINT(1) NULL,
   `Comments` LONGTEXT NULL,
   `SortOrder` INT NULL,
+  `ReceivedQty` INT NULL,
   PRIMARY KEY (`PurchaseDetailsId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 

@@ -50,10 +50,6 @@ namespace Pelviria.Tests
             Call("InitialisePaths");
             Call("Start", (object)new string[0]);
             Port = Connections.LocalServerPort;
-            // Start's task scheduler makes the server's first call to itself through 022 at once; under Mono two first
-            // HTTPS requests of one process started together on a new service point can both hang, so a test's first
-            // call waits until the server's own has been answered.
-            System.Threading.Thread.Sleep(5000);
         }
 
         /// <summary>A context of 022's connector on this server with the credentials a client sends.</summary>

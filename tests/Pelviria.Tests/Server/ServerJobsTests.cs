@@ -207,6 +207,7 @@ namespace Pelviria.Tests
             var read = purchases.GetPurchaseDetailsDto(purchaseNo);
             Assert.Equal(new[] { "Bolts", "Nuts" }, read.Select(l => l.Description));
             Assert.Equal("for the job", read[0].Comments);
+            Assert.Equal(new[] { 2, 5 }, read.Select(l => l.ReceivedQty));
             var link = read[0].OrderDetails.Single();
             Assert.Equal((orderNo, 3, 2), (link.OrderNo, link.QtyRequired, link.QtyReceived));
             Assert.Empty(read[1].OrderDetails);
@@ -217,10 +218,11 @@ namespace Pelviria.Tests
             Assert.Equal(10m, X.Purchases.Tax(purchaseNo));
             Assert.Equal(1, X.Purchases.VirtualListViewItemsCount("Buy " + Run, null, null, null, null));
 
-            var unlink = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo, StatusId = 2 };
+            var unlink = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo, StatusId = 3 };
             unlink.DeletedPurchaseDetailDetails.Add(new PurchaseDetailDetailsWrite { OrderDetailsId = orderLine });
             purchases.UpdatePurchaseDetails(unlink);
             Assert.Empty(purchases.GetPurchaseDetailsDto(purchaseNo)[0].OrderDetails);
+            Assert.Equal(3, X.Purchases.Purchase(purchaseNo, Ctx()).PurchaseStatusId);
             Assert.Empty(purchases.GetPurchaseDetailsDto(-1));
         }
 
