@@ -176,7 +176,7 @@ namespace RenvaTra
                 customers = customers.Where(c => c.Company.Contains(SearchString) || c.FirstName.Contains(SearchString) || c.Surname.Contains(SearchString) ||
                                                  c.Postcode.Contains(SearchString) || c.Email.Contains(SearchString) || c.Address1.Contains(SearchString) ||
                                                  c.Town.Contains(SearchString) || c.WorkTel.Contains(SearchString) || c.HomeTel.Contains(SearchString) ||
-                                                 c.MobileTel.Contains(SearchString) || c.CustomerNo == number);
+                                                 c.MobileTel.Contains(SearchString) || (number != null && c.CustomerNo == number));
             }
             string relationship = (RelationshipFilter ?? "").Trim('%');
             if (relationship.Length > 0) customers = customers.Where(c => c.CustomerRelationship.Description == relationship);

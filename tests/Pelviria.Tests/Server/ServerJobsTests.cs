@@ -68,6 +68,9 @@ namespace Pelviria.Tests
         {
             int first = NewCustomer("Smith " + Run, 500m);
             int second = NewCustomer("Jones " + Run, 0m);
+            var unnumbered = Ctx();
+            unnumbered.AddToCustomers(new Db.Customer { Surname = "Unnumbered", Active = true }); // a search matches no customer by a number it lacks
+            unnumbered.SaveChanges();
             Assert.Equal(2, X.Customers.VirtualListViewItemsCount(Run, "", ""));
             Assert.Equal(new[] { first, second }.OrderBy(i => i), X.Customers.VirtualListViewData(0, 10, Run, "", "", 0, 0).Select(c => c.CustomerId).OrderBy(i => i));
             Assert.Equal(0, X.Customers.VirtualListViewItemsCount("nobody " + Run, "", ""));
