@@ -49,6 +49,10 @@ namespace RenvaTra.Security.SSL
             // 2048-bit RSA key pair.
             keyPairGenerator.Init(new KeyGenerationParameters(new SecureRandom(new CryptoApiRandomGenerator()), 2048));
             kp = keyPairGenerator.GenerateKeyPair();
+            // Mono writes a key value shorter than its full length with a leading zero, which its TLS and its PFX reader
+            // refuse, so under Mono a key with such a value is made again.
+            while (Type.GetType("Mono.Runtime") != null && !FullLength((Org.BouncyCastle.Crypto.Parameters.RsaPrivateCrtKeyParameters)kp.Private))
+                kp = keyPairGenerator.GenerateKeyPair();
 
             X509V3CertificateGenerator gen = new X509V3CertificateGenerator();
             X509Name name = new X509Name("CN=" + subjectName);
@@ -82,6 +86,10 @@ namespace RenvaTra.Security.SSL
             return gen.Generate(kp.Private);
         }
 
+        private static bool FullLength(Org.BouncyCastle.Crypto.Parameters.RsaPrivateCrtKeyParameters key) =>
+            key.Exponent.BitLength > key.Modulus.BitLength - 8 && key.P.BitLength > key.Modulus.BitLength / 2 - 8 && key.Q.BitLength > key.Modulus.BitLength / 2 - 8
+            && key.DP.BitLength > key.Modulus.BitLength / 2 - 8 && key.DQ.BitLength > key.Modulus.BitLength / 2 - 8 && key.QInv.BitLength > key.Modulus.BitLength / 2 - 8;
+
         public static void SaveToFile(X509Certificate newCert, AsymmetricCipherKeyPair kp, String FilePath, String CertAlias, String Password)
         {
             Pkcs12Store store = new Pkcs12Store();
@@ -103,6 +111,7 @@ namespace RenvaTra.Security.SSL
             store.Open(OpenFlags.ReadWrite);
             if (cert != null)
             {
+                var given = cert;
                 // An empty password, not none: a PFX exported without a password has no MAC, and Mono cannot read it back.
                 cert = new X509Certificate2(cert.Export(X509ContentType.Pfx, ""),
                             "", X509KeyStorageFlags.MachineKeySet | X509KeyStorageFlags.PersistKeySet);
@@ -111,10 +120,11 @@ namespace RenvaTra.Security.SSL
                 else
                 {
                     // Mono's store keeps neither a friendly name nor the private key: the key goes to the machine key
-                    // container named by the thumbprint, where netsh finds it.
+                    // container named by the thumbprint, where netsh finds it. It is taken from the certificate as given:
+                    // Mono reads some keys it exported to PFX back without them.
                     var key = new System.Security.Cryptography.RSACryptoServiceProvider(new System.Security.Cryptography.CspParameters
                         { KeyContainerName = cert.Thumbprint, Flags = System.Security.Cryptography.CspProviderFlags.UseMachineKeyStore });
-                    key.ImportParameters(((System.Security.Cryptography.RSA)cert.PrivateKey).ExportParameters(true));
+                    key.ImportParameters(((System.Security.Cryptography.RSA)given.PrivateKey).ExportParameters(true));
                     key.PersistKeyInCsp = true;
                 }
                 store.Add(cert);
