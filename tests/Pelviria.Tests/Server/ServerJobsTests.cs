@@ -9,8 +9,8 @@ using Xunit;
 using Db = IXTETOR.db;
 using X = IXTETOR;
 
-// The server host of the "Server" collection runs in the test process: with test collections on several threads at once,
-// requests to it were seen to hang (two connections held, none answered); one test thread at a time avoids it.
+// The server host of the "Server" collection runs in the test process, and other tests set process-wide settings that
+// its calls read (http_proxy, PATH): one test thread at a time.
 [assembly: CollectionBehavior(MaxParallelThreads = 1)]
 
 namespace Pelviria.Tests
