@@ -17,6 +17,8 @@ namespace System.Data.Services
         private readonly Type ServiceType;
         private readonly List<ServiceEndpoint> Endpoints = new List<ServiceEndpoint>();
         private HttpListener Listener;
+        // The host answers the Basic challenge itself (Serve): Mono's HttpListener, when it does, loses requests that come
+        // on two connections at once.
         private bool Basic;
 
         private readonly Uri[] BaseAddresses;
@@ -41,14 +43,13 @@ namespace System.Data.Services
         public void Open()
         {
             Listener = new HttpListener();
-            bool basic = false;
             var addresses = new List<Uri>();
             foreach (var endpoint in Endpoints)
             {
                 addresses.Add(endpoint.Address.Uri);
                 if (endpoint.Binding is WebHttpBinding web && web.Security.Mode == WebHttpSecurityMode.Transport
                     && web.Security.Transport.ClientCredentialType == HttpClientCredentialType.Basic)
-                    basic = true;
+                    Basic = true;
             }
             if (addresses.Count == 0)
                 addresses.AddRange(BaseAddresses);
@@ -59,9 +60,6 @@ namespace System.Data.Services
                 string path = address.AbsolutePath.EndsWith("/") ? address.AbsolutePath : address.AbsolutePath + "/";
                 Listener.Prefixes.Add($"{address.Scheme}://{host}:{address.Port}{path}");
             }
-            // The host answers the Basic challenge itself (Serve): Mono's HttpListener, when it does, loses requests that come
-            // on two connections at once.
-            Basic = basic;
             foreach (var address in addresses)
                 if (address.Scheme == Uri.UriSchemeHttps)
                     AwaitCertificateBinding(address.Port);

@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Security.Cryptography.X509Certificates;
 using Org.BouncyCastle.Asn1.X509;
@@ -86,9 +87,13 @@ namespace RenvaTra.Security.SSL
             return gen.Generate(kp.Private);
         }
 
-        private static bool FullLength(Org.BouncyCastle.Crypto.Parameters.RsaPrivateCrtKeyParameters key) =>
-            key.Exponent.BitLength > key.Modulus.BitLength - 8 && key.P.BitLength > key.Modulus.BitLength / 2 - 8 && key.Q.BitLength > key.Modulus.BitLength / 2 - 8
-            && key.DP.BitLength > key.Modulus.BitLength / 2 - 8 && key.DQ.BitLength > key.Modulus.BitLength / 2 - 8 && key.QInv.BitLength > key.Modulus.BitLength / 2 - 8;
+        /// <summary>Whether the private exponent fills the modulus's bytes, and P, Q and the CRT values half of them.</summary>
+        private static bool FullLength(Org.BouncyCastle.Crypto.Parameters.RsaPrivateCrtKeyParameters key)
+        {
+            int half = key.Modulus.BitLength / 2 - 8;
+            return key.Exponent.BitLength > key.Modulus.BitLength - 8
+                   && new[] { key.P, key.Q, key.DP, key.DQ, key.QInv }.All(value => value.BitLength > half);
+        }
 
         public static void SaveToFile(X509Certificate newCert, AsymmetricCipherKeyPair kp, String FilePath, String CertAlias, String Password)
         {
@@ -111,7 +116,6 @@ namespace RenvaTra.Security.SSL
             store.Open(OpenFlags.ReadWrite);
             if (cert != null)
             {
-                var given = cert;
                 // An empty password, not none: a PFX exported without a password has no MAC, and Mono cannot read it back.
                 cert = new X509Certificate2(cert.Export(X509ContentType.Pfx, ""),
                             "", X509KeyStorageFlags.MachineKeySet | X509KeyStorageFlags.PersistKeySet);
@@ -120,11 +124,10 @@ namespace RenvaTra.Security.SSL
                 else
                 {
                     // Mono's store keeps neither a friendly name nor the private key: the key goes to the machine key
-                    // container named by the thumbprint, where netsh finds it. It is taken from the certificate as given:
-                    // Mono reads some keys it exported to PFX back without them.
+                    // container named by the thumbprint, where netsh finds it.
                     var key = new System.Security.Cryptography.RSACryptoServiceProvider(new System.Security.Cryptography.CspParameters
                         { KeyContainerName = cert.Thumbprint, Flags = System.Security.Cryptography.CspProviderFlags.UseMachineKeyStore });
-                    key.ImportParameters(((System.Security.Cryptography.RSA)given.PrivateKey).ExportParameters(true));
+                    key.ImportParameters(((System.Security.Cryptography.RSA)cert.PrivateKey).ExportParameters(true));
                     key.PersistKeyInCsp = true;
                 }
                 store.Add(cert);
