@@ -7,11 +7,13 @@ namespace IWshRuntimeLibrary
 {
     /// <summary>
     /// Hand-declared COM interface for the Windows Script Host shortcut object. The GUID and
-    /// dispatch IDs must match the COM type library, or calls will bind to the wrong members.
+    /// dispatch IDs must match the COM type library, or calls will bind to the wrong members. Only some of the
+    /// object's members are declared, so calls go through IDispatch by dispatch ID, not by vtable slot.
     /// </summary>
     [DefaultMember("FullName")]
     [Guid("F935DC23-1CF0-11D0-ADB9-00C04FD58A0B")]
     [ComImport]
+    [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     [TypeIdentifier]
     public interface IWshShortcut
     {
