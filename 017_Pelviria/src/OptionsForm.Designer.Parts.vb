@@ -3,9 +3,13 @@ Partial Public Class OptionsForm
 
     ' The designer's parts 2 and 3 are missing from this form: part 2 puts the controls in their
     ' tabs and panels, part 3 lays them out. Both follow the older options form (frmOptions), which
-    ' holds the same controls; controls it lacks keep the settings part 1 gives them.
+    ' holds the same controls; controls it lacks keep the settings part 1 gives them. Where the older
+    ' form places nothing (Credit Control, the Orders Advanced page's controls, Assemblies) the pages
+    ' stand where part 1 makes them, and the image resize fields in the panel the code enables.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponentPart2()
+        Me.tcMain.Controls.Add(Me.tpCustomers)
+        Me.tcMain.Controls.Add(Me.tpFinance)
         Me.tcMain.Controls.Add(Me.tpQuotesInvoices)
         Me.tcMain.Controls.Add(Me.tpEPOS)
         Me.tcMain.Controls.Add(Me.tpProducts)
@@ -49,6 +53,7 @@ Partial Public Class OptionsForm
         Me.tpFinance.Controls.Add(Me.tcFinance)
         Me.tcFinance.Controls.Add(Me.tpPaymentRouting)
         Me.tcFinance.Controls.Add(Me.tpPaymentTerms)
+        Me.tcFinance.Controls.Add(Me.tpCreditControl)
         Me.tcFinance.Controls.Add(Me.tpFinanceRegionalSettings)
         Me.tcFinance.Controls.Add(Me.tpPaymentSense)
         Me.tpPaymentRouting.Controls.Add(Me.TextBox12)
@@ -64,6 +69,20 @@ Partial Public Class OptionsForm
         Me.tpPaymentTerms.Controls.Add(Me.PictureBox9)
         Me.tpPaymentTerms.Controls.Add(Me.Label32)
         Me.tpPaymentTerms.Controls.Add(Me.dgvPaymentTerms)
+        Me.tpCreditControl.Controls.Add(Me.pnCreditControl)
+        Me.tpCreditControl.Controls.Add(Me.cbEnableCreditControl)
+        Me.pnCreditControl.Controls.Add(Me.cbCreditControlInsufficientCreditOverride)
+        Me.pnCreditControl.Controls.Add(Me.cbCreditControlNoCreditOverride)
+        Me.pnCreditControl.Controls.Add(Me.ddlCreditControlInsufficientCredit)
+        Me.pnCreditControl.Controls.Add(Me.cbCreditControlOverduePaymentOverride)
+        Me.pnCreditControl.Controls.Add(Me.ddlCreditControlOverduePayment)
+        Me.pnCreditControl.Controls.Add(Me.cbCreditControlOnStopOverride)
+        Me.pnCreditControl.Controls.Add(Me.ddlCreditControlOnStop)
+        Me.pnCreditControl.Controls.Add(Me.ddlCreditControlNoCredit)
+        Me.pnCreditControl.Controls.Add(Me.Label14)
+        Me.pnCreditControl.Controls.Add(Me.Label13)
+        Me.pnCreditControl.Controls.Add(Me.Label12)
+        Me.pnCreditControl.Controls.Add(Me.Label11)
         Me.tpFinanceRegionalSettings.Controls.Add(Me.TextBox14)
         Me.tpFinanceRegionalSettings.Controls.Add(Me.PelviriaHelpButton10)
         Me.tpFinanceRegionalSettings.Controls.Add(Me.gbFinanceRegionReceiptCode)
@@ -109,11 +128,77 @@ Partial Public Class OptionsForm
         Me.tpOrderStatuses.Controls.Add(Me.PictureBox30)
         Me.tpOrderStatuses.Controls.Add(Me.ddlDefaultOrderStatus)
         Me.tpOrderStatuses.Controls.Add(Me.dgvOrderStatuses)
+        Me.dgvOrderStatuses.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.StatusIdDataGridViewTextBoxColumn, Me.OrderStatusDataGridViewTextBoxColumn, Me.ddlOrderStatusTypes, Me.dgvOrderStatusSystem, Me.dgvOrderStatusDefaultType})
         Me.tpOrderTypes.Controls.Add(Me.TextBox17)
         Me.tpOrderTypes.Controls.Add(Me.PelviriaHelpButton5)
         Me.tpOrderTypes.Controls.Add(Me.PictureBox10)
         Me.tpOrderTypes.Controls.Add(Me.Label34)
         Me.tpOrderTypes.Controls.Add(Me.dgvOrderTypes)
+        Me.dgvOrderTypes.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.OrderTypeIdDataGridViewTextBoxColumn, Me.DescriptionDataGridViewTextBoxColumn2})
+        Me.tpOrdersQuotesAdvanced.Controls.Add(Me.txtSerialNumberColumnName)
+        Me.tpOrdersQuotesAdvanced.Controls.Add(Me.lblOrdersSerialNumberCol)
+        Me.tpOrdersQuotesAdvanced.Controls.Add(Me.cbShowSerialNumberColumn)
+        Me.tpOrdersQuotesAdvanced.Controls.Add(Me.btnOrderQuoteChangeNumber)
+        Me.tpEPOS.Controls.Add(Me.tcEPOSOptions)
+        Me.tcEPOSOptions.Controls.Add(Me.tpEPOSOptionsReceiptPrinter)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.cbEnableReceiptPrinter)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.cbReceiptPrinter)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.rbPOSPrintDriverTypeWindows)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.rbPOSPrintDriverTypeESCPOS)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.cbReceiptPrintMultipleLines)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.cbPOSPrintLogoOnReceipts)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.cbPOSPrintPaymentSummaryOnReceipts)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.cbPOSPrintSKUOnReceipts)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.btnReceiptText)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.txtPOSPostPrintCommand)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.btnPOSTestPostPrintCommand)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.btnPOSPrintTestReceipt)
+        Me.tcEPOSOptions.Controls.Add(Me.tpEPOSOptionsPoleDisplay)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.cbEnablePoleDisplay)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.nudComPort)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.nudPoleLines)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.nudPoleCharacters)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.txtPoleInitCommand)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.btnPoleSendInitCommand)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.txtIdlePoleText)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.btnPoleSendWelcomeMessage)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.txtPoleTotalText)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.txtPoleAmountDueText)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.txtPoleChangeText)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.txtPoleDisplayCurrencySymbol)
+        Me.tcEPOSOptions.Controls.Add(Me.tpPOSAdvanced)
+        Me.tpPOSAdvanced.Controls.Add(Me.cbPOSShowClock)
+        Me.tpPOSAdvanced.Controls.Add(Me.cbPOSShowStockLevels)
+        Me.tpPOSAdvanced.Controls.Add(Me.txtTillCurrencySymbol)
+        Me.tpPOSAdvanced.Controls.Add(Me.txtTillOpenString)
+        Me.tpPOSAdvanced.Controls.Add(Me.btnPOSTestTillOpenCommand)
+        Me.tpPOSAdvanced.Controls.Add(Me.cbEnableAdvancedPrintOptions)
+        Me.tpPOSAdvanced.Controls.Add(Me.btnPOSAdvancedPrintOptions)
+        Me.tpProducts.Controls.Add(Me.tcProducts)
+        Me.tcProducts.Controls.Add(Me.tpProductInfo)
+        Me.tpProductInfo.Controls.Add(Me.txtSummaryProductInfo)
+        Me.tpProductInfo.Controls.Add(Me.cbProductInfoResizeImages)
+        Me.tpProductInfo.Controls.Add(Me.pnProductsInfoResizeControls)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.rbResizeHeight)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.txtProductInfoHeight)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.txtProductInfoResizeHigh)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.rbResizeWidth)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.txtProductInfoWidth)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.txtProductInfoResizeWide)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.rbProductInfoResizeSquare)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.txtProductInfoSquareSize)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.txtProductInfoResizePad)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.txtProductInfoResizeBackground)
+        Me.pnProductsInfoResizeControls.Controls.Add(Me.pnProductInfoBGColour)
+        Me.tpProductInfo.Controls.Add(Me.txtProductInfoJPGQuality)
+        Me.tcProducts.Controls.Add(Me.tpAssemblies)
+        Me.tcProducts.Controls.Add(Me.tpLoyaltyPoints)
+        Me.tcProducts.Controls.Add(Me.tpDefaultMargins)
+        Me.tpDefaultMargins.Controls.Add(Me.txtSummaryDefaultMargins)
+        Me.tpDefaultMargins.Controls.Add(Me.cbUpdateSubcategoryMargins)
+        Me.tpDefaultMargins.Controls.Add(Me.dgvDefaultMargins)
+        Me.dgvDefaultMargins.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Description, Me.TradeMargin, Me.RetailMargin, Me.TradeMarkup, Me.RetailMarkup, Me.CategoryOptionsId, Me.IsSubCategory, Me.OriginalCategoryId, Me.ParentCategoryId})
+        Me.tcProducts.Controls.Add(Me.tpProductsAdvanced)
     End Sub
 
     <System.Diagnostics.DebuggerStepThrough()>
@@ -129,7 +214,6 @@ Partial Public Class OptionsForm
         Me.tcMain.TabSize = New System.Drawing.Size(120, 30)
         Me.tcMain.TabTextAlignment = System.Drawing.StringAlignment.[Near]
         Me.tpCustomers.BackColor = System.Drawing.SystemColors.Control
-        Me.tpCustomers.ImageKey = "users4.png"
         Me.tpCustomers.Location = New System.Drawing.Point(124, 4)
         Me.tpCustomers.Name = "tpCustomers"
         Me.tpCustomers.Padding = New System.Windows.Forms.Padding(3)
@@ -703,6 +787,231 @@ Partial Public Class OptionsForm
         Me.dgvOrderTypes.Size = New System.Drawing.Size(464, 337)
         Me.dgvOrderTypes.TabIndex = 8
         Me.OrderTypeIdDataGridViewTextBoxColumn.HeaderText = "OrderTypeId"
+        Me.OrderTypeIdDataGridViewTextBoxColumn.Name = "OrderTypeIdDataGridViewTextBoxColumn"
+        Me.DescriptionDataGridViewTextBoxColumn2.HeaderText = "Description"
+        Me.DescriptionDataGridViewTextBoxColumn2.Name = "DescriptionDataGridViewTextBoxColumn2"
+        Me.DescriptionDataGridViewTextBoxColumn2.Width = 300
+        Me.tpCreditControl.BackColor = System.Drawing.SystemColors.Control
+        Me.tpCreditControl.Location = New System.Drawing.Point(4, 22)
+        Me.tpCreditControl.Name = "tpCreditControl"
+        Me.tpCreditControl.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpCreditControl.Size = New System.Drawing.Size(473, 433)
+        Me.tpCreditControl.TabIndex = 6
+        Me.tpCreditControl.Text = "Credit Control"
+        Me.cbEnableCreditControl.Location = New System.Drawing.Point(6, 6)
+        Me.cbEnableCreditControl.Name = "cbEnableCreditControl"
+        Me.cbEnableCreditControl.Size = New System.Drawing.Size(300, 23)
+        Me.cbEnableCreditControl.Text = "Enable Credit Control"
+        Me.pnCreditControl.Location = New System.Drawing.Point(6, 34)
+        Me.pnCreditControl.Name = "pnCreditControl"
+        Me.pnCreditControl.Size = New System.Drawing.Size(460, 112)
+        Me.Label11.Location = New System.Drawing.Point(0, 3)
+        Me.Label11.Size = New System.Drawing.Size(130, 21)
+        Me.Label11.Text = "No Credit"
+        Me.ddlCreditControlNoCredit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ddlCreditControlNoCredit.Location = New System.Drawing.Point(136, 0)
+        Me.ddlCreditControlNoCredit.Size = New System.Drawing.Size(200, 21)
+        Me.cbCreditControlNoCreditOverride.Location = New System.Drawing.Point(346, 0)
+        Me.cbCreditControlNoCreditOverride.Size = New System.Drawing.Size(110, 23)
+        Me.cbCreditControlNoCreditOverride.Text = "Override"
+        Me.Label12.Location = New System.Drawing.Point(0, 31)
+        Me.Label12.Size = New System.Drawing.Size(130, 21)
+        Me.Label12.Text = "Insufficient Credit"
+        Me.ddlCreditControlInsufficientCredit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ddlCreditControlInsufficientCredit.Location = New System.Drawing.Point(136, 28)
+        Me.ddlCreditControlInsufficientCredit.Size = New System.Drawing.Size(200, 21)
+        Me.cbCreditControlInsufficientCreditOverride.Location = New System.Drawing.Point(346, 28)
+        Me.cbCreditControlInsufficientCreditOverride.Size = New System.Drawing.Size(110, 23)
+        Me.cbCreditControlInsufficientCreditOverride.Text = "Override"
+        Me.Label13.Location = New System.Drawing.Point(0, 59)
+        Me.Label13.Size = New System.Drawing.Size(130, 21)
+        Me.Label13.Text = "Overdue Payment"
+        Me.ddlCreditControlOverduePayment.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ddlCreditControlOverduePayment.Location = New System.Drawing.Point(136, 56)
+        Me.ddlCreditControlOverduePayment.Size = New System.Drawing.Size(200, 21)
+        Me.cbCreditControlOverduePaymentOverride.Location = New System.Drawing.Point(346, 56)
+        Me.cbCreditControlOverduePaymentOverride.Size = New System.Drawing.Size(110, 23)
+        Me.cbCreditControlOverduePaymentOverride.Text = "Override"
+        Me.Label14.Location = New System.Drawing.Point(0, 87)
+        Me.Label14.Size = New System.Drawing.Size(130, 21)
+        Me.Label14.Text = "On Stop"
+        Me.ddlCreditControlOnStop.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ddlCreditControlOnStop.Location = New System.Drawing.Point(136, 84)
+        Me.ddlCreditControlOnStop.Size = New System.Drawing.Size(200, 21)
+        Me.cbCreditControlOnStopOverride.Location = New System.Drawing.Point(346, 84)
+        Me.cbCreditControlOnStopOverride.Size = New System.Drawing.Size(110, 23)
+        Me.cbCreditControlOnStopOverride.Text = "Override"
+        Me.tpOrdersQuotesAdvanced.BackColor = System.Drawing.SystemColors.Control
+        Me.tpOrdersQuotesAdvanced.Location = New System.Drawing.Point(4, 22)
+        Me.tpOrdersQuotesAdvanced.Name = "tpOrdersQuotesAdvanced"
+        Me.tpOrdersQuotesAdvanced.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpOrdersQuotesAdvanced.Size = New System.Drawing.Size(473, 433)
+        Me.tpOrdersQuotesAdvanced.TabIndex = 2
+        Me.tpOrdersQuotesAdvanced.Text = "Advanced"
+        Me.cbShowSerialNumberColumn.Location = New System.Drawing.Point(6, 6)
+        Me.cbShowSerialNumberColumn.Name = "cbShowSerialNumberColumn"
+        Me.cbShowSerialNumberColumn.Size = New System.Drawing.Size(300, 23)
+        Me.cbShowSerialNumberColumn.Text = "Show Serial Number Column"
+        Me.lblOrdersSerialNumberCol.Enabled = False
+        Me.lblOrdersSerialNumberCol.Location = New System.Drawing.Point(6, 37)
+        Me.lblOrdersSerialNumberCol.Name = "lblOrdersSerialNumberCol"
+        Me.lblOrdersSerialNumberCol.Size = New System.Drawing.Size(130, 21)
+        Me.lblOrdersSerialNumberCol.Text = "Serial Number Column"
+        Me.txtSerialNumberColumnName.Enabled = False
+        Me.txtSerialNumberColumnName.Location = New System.Drawing.Point(142, 34)
+        Me.txtSerialNumberColumnName.Name = "txtSerialNumberColumnName"
+        Me.txtSerialNumberColumnName.Size = New System.Drawing.Size(200, 20)
+        Me.btnOrderQuoteChangeNumber.Location = New System.Drawing.Point(6, 70)
+        Me.btnOrderQuoteChangeNumber.Name = "btnOrderQuoteChangeNumber"
+        Me.btnOrderQuoteChangeNumber.Size = New System.Drawing.Size(250, 23)
+        Me.btnOrderQuoteChangeNumber.Text = "Change Order/Quote Auto-numbering"
+        Me.btnOrderQuoteChangeNumber.UseVisualStyleBackColor = True
+        Me.tpEPOS.BackColor = System.Drawing.SystemColors.Control
+        Me.tpEPOS.Location = New System.Drawing.Point(124, 4)
+        Me.tpEPOS.Name = "tpEPOS"
+        Me.tpEPOS.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpEPOS.Size = New System.Drawing.Size(487, 465)
+        Me.tpEPOS.TabIndex = 3
+        Me.tpEPOS.Text = "EPOS"
+        Me.tpProducts.BackColor = System.Drawing.SystemColors.Control
+        Me.tpProducts.Location = New System.Drawing.Point(124, 4)
+        Me.tpProducts.Name = "tpProducts"
+        Me.tpProducts.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpProducts.Size = New System.Drawing.Size(487, 465)
+        Me.tpProducts.TabIndex = 4
+        Me.tpProducts.Text = "Products"
+        Me.tcEPOSOptions.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tcEPOSOptions.Name = "tcEPOSOptions"
+        Me.tpEPOSOptionsReceiptPrinter.BackColor = System.Drawing.SystemColors.Control
+        Me.tpEPOSOptionsReceiptPrinter.Name = "tpEPOSOptionsReceiptPrinter"
+        Me.tpEPOSOptionsReceiptPrinter.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpEPOSOptionsReceiptPrinter.Text = "Receipt Printer"
+        Me.cbEnableReceiptPrinter.Location = New System.Drawing.Point(6, 6)
+        Me.cbEnableReceiptPrinter.Name = "cbEnableReceiptPrinter"
+        Me.cbEnableReceiptPrinter.Size = New System.Drawing.Size(300, 23)
+        Me.cbEnableReceiptPrinter.Text = "Enable Receipt Printer"
+        Me.cbReceiptPrinter.Location = New System.Drawing.Point(6, 34)
+        Me.cbReceiptPrinter.Name = "cbReceiptPrinter"
+        Me.cbReceiptPrinter.Size = New System.Drawing.Size(300, 23)
+        Me.cbReceiptPrintMultipleLines.Location = New System.Drawing.Point(6, 118)
+        Me.cbReceiptPrintMultipleLines.Name = "cbReceiptPrintMultipleLines"
+        Me.cbReceiptPrintMultipleLines.Size = New System.Drawing.Size(300, 23)
+        Me.cbReceiptPrintMultipleLines.Text = "Receipt Print Multiple Lines"
+        Me.btnReceiptText.Location = New System.Drawing.Point(6, 230)
+        Me.btnReceiptText.Name = "btnReceiptText"
+        Me.btnReceiptText.Size = New System.Drawing.Size(300, 23)
+        Me.btnReceiptText.Text = "Receipt Text"
+        Me.btnPOSTestPostPrintCommand.Text = "POS Test Post Print Command"
+        Me.tpEPOSOptionsPoleDisplay.BackColor = System.Drawing.SystemColors.Control
+        Me.tpEPOSOptionsPoleDisplay.Name = "tpEPOSOptionsPoleDisplay"
+        Me.tpEPOSOptionsPoleDisplay.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpEPOSOptionsPoleDisplay.Text = "Pole Display"
+        Me.cbEnablePoleDisplay.Location = New System.Drawing.Point(6, 6)
+        Me.cbEnablePoleDisplay.Name = "cbEnablePoleDisplay"
+        Me.cbEnablePoleDisplay.Size = New System.Drawing.Size(300, 23)
+        Me.cbEnablePoleDisplay.Text = "Enable Pole Display"
+        Me.nudComPort.Location = New System.Drawing.Point(6, 34)
+        Me.nudComPort.Name = "nudComPort"
+        Me.nudComPort.Size = New System.Drawing.Size(300, 23)
+        Me.nudPoleLines.Location = New System.Drawing.Point(6, 62)
+        Me.nudPoleLines.Name = "nudPoleLines"
+        Me.nudPoleLines.Size = New System.Drawing.Size(300, 23)
+        Me.nudPoleCharacters.Location = New System.Drawing.Point(6, 90)
+        Me.nudPoleCharacters.Name = "nudPoleCharacters"
+        Me.nudPoleCharacters.Size = New System.Drawing.Size(300, 23)
+        Me.btnPoleSendInitCommand.Text = "Pole Send Init Command"
+        Me.txtIdlePoleText.Location = New System.Drawing.Point(6, 174)
+        Me.txtIdlePoleText.Name = "txtIdlePoleText"
+        Me.txtIdlePoleText.Size = New System.Drawing.Size(300, 23)
+        Me.btnPoleSendWelcomeMessage.Text = "Pole Send Welcome Message"
+        Me.txtPoleTotalText.Location = New System.Drawing.Point(6, 230)
+        Me.txtPoleTotalText.Name = "txtPoleTotalText"
+        Me.txtPoleTotalText.Size = New System.Drawing.Size(300, 23)
+        Me.txtPoleAmountDueText.Location = New System.Drawing.Point(6, 258)
+        Me.txtPoleAmountDueText.Name = "txtPoleAmountDueText"
+        Me.txtPoleAmountDueText.Size = New System.Drawing.Size(300, 23)
+        Me.txtPoleChangeText.Location = New System.Drawing.Point(6, 286)
+        Me.txtPoleChangeText.Name = "txtPoleChangeText"
+        Me.txtPoleChangeText.Size = New System.Drawing.Size(300, 23)
+        Me.txtPoleDisplayCurrencySymbol.Location = New System.Drawing.Point(6, 314)
+        Me.txtPoleDisplayCurrencySymbol.Name = "txtPoleDisplayCurrencySymbol"
+        Me.txtPoleDisplayCurrencySymbol.Size = New System.Drawing.Size(300, 23)
+        Me.tpPOSAdvanced.BackColor = System.Drawing.SystemColors.Control
+        Me.tpPOSAdvanced.Name = "tpPOSAdvanced"
+        Me.tpPOSAdvanced.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpPOSAdvanced.Text = "Advanced"
+        Me.cbPOSShowClock.Location = New System.Drawing.Point(6, 6)
+        Me.cbPOSShowClock.Name = "cbPOSShowClock"
+        Me.cbPOSShowClock.Size = New System.Drawing.Size(300, 23)
+        Me.cbPOSShowClock.Text = "POS Show Clock"
+        Me.cbPOSShowStockLevels.Location = New System.Drawing.Point(6, 34)
+        Me.cbPOSShowStockLevels.Name = "cbPOSShowStockLevels"
+        Me.cbPOSShowStockLevels.Size = New System.Drawing.Size(300, 23)
+        Me.cbPOSShowStockLevels.Text = "POS Show Stock Levels"
+        Me.btnPOSTestTillOpenCommand.Text = "POS Test Till Open Command"
+        Me.cbEnableAdvancedPrintOptions.Location = New System.Drawing.Point(6, 146)
+        Me.cbEnableAdvancedPrintOptions.Name = "cbEnableAdvancedPrintOptions"
+        Me.cbEnableAdvancedPrintOptions.Size = New System.Drawing.Size(300, 23)
+        Me.cbEnableAdvancedPrintOptions.Text = "Enable Advanced Print Options"
+        Me.btnPOSAdvancedPrintOptions.Location = New System.Drawing.Point(6, 174)
+        Me.btnPOSAdvancedPrintOptions.Name = "btnPOSAdvancedPrintOptions"
+        Me.btnPOSAdvancedPrintOptions.Size = New System.Drawing.Size(300, 23)
+        Me.btnPOSAdvancedPrintOptions.Text = "POS Advanced Print Options"
+        Me.tcProducts.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tcProducts.Name = "tcProducts"
+        Me.tpProductInfo.BackColor = System.Drawing.SystemColors.Control
+        Me.tpProductInfo.Name = "tpProductInfo"
+        Me.tpProductInfo.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpProductInfo.Text = "Product Info"
+        Me.txtSummaryProductInfo.Location = New System.Drawing.Point(6, 6)
+        Me.txtSummaryProductInfo.Name = "txtSummaryProductInfo"
+        Me.txtSummaryProductInfo.Multiline = True
+        Me.txtSummaryProductInfo.ReadOnly = True
+        Me.txtSummaryProductInfo.Size = New System.Drawing.Size(460, 48)
+        Me.pnProductsInfoResizeControls.Location = New System.Drawing.Point(6, 178)
+        Me.pnProductsInfoResizeControls.Name = "pnProductsInfoResizeControls"
+        Me.pnProductsInfoResizeControls.Size = New System.Drawing.Size(460, 150)
+        Me.txtProductInfoJPGQuality.Location = New System.Drawing.Point(6, 340)
+        Me.txtProductInfoJPGQuality.Name = "txtProductInfoJPGQuality"
+        Me.txtProductInfoJPGQuality.Size = New System.Drawing.Size(300, 23)
+        Me.tpDefaultMargins.BackColor = System.Drawing.SystemColors.Control
+        Me.tpDefaultMargins.Name = "tpDefaultMargins"
+        Me.tpDefaultMargins.Padding = New System.Windows.Forms.Padding(3)
+        Me.tpDefaultMargins.Text = "Default Margins"
+        Me.txtSummaryDefaultMargins.Location = New System.Drawing.Point(6, 6)
+        Me.txtSummaryDefaultMargins.Name = "txtSummaryDefaultMargins"
+        Me.txtSummaryDefaultMargins.Multiline = True
+        Me.txtSummaryDefaultMargins.ReadOnly = True
+        Me.txtSummaryDefaultMargins.Size = New System.Drawing.Size(460, 48)
+        Me.cbUpdateSubcategoryMargins.Location = New System.Drawing.Point(6, 60)
+        Me.cbUpdateSubcategoryMargins.Name = "cbUpdateSubcategoryMargins"
+        Me.cbUpdateSubcategoryMargins.Size = New System.Drawing.Size(300, 23)
+        Me.cbUpdateSubcategoryMargins.Text = "Update Subcategory Margins"
+        Me.dgvDefaultMargins.Location = New System.Drawing.Point(6, 88)
+        Me.dgvDefaultMargins.Name = "dgvDefaultMargins"
+        Me.dgvDefaultMargins.Size = New System.Drawing.Size(460, 300)
+        Me.dgvDefaultMargins.AllowUserToAddRows = False
+        Me.dgvDefaultMargins.AllowUserToDeleteRows = False
+        Me.Description.HeaderText = "Product Category"
+        Me.Description.Name = "Description"
+        Me.Description.ReadOnly = True
+        Me.Description.Width = 160
+        Me.TradeMargin.HeaderText = "Trade Margin"
+        Me.TradeMargin.Name = "TradeMargin"
+        Me.RetailMargin.HeaderText = "Retail Margin"
+        Me.RetailMargin.Name = "RetailMargin"
+        Me.TradeMarkup.HeaderText = "Trade Markup"
+        Me.TradeMarkup.Name = "TradeMarkup"
+        Me.RetailMarkup.HeaderText = "Retail Markup"
+        Me.RetailMarkup.Name = "RetailMarkup"
+        Me.CategoryOptionsId.Name = "CategoryOptionsId"
+        Me.CategoryOptionsId.Visible = False
+        Me.IsSubCategory.Name = "IsSubcategory"
+        Me.IsSubCategory.Visible = False
+        Me.OriginalCategoryId.Name = "OriginalCategoryId"
+        Me.OriginalCategoryId.Visible = False
+        Me.ParentCategoryId.Name = "ParentCategoryId"
+        Me.ParentCategoryId.Visible = False
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.OpenFileDialog1.FileName = "OpenFileDialog1"
     End Sub

@@ -1,0 +1,37 @@
+Imports System.Reflection
+Imports System.Runtime.Serialization
+Imports System.Windows.Forms
+Imports Pelviria
+
+''' <summary>
+''' Tools > Options shows every page of settings the older options form (frmOptions) shows, and the grids its loaders
+''' fill by column index have their columns.
+''' </summary>
+Public Class OptionsFormTests
+
+    <Fact>
+    Public Sub OptionsFormPlacesEveryPageAndGrid()
+        ' OptionsForm's constructor handles the DpiChanged event, which Mono lacks: the form is made with Form's own
+        ' constructor and laid out by the designer's InitializeComponent, as its constructor does.
+        Dim made = CType(FormatterServices.GetUninitializedObject(GetType(OptionsForm)), OptionsForm)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(made, Nothing)
+        GetType(OptionsForm).GetMethod("InitializeComponent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(made, Nothing)
+        Using options As OptionsForm = made
+            Dim Find = Function(name As String) options.Controls.Find(name, True).Single()
+            Dim tcMain = CType(Find("tcMain"), TabControl)
+
+            Assert.Equal({"tpCustomers", "tpFinance", "tpQuotesInvoices", "tpEPOS", "tpProducts", "tpPurchasing", "tpGeneral"}, tcMain.TabPages.Cast(Of TabPage)().Select(Function(page) page.Name))
+            Assert.Equal({"tpEPOSOptionsReceiptPrinter", "tpEPOSOptionsPoleDisplay", "tpPOSAdvanced"}, CType(Find("tcEPOSOptions"), TabControl).TabPages.Cast(Of TabPage)().Select(Function(page) page.Name))
+            Assert.Contains("tpProductInfo", CType(Find("tcProducts"), TabControl).TabPages.Cast(Of TabPage)().Select(Function(page) page.Name))
+            Assert.Same(Find("tpCreditControl").Parent, Find("tcFinance"))
+            Assert.Same(Find("cbShowSerialNumberColumn").Parent, Find("tpOrdersQuotesAdvanced"))
+
+            For Each grid In {({"dgvOrderStatuses", "StatusIdDataGridViewTextBoxColumn", "OrderStatusDataGridViewTextBoxColumn", "ddlOrderStatusTypes", "dgvOrderStatusSystem", "dgvOrderStatusDefaultType"}),
+                              ({"dgvOrderTypes", "OrderTypeIdDataGridViewTextBoxColumn", "DescriptionDataGridViewTextBoxColumn2"}),
+                              ({"dgvDefaultMargins", "Description", "TradeMargin", "RetailMargin", "TradeMarkup", "RetailMarkup", "CategoryOptionsId", "IsSubcategory", "OriginalCategoryId", "ParentCategoryId"})}
+                Assert.Equal(grid.Skip(1), CType(Find(grid(0)), DataGridView).Columns.Cast(Of DataGridViewColumn)().Select(Function(column) column.Name))
+            Next
+        End Using
+    End Sub
+
+End Class
