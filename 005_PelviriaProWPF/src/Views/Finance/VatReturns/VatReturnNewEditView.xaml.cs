@@ -21,6 +21,14 @@ namespace Pelviria.Pro.WPF.Views.Finance.VatReturns
             this.DataContext = viewModel;           
         }
 
+        /// <summary>
+        /// Runs the view model's closing command (its save prompt) and lets the window close.
+        /// </summary>
+        private void Window_Closing(object sender, System.ComponentModel.CancelEventArgs e)
+        {
+            ((ViewModels.Finance.VatReturns.VatReturnNewEditViewModel)DataContext).ClosingCommand.Execute(null);
+        }
+
         private void Button_Click(object sender, RoutedEventArgs e)
         {
             PrintGrid(MainContainer);
