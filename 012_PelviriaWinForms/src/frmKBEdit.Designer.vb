@@ -20,6 +20,7 @@ Partial Class frmKBEdit
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmKBEdit))
+        Me.AxXHTMLEditor1 = New AxXStandard.AxXHTMLEditor()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.txtKeywords = New System.Windows.Forms.TextBox()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -31,10 +32,21 @@ Partial Class frmKBEdit
         Me.Label2 = New System.Windows.Forms.Label()
         Me.cbCategory = New System.Windows.Forms.ComboBox()
         Me.Label1 = New System.Windows.Forms.Label()
+        CType(Me.AxXHTMLEditor1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Panel1.SuspendLayout()
         Me.Panel2.SuspendLayout()
         CType(Me.PelviriaHelpButton1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
+        '
+        'AxXHTMLEditor1
+        '
+        Me.AxXHTMLEditor1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.AxXHTMLEditor1.Enabled = True
+        Me.AxXHTMLEditor1.Location = New System.Drawing.Point(0, 36)
+        Me.AxXHTMLEditor1.Name = "AxXHTMLEditor1"
+        Me.AxXHTMLEditor1.OcxState = CType(resources.GetObject("AxXHTMLEditor1.OcxState"), System.Windows.Forms.AxHost.State)
+        Me.AxXHTMLEditor1.Size = New System.Drawing.Size(652, 312)
+        Me.AxXHTMLEditor1.TabIndex = 0
         '
         'Panel1
         '
@@ -155,6 +167,7 @@ Partial Class frmKBEdit
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(652, 398)
+        Me.Controls.Add(Me.AxXHTMLEditor1)
         Me.Controls.Add(Me.Panel2)
         Me.Controls.Add(Me.Panel1)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -162,6 +175,7 @@ Partial Class frmKBEdit
         Me.Name = "frmKBEdit"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Edit Knowledge Base Article"
+        CType(Me.AxXHTMLEditor1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Panel1.ResumeLayout(False)
         Me.Panel1.PerformLayout()
         Me.Panel2.ResumeLayout(False)
@@ -170,6 +184,7 @@ Partial Class frmKBEdit
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents AxXHTMLEditor1 As AxXStandard.AxXHTMLEditor
     Friend WithEvents Panel1 As Panel
     Friend WithEvents btnOk As Button
     Friend WithEvents btnCancel As Button

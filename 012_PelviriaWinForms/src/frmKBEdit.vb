@@ -85,6 +85,7 @@ Public Class frmKBEdit
 
         txtTitle.Text = Article.Title
         txtKeywords.Text = Article.Keywords
+        AxXHTMLEditor1.Value = Article.Content
 
         Me.Text = "Edit KB Article - " & Article.Title
     End Sub
@@ -110,6 +111,7 @@ Public Class frmKBEdit
 
             Article.Title = txtTitle.Text
             Article.Keywords = txtKeywords.Text
+            Article.Content = AxXHTMLEditor1.Value
             Article.CategoryId = CType(cbCategory.SelectedValue, Integer)
 
             If IsEditMode() Then
