@@ -121,7 +121,7 @@ namespace IXTETOR
                 return new IXTETORDataNotFoundException(message, ex);
             if (statusCode == 412 || typeName == "OptimisticConcurrencyException" || typeName == "DbUpdateConcurrencyException")
                 return new IXTETOROptimisticConcurrencyViolationException(message, ex);
-            if (message != null && (message.Contains("REFERENCE constraint") || message.Contains("FOREIGN KEY constraint")))
+            if (message != null && (message.Contains("REFERENCE constraint") || message.Contains("FOREIGN KEY constraint") || message.Contains("a foreign key constraint fails")))
                 return new IXTETORReferentialIntegrityViolationException(message, ex);
             if (typeName == "SqlException" && message != null && message.IndexOf("timeout", StringComparison.OrdinalIgnoreCase) >= 0)
                 return new IXTETORTimeoutException(message, ex);

@@ -1172,6 +1172,22 @@ CREATE TABLE `EcommerceQueuesEntityNames` (
   PRIMARY KEY (`QueueId`, `EntityNameId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
+-- The refusals the client relies on (a delete of what is in use fails; 022 turns it into its referential-integrity
+-- exception): products' subcategory, manufacturer, location, commodity code and supplier, a supplier's purchases, and
+-- the order lines and assembly components that name a product.
+ALTER TABLE `Products`
+  ADD CONSTRAINT `FK_Products_ProductSubcategories` FOREIGN KEY (`SubcategoryId`) REFERENCES `ProductSubcategories` (`SubCategoryId`),
+  ADD CONSTRAINT `FK_Products_Manufacturers` FOREIGN KEY (`ManufacturerId`) REFERENCES `Manufacturers` (`ManufacturerId`),
+  ADD CONSTRAINT `FK_Products_ProductLocations` FOREIGN KEY (`LocationId`) REFERENCES `ProductLocations` (`LocationId`),
+  ADD CONSTRAINT `FK_Products_ProductCommodityCodes` FOREIGN KEY (`CommodityCodeId`) REFERENCES `ProductCommodityCodes` (`Id`),
+  ADD CONSTRAINT `FK_Products_Suppliers` FOREIGN KEY (`SupplierId`) REFERENCES `Suppliers` (`SupplierId`);
+ALTER TABLE `Purchases`
+  ADD CONSTRAINT `FK_Purchases_Suppliers` FOREIGN KEY (`SupplierId`) REFERENCES `Suppliers` (`SupplierId`);
+ALTER TABLE `OrderDetails`
+  ADD CONSTRAINT `FK_OrderDetails_Products` FOREIGN KEY (`Sku`) REFERENCES `Products` (`SKU`);
+ALTER TABLE `AssembliesComponents`
+  ADD CONSTRAINT `FK_AssembliesComponents_Products` FOREIGN KEY (`ComponentSKU`) REFERENCES `Products` (`SKU`);
+
 -- A row for every setting the server (Configuration) and the client (IXTETOR.Config) read or write; NULL where the
 -- question is not answered yet (the client asks), else the plain default of its type.
 INSERT INTO `Config` (`Mnemonic`, `Value`) VALUES
@@ -1951,6 +1967,11 @@ INSERT INTO `CustomerRelationships` (`CustomerRelationshipId`, `Description`) VA
 INSERT INTO `ProductTypes` (`TypeId`, `Description`) VALUES
 (1, 'Stock Item'),
 (2, 'Service');
+
+-- The hidden product -100 the loyalty points discount lines name (Discount_ApplyLoyaltyDiscountToOrder); the lists,
+-- counts, reseeding and reports leave it out.
+INSERT INTO `Products` (`SKU`, `Description`, `ReorderWhenLow`, `ItemTypeId`, `Discontinued`, `Published`, `Allocatable`) VALUES
+(-100, 'Loyalty points discount', 0, 2, 0, 0, 0);
 
 -- Product category types (the category tree reads type 1).
 INSERT INTO `ProductCategoryTypes` (`ProductCategoryTypeId`, `Description`) VALUES

@@ -301,6 +301,7 @@ namespace Pelviria.Tests
             Assert.Contains(sales.Descendants(), e => e.Value == orderNo.ToString());
             Assert.Contains("<html", X.Reports.Sales.HTML(start, end), StringComparison.OrdinalIgnoreCase);
             Assert.Contains("<html", X.Reports.StockTake.HTML(), StringComparison.OrdinalIgnoreCase);
+            Assert.Equal(X.Paperwork.DataTypes.Text, X.PaperworkCache.General.FieldType("Order.Customer.Surname")); // the merge field by name
         }
 
         [Fact]
@@ -318,6 +319,14 @@ namespace Pelviria.Tests
             X.Users.Permissions.DefaultColumnPermissions(user, false);
             var ctx = Ctx();
             Assert.Equal(ctx.ListViewColumns.Count(), ctx.ListViewUsersColumns.Where(c => c.UserId == user).Count());
+            // The administrator's products, orders, purchases and customers lists: columns their forms fill by name, aligned by HorizontalAlignment's names.
+            foreach (var (list, names) in new[] { (1, new[] { "ID", "Description", "StockLevel" }), (3, new[] { "OrderNo", "Net", "VAT", "Gross" }),
+                                                  (4, new[] { "PurchaseId", "Net", "VAT", "Gross" }), (5, new[] { "CustomerNo", "Surname" }) })
+            {
+                var columns = X.Config.ListViews.ListColumns(1, list);
+                Assert.Subset(new HashSet<string>(columns.Select(c => c.Name)), new HashSet<string>(names));
+                Assert.All(columns, c => Assert.Contains(c.TextAlignType, new[] { "Left", "Center", "Right" }));
+            }
 
             X.History.SecurityEvent(user, "Signed in " + Run, X.History.HistoryEventType.htSecurity, null);
             Assert.Contains(X.History.List(), h => h.Description == "Signed in " + Run && h.UserName == "u" + Run);
@@ -488,6 +497,20 @@ namespace Pelviria.Tests
             X.Products.Update(zeroRated, ctx);
             X.Products.UpdateDefaultTaxId(1);
             Assert.Equal(1, X.Products.TaxId(second));
+
+            // A manufacturer in use is not deleted.
+            int maker = X.Manufacturers.Add("Maker " + Run);
+            product.ManufacturerId = maker;
+            X.Products.Update(product, ctx);
+            Assert.Throws<X.Exceptions.IXTETORReferentialIntegrityViolationException>(() => X.Manufacturers.Delete(maker));
+        }
+
+        [Fact]
+        public void ReseedSetsTheNextNumber()
+        {
+            int next = (X.Products.MaxSKU() ?? 0) + 1000; // none yet on a fresh database
+            X.Products.Reseed(next);
+            Assert.Equal(next, NewProduct("Reseed " + Run, 1m, 0));
         }
     }
 }
