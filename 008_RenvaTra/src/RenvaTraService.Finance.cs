@@ -48,8 +48,8 @@ namespace RenvaTra
         }
 
         /// <summary>
-        /// The till's takings since it was last cashed up, by payment method type: payments of each method type
-        /// into the account the till routes that type to.
+        /// The till's takings since it was last cashed up, by payment method type: payments into the till's own account
+        /// (where the POS posts every taking), transfers excluded.
         /// </summary>
         [WebGet]
         public string Payments_TillTakings(string computerName)
@@ -58,24 +58,21 @@ namespace RenvaTra
             if (computer == null)
                 return null;
             DateTime? since = computer.TillLastCashedUpDate;
-            var takings = new List<PaymentsView.Accounts.TillTakingsSummary>();
-            foreach (var route in CurrentDataSource.TillPaymentAccountRoutings.Where(r => r.TillComputerId == computer.ComputerId).ToList())
+            var payments = CurrentDataSource.Payments.Where(p => p.PaymentAccountId == computer.TillDestinationAccountId && p.PaymentTypeId != TransferPaymentType && (since == null || p.PaymentDate > since))
+                .Select(p => new { p.PaymentMethod.PaymentMethodTypeId, p.MoneyIn, p.MoneyOut }).ToList();
+            var takings = payments.GroupBy(p => p.PaymentMethodTypeId ?? 0).Select(g => new PaymentsView.Accounts.TillTakingsSummary
             {
-                var payments = CurrentDataSource.Payments.Where(p => p.PaymentAccountId == route.DestPaymentAccountId && p.PaymentMethod.PaymentMethodTypeId == route.PaymentMethodTypeId && (since == null || p.PaymentDate > since));
-                takings.Add(new PaymentsView.Accounts.TillTakingsSummary
-                {
-                    PaymentMethodTypeId = route.PaymentMethodTypeId,
-                    Takings = (payments.Sum(p => p.MoneyIn) ?? 0) - (payments.Sum(p => p.MoneyOut) ?? 0)
-                });
-            }
+                PaymentMethodTypeId = g.Key,
+                Takings = g.Sum(p => (p.MoneyIn ?? 0) - (p.MoneyOut ?? 0))
+            }).ToList();
             return Helpers.SerialiseToJson(takings);
         }
 
         /// <summary>
         /// The cash book: payments in the date range, filtered by search text (reference, comments, transaction
-        /// reference), account, payment method, reconciled and reconciling state, reconciliation, section (TransferType:
+        /// reference; in the transfers section a transfer id matches the reference exactly), account, payment method, reconciled and reconciling state, reconciliation, section (TransferType:
         /// SALES, PURCHASES or TRANSFERS) and the order or purchase type within it (PurchaseType; a section's own name
-        /// means all); each with its share of its order's or purchase's tax.
+        /// means all); each with its share of its order's or purchase's tax (money paid to a supplier carries its VAT positive).
         /// </summary>
         [WebGet]
         public string Payments_List(string SearchString, string AccountName, string PaymentMethod, bool? Reconciled, bool? Reconciling, int? ReconciliationId,
@@ -120,10 +117,11 @@ namespace RenvaTra
                 DateTime? invoiced = null;
                 decimal tax = 0, paid = (r.MoneyIn ?? 0) - (r.MoneyOut ?? 0);
                 if (r.OurRef != null && r.PaymentTypeId == SalePaymentType && orders.TryGetValue(r.OurRef.Value, out var order)) { type = order.Type; invoiced = order.DateInvoiced; tax = PaymentTax(order.Totals.TaxTotal(), order.Totals.GrossTotal(), paid); }
-                if (r.OurRef != null && r.PaymentTypeId == PurchasePaymentType && purchases.TryGetValue(r.OurRef.Value, out var purchase)) { type = purchase.Type; invoiced = purchase.DateInvoiced; tax = PaymentTax(purchase.Tax, purchase.Net + purchase.Tax, paid); }
+                if (r.OurRef != null && r.PaymentTypeId == PurchasePaymentType && purchases.TryGetValue(r.OurRef.Value, out var purchase)) { type = purchase.Type; invoiced = purchase.DateInvoiced; tax = PaymentTax(purchase.Tax, purchase.Net + purchase.Tax, -paid); }
                 if (filterByType && !string.Equals(type, typeFilter, StringComparison.OrdinalIgnoreCase))
                     continue;
-                if (search.Length > 0 && !(Matches(r.OurRef?.ToString(), search) || Matches(r.Comments, search) || Matches(r.TransactionRef, search)))
+                if (search.Length > 0 && !(section == TransferPaymentType && int.TryParse(search, out int transferId) ? r.OurRef == transferId
+                                           : Matches(r.OurRef?.ToString(), search) || Matches(r.Comments, search) || Matches(r.TransactionRef, search)))
                     continue;
                 list.Add(new PaymentsView.PaymentsListView
                 {

@@ -298,7 +298,8 @@ namespace RenvaTra
             OrderTypeId = IXTETOR.Config.Orders.ShopSaleTypeId,
             DateOrdered = DateTime.Now,
             PaymentTermsId = 1,
-            UseTradeMargins = useTradeMode
+            UseTradeMargins = useTradeMode,
+            TaxCalculationMethod = (int)IXTETOR.Config.Finance.DefaultTaxCalculationMode
         };
 
         /// <summary>Saves a new shop sale for the customer raised by the user, in the default tax calculation mode; its order number.</summary>
@@ -309,7 +310,6 @@ namespace RenvaTra
             {
                 var order = NewPosOrder(customerId, useTradeMode);
                 order.RaisedBy = pelviriaUserId;
-                order.TaxCalculationMethod = (int)IXTETOR.Config.Finance.DefaultTaxCalculationMode;
                 db.Orders.Add(order);
                 db.SaveChanges();
                 return order.OrderNo;
@@ -758,7 +758,7 @@ namespace RenvaTra
                 var t = OrderTotaliser(db, o.OrderNo);
                 items.Add(new VatReturnItem
                 {
-                    EntityId = o.OrderNo, OurRef = o.OrderNo.ToString(), Type = "Sale", SubType = o.Type, Comments = o.Comments,
+                    EntityId = o.OrderNo, OurRef = o.OrderNo.ToString(), Type = "Sale", SubType = o.Type ?? "", Comments = o.Comments ?? "",
                     Date = o.DateInvoiced ?? o.DatePlaced ?? DateTime.MinValue, Net = t.NetTotal(), Vat = t.TaxTotal(), VatBoxNumber = 1
                 });
             }
@@ -768,7 +768,7 @@ namespace RenvaTra
             foreach (var p in purchases)
                 items.Add(new VatReturnItem
                 {
-                    EntityId = p.PurchaseId, OurRef = p.PurchaseId.ToString(), Type = "Purchase", SubType = p.Type, Comments = p.Comments,
+                    EntityId = p.PurchaseId, OurRef = p.PurchaseId.ToString(), Type = "Purchase", SubType = p.Type ?? "", Comments = p.Comments ?? "",
                     Date = p.DateInvoiced ?? p.DateCreated,
                     Net = p.Lines.Sum(d => Maths.RoundedExTaxPrice(d.PriceEach, d.Qty ?? 0)),
                     Vat = PurchaseVat(p.Tax, p.Lines.Select(d => Maths.RoundedTaxAmount(d.PriceEach, d.VatRate, d.Qty ?? 0))),
@@ -776,7 +776,7 @@ namespace RenvaTra
                 });
             var endDate = db.VatReturns.Where(r => r.VatReturnId == vatReturnId).Select(r => r.EndDate).FirstOrDefault() ?? DateTime.Today;
             foreach (var a in db.VatAdjustments.Where(a => a.VatReturnId == vatReturnId).OrderBy(a => a.Id).ToList())
-                items.Add(new VatReturnItem { EntityId = a.Id, OurRef = a.Id.ToString(), Type = "Adjustment", Comments = a.Notes, Date = endDate, Vat = a.Amount, VatBoxNumber = 1 });
+                items.Add(new VatReturnItem { EntityId = a.Id, OurRef = a.Id.ToString(), Type = "Adjustment", SubType = "", Comments = a.Notes ?? "", Date = endDate, Vat = a.Amount, VatBoxNumber = 1 });
             return items;
         }
 

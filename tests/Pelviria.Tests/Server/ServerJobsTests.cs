@@ -160,25 +160,36 @@ namespace Pelviria.Tests
             string till = "Till " + Run;
             var ctx = Ctx();
             var drawer = new Db.PaymentAccount { Description = "Drawer " + Run, Active = true, OpeningBalance = 0m };
+            var bank = new Db.PaymentAccount { Description = "Bank " + Run, Active = true, OpeningBalance = 0m };
             ctx.AddToPaymentAccounts(drawer);
+            ctx.AddToPaymentAccounts(bank);
             ctx.SaveChanges();
             int computerId = X.Computers.Add(new Db.Computer { ComputerName = till, IsTill = true, Active = true, TillDestinationAccountId = drawer.PaymentAccountId, TillLastCashedUpDate = DateTime.Now.AddHours(-1) });
-            ctx.AddToTillPaymentAccountRoutings(new Db.TillPaymentAccountRouting { TillComputerId = computerId, PaymentMethodTypeId = 1, DestPaymentAccountId = drawer.PaymentAccountId });
+            ctx.AddToTillPaymentAccountRoutings(new Db.TillPaymentAccountRouting { TillComputerId = computerId, PaymentMethodTypeId = 1, DestPaymentAccountId = bank.PaymentAccountId });
             ctx.SaveChanges();
 
+            // A sale as MainPOSForm makes it: the server's new shop sale, saved, then its lines.
             int sku = NewProduct("Pos " + Run, 10m, 4);
-            int orderNo = X.Orders.AddPosOrder(1, -1, false);
+            var pos = new X.DAL.OrdersDynamic(new X.classes.Compression.StringCompressor());
+            var sale = pos.CreateNewPosOrder();
+            sale.RaisedBy = 1;
+            int orderNo = pos.Add(sale);
             X.Orders.OrderDetails.Add(sku, orderNo, true, false);
             X.Orders.OrderDetails.Add(sku, orderNo, true, false);
             var lines = X.Orders.OrderDetails.List(orderNo);
             Assert.Equal(2, lines.Sum(l => l.Qty ?? 0));
+            Assert.Equal(48m, X.Orders.OrderDetails.ListSummary(orderNo).Sum(l => l.IncVatPrice));
             decimal due = X.Orders.GrossTotalLessDiscounts(orderNo);
             Assert.Equal(48m, due);
-            new X.DAL.PaymentsDynamic().AddPayment(drawer.PaymentAccountId, "", 1, 1, false, 1, orderNo, "POS", due, 0m, false, null, DateTime.Now);
+            var payments = new X.DAL.PaymentsDynamic();
+            payments.AddPayment(drawer.PaymentAccountId, "", 1, 1, false, 1, orderNo, "POS", due, 0m, false, null, DateTime.Now);
 
+            // The takings are the till account's payments: not the routed account's, nor the float moved in.
+            payments.AddPayment(bank.PaymentAccountId, "", 1, 1, false, 1, 0, "elsewhere", 40m, 0m, false, null, DateTime.Now);
+            X.Payments.Transfers.Transfer(25m, bank.PaymentAccountId, drawer.PaymentAccountId, "Float " + Run, "", DateTime.Now, 1, 1);
             Assert.Equal(48m, X.Payments.Accounts.TillTakings(till).Single(t => t.PaymentMethodTypeId == 1).Takings);
             X.Payments.Accounts.UpdateLastCashedUpDate(till, DateTime.Now.AddSeconds(1));
-            Assert.Equal(0m, X.Payments.Accounts.TillTakings(till).Single(t => t.PaymentMethodTypeId == 1).Takings);
+            Assert.Empty(X.Payments.Accounts.TillTakings(till));
             Assert.Null(X.Payments.Accounts.TillTakings("no till " + Run));
         }
 
@@ -259,17 +270,27 @@ namespace Pelviria.Tests
             Assert.Equal(125m, X.Payments.Accounts.Balance(account.PaymentAccountId));
             Assert.Equal(125m, X.Payments.Accounts.Summary().Single(a => a.PaymentAccountId == account.PaymentAccountId).Balance);
 
+            // Editing a transfer finds its two payments by its id, whatever other transfers say.
+            int transferId = Ctx().PaymentTransfers.Where(t => t.Description == "move " + Run).Single().PaymentTransfersId;
+            X.Payments.Transfers.Transfer(5m, account.PaymentAccountId, 2, "after " + transferId, "TR", DateTime.Now, 1, 1);
+            Assert.Equal(2, X.Payments.List(transferId.ToString(), null, null, null, null, "TRANSFERS", "TRANSFERS", DateTime.Now.AddYears(-99), DateTime.Now.AddYears(99)).Count);
+
             // A VAT return of January 2001: the order's 20 of VAT, a purchase's 10 reclaimed.
             int purchaseNo = X.Purchases.Add(new Db.Purchase { DateCreated = new DateTime(2001, 1, 20), DateInvoiced = new DateTime(2001, 1, 20), PurchaseStatusId = 4, UserId = 1, Comments = "Vat " + Run });
             var write = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo };
             write.PurchaseDetails.Add(new PurchaseDetailsWrite { Id = -1, Description = "Stock", OurSku = sku.ToString(), Qty = 5, TaxRateId = 1, TaxRate = 20, PriceEach = 10m });
             new X.DAL.PurchasesDynamic(new X.classes.Compression.StringCompressor()).UpdatePurchaseDetails(write);
+            // The cash book subtracts purchase VAT: a supplier payment carries its VAT positive.
+            payments.AddPayment(account.PaymentAccountId, "P1", 1, 1, false, 2, purchaseNo, "supplier", 0m, 60m, false, null, DateTime.Now);
+            Assert.Equal(10m, payments.List("", account.Description, "", null, null, null, "", "PURCHASES", DateTime.Today.AddDays(-1), DateTime.Today.AddDays(1)).Single().Tax);
             var vatReturn = new Db.VatReturn { Description = "Jan 2001 " + Run, StartDate = new DateTime(2001, 1, 1), EndDate = new DateTime(2001, 1, 31), IsComplete = false };
             ctx.AddToVatReturns(vatReturn);
             ctx.SaveChanges();
             var tax = new X.DAL.TaxDynamic(new X.classes.Compression.StringCompressor());
             tax.GenerateVatReturn(vatReturn.VatReturnId);
-            Assert.Equal(2, tax.GetVatReturnData(vatReturn.VatReturnId).Count);
+            var items = tax.GetVatReturnData(vatReturn.VatReturnId);
+            Assert.Equal(2, items.Count);
+            Assert.DoesNotContain(items, i => i.SubType == null || i.Comments == null); // the CSV export strips both
             tax.CompleteVatReturn(vatReturn.VatReturnId);
             var generated = Ctx().VatReturns.Where(r => r.VatReturnId == vatReturn.VatReturnId).Single();
             Assert.Equal((20m, 10m, 10m, true), (generated.VatDueSales, generated.VatReclaimedCurrentPeriod, generated.NetVatDue, generated.IsComplete == true));
