@@ -321,7 +321,7 @@ namespace RenvaTra
             return Helpers.Serialise(list, typeof(List<Export.Purchases.ListView>));
         }
 
-        /// <summary>Each order ordered in the range, followed by its payments.</summary>
+        /// <summary>Each order ordered in the range as a "Sale" of its order type (the client adds the payments from the cash book).</summary>
         [WebGet]
         public string Export_Sales_AllTransactions(DateTime StartDate, DateTime EndDate)
         {
@@ -331,17 +331,16 @@ namespace RenvaTra
                 var o = s.Order;
                 rows.Add(new Export.AllTransactionsView
                 {
-                    ID = o.OrderNo.ToString(CultureInfo.InvariantCulture), DateOrdered = o.DateOrdered, Type = s.OrderType, OurRef = o.OrderNo.ToString(CultureInfo.InvariantCulture),
-                    Description = s.Customer, TransactionType = "Sale", NetTotal = s.Net, TaxTotal = s.Tax, GrossTotal = s.Net + s.Tax, PaidInFull = YesNo(o.Paid),
+                    ID = o.OrderNo.ToString(CultureInfo.InvariantCulture), DateOrdered = o.DateOrdered, Type = "Sale", OurRef = o.OrderNo.ToString(CultureInfo.InvariantCulture),
+                    Description = s.Customer, TransactionType = s.OrderType, NetTotal = s.Net, TaxTotal = s.Tax, GrossTotal = s.Net + s.Tax, PaidInFull = YesNo(o.Paid),
                     DateInvoiced = o.DateInvoiced, DatePaymentDue = o.DateInvoiced?.AddDays(o.PaymentTerm?.PaymentDays ?? 0), PaymentTerms = s.Terms,
-                    Status = s.Status, Invoiced = YesNo(o.Invoiced), DatePaidInFull = o.DatePaid, SortOrder = 0, TransactionTypeId = SalePaymentType.ToString(CultureInfo.InvariantCulture)
+                    Status = s.Status, Invoiced = YesNo(o.Invoiced), DatePaidInFull = o.DatePaid, SortOrder = 0, TransactionTypeId = Convert.ToString(o.OrderTypeId, CultureInfo.InvariantCulture)
                 });
-                rows.AddRange(PaymentRowsOf(o.OrderNo, SalePaymentType, o.OrderNo.ToString(CultureInfo.InvariantCulture)));
             }
             return Helpers.Serialise(rows, typeof(List<Export.AllTransactionsView>));
         }
 
-        /// <summary>Each purchase ordered in the range, followed by its payments.</summary>
+        /// <summary>Each purchase ordered in the range as a "Purchase" of its purchase type (the client adds the payments from the cash book).</summary>
         [WebGet]
         public string Export_Purchases_AllTransactions(DateTime StartDate, DateTime EndDate)
         {
@@ -351,28 +350,14 @@ namespace RenvaTra
                 var pu = p.Purchase;
                 rows.Add(new Export.AllTransactionsView
                 {
-                    ID = pu.PurchaseId.ToString(CultureInfo.InvariantCulture), DateOrdered = pu.DateOrdered, Type = p.PurchaseType, OurRef = pu.PurchaseId.ToString(CultureInfo.InvariantCulture),
-                    Description = p.Supplier, TransactionType = "Purchase", NetTotal = p.Net, TaxTotal = p.Tax, GrossTotal = p.Net + p.Tax, PaidInFull = YesNo(pu.Paid),
+                    ID = pu.PurchaseId.ToString(CultureInfo.InvariantCulture), DateOrdered = pu.DateOrdered, Type = "Purchase", OurRef = pu.PurchaseId.ToString(CultureInfo.InvariantCulture),
+                    Description = p.Supplier, TransactionType = p.PurchaseType, NetTotal = p.Net, TaxTotal = p.Tax, GrossTotal = p.Net + p.Tax, PaidInFull = YesNo(pu.Paid),
                     DateInvoiced = pu.DateInvoiced, DatePaymentDue = pu.DatePaymentDue, PaymentTerms = p.Terms, SupplierRef = pu.SupplierRef,
                     SupplierInvoiceNo = pu.SupplierInvoiceNo, Status = p.Status, DatePaidInFull = pu.DatePaid, SortOrder = 0,
-                    TransactionTypeId = PurchasePaymentType.ToString(CultureInfo.InvariantCulture)
+                    TransactionTypeId = Convert.ToString(pu.PurchaseTypeId, CultureInfo.InvariantCulture)
                 });
-                rows.AddRange(PaymentRowsOf(pu.PurchaseId, PurchasePaymentType, pu.PurchaseId.ToString(CultureInfo.InvariantCulture)));
             }
             return Helpers.Serialise(rows, typeof(List<Export.AllTransactionsView>));
-        }
-
-        private IEnumerable<Export.AllTransactionsView> PaymentRowsOf(int ourRef, int paymentType, string id)
-        {
-            return CurrentDataSource.Payments.Where(p => p.OurRef == ourRef && p.PaymentTypeId == paymentType).OrderBy(p => p.PaymentDate)
-                .Select(p => new { p.PaymentId, p.PaymentDate, p.MoneyIn, p.MoneyOut, Method = p.PaymentMethod.Description, Account = p.PaymentAccount.Description, p.TransactionRef, p.Reconciled, p.Comments, Type = p.PaymentType.Description })
-                .ToList().Select(p => new Export.AllTransactionsView
-                {
-                    ID = id, OurRef = id, SortOrder = 1, PaymentId = p.PaymentId.ToString(CultureInfo.InvariantCulture), PaymentDate = p.PaymentDate, PaymentIn = p.MoneyIn, PaymentOut = p.MoneyOut,
-                    PaymentMethod = p.Method, PaymentAccount = p.Account, PaymentTransactionRef = p.TransactionRef, PaymentReconciled = YesNo(p.Reconciled),
-                    PaymentComments = p.Comments, PaymentDescription = p.Comments, PaymentOurRef = id, PaymentTransactionType = p.Type,
-                    TransactionTypeId = paymentType.ToString(CultureInfo.InvariantCulture)
-                });
         }
     }
 }

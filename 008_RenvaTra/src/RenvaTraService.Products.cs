@@ -119,7 +119,11 @@ namespace RenvaTra
                 return db.Products.Where(p => p.EANCode == barcode).Select(p => p.SKU).ToList();
         }
 
-        /// <summary>Adds a copy of each listed product (JSON list of SKUs) under a new SKU.</summary>
+        /// <summary>
+        /// Adds a copy of each listed product (JSON list of SKUs) under a new SKU, as 022's Products.CopyOld copies one: no stock,
+        /// unpublished, not discontinued, no location, " (Copy)" on the description, added and stock-checked now, with a copy
+        /// of its (first) product info and that info's images.
+        /// </summary>
         [WebGet]
         public string Products_CopyProducts(string skus)
         {
@@ -131,7 +135,19 @@ namespace RenvaTra
                     var original = db.Products.Find(sku);
                     if (original == null) continue;
                     var copy = (Product)db.Entry(original).CurrentValues.ToObject();
+                    copy.StockLevel = 0;
+                    copy.Published = copy.Discontinued = false;
+                    copy.LocationId = null;
+                    copy.Description += (copy.Description?.Length ?? 0) < 248 ? " (Copy)" : string.Empty;
+                    copy.DateAddedToPelviria = copy.LastStockCheckDate = DateTime.Now;
                     db.Products.Add(copy);
+                    var info = db.ProductInfo.Where(i => i.SKU == sku).OrderBy(i => i.ProductInfoId).FirstOrDefault();
+                    if (info == null) continue;
+                    var infoCopy = new ProductInfo { Description = info.Description, Product = copy };
+                    db.ProductInfo.Add(infoCopy);
+                    db.SaveChanges();
+                    foreach (var image in db.ProductInfoImages.Where(i => i.ProductInfoId == info.ProductInfoId).ToList())
+                        db.ProductInfoImages.Add(new ProductInfoImage { ProductInfoId = infoCopy.ProductInfoId, ImageName = image.ImageName, SortOrder = image.SortOrder });
                 }
                 db.SaveChanges();
             }

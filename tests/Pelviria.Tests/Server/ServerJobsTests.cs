@@ -298,6 +298,9 @@ namespace Pelviria.Tests
             var sales = X.Export.Sales.List(null, new DateTime(2001, 1, 1), new DateTime(2001, 1, 31), X.Export.Sales.DateType.DateInvoiced, false);
             Assert.Equal("100.00", sales.Single(x => x.OrderNo == orderNo.ToString()).Net);
             Assert.Contains(X.Export.Purchases.List(null, new DateTime(2001, 1, 1), new DateTime(2001, 1, 31), X.Export.Purchases.DateType.DateInvoiced, false), x => x.PurchaseNo == purchaseNo.ToString());
+            // Export all transactions: the order as a "Sale" of its order type, without payment rows (the client adds them).
+            var all = X.Export.Sales.AllTransactions(DateTime.Today, DateTime.Today.AddDays(1)).Where(x => x.OurRef == orderNo.ToString()).ToList();
+            Assert.Equal(("Sale", X.Orders.Order(orderNo).OrderTypeId.ToString()), (all.Single().Type, all.Single().TransactionTypeId));
         }
 
         [Fact]
@@ -502,6 +505,17 @@ namespace Pelviria.Tests
             Assert.Equal(3, products.FreeStockLevel(first));
             Assert.Equal("5", products.GetStockLevel(first));
             Assert.Null(products.GetImageByName("missing " + Run + ".png", 10, 10));
+
+            // Copying a product (frmStock): no stock, unpublished, " (Copy)", with a copy of its info and images.
+            product.Published = product.WebInfoPresent = true;
+            X.Products.Update(product, ctx);
+            int infoId = X.Products.Info.Add(new Db.ProductInfo { SKU = first, Description = "Info " + Run });
+            X.Products.Info.Images.SaveImages(new List<X.Products.Info.Images.RawImage> { new X.Products.Info.Images.RawImage { Name = "copy" + Run + ".png", Bytes = new byte[] { 1 }, SortOrder = 0 } }, first, infoId);
+            X.Products.Copy(new List<int> { first });
+            var copy = Ctx().Products.Where(p => p.Description == "Widget edited " + Run + " (Copy)").Single();
+            Assert.Equal((0, false), (copy.StockLevel ?? -1, copy.Published ?? true));
+            var copyInfo = X.Products.Info.GetInfo(copy.SKU);
+            Assert.Equal(("Info " + Run, "copy" + Run + ".png"), (copyInfo.Description, X.Products.Info.Images.GetImages(copyInfo.ProductInfoId, 0, 0).Single().Name));
 
             // Becoming VAT registered puts the products on the default rate.
             var zeroRated = X.Products.Product(second, ctx);
