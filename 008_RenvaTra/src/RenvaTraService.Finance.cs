@@ -48,8 +48,8 @@ namespace RenvaTra
         }
 
         /// <summary>
-        /// The till's takings since it was last cashed up, by payment method type: payments of each method type
-        /// into the account the till routes that type to.
+        /// The till's takings since it was last cashed up, by payment method type: payments into the till's own account
+        /// (where the POS posts every taking), transfers excluded.
         /// </summary>
         [WebGet]
         public string Payments_TillTakings(string computerName)
@@ -58,24 +58,21 @@ namespace RenvaTra
             if (computer == null)
                 return null;
             DateTime? since = computer.TillLastCashedUpDate;
-            var takings = new List<PaymentsView.Accounts.TillTakingsSummary>();
-            foreach (var route in CurrentDataSource.TillPaymentAccountRoutings.Where(r => r.TillComputerId == computer.ComputerId).ToList())
+            var payments = CurrentDataSource.Payments.Where(p => p.PaymentAccountId == computer.TillDestinationAccountId && p.PaymentTypeId != TransferPaymentType && (since == null || p.PaymentDate > since))
+                .Select(p => new { p.PaymentMethod.PaymentMethodTypeId, p.MoneyIn, p.MoneyOut }).ToList();
+            var takings = payments.GroupBy(p => p.PaymentMethodTypeId ?? 0).Select(g => new PaymentsView.Accounts.TillTakingsSummary
             {
-                var payments = CurrentDataSource.Payments.Where(p => p.PaymentAccountId == route.DestPaymentAccountId && p.PaymentMethod.PaymentMethodTypeId == route.PaymentMethodTypeId && (since == null || p.PaymentDate > since));
-                takings.Add(new PaymentsView.Accounts.TillTakingsSummary
-                {
-                    PaymentMethodTypeId = route.PaymentMethodTypeId,
-                    Takings = (payments.Sum(p => p.MoneyIn) ?? 0) - (payments.Sum(p => p.MoneyOut) ?? 0)
-                });
-            }
+                PaymentMethodTypeId = g.Key,
+                Takings = g.Sum(p => (p.MoneyIn ?? 0) - (p.MoneyOut ?? 0))
+            }).ToList();
             return Helpers.SerialiseToJson(takings);
         }
 
         /// <summary>
         /// The cash book: payments in the date range, filtered by search text (reference, comments, transaction
-        /// reference), account, payment method, reconciled and reconciling state, reconciliation, section (TransferType:
+        /// reference; in the transfers section a transfer id matches the reference exactly), account, payment method, reconciled and reconciling state, reconciliation, section (TransferType:
         /// SALES, PURCHASES or TRANSFERS) and the order or purchase type within it (PurchaseType; a section's own name
-        /// means all); each with its share of its order's or purchase's tax.
+        /// means all); each with its share of its order's or purchase's tax (money paid to a supplier carries its VAT positive).
         /// </summary>
         [WebGet]
         public string Payments_List(string SearchString, string AccountName, string PaymentMethod, bool? Reconciled, bool? Reconciling, int? ReconciliationId,
@@ -120,10 +117,11 @@ namespace RenvaTra
                 DateTime? invoiced = null;
                 decimal tax = 0, paid = (r.MoneyIn ?? 0) - (r.MoneyOut ?? 0);
                 if (r.OurRef != null && r.PaymentTypeId == SalePaymentType && orders.TryGetValue(r.OurRef.Value, out var order)) { type = order.Type; invoiced = order.DateInvoiced; tax = PaymentTax(order.Totals.TaxTotal(), order.Totals.GrossTotal(), paid); }
-                if (r.OurRef != null && r.PaymentTypeId == PurchasePaymentType && purchases.TryGetValue(r.OurRef.Value, out var purchase)) { type = purchase.Type; invoiced = purchase.DateInvoiced; tax = PaymentTax(purchase.Tax, purchase.Net + purchase.Tax, paid); }
+                if (r.OurRef != null && r.PaymentTypeId == PurchasePaymentType && purchases.TryGetValue(r.OurRef.Value, out var purchase)) { type = purchase.Type; invoiced = purchase.DateInvoiced; tax = PaymentTax(purchase.Tax, purchase.Net + purchase.Tax, -paid); }
                 if (filterByType && !string.Equals(type, typeFilter, StringComparison.OrdinalIgnoreCase))
                     continue;
-                if (search.Length > 0 && !(Matches(r.OurRef?.ToString(), search) || Matches(r.Comments, search) || Matches(r.TransactionRef, search)))
+                if (search.Length > 0 && !(section == TransferPaymentType && int.TryParse(search, out int transferId) ? r.OurRef == transferId
+                                           : Matches(r.OurRef?.ToString(), search) || Matches(r.Comments, search) || Matches(r.TransactionRef, search)))
                     continue;
                 list.Add(new PaymentsView.PaymentsListView
                 {
@@ -323,7 +321,7 @@ namespace RenvaTra
             return Helpers.Serialise(list, typeof(List<Export.Purchases.ListView>));
         }
 
-        /// <summary>Each order ordered in the range, followed by its payments.</summary>
+        /// <summary>Each order ordered in the range as a "Sale" of its order type (the client adds the payments from the cash book).</summary>
         [WebGet]
         public string Export_Sales_AllTransactions(DateTime StartDate, DateTime EndDate)
         {
@@ -333,17 +331,16 @@ namespace RenvaTra
                 var o = s.Order;
                 rows.Add(new Export.AllTransactionsView
                 {
-                    ID = o.OrderNo.ToString(CultureInfo.InvariantCulture), DateOrdered = o.DateOrdered, Type = s.OrderType, OurRef = o.OrderNo.ToString(CultureInfo.InvariantCulture),
-                    Description = s.Customer, TransactionType = "Sale", NetTotal = s.Net, TaxTotal = s.Tax, GrossTotal = s.Net + s.Tax, PaidInFull = YesNo(o.Paid),
+                    ID = o.OrderNo.ToString(CultureInfo.InvariantCulture), DateOrdered = o.DateOrdered, Type = "Sale", OurRef = o.OrderNo.ToString(CultureInfo.InvariantCulture),
+                    Description = s.Customer, TransactionType = s.OrderType, NetTotal = s.Net, TaxTotal = s.Tax, GrossTotal = s.Net + s.Tax, PaidInFull = YesNo(o.Paid),
                     DateInvoiced = o.DateInvoiced, DatePaymentDue = o.DateInvoiced?.AddDays(o.PaymentTerm?.PaymentDays ?? 0), PaymentTerms = s.Terms,
-                    Status = s.Status, Invoiced = YesNo(o.Invoiced), DatePaidInFull = o.DatePaid, SortOrder = 0, TransactionTypeId = SalePaymentType.ToString(CultureInfo.InvariantCulture)
+                    Status = s.Status, Invoiced = YesNo(o.Invoiced), DatePaidInFull = o.DatePaid, SortOrder = 0, TransactionTypeId = Convert.ToString(o.OrderTypeId, CultureInfo.InvariantCulture)
                 });
-                rows.AddRange(PaymentRowsOf(o.OrderNo, SalePaymentType, o.OrderNo.ToString(CultureInfo.InvariantCulture)));
             }
             return Helpers.Serialise(rows, typeof(List<Export.AllTransactionsView>));
         }
 
-        /// <summary>Each purchase ordered in the range, followed by its payments.</summary>
+        /// <summary>Each purchase ordered in the range as a "Purchase" of its purchase type (the client adds the payments from the cash book).</summary>
         [WebGet]
         public string Export_Purchases_AllTransactions(DateTime StartDate, DateTime EndDate)
         {
@@ -353,28 +350,14 @@ namespace RenvaTra
                 var pu = p.Purchase;
                 rows.Add(new Export.AllTransactionsView
                 {
-                    ID = pu.PurchaseId.ToString(CultureInfo.InvariantCulture), DateOrdered = pu.DateOrdered, Type = p.PurchaseType, OurRef = pu.PurchaseId.ToString(CultureInfo.InvariantCulture),
-                    Description = p.Supplier, TransactionType = "Purchase", NetTotal = p.Net, TaxTotal = p.Tax, GrossTotal = p.Net + p.Tax, PaidInFull = YesNo(pu.Paid),
+                    ID = pu.PurchaseId.ToString(CultureInfo.InvariantCulture), DateOrdered = pu.DateOrdered, Type = "Purchase", OurRef = pu.PurchaseId.ToString(CultureInfo.InvariantCulture),
+                    Description = p.Supplier, TransactionType = p.PurchaseType, NetTotal = p.Net, TaxTotal = p.Tax, GrossTotal = p.Net + p.Tax, PaidInFull = YesNo(pu.Paid),
                     DateInvoiced = pu.DateInvoiced, DatePaymentDue = pu.DatePaymentDue, PaymentTerms = p.Terms, SupplierRef = pu.SupplierRef,
                     SupplierInvoiceNo = pu.SupplierInvoiceNo, Status = p.Status, DatePaidInFull = pu.DatePaid, SortOrder = 0,
-                    TransactionTypeId = PurchasePaymentType.ToString(CultureInfo.InvariantCulture)
+                    TransactionTypeId = Convert.ToString(pu.PurchaseTypeId, CultureInfo.InvariantCulture)
                 });
-                rows.AddRange(PaymentRowsOf(pu.PurchaseId, PurchasePaymentType, pu.PurchaseId.ToString(CultureInfo.InvariantCulture)));
             }
             return Helpers.Serialise(rows, typeof(List<Export.AllTransactionsView>));
-        }
-
-        private IEnumerable<Export.AllTransactionsView> PaymentRowsOf(int ourRef, int paymentType, string id)
-        {
-            return CurrentDataSource.Payments.Where(p => p.OurRef == ourRef && p.PaymentTypeId == paymentType).OrderBy(p => p.PaymentDate)
-                .Select(p => new { p.PaymentId, p.PaymentDate, p.MoneyIn, p.MoneyOut, Method = p.PaymentMethod.Description, Account = p.PaymentAccount.Description, p.TransactionRef, p.Reconciled, p.Comments, Type = p.PaymentType.Description })
-                .ToList().Select(p => new Export.AllTransactionsView
-                {
-                    ID = id, OurRef = id, SortOrder = 1, PaymentId = p.PaymentId.ToString(CultureInfo.InvariantCulture), PaymentDate = p.PaymentDate, PaymentIn = p.MoneyIn, PaymentOut = p.MoneyOut,
-                    PaymentMethod = p.Method, PaymentAccount = p.Account, PaymentTransactionRef = p.TransactionRef, PaymentReconciled = YesNo(p.Reconciled),
-                    PaymentComments = p.Comments, PaymentDescription = p.Comments, PaymentOurRef = id, PaymentTransactionType = p.Type,
-                    TransactionTypeId = paymentType.ToString(CultureInfo.InvariantCulture)
-                });
         }
     }
 }

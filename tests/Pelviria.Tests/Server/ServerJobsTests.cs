@@ -160,25 +160,36 @@ namespace Pelviria.Tests
             string till = "Till " + Run;
             var ctx = Ctx();
             var drawer = new Db.PaymentAccount { Description = "Drawer " + Run, Active = true, OpeningBalance = 0m };
+            var bank = new Db.PaymentAccount { Description = "Bank " + Run, Active = true, OpeningBalance = 0m };
             ctx.AddToPaymentAccounts(drawer);
+            ctx.AddToPaymentAccounts(bank);
             ctx.SaveChanges();
             int computerId = X.Computers.Add(new Db.Computer { ComputerName = till, IsTill = true, Active = true, TillDestinationAccountId = drawer.PaymentAccountId, TillLastCashedUpDate = DateTime.Now.AddHours(-1) });
-            ctx.AddToTillPaymentAccountRoutings(new Db.TillPaymentAccountRouting { TillComputerId = computerId, PaymentMethodTypeId = 1, DestPaymentAccountId = drawer.PaymentAccountId });
+            ctx.AddToTillPaymentAccountRoutings(new Db.TillPaymentAccountRouting { TillComputerId = computerId, PaymentMethodTypeId = 1, DestPaymentAccountId = bank.PaymentAccountId });
             ctx.SaveChanges();
 
+            // A sale as MainPOSForm makes it: the server's new shop sale, saved, then its lines.
             int sku = NewProduct("Pos " + Run, 10m, 4);
-            int orderNo = X.Orders.AddPosOrder(1, -1, false);
+            var pos = new X.DAL.OrdersDynamic(new X.classes.Compression.StringCompressor());
+            var sale = pos.CreateNewPosOrder();
+            sale.RaisedBy = 1;
+            int orderNo = pos.Add(sale);
             X.Orders.OrderDetails.Add(sku, orderNo, true, false);
             X.Orders.OrderDetails.Add(sku, orderNo, true, false);
             var lines = X.Orders.OrderDetails.List(orderNo);
             Assert.Equal(2, lines.Sum(l => l.Qty ?? 0));
+            Assert.Equal(48m, X.Orders.OrderDetails.ListSummary(orderNo).Sum(l => l.IncVatPrice));
             decimal due = X.Orders.GrossTotalLessDiscounts(orderNo);
             Assert.Equal(48m, due);
-            new X.DAL.PaymentsDynamic().AddPayment(drawer.PaymentAccountId, "", 1, 1, false, 1, orderNo, "POS", due, 0m, false, null, DateTime.Now);
+            var payments = new X.DAL.PaymentsDynamic();
+            payments.AddPayment(drawer.PaymentAccountId, "", 1, 1, false, 1, orderNo, "POS", due, 0m, false, null, DateTime.Now);
 
+            // The takings are the till account's payments: not the routed account's, nor the float moved in.
+            payments.AddPayment(bank.PaymentAccountId, "", 1, 1, false, 1, 0, "elsewhere", 40m, 0m, false, null, DateTime.Now);
+            X.Payments.Transfers.Transfer(25m, bank.PaymentAccountId, drawer.PaymentAccountId, "Float " + Run, "", DateTime.Now, 1, 1);
             Assert.Equal(48m, X.Payments.Accounts.TillTakings(till).Single(t => t.PaymentMethodTypeId == 1).Takings);
             X.Payments.Accounts.UpdateLastCashedUpDate(till, DateTime.Now.AddSeconds(1));
-            Assert.Equal(0m, X.Payments.Accounts.TillTakings(till).Single(t => t.PaymentMethodTypeId == 1).Takings);
+            Assert.Empty(X.Payments.Accounts.TillTakings(till));
             Assert.Null(X.Payments.Accounts.TillTakings("no till " + Run));
         }
 
@@ -259,17 +270,27 @@ namespace Pelviria.Tests
             Assert.Equal(125m, X.Payments.Accounts.Balance(account.PaymentAccountId));
             Assert.Equal(125m, X.Payments.Accounts.Summary().Single(a => a.PaymentAccountId == account.PaymentAccountId).Balance);
 
+            // Editing a transfer finds its two payments by its id, whatever other transfers say.
+            int transferId = Ctx().PaymentTransfers.Where(t => t.Description == "move " + Run).Single().PaymentTransfersId;
+            X.Payments.Transfers.Transfer(5m, account.PaymentAccountId, 2, "after " + transferId, "TR", DateTime.Now, 1, 1);
+            Assert.Equal(2, X.Payments.List(transferId.ToString(), null, null, null, null, "TRANSFERS", "TRANSFERS", DateTime.Now.AddYears(-99), DateTime.Now.AddYears(99)).Count);
+
             // A VAT return of January 2001: the order's 20 of VAT, a purchase's 10 reclaimed.
             int purchaseNo = X.Purchases.Add(new Db.Purchase { DateCreated = new DateTime(2001, 1, 20), DateInvoiced = new DateTime(2001, 1, 20), PurchaseStatusId = 4, UserId = 1, Comments = "Vat " + Run });
             var write = new PurchaseDetailsWriteDto { PurchaseNo = purchaseNo };
             write.PurchaseDetails.Add(new PurchaseDetailsWrite { Id = -1, Description = "Stock", OurSku = sku.ToString(), Qty = 5, TaxRateId = 1, TaxRate = 20, PriceEach = 10m });
             new X.DAL.PurchasesDynamic(new X.classes.Compression.StringCompressor()).UpdatePurchaseDetails(write);
+            // The cash book subtracts purchase VAT: a supplier payment carries its VAT positive.
+            payments.AddPayment(account.PaymentAccountId, "P1", 1, 1, false, 2, purchaseNo, "supplier", 0m, 60m, false, null, DateTime.Now);
+            Assert.Equal(10m, payments.List("", account.Description, "", null, null, null, "", "PURCHASES", DateTime.Today.AddDays(-1), DateTime.Today.AddDays(1)).Single().Tax);
             var vatReturn = new Db.VatReturn { Description = "Jan 2001 " + Run, StartDate = new DateTime(2001, 1, 1), EndDate = new DateTime(2001, 1, 31), IsComplete = false };
             ctx.AddToVatReturns(vatReturn);
             ctx.SaveChanges();
             var tax = new X.DAL.TaxDynamic(new X.classes.Compression.StringCompressor());
             tax.GenerateVatReturn(vatReturn.VatReturnId);
-            Assert.Equal(2, tax.GetVatReturnData(vatReturn.VatReturnId).Count);
+            var items = tax.GetVatReturnData(vatReturn.VatReturnId);
+            Assert.Equal(2, items.Count);
+            Assert.DoesNotContain(items, i => i.SubType == null || i.Comments == null); // the CSV export strips both
             tax.CompleteVatReturn(vatReturn.VatReturnId);
             var generated = Ctx().VatReturns.Where(r => r.VatReturnId == vatReturn.VatReturnId).Single();
             Assert.Equal((20m, 10m, 10m, true), (generated.VatDueSales, generated.VatReclaimedCurrentPeriod, generated.NetVatDue, generated.IsComplete == true));
@@ -277,6 +298,9 @@ namespace Pelviria.Tests
             var sales = X.Export.Sales.List(null, new DateTime(2001, 1, 1), new DateTime(2001, 1, 31), X.Export.Sales.DateType.DateInvoiced, false);
             Assert.Equal("100.00", sales.Single(x => x.OrderNo == orderNo.ToString()).Net);
             Assert.Contains(X.Export.Purchases.List(null, new DateTime(2001, 1, 1), new DateTime(2001, 1, 31), X.Export.Purchases.DateType.DateInvoiced, false), x => x.PurchaseNo == purchaseNo.ToString());
+            // Export all transactions: the order as a "Sale" of its order type, without payment rows (the client adds them).
+            var all = X.Export.Sales.AllTransactions(DateTime.Today, DateTime.Today.AddDays(1)).Where(x => x.OurRef == orderNo.ToString()).ToList();
+            Assert.Equal(("Sale", X.Orders.Order(orderNo).OrderTypeId.ToString()), (all.Single().Type, all.Single().TransactionTypeId));
         }
 
         [Fact]
@@ -490,6 +514,17 @@ namespace Pelviria.Tests
             Assert.Equal(3, products.FreeStockLevel(first));
             Assert.Equal("5", products.GetStockLevel(first));
             Assert.Null(products.GetImageByName("missing " + Run + ".png", 10, 10));
+
+            // Copying a product (frmStock): no stock, unpublished, " (Copy)", with a copy of its info and images.
+            product.Published = product.WebInfoPresent = true;
+            X.Products.Update(product, ctx);
+            int infoId = X.Products.Info.Add(new Db.ProductInfo { SKU = first, Description = "Info " + Run });
+            X.Products.Info.Images.SaveImages(new List<X.Products.Info.Images.RawImage> { new X.Products.Info.Images.RawImage { Name = "copy" + Run + ".png", Bytes = new byte[] { 1 }, SortOrder = 0 } }, first, infoId);
+            X.Products.Copy(new List<int> { first });
+            var copy = Ctx().Products.Where(p => p.Description == "Widget edited " + Run + " (Copy)").Single();
+            Assert.Equal((0, false), (copy.StockLevel ?? -1, copy.Published ?? true));
+            var copyInfo = X.Products.Info.GetInfo(copy.SKU);
+            Assert.Equal(("Info " + Run, "copy" + Run + ".png"), (copyInfo.Description, X.Products.Info.Images.GetImages(copyInfo.ProductInfoId, 0, 0).Single().Name));
 
             // Becoming VAT registered puts the products on the default rate.
             var zeroRated = X.Products.Product(second, ctx);
