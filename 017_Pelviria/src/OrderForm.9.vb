@@ -188,6 +188,8 @@ Partial Public Class OrderForm
             Text = "Edit Order No. " & OrderNo
             _text = Text
 
+            ' Loaded through the context the save uses, so that Update finds it tracked.
+            _order.DbOrder = IXTETOR.Orders.Order(OrderNo, _orderContext)
             _orderCustomer = IXTETOR.Customers.Customer(If(_order.DbOrder.CustomerId, -1), Nothing)
 
             ' Change handlers on the grids check this flag, so rows filled in by binding are not
@@ -381,11 +383,13 @@ Partial Public Class OrderForm
         ' discount never stacks lines.
         RemoveLoyaltyPointsRowsFromDataTable()
 
-        Dim pointsProducts As List(Of IXTETOR.db.OrderDetail) = IXTETOR.Discount.LoyaltyPoints.ApplyLoyaltyDiscountToOrder(OrderNo, loyaltyPointsDiscountAmount, False, Nothing)
+        Dim pointsProducts As List(Of IXTETOR.db.OrderDetail) = IXTETOR.Discount.LoyaltyPoints.ApplyLoyaltyDiscountToOrder(OrderNo, loyaltyPointsDiscountAmount, True, Nothing)
 
         For Each orderDetail As IXTETOR.db.OrderDetail In pointsProducts
             AddLoyaltyPointLineItemToDataTable(orderDetail)
         Next
+        ' The totals are taken from the line view model, so it reloads the saved lines with the loyalty lines among them.
+        _orderDetailsProductsView.ViewModel.LoadDataFromModel()
     End Sub
 
     Private Sub DeleteAllLoyaltyPoints()
