@@ -169,7 +169,7 @@ Partial Public Class PurchaseForm
         Dim tasks As New List(Of Task)
         If Reason = Globals.FormCreateReasons.fcrEdit Then
             _purchaseContext = IXTETOR.RenvaTraConnector.ContextWithTracking(Nothing)
-            tasks.Add(Task.Run(Sub() IXTETOR.Purchases.Cache(_purchase.PurchaseId, _purchaseContext)))
+            tasks.Add(Task.Run(Sub() _purchase = IXTETOR.Purchases.Purchase(PurchaseNo, _purchaseContext)))
         End If
         Await Task.WhenAll(tasks)
     End Function
