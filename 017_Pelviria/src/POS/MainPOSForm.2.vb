@@ -103,8 +103,10 @@ Partial Public Class MainPOSForm
         TearDownWpfOrderDetails()
 
         _posOrder.Order.StatusContext = _orderStatusContextFactory.GetStatusContext()
+        _posOrder.Order.StatusContext.SetSelectedStatusBypassLogic(_posOrder.Order.StatusContext.Statuses.FirstOrDefault(Function(x) x.Id = _posOrder.Order.DbOrder.StatusId))
         Dim viewFactory As IViewFactory = Pro.WPF.IoC.Container.Resolve(Of IViewFactory)()
         _orderDetailsProductsView = viewFactory.CreatePosOrderDetailsView(_posOrder.Order, _stockControlMode, Handle.ToInt32())
+        If _posButtonsLineItemsView IsNot Nothing Then _posButtonsLineItemsView.PublicViewModel = _orderDetailsProductsView.ViewModel
 
         AddHandler _orderDetailsProductsView.ViewModel.OnLineItemPriceChanged, AddressOf OrderDetailPriceChanged
         AddHandler _orderDetailsProductsView.ViewModel.OnLineItemAdded, AddressOf OrderDetailStockSituationChanged

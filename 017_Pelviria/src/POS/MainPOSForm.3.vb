@@ -222,7 +222,7 @@ Partial Public Class MainPOSForm
 
     Private Sub SetCustomerRelationshipToActive()
         If _posOrder.IsCustomerLoaded Then
-            _posOrder.Customer.CustomerRelationshipId = Config.Customers.ActiveRelationship
+            IXTETOR.Customers.Relationships.Update(_posOrder.Customer.CustomerId, Config.Customers.ActiveRelationship, Nothing)
         End If
 
     End Sub
@@ -755,7 +755,7 @@ Partial Public Class MainPOSForm
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) _
         Handles btnPrint.Click
         If PanelDragged Then Exit Sub
-        Print(_posOrder.Order.DbOrder.OrderNo)
+        Print()
     End Sub
 
     Private Sub PrintReceipt(lr As String, orderNo As Integer)

@@ -77,7 +77,7 @@ Partial Public Class MainPOSForm
             If e.Control And e.KeyCode = Keys.P Then
                 _keyHandled = True
 
-                Print(_posOrder.Order.DbOrder.OrderNo)
+                Print()
                 e.SuppressKeyPress = True
             End If
 

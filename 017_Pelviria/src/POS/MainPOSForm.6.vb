@@ -157,7 +157,7 @@ Partial Public Class MainPOSForm
     End Function
 
 
-    Private Async Sub Print(ByVal orderNo As Integer)
+    Private Async Sub Print()
         Try
             CancelWarning()
             'First off check if an order is loaded
@@ -186,6 +186,8 @@ Partial Public Class MainPOSForm
             ' The order is saved before the print dialog opens so that it works from the saved
             ' order.
             Await Me.SaveOrderAsync()
+            ' Read after the save, which gives a new sale its number.
+            Dim orderNo As Integer = _posOrder.Order.DbOrder.OrderNo
 
             Dim frmOrderPrint As New frmPOSPrint With {
                 .OrderNo = orderNo
