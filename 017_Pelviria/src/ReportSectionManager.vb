@@ -212,7 +212,7 @@ Public Class ReportSectionManager
             ' With Dock Top the control added last sits topmost, so adding in this reverse
             ' order shows Document Header, Page Header, Details, Document Footer and Page
             ' Footer from top to bottom. All five get SortOrder 10.
-            AddInMemorySection(Paperwork.ReportSectionTypes.DocumentFooter)
+            AddInMemorySection(Paperwork.ReportSectionTypes.PageFooter)
             AddInMemorySection(Paperwork.ReportSectionTypes.DocumentFooter)
             AddInMemorySection(Paperwork.ReportSectionTypes.Details)
             AddInMemorySection(Paperwork.ReportSectionTypes.PageHeader)
@@ -584,7 +584,7 @@ Public Class ReportSectionManager
                         documentDetailsSection.Add(ctrl)
                     Case Paperwork.ReportSectionTypes.DocumentFooter
                         documentFooterSection.Add(ctrl)
-                    Case Paperwork.ReportSectionTypes.DocumentFooter
+                    Case Paperwork.ReportSectionTypes.PageFooter
                         pageFooterSection.Add(ctrl)
                 End Select
             End If
@@ -599,7 +599,7 @@ Public Class ReportSectionManager
                         documentDetailsSplitter.Add(ctrl)
                     Case Paperwork.ReportSectionTypes.DocumentFooter
                         documentFooterSplitter.Add(ctrl)
-                    Case Paperwork.ReportSectionTypes.DocumentFooter
+                    Case Paperwork.ReportSectionTypes.PageFooter
                         pageFooterSplitter.Add(ctrl)
                 End Select
             End If
@@ -792,7 +792,7 @@ HideOrShow:
                         currentSection.Title = "Details" & VersionString
                     Case Paperwork.ReportSectionTypes.DocumentFooter
                         currentSection.Title = "Document Footer" & VersionString
-                    Case Paperwork.ReportSectionTypes.DocumentFooter
+                    Case Paperwork.ReportSectionTypes.PageFooter
                         currentSection.Title = "Page Footer" & VersionString
                 End Select
 
