@@ -517,17 +517,17 @@ Public Class frmPelviriaReportForm
     End Sub
 
     ''' <summary>
-    ''' An already running Outlook is reused. GetActiveObject throws COMException when none is
-    ''' registered, and only that case falls through to creating a new instance.
+    ''' An already running Outlook is reused. When there is none, or it can't be had or used
+    ''' here, a new instance is created.
     ''' </summary>
     Private Function GetOutlookApplication() As Microsoft.Office.Interop.Outlook.Application
         Dim oApp As Microsoft.Office.Interop.Outlook.Application = Nothing
         ' check for a running instance of Outlook...
         Try
             oApp = DirectCast(Marshal.GetActiveObject("Outlook.Application"), Microsoft.Office.Interop.Outlook.Application)
-        Catch ex As COMException
+        Catch ex As Exception
             ' no running instance of Outlook, so create a new one
-            oApp = DirectCast(Activator.CreateInstance(Marshal.GetTypeFromCLSID(New Guid("0006F03A-0000-0000-C000-000000000046"))), Microsoft.Office.Interop.Outlook.Application)
+            oApp = New Microsoft.Office.Interop.Outlook.ApplicationClass()
         End Try
         Return oApp
     End Function
