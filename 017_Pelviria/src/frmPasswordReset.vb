@@ -40,6 +40,8 @@ Public Class frmPasswordReset
             Return
         End If
         Global.IXTETOR.Users.UpdatePassword(UserId, txtPassword.Text, Nothing)
+        ' The signed-in user's own password: the connector sends the new one from now on, as the login set the old.
+        If UserId = gCurrentUser.PelviriaUserId Then Global.IXTETOR.RenvaTraConnector.SetCredentials(Global.IXTETOR.RenvaTraConnector.credentials.UserName, txtPassword.Text, Global.IXTETOR.RenvaTraConnector.credentials.Domain)
         DialogResult = DialogResult.OK
     End Sub
 
