@@ -20,6 +20,12 @@
 
             If Globals.gCurrentConnection Is Nothing Then
                 Globals.gCurrentConnection = GetConnection()
+                ' As at start-up and on a server switch: the server's details, its Guid and the ticked server.
+                If Globals.gCurrentConnection IsNot Nothing Then
+                    InitialiseServerConnection(Globals.gCurrentConnection)
+                    IXTETOR.Config.ServerGuid = Globals.gCurrentConnection.Guid
+                    PopulateRenvaTraMenu()
+                End If
             End If
 
             ' GetConnection can still leave this as Nothing. In that case the login stops here and
