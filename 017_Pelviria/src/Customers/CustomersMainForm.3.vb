@@ -596,11 +596,11 @@ Partial Public Class CustomersMainForm
                             End If
                         Case "PaymentTerms"
                             If ownerItem Then
-                                lvitem.Text = dr.DelCountry
+                                lvitem.Text = dr.PaymentTerms
                                 lvitem.Name = col.Name
                                 DoColouring(lvitem, dr)
                             Else
-                                lvsi = lvitem.SubItems.Add(dr.DelCountry)
+                                lvsi = lvitem.SubItems.Add(dr.PaymentTerms)
                                 lvsi.Name = col.Name
                                 lvsi.ForeColor = Color.Black
                                 lvsi.Font = lvitem.Font
