@@ -583,13 +583,12 @@ Partial Public Class frmStock
         Me.Cursor = Cursors.WaitCursor
 
         Try
-            ' The menu is filled once. A single item with no Tag is the placeholder, and after
-            ' PopulateMenu the item at index 0 is removed.
+            ' The menu is filled once. A single item with no Tag is the placeholder, which
+            ' PopulateMenu clears with the rest of the button's items.
             If tsbPrintStockLabels.DropDownItems.Count > 1 Then Exit Sub
             If tsbPrintStockLabels.DropDownItems.Count = 1 AndAlso tsbPrintStockLabels.DropDownItems(0).Tag IsNot Nothing Then Exit Sub
 
             PopulateMenu(tsbPrintStockLabels, "Products.Print", AddressOf OnPrintMenuItemClick, Nothing)
-            tsbPrintStockLabels.DropDownItems.RemoveAt(0)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -617,7 +616,7 @@ Partial Public Class frmStock
             If tsLvMenuItem_Print.DropDownItems.Count = 1 AndAlso tsLvMenuItem_Print.DropDownItems(0).Tag IsNot Nothing Then Exit Sub
 
             PopulateMenu(tsLvMenuItem_Print, "Products.Print", AddressOf OnPrintMenuItemClick)
-            ' The count is checked here before removing index 0, unlike the two handlers above.
+            ' The count is checked here before removing index 0, unlike the handler above.
             If tsLvMenuItem_Print.DropDownItems.Count > 0 Then tsLvMenuItem_Print.DropDownItems.RemoveAt(0)
         Finally
             Me.Cursor = Cursors.Default
