@@ -152,6 +152,14 @@ namespace Pelviria.Tests
             int repeat = X.Orders.Copy(orderNo, 1);
             Assert.NotEqual(orderNo, repeat);
             Assert.Equal(new[] { gadget, widget }.OrderBy(x => x), orders.GetOrderDetailsDtoByOrderNo(repeat).Select(l => l.Sku).OrderBy(x => x));
+
+            // The order form's loyalty discount is saved as the order's lines (here one tax rate: one line ex tax), each
+            // time replacing the earlier ones; the line editor and the order's total read them back.
+            int loyal = NewOrder(customer, (gadget, 1, 20m));
+            X.Discount.LoyaltyPoints.ApplyLoyaltyDiscountToOrder(loyal, 12m, true);
+            X.Discount.LoyaltyPoints.ApplyLoyaltyDiscountToOrder(loyal, 6m, true);
+            Assert.Equal(-5m, orders.GetOrderDetailsDtoByOrderNo(loyal).Single(l => l.Sku == -100).PriceEach);
+            Assert.Equal(18m, X.Orders.GrossTotalLessDiscounts(loyal));
         }
 
         [Fact]
@@ -226,6 +234,12 @@ namespace Pelviria.Tests
             purchases.UpdatePurchaseDetails(unlink);
             Assert.Empty(purchases.GetPurchaseDetailsDto(purchaseNo)[0].OrderDetails);
             Assert.Equal(3, X.Purchases.Purchase(purchaseNo, Ctx()).PurchaseStatusId);
+            // The purchase form's edit path: the purchase is taken from the context its save updates it in.
+            var edit = Ctx();
+            var purchase = X.Purchases.Purchase(purchaseNo, edit);
+            purchase.Comments = "Bought " + Run;
+            X.Purchases.Update(purchase, edit);
+            Assert.Equal("Bought " + Run, X.Purchases.Purchase(purchaseNo, Ctx()).Comments);
             Assert.Empty(purchases.GetPurchaseDetailsDto(-1));
         }
 
