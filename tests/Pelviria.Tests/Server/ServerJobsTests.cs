@@ -73,6 +73,8 @@ namespace Pelviria.Tests
             unnumbered.SaveChanges();
             Assert.Equal(2, X.Customers.VirtualListViewItemsCount(Run, "", ""));
             Assert.Equal(new[] { first, second }.OrderBy(i => i), X.Customers.VirtualListViewData(0, 10, Run, "", "", 0, 0).Select(c => c.CustomerId).OrderBy(i => i));
+            // The customers list's payment terms column shows the customer's terms.
+            Assert.Equal("30 Days", X.Customers.VirtualListViewData(0, 10, Run, "", "", 0, 0).First().PaymentTerms);
             Assert.Equal(0, X.Customers.VirtualListViewItemsCount("nobody " + Run, "", ""));
 
             var ctx = Ctx();
