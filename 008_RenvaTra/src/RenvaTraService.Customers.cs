@@ -200,14 +200,14 @@ namespace RenvaTra
             return SortByColumn(db, rows, SortColumn, SortDirection, r => r.CustomerNo);
         }
 
-        /// <summary>Sorts rows by the property the list column (ListViewColumns row SortColumn) names; SortDirection 1 is descending.
-        /// A column naming no property of the row leaves the rows in the fallback order.</summary>
-        internal static List<T> SortByColumn<T, TKey>(PelviriaEntities db, List<T> rows, int SortColumn, int SortDirection, Func<T, TKey> fallback)
+        /// <summary>Sorts rows by the property the list column (ListViewColumns row SortColumn) names, or the one names maps its name
+        /// to; SortDirection 1 is ascending (the lists' sdAsc). A column naming no property of the row leaves the rows in the fallback order.</summary>
+        internal static List<T> SortByColumn<T, TKey>(PelviriaEntities db, List<T> rows, int SortColumn, int SortDirection, Func<T, TKey> fallback, IDictionary<string, string> names = null)
         {
             string name = db.ListViewColumns.Where(c => c.ListViewColumnId == SortColumn).Select(c => c.Name).FirstOrDefault();
-            var property = name == null ? null : typeof(T).GetProperty(name);
+            var property = name == null ? null : typeof(T).GetProperty(names != null && names.ContainsKey(name) ? names[name] : name);
             Func<T, object> key = property == null ? (Func<T, object>)(r => fallback(r)) : r => property.GetValue(r, null);
-            return (SortDirection == 1 ? rows.OrderByDescending(key) : rows.OrderBy(key)).ToList();
+            return (SortDirection == 1 ? rows.OrderBy(key) : rows.OrderByDescending(key)).ToList();
         }
 
         /// <summary>Rows StartIndex up to (not including) EndIndex of the sorted list, as JSON.</summary>

@@ -210,7 +210,7 @@ namespace RenvaTra
         {
             using (var db = new PelviriaEntities())
             {
-                var rows = SortByColumn(db, OrderList(db, SearchString, StatusId, Paid, Invoiced, Year), SortColumn, SortDirection, r => -r.OrderNo);
+                var rows = SortByColumn(db, OrderList(db, SearchString, StatusId, Paid, Invoiced, Year), SortColumn, SortDirection, r => r.OrderNo);
                 return Helpers.Serialise(rows.Skip(StartIndex).Take(Math.Max(0, EndIndex - StartIndex)).ToList(), typeof(List<OrderListView>));
             }
         }

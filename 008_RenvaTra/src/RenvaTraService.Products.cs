@@ -212,6 +212,15 @@ namespace RenvaTra
                 return ProductQuery(db, SearchString, CategoryFilter, SubCategoryFilter, ShowDiscontinued, ShowInStockOnly).Count().ToString();
         }
 
+        /// <summary>The product list's column names (frmStock) that are not the names of the list row's properties.</summary>
+        private static readonly Dictionary<string, string> ProductListColumns = new Dictionary<string, string>
+        {
+            ["ID"] = "SKU", ["OurSKU"] = "OurStockCode", ["Manufacturer"] = "ManufacturerName", ["SubType"] = "SubCategory", ["Supplier"] = "SupplierName",
+            ["IncVatPrice"] = "RetailIncVatPrice", ["LastPricedDate"] = "PriceChangeDate", ["LastStockCheckDate"] = "LastStockCheck", ["IsPublished"] = "Published",
+            ["AllocFreeStock"] = "Allocated", ["ManuSKU"] = "ManufacturerStockCode", ["MinStock"] = "MinStockLevel", ["SupplierSKU"] = "SupplierStockCode",
+            ["EAN"] = "EANCode", ["ReorderQty"] = "OrderAmount", ["ShippingWeight"] = "Weight"
+        };
+
         /// <summary>Rows StartIndex up to (not including) EndIndex, sorted by the list column SortColumn names, with prices from cost and margins (JSON of List of Products.ProductsListViewData).</summary>
         [WebGet]
         public string Products_VirtualListViewData2(int StartIndex, int EndIndex, string SearchString, int CategoryFilter, int SubCategoryFilter, bool ShowDiscontinued, bool ShowInStockOnly, int SortColumn, int SortDirection)
@@ -226,7 +235,7 @@ namespace RenvaTra
                     Allocated = p.ProductsAllocatedToOrders.Sum(a => (int?)a.QtyAllocated) ?? 0, Category = p.ProductCategory.Description,
                     p.ManufacturerStockCode, p.Comments, p.SupplierStockCode, p.EANCode, p.ReorderWhenLow, p.ReorderQty, p.ManufacturerId,
                     p.LastStockCheckDate, p.SupplierId, p.TaxId, p.LoyaltyPoints, p.Weight, Location = p.ProductLocation.Description,
-                    p.WebInfoPresent, ConditionName = p.ProductCondition.Description, p.ConditionDescription, p.Tags
+                    p.WebInfoPresent, ConditionName = p.ProductCondition.Description, p.ConditionDescription, p.Tags, p.AssemblyIdDefaultVersion
                 }).ToList();
                 var list = rows.Select(p =>
                 {
@@ -244,10 +253,11 @@ namespace RenvaTra
                         ReorderWhenLow = p.ReorderWhenLow, OrderAmount = p.ReorderQty, ManufacturerId = p.ManufacturerId,
                         LastStockCheck = p.LastStockCheckDate, SupplierId = p.SupplierId, TaxId = p.TaxId, TaxRate = p.Rate,
                         LoyaltyPoints = p.LoyaltyPoints ?? 0, Weight = p.Weight, Location = p.Location, WebInfoPresent = p.WebInfoPresent,
-                        ConditionName = p.ConditionName, ConditionDescription = p.ConditionDescription, Tags = p.Tags
+                        ConditionName = p.ConditionName, ConditionDescription = p.ConditionDescription, Tags = p.Tags,
+                        AssemblyIdDefaultVersion = p.AssemblyIdDefaultVersion
                     };
                 }).ToList();
-                var page = SortByColumn(db, list, SortColumn, SortDirection, r => r.SKU).Skip(StartIndex).Take(Math.Max(0, EndIndex - StartIndex)).ToList();
+                var page = SortByColumn(db, list, SortColumn, SortDirection, r => r.SKU, ProductListColumns).Skip(StartIndex).Take(Math.Max(0, EndIndex - StartIndex)).ToList();
                 return Helpers.SerialiseToJson(page);
             }
         }

@@ -81,7 +81,7 @@ namespace RenvaTra
         {
             using (var db = new PelviriaEntities())
             {
-                var rows = SortByColumn(db, PurchaseList(db, SearchString, StatusId, SupplierId, Year, Paid), SortColumn, SortDirection, r => -r.PurchaseId);
+                var rows = SortByColumn(db, PurchaseList(db, SearchString, StatusId, SupplierId, Year, Paid), SortColumn, SortDirection, r => r.PurchaseId);
                 return Helpers.SerialiseToJson(rows.Skip(StartIndex).Take(Math.Max(0, EndIndex - StartIndex)).ToList());
             }
         }

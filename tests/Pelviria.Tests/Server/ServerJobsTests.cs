@@ -469,7 +469,24 @@ namespace Pelviria.Tests
             Assert.Equal(0, X.Products.GetSKUFromAnyOtherSKU("no such code " + Run));
             Assert.Equal(0, X.Products.VirtualListViewItemsCount("nothing like " + Run, 0, 0, false, false));
 
+            // The list sorts by the clicked column's property (frmStock's names: ID is the SKU, OurSKU our stock code), 1 ascending.
             var ctx = Ctx();
+            var idColumn = new Db.ListViewColumn { ListViewId = 1, Name = "ID", Text = "ID", TextAlignId = 1, DataTypeId = 1 };
+            var ourSkuColumn = new Db.ListViewColumn { ListViewId = 1, Name = "OurSKU", Text = "Our SKU", TextAlignId = 1, DataTypeId = 2 };
+            ctx.AddObject("ListViewColumns", idColumn);
+            ctx.AddObject("ListViewColumns", ourSkuColumn);
+            ctx.SaveChanges();
+            Func<int, IEnumerable<int>> sorted = column => X.Products.VirtualListViewData(0, 10, Run, category, subcategory, false, false, column, 1).Select(p => p.SKU);
+            Assert.Equal(new[] { first, second }, sorted(idColumn.ListViewColumnId));
+            Assert.Equal(new[] { second, first }, sorted(ourSkuColumn.ListViewColumnId));
+
+            // A product with a default assembly version shows as an assembly.
+            var version = new X.DAL.ProductsDynamic().UpdateAssemblyProductsAllVersions(new List<X.Data.Products.AssemblyVersionDto>
+                { new X.Data.Products.AssemblyVersionDto { AssemblyVersion = new Db.Assembly { SKU = second, VersionNumber = 1, Description = "Kit " + Run, IsEnabled = true } } }).Single();
+            var kit = X.Products.Product(second, ctx);
+            kit.AssemblyIdDefaultVersion = version.AssemblyVersion.Id;
+            X.Products.Update(kit, ctx);
+            Assert.Equal(version.AssemblyVersion.Id, X.Products.VirtualListViewData(0, 10, Run, category, subcategory, false, false, 0, 0).Single(p => p.SKU == second).AssemblyIdDefaultVersion);
             var product = X.Products.Product(first, ctx);
             product.Description = "Widget edited " + Run;
             X.Products.Update(product, ctx);
