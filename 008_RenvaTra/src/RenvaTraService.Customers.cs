@@ -156,7 +156,7 @@ namespace RenvaTra
             using (var db = new PelviriaEntities())
             {
                 var customer = db.Customers.Find(customerId);
-                var active = db.CustomerRelationships.FirstOrDefault(r => r.Description == "Active");
+                var active = db.CustomerRelationships.Find(IXTETOR.Config.Customers.ActiveRelationship);
                 if (customer == null || active == null) return null;
                 customer.CustomerRelationshipId = active.CustomerRelationshipId;
                 db.SaveChanges();
@@ -194,7 +194,7 @@ namespace RenvaTra
                 DelJobTitle = c.DelJobTitle, DelDepartment = c.DelDepartment, DelCompany = c.DelCompany, DelTelephone = c.DelTelephone,
                 DelEmail = c.DelEmail, DelAddress1 = c.DelAddress1, DelAddress2 = c.DelAddress2, DelAddress3 = c.DelAddress3, DelTown = c.DelTown,
                 DelCounty = c.DelCounty, DelPostcode = c.DelPostcode, DelCountry = c.DelCountry, PaymentTerms = c.PaymentTerm.Description,
-                CreditLimit = c.CreditLimit, TradeAccount = c.TradeAccount, Notes = c.Notes
+                CreditLimit = c.CreditLimit, TradeAccount = c.TradeAccount, Notes = c.Notes, DiscountPercentage = c.DiscountPercentage, OnStop = c.OnStop
             }).ToList();
 
             return SortByColumn(db, rows, SortColumn, SortDirection, r => r.CustomerNo);

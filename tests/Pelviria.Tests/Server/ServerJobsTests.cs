@@ -78,9 +78,15 @@ namespace Pelviria.Tests
             var ctx = Ctx();
             var customer = X.Customers.Customer(first, ctx);
             customer.Surname = "Smyth " + Run;
+            customer.OnStop = true;
+            customer.DiscountPercentage = 5m;
             X.Customers.Update(customer, ctx);
             int customerNo = X.Customers.CustomerNo(first);
             Assert.Equal("Smyth " + Run, X.Customers.Customer(first).Surname);
+            var row = X.Customers.VirtualListViewData(0, 10, Run, "", "", 0, 0).Single(c => c.CustomerId == first);
+            Assert.Equal((true, 5m, "30 Days"), (row.OnStop == true, row.DiscountPercentage ?? 0m, row.PaymentTerms));
+            new X.DAL.CustomersDynamic().SetCustomerRelationshipToActiveByCustomerId(second); // as an order made active does
+            Assert.Equal(X.Config.Customers.ActiveRelationship, X.Customers.Customer(second).CustomerRelationshipId);
 
             int sku = NewProduct("Debt " + Run, 10m, 10);
             int orderNo = NewOrder(first, (sku, 2, 50m));
