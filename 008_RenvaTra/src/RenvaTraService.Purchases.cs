@@ -178,8 +178,8 @@ namespace RenvaTra
 
         /// <summary>
         /// Makes the quantity of the order line on purchases in progress what is still to be bought of qty (0 takes it off them):
-        /// a new line goes on an in-progress purchase of the product's supplier, a new purchase where there is none. Answers the
-        /// quantity now on purchases in progress.
+        /// a new line, linked to the order line, goes on an in-progress purchase of the product's supplier, a new purchase where
+        /// there is none; lines taken off go with their links. Answers the quantity now on purchases in progress.
         /// </summary>
         private static int AutoPurchase(PelviriaEntities db, int sku, int orderDetailsId, int qty)
         {
@@ -188,7 +188,10 @@ namespace RenvaTra
             var wanted = QtyToPurchase(qty, QtyOnPurchases(db, orderDetailsId, PurchaseState.OnOrder, PurchaseState.Received));
             var inProgress = OrderLinePurchaseLines(db, orderDetailsId, (int)PurchaseState.InProgress).ToList();
             if (inProgress.Sum(d => d.Qty ?? 0) == wanted) return wanted;
+            var inProgressIds = inProgress.Select(d => d.PurchaseDetailsId).ToList();
+            db.PurchaseDetailDetails.RemoveRange(db.PurchaseDetailDetails.Where(l => inProgressIds.Contains(l.PurchaseDetailsId)));
             db.PurchaseDetails.RemoveRange(inProgress);
+            PurchaseDetail line = null;
             if (wanted > 0)
             {
                 var product = db.Products.First(p => p.SKU == sku);
@@ -201,7 +204,7 @@ namespace RenvaTra
                                    SupplierId = product.SupplierId,
                                    UserId = orderLine.RaisedBy ?? 0
                                });
-                purchase.PurchaseDetails.Add(new PurchaseDetail
+                purchase.PurchaseDetails.Add(line = new PurchaseDetail
                 {
                     Description = product.Description,
                     OurSku = sku.ToString(),
@@ -215,6 +218,11 @@ namespace RenvaTra
                 });
             }
             db.SaveChanges();
+            if (line != null)
+            {
+                db.PurchaseDetailDetails.Add(new PurchaseDetailDetail { PurchaseDetailsId = line.PurchaseDetailsId, OrderDetailsId = orderDetailsId, QtyRequired = wanted });
+                db.SaveChanges();
+            }
             return wanted;
         }
 

@@ -233,6 +233,22 @@ namespace Pelviria.Tests
             Assert.Empty(purchases.GetPurchaseDetailsDto(purchaseNo)[0].OrderDetails);
             Assert.Equal(3, X.Purchases.Purchase(purchaseNo, Ctx()).PurchaseStatusId);
             Assert.Empty(purchases.GetPurchaseDetailsDto(-1));
+
+            // Auto-purchase puts what an order line needs on a purchase in progress, linked to the line, and takes both off again.
+            int autoSku = NewProduct("PAuto " + Run, 3m, 0);
+            var auto = X.Products.Product(autoSku, ctx);
+            auto.SupplierId = supplier.SupplierId;
+            X.Products.Update(auto, ctx);
+            int autoOrder = NewOrder(NewCustomer("Auto " + Run, 0m), (autoSku, 2, 9m));
+            int autoLine = orders.GetOrderDetailsDtoByOrderNo(autoOrder).Single().Id;
+            int links = Ctx().PurchaseDetailDetails.Count();
+            purchases.AddOrderLineItemToPurchases(autoSku, autoLine, 2);
+            var autoDetail = Ctx().PurchaseDetails.Where(d => d.OurSku == autoSku.ToString()).Single();
+            var autoLink = purchases.GetPurchaseDetailsDto(autoDetail.PurchaseId.Value).Single(l => l.Id == autoDetail.PurchaseDetailsId).OrderDetails.Single();
+            Assert.Equal((autoOrder, 2, 0), (autoLink.OrderNo, autoLink.QtyRequired, autoLink.QtyReceived));
+            purchases.AddOrderLineItemToPurchases(autoSku, autoLine, 0);
+            Assert.Empty(Ctx().PurchaseDetails.Where(d => d.OurSku == autoSku.ToString()).ToList());
+            Assert.Equal(links, Ctx().PurchaseDetailDetails.Count());
         }
 
         [Fact]
