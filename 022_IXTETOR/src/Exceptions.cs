@@ -117,7 +117,7 @@ namespace IXTETOR
             if (ixtetorType != null)
                 return (Exception)Activator.CreateInstance(ixtetorType, message, ex);
 
-            if (statusCode == 404)
+            if (statusCode == 404 || statusCode == 401)
                 return new IXTETORDataNotFoundException(message, ex);
             if (statusCode == 412 || typeName == "OptimisticConcurrencyException" || typeName == "DbUpdateConcurrencyException")
                 return new IXTETOROptimisticConcurrencyViolationException(message, ex);

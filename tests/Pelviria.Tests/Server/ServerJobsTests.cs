@@ -331,6 +331,8 @@ namespace Pelviria.Tests
             int user = X.Users.Add(new Db.User { UserName = "u" + Run, Password = X.Users.MakeHash("pw"), Active = true });
             Assert.Equal(user, X.Users.Authenticate("u" + Run, X.Users.MakeHash("pw")));
             Assert.Equal(0, X.Users.Authenticate("u" + Run, X.Users.MakeHash("wrong")));
+            // A wrong password at sign-in is the error the login dialogue answers with "Invalid username / password".
+            Assert.Throws<X.Exceptions.IXTETORDataNotFoundException>(() => X.Security.Authenticate(ServerHost.AdminUser, "wrong", Server.Connect(ServerHost.AdminUser, "wrong")));
 
             X.Users.Permissions.Grant(user, "ALLOW_POS_USER_DO_RETURN");
             Assert.True(X.Users.Permissions.IsGrantedUnCached(user, "ALLOW_POS_USER_DO_RETURN"));
