@@ -150,11 +150,11 @@ namespace IXTETOR.db
 
     [DataServiceKey("LocationId")]
     [EntitySet("ProductLocations")]
-    public partial class ProductLocation
+    public partial class ProductLocation : NotifyingEntity
     {
-        public int LocationId { get; set; }
-        public string Description { get; set; }
-        public Collection<Product> Products { get; set; } = new Collection<Product>();
+        public int LocationId { get => Get<int>(); set => Set(value); }
+        public string Description { get => Get<string>(); set => Set(value); }
+        public Collection<Product> Products { get => Get(() => new Collection<Product>()); set => Set(value); }
     }
 
     [DataServiceKey("Id")]
@@ -182,11 +182,11 @@ namespace IXTETOR.db
 
     [DataServiceKey("Id")]
     [EntitySet("ProductCommodityCodes")]
-    public partial class ProductCommodityCode
+    public partial class ProductCommodityCode : NotifyingEntity
     {
-        public int Id { get; set; }
-        public string Code { get; set; }
-        public string Description { get; set; }
+        public int Id { get => Get<int>(); set => Set(value); }
+        public string Code { get => Get<string>(); set => Set(value); }
+        public string Description { get => Get<string>(); set => Set(value); }
     }
 
     [DataServiceKey("ProductImporterSettingsId")]
