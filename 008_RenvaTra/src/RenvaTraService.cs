@@ -14,6 +14,16 @@ namespace RenvaTra
         {
             config.SetEntitySetAccessRule("*", EntitySetRights.All);
             config.SetServiceOperationAccessRule("*", ServiceOperationRights.All);
+            config.UseVerboseErrors = true; // the client maps the server's errors by their type names (IXTETOR.Exceptions)
+        }
+
+        /// <summary>While the trial has expired or the licence is used on another server, every request is refused with the error the client logs out on.</summary>
+        protected override void OnStartProcessingRequest(ProcessRequestArgs args)
+        {
+            if (Program.ILSLicenseStatus == Program.LicenseStatuses.TrialExpired)
+                throw new IXTETOR.Exceptions.IXTETORServerLicenceExpiredOrInvalidException("The Pelviria Server licence has expired or is invalid.");
+            if (Program.ILSLicenseStatus == Program.LicenseStatuses.Duplicate)
+                throw new IXTETOR.Exceptions.IXTETORServerLicenceDuplicateException("The Pelviria Server licence has been used on another server.");
         }
 
         [WebGet]

@@ -53,6 +53,9 @@ namespace System.Data.Services
 
         public void SetServiceOperationAccessRule(string name, ServiceOperationRights rights) => OperationRules[name] = rights;
 
+        /// <summary>Error replies carry the exception's type and message and those of its inner exceptions ("innererror").</summary>
+        public bool UseVerboseErrors { get; set; }
+
         internal EntitySetRights RightsOf(string entitySet) =>
             EntitySetRules.TryGetValue(entitySet, out var r) ? r : EntitySetRules.TryGetValue("*", out r) ? r : EntitySetRights.None;
 
@@ -71,6 +74,12 @@ namespace System.Data.Services
         public int StatusCode { get; }
     }
 
+    /// <summary>The request a data service is about to answer (OnStartProcessingRequest).</summary>
+    public class ProcessRequestArgs
+    {
+        internal ProcessRequestArgs() { }
+    }
+
     /// <summary>
     /// A data service over the data source T (an Entity Framework context). The service type may declare
     /// "public static void InitializeService(DataServiceConfiguration config)" and service operations marked
@@ -82,6 +91,9 @@ namespace System.Data.Services
 
         protected virtual T CreateDataSource() => (T)Activator.CreateInstance(typeof(T));
 
+        /// <summary>Called before each request is answered; an exception it throws is the request's error reply.</summary>
+        protected virtual void OnStartProcessingRequest(ProcessRequestArgs args) { }
+
         Message IRequestHandler.ProcessRequestForMessage(Stream messageBody) =>
             throw new NotSupportedException("This data service is served by DataServiceHost over HttpListener.");
 
@@ -91,7 +103,7 @@ namespace System.Data.Services
             CurrentDataSource = CreateDataSource();
             try
             {
-                new RequestProcessor(this, CurrentDataSource, ConfigurationFor(GetType()), request, basePath).Process();
+                new RequestProcessor(this, CurrentDataSource, ConfigurationFor(GetType()), request, basePath).Process(() => OnStartProcessingRequest(new ProcessRequestArgs()));
             }
             finally
             {

@@ -41,10 +41,11 @@ namespace System.Data.Services
             ServiceRoot = context.Request.Url.GetLeftPart(UriPartial.Authority) + basePath;
         }
 
-        internal void Process()
+        internal void Process(Action start)
         {
             try
             {
+                start();
                 var request = Context.Request;
                 string path = request.Url.AbsolutePath;
                 path = Uri.UnescapeDataString(path.Length >= BasePath.Length ? path.Substring(BasePath.Length) : "").Trim('/');
@@ -71,10 +72,11 @@ namespace System.Data.Services
             }
             catch (Exception ex)
             {
-                var inner = ex is TargetInvocationException && ex.InnerException != null ? ex.InnerException : ex;
+                var thrown = ex is TargetInvocationException && ex.InnerException != null ? ex.InnerException : ex;
+                var inner = thrown;
                 while (!(inner is DataServiceException) && inner.InnerException != null && !(inner is HttpListenerException))
                     inner = inner.InnerException;
-                WriteError(Context.Response, inner is DataServiceException d ? d.StatusCode : 500, inner.Message);
+                WriteError(Context.Response, inner is DataServiceException d ? d.StatusCode : 500, inner.Message, Configuration.UseVerboseErrors ? thrown : null);
             }
         }
 
@@ -598,13 +600,23 @@ namespace System.Data.Services
             response.Close();
         }
 
-        internal static void WriteError(HttpListenerResponse response, int status, string message)
+        /// <summary>Writes the error reply; with verbose errors (the exception given) its "innererror" names the exception and its inner ones.</summary>
+        internal static void WriteError(HttpListenerResponse response, int status, string message, Exception verbose = null)
         {
-            var body = Encoding.UTF8.GetBytes(new JObject { ["odata.error"] = new JObject { ["code"] = "", ["message"] = new JObject { ["lang"] = "en-US", ["value"] = message } } }.ToString(Newtonsoft.Json.Formatting.None));
+            var error = new JObject { ["code"] = "", ["message"] = new JObject { ["lang"] = "en-US", ["value"] = message } };
+            if (verbose != null) error["innererror"] = InnerError(verbose);
+            var body = Encoding.UTF8.GetBytes(new JObject { ["odata.error"] = error }.ToString(Newtonsoft.Json.Formatting.None));
             response.StatusCode = status;
             response.ContentType = "application/json;odata=minimalmetadata;charset=utf-8";
             response.OutputStream.Write(body, 0, body.Length);
             response.Close();
+        }
+
+        private static JObject InnerError(Exception ex)
+        {
+            var error = new JObject { ["message"] = ex.Message, ["type"] = ex.GetType().FullName };
+            if (ex.InnerException != null) error["internalexception"] = InnerError(ex.InnerException);
+            return error;
         }
     }
 }

@@ -369,7 +369,26 @@ namespace Pelviria.Tests
             }
         }
 
-        /// <summary>An SMTP server on 127.0.0.1 that takes every message and keeps what it was sent.</summary>
+        /// <summary>A server whose trial has ended refuses the client's calls with the error the client logs out on; back in its trial it answers.</summary>
+        [Fact]
+        public void TrialEnd()
+        {
+            string firstRun = global::RenvaTra.Configuration.DateFirstRun;
+            try
+            {
+                global::RenvaTra.Configuration.DateFirstRun = DateTime.Now.AddDays(-31).ToString(System.Globalization.CultureInfo.InvariantCulture);
+                global::RenvaTra.Configuration.DoILSLicenseCheck();
+                Assert.Throws<X.Exceptions.IXTETORServerLicenceExpiredOrInvalidException>(() => X.VersionControl.GetServerVersion());
+            }
+            finally
+            {
+                global::RenvaTra.Configuration.DateFirstRun = firstRun;
+                global::RenvaTra.Configuration.DoILSLicenseCheck();
+            }
+            Assert.False(string.IsNullOrEmpty(X.VersionControl.GetServerVersion()));
+        }
+
+        /// <summary>An SMTP server on 127.0.0.1 that takes every message and keeps what it was sent (and "STARTTLS" when asked for it, which it refuses).</summary>
         private sealed class SmtpListener : IDisposable
         {
             private readonly System.Net.Sockets.TcpListener Listener = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
