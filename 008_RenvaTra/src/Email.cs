@@ -44,8 +44,8 @@ namespace RenvaTra
                     MailMessage.To.Add(recipient);
                 }
 
-                // Server, port and credentials come from IXTETOR.Config on every call.
-                SmtpClient smtpClient = new SmtpClient(IXTETOR.Config.SmtpServerName, IXTETOR.Config.SmtpPort);
+                // Server, port, STARTTLS and credentials come from IXTETOR.Config on every call.
+                SmtpClient smtpClient = new SmtpClient(IXTETOR.Config.SmtpServerName, IXTETOR.Config.SmtpPort) { EnableSsl = IXTETOR.Config.SmtpSTARTTLS };
 
                 if (IXTETOR.Config.SmtpAuthentication)
                 {

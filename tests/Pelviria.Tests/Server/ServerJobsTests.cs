@@ -420,6 +420,7 @@ namespace Pelviria.Tests
                                 }
                                 else if (line.StartsWith("DATA", StringComparison.OrdinalIgnoreCase)) { data = ""; writer.WriteLine("354 go on"); }
                                 else if (line.StartsWith("QUIT", StringComparison.OrdinalIgnoreCase)) { writer.WriteLine("221 bye"); break; }
+                                else if (line.StartsWith("STARTTLS", StringComparison.OrdinalIgnoreCase)) { Messages.Enqueue("STARTTLS"); writer.WriteLine("454 TLS not available"); }
                                 else writer.WriteLine("250 OK");
                             }
                         }
@@ -448,6 +449,12 @@ namespace Pelviria.Tests
                 X.Email.Queue("Your job is ready " + Run, "Job " + Run, new List<string> { "ann@example.com" });
                 Assert.True(Eventually(() => smtp.Messages.Any(m => m.Contains("Your job is ready " + Run))));
                 Assert.True(Eventually(() => !Ctx().EmailQueues.ToList().Any(e => e.Subject == "Job " + Run)));
+
+                // Over STARTTLS where the settings ask for it.
+                X.Config.SetConfigValue("SMTP_STARTTLS", "True");
+                X.Email.Queue("Secure " + Run, "Secure " + Run, new List<string> { "ann@example.com" });
+                Assert.True(Eventually(() => smtp.Messages.Contains("STARTTLS")));
+                X.Config.SetConfigValue("SMTP_STARTTLS", "False");
             }
 
             // A repeat order task that is due runs: the order is copied.
