@@ -156,7 +156,7 @@ namespace RenvaTra
             using (var db = new PelviriaEntities())
             {
                 var customer = db.Customers.Find(customerId);
-                var active = db.CustomerRelationships.FirstOrDefault(r => r.Description == "Active");
+                var active = db.CustomerRelationships.Find(IXTETOR.Config.Customers.ActiveRelationship);
                 if (customer == null || active == null) return null;
                 customer.CustomerRelationshipId = active.CustomerRelationshipId;
                 db.SaveChanges();
@@ -194,20 +194,20 @@ namespace RenvaTra
                 DelJobTitle = c.DelJobTitle, DelDepartment = c.DelDepartment, DelCompany = c.DelCompany, DelTelephone = c.DelTelephone,
                 DelEmail = c.DelEmail, DelAddress1 = c.DelAddress1, DelAddress2 = c.DelAddress2, DelAddress3 = c.DelAddress3, DelTown = c.DelTown,
                 DelCounty = c.DelCounty, DelPostcode = c.DelPostcode, DelCountry = c.DelCountry, PaymentTerms = c.PaymentTerm.Description,
-                CreditLimit = c.CreditLimit, TradeAccount = c.TradeAccount, Notes = c.Notes
+                CreditLimit = c.CreditLimit, TradeAccount = c.TradeAccount, Notes = c.Notes, DiscountPercentage = c.DiscountPercentage, OnStop = c.OnStop
             }).ToList();
 
             return SortByColumn(db, rows, SortColumn, SortDirection, r => r.CustomerNo);
         }
 
-        /// <summary>Sorts rows by the property the list column (ListViewColumns row SortColumn) names; SortDirection 1 is descending.
-        /// A column naming no property of the row leaves the rows in the fallback order.</summary>
-        internal static List<T> SortByColumn<T, TKey>(PelviriaEntities db, List<T> rows, int SortColumn, int SortDirection, Func<T, TKey> fallback)
+        /// <summary>Sorts rows by the property the list column (ListViewColumns row SortColumn) names, or the one names maps its name
+        /// to; SortDirection 1 is ascending (the lists' sdAsc). A column naming no property of the row leaves the rows in the fallback order.</summary>
+        internal static List<T> SortByColumn<T, TKey>(PelviriaEntities db, List<T> rows, int SortColumn, int SortDirection, Func<T, TKey> fallback, IDictionary<string, string> names = null)
         {
             string name = db.ListViewColumns.Where(c => c.ListViewColumnId == SortColumn).Select(c => c.Name).FirstOrDefault();
-            var property = name == null ? null : typeof(T).GetProperty(name);
+            var property = name == null ? null : typeof(T).GetProperty(names != null && names.ContainsKey(name) ? names[name] : name);
             Func<T, object> key = property == null ? (Func<T, object>)(r => fallback(r)) : r => property.GetValue(r, null);
-            return (SortDirection == 1 ? rows.OrderByDescending(key) : rows.OrderBy(key)).ToList();
+            return (SortDirection == 1 ? rows.OrderBy(key) : rows.OrderByDescending(key)).ToList();
         }
 
         /// <summary>Rows StartIndex up to (not including) EndIndex of the sorted list, as JSON.</summary>

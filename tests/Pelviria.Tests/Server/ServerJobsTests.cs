@@ -80,9 +80,15 @@ namespace Pelviria.Tests
             var ctx = Ctx();
             var customer = X.Customers.Customer(first, ctx);
             customer.Surname = "Smyth " + Run;
+            customer.OnStop = true;
+            customer.DiscountPercentage = 5m;
             X.Customers.Update(customer, ctx);
             int customerNo = X.Customers.CustomerNo(first);
             Assert.Equal("Smyth " + Run, X.Customers.Customer(first).Surname);
+            var row = X.Customers.VirtualListViewData(0, 10, Run, "", "", 0, 0).Single(c => c.CustomerId == first);
+            Assert.Equal((true, 5m, "30 Days"), (row.OnStop == true, row.DiscountPercentage ?? 0m, row.PaymentTerms));
+            new X.DAL.CustomersDynamic().SetCustomerRelationshipToActiveByCustomerId(second); // as an order made active does
+            Assert.Equal(X.Config.Customers.ActiveRelationship, X.Customers.Customer(second).CustomerRelationshipId);
 
             int sku = NewProduct("Debt " + Run, 10m, 10);
             int orderNo = NewOrder(first, (sku, 2, 50m));
@@ -254,6 +260,22 @@ namespace Pelviria.Tests
             X.Purchases.Update(purchase, edit);
             Assert.Equal("Bought " + Run, X.Purchases.Purchase(purchaseNo, Ctx()).Comments);
             Assert.Empty(purchases.GetPurchaseDetailsDto(-1));
+
+            // Auto-purchase puts what an order line needs on a purchase in progress, linked to the line, and takes both off again.
+            int autoSku = NewProduct("PAuto " + Run, 3m, 0);
+            var auto = X.Products.Product(autoSku, ctx);
+            auto.SupplierId = supplier.SupplierId;
+            X.Products.Update(auto, ctx);
+            int autoOrder = NewOrder(NewCustomer("Auto " + Run, 0m), (autoSku, 2, 9m));
+            int autoLine = orders.GetOrderDetailsDtoByOrderNo(autoOrder).Single().Id;
+            int links = Ctx().PurchaseDetailDetails.Count();
+            purchases.AddOrderLineItemToPurchases(autoSku, autoLine, 2);
+            var autoDetail = Ctx().PurchaseDetails.Where(d => d.OurSku == autoSku.ToString()).Single();
+            var autoLink = purchases.GetPurchaseDetailsDto(autoDetail.PurchaseId.Value).Single(l => l.Id == autoDetail.PurchaseDetailsId).OrderDetails.Single();
+            Assert.Equal((autoOrder, 2, 0), (autoLink.OrderNo, autoLink.QtyRequired, autoLink.QtyReceived));
+            purchases.AddOrderLineItemToPurchases(autoSku, autoLine, 0);
+            Assert.Empty(Ctx().PurchaseDetails.Where(d => d.OurSku == autoSku.ToString()).ToList());
+            Assert.Equal(links, Ctx().PurchaseDetailDetails.Count());
         }
 
         [Fact]
@@ -350,6 +372,8 @@ namespace Pelviria.Tests
             int user = X.Users.Add(new Db.User { UserName = "u" + Run, Password = X.Users.MakeHash("pw"), Active = true });
             Assert.Equal(user, X.Users.Authenticate("u" + Run, X.Users.MakeHash("pw")));
             Assert.Equal(0, X.Users.Authenticate("u" + Run, X.Users.MakeHash("wrong")));
+            // A wrong password at sign-in is the error the login dialogue answers with "Invalid username / password".
+            Assert.Throws<X.Exceptions.IXTETORDataNotFoundException>(() => X.Security.Authenticate(ServerHost.AdminUser, "wrong", Server.Connect(ServerHost.AdminUser, "wrong")));
 
             X.Users.Permissions.Grant(user, "ALLOW_POS_USER_DO_RETURN");
             Assert.True(X.Users.Permissions.IsGrantedUnCached(user, "ALLOW_POS_USER_DO_RETURN"));
@@ -394,7 +418,26 @@ namespace Pelviria.Tests
             }
         }
 
-        /// <summary>An SMTP server on 127.0.0.1 that takes every message and keeps what it was sent.</summary>
+        /// <summary>A server whose trial has ended refuses the client's calls with the error the client logs out on; back in its trial it answers.</summary>
+        [Fact]
+        public void TrialEnd()
+        {
+            string firstRun = global::RenvaTra.Configuration.DateFirstRun;
+            try
+            {
+                global::RenvaTra.Configuration.DateFirstRun = DateTime.Now.AddDays(-31).ToString(System.Globalization.CultureInfo.InvariantCulture);
+                global::RenvaTra.Configuration.DoILSLicenseCheck();
+                Assert.Throws<X.Exceptions.IXTETORServerLicenceExpiredOrInvalidException>(() => X.VersionControl.GetServerVersion());
+            }
+            finally
+            {
+                global::RenvaTra.Configuration.DateFirstRun = firstRun;
+                global::RenvaTra.Configuration.DoILSLicenseCheck();
+            }
+            Assert.False(string.IsNullOrEmpty(X.VersionControl.GetServerVersion()));
+        }
+
+        /// <summary>An SMTP server on 127.0.0.1 that takes every message and keeps what it was sent (and "STARTTLS" when asked for it, which it refuses).</summary>
         private sealed class SmtpListener : IDisposable
         {
             private readonly System.Net.Sockets.TcpListener Listener = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
@@ -426,6 +469,7 @@ namespace Pelviria.Tests
                                 }
                                 else if (line.StartsWith("DATA", StringComparison.OrdinalIgnoreCase)) { data = ""; writer.WriteLine("354 go on"); }
                                 else if (line.StartsWith("QUIT", StringComparison.OrdinalIgnoreCase)) { writer.WriteLine("221 bye"); break; }
+                                else if (line.StartsWith("STARTTLS", StringComparison.OrdinalIgnoreCase)) { Messages.Enqueue("STARTTLS"); writer.WriteLine("454 TLS not available"); }
                                 else writer.WriteLine("250 OK");
                             }
                         }
@@ -454,6 +498,12 @@ namespace Pelviria.Tests
                 X.Email.Queue("Your job is ready " + Run, "Job " + Run, new List<string> { "ann@example.com" });
                 Assert.True(Eventually(() => smtp.Messages.Any(m => m.Contains("Your job is ready " + Run))));
                 Assert.True(Eventually(() => !Ctx().EmailQueues.ToList().Any(e => e.Subject == "Job " + Run)));
+
+                // Over STARTTLS where the settings ask for it.
+                X.Config.SetConfigValue("SMTP_STARTTLS", "True");
+                X.Email.Queue("Secure " + Run, "Secure " + Run, new List<string> { "ann@example.com" });
+                Assert.True(Eventually(() => smtp.Messages.Contains("STARTTLS")));
+                X.Config.SetConfigValue("SMTP_STARTTLS", "False");
             }
 
             // A repeat order task that is due runs: the order is copied.
@@ -518,7 +568,24 @@ namespace Pelviria.Tests
             Assert.Equal(0, X.Products.GetSKUFromAnyOtherSKU("no such code " + Run));
             Assert.Equal(0, X.Products.VirtualListViewItemsCount("nothing like " + Run, 0, 0, false, false));
 
+            // The list sorts by the clicked column's property (frmStock's names: ID is the SKU, OurSKU our stock code), 1 ascending.
             var ctx = Ctx();
+            var idColumn = new Db.ListViewColumn { ListViewId = 1, Name = "ID", Text = "ID", TextAlignId = 1, DataTypeId = 1 };
+            var ourSkuColumn = new Db.ListViewColumn { ListViewId = 1, Name = "OurSKU", Text = "Our SKU", TextAlignId = 1, DataTypeId = 2 };
+            ctx.AddObject("ListViewColumns", idColumn);
+            ctx.AddObject("ListViewColumns", ourSkuColumn);
+            ctx.SaveChanges();
+            Func<int, IEnumerable<int>> sorted = column => X.Products.VirtualListViewData(0, 10, Run, category, subcategory, false, false, column, 1).Select(p => p.SKU);
+            Assert.Equal(new[] { first, second }, sorted(idColumn.ListViewColumnId));
+            Assert.Equal(new[] { second, first }, sorted(ourSkuColumn.ListViewColumnId));
+
+            // A product with a default assembly version shows as an assembly.
+            var version = new X.DAL.ProductsDynamic().UpdateAssemblyProductsAllVersions(new List<X.Data.Products.AssemblyVersionDto>
+                { new X.Data.Products.AssemblyVersionDto { AssemblyVersion = new Db.Assembly { SKU = second, VersionNumber = 1, Description = "Kit " + Run, IsEnabled = true } } }).Single();
+            var kit = X.Products.Product(second, ctx);
+            kit.AssemblyIdDefaultVersion = version.AssemblyVersion.Id;
+            X.Products.Update(kit, ctx);
+            Assert.Equal(version.AssemblyVersion.Id, X.Products.VirtualListViewData(0, 10, Run, category, subcategory, false, false, 0, 0).Single(p => p.SKU == second).AssemblyIdDefaultVersion);
             var product = X.Products.Product(first, ctx);
             product.Description = "Widget edited " + Run;
             X.Products.Update(product, ctx);
