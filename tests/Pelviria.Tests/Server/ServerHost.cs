@@ -19,7 +19,7 @@ namespace Pelviria.Tests
     /// <summary>
     /// RenvaTra's host started in this process as Program.Start starts it (configuration check, licence, port, SSL
     /// through the netsh stand-in, OData host, queues, task scheduler, ...) on a free port, against the database of the
-    /// test's App.config (the one .ci/run creates, `pelviria`), or the one PELVIRIA_DB_CONNECTION names (a MySQL
+    /// test's App.config (the tests' own, `pelviria_tests`, which .ci/run creates from the same script as `pelviria`), or the one PELVIRIA_DB_CONNECTION names (a MySQL
     /// connection string, e.g. "server=127.0.0.1;port=3306;database=mine;uid=renvatra;pwd=renvatra;CharSet=utf8").
     /// Clients reach it through 022's own connector.
     /// </summary>
