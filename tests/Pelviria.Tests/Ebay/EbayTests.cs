@@ -218,6 +218,18 @@ namespace Pelviria.Tests.Ebay
         }
 
         [Fact]
+        public void StockLevelRevisesAnActiveListingsQuantityBySku()
+        {
+            using (var api = new FakeTradingApi((call, req) => call == "GetItem" ? FakeTradingApi.Success(ActiveItem()) : FakeTradingApi.Success()))
+            {
+                Connect(api).UpdateStockLevel(42, 7);
+
+                var revise = api.Sent("ReviseInventoryStatus").Single().Descendants().First(e => e.Name.LocalName == "InventoryStatus");
+                Assert.Equal(("42", "7"), (revise.Elements().First(e => e.Name.LocalName == "SKU").Value, revise.Elements().First(e => e.Name.LocalName == "Quantity").Value));
+            }
+        }
+
+        [Fact]
         public void LinkingGetsASessionThenTheTokenWithTheAppKeys()
         {
             using (var api = new FakeTradingApi((call, req) =>

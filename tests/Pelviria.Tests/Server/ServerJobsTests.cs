@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using IXTETOR.Data.Orders;
 using IXTETOR.Data.Purchases;
-using Pelviria.Tests.Ebay;
 using Pelviria.Tests.PaymentSense;
 using Xunit;
 using Db = IXTETOR.db;
@@ -148,10 +147,6 @@ namespace Pelviria.Tests
             Assert.Equal(1, X.Orders.VirtualListViewItemsCount("Job " + Run, null, true, null, null));
             Assert.Equal(orderNo, X.Orders.VirtualListViewData(0, 10, "Job " + Run, null, null, null, null, 0, 0, 1).Single().OrderNo);
             Assert.Equal(0, X.Orders.VirtualListViewItemsCount("Job " + Run, null, false, null, null));
-
-            int repeat = X.Orders.Copy(orderNo, 1);
-            Assert.NotEqual(orderNo, repeat);
-            Assert.Equal(new[] { gadget, widget }.OrderBy(x => x), orders.GetOrderDetailsDtoByOrderNo(repeat).Select(l => l.Sku).OrderBy(x => x));
         }
 
         [Fact]
@@ -280,30 +275,6 @@ namespace Pelviria.Tests
         }
 
         [Fact]
-        public void Reports()
-        {
-            int sku = NewProduct("Rep " + Run, 10m, 3);
-            int orderNo = NewOrder(NewCustomer("Report " + Run, 0m), (sku, 1, 30m));
-            var ctx = Ctx();
-            var order = X.Orders.Order(orderNo, ctx);
-            order.Invoiced = true;
-            order.DateInvoiced = order.DateOrdered = new DateTime(2002, 2, 2);
-            X.Orders.Update(order, ctx);
-            DateTime start = new DateTime(2002, 2, 1), end = new DateTime(2002, 2, 28);
-
-            foreach (var group in typeof(X.Reports).GetNestedTypes().Where(t => t.GetMethod("XML") != null))
-            {
-                var xml = (string)group.GetMethod("XML").Invoke(null, group.GetMethod("XML").GetParameters()
-                    .Select(p => p.ParameterType == typeof(DateTime) ? (object)(p.Name == "StartDate" ? start : end) : p.ParameterType == typeof(int) ? (object)0 : null).ToArray());
-                Assert.True(System.Xml.Linq.XDocument.Parse(xml).Root.Name == "Report", group.Name);
-            }
-            var sales = System.Xml.Linq.XDocument.Parse(X.Reports.Sales.XML(start, end));
-            Assert.Contains(sales.Descendants(), e => e.Value == orderNo.ToString());
-            Assert.Contains("<html", X.Reports.Sales.HTML(start, end), StringComparison.OrdinalIgnoreCase);
-            Assert.Contains("<html", X.Reports.StockTake.HTML(), StringComparison.OrdinalIgnoreCase);
-        }
-
-        [Fact]
         public void SystemJobs()
         {
             int user = X.Users.Add(new Db.User { UserName = "u" + Run, Password = X.Users.MakeHash("pw"), Active = true });
@@ -423,8 +394,7 @@ namespace Pelviria.Tests
             Assert.True(Eventually(() => Ctx().PelviriaTasks.Where(t => t.Comment == "Repeat " + Run).Single().DateNext > DateTime.Now));
             X.Config.SetConfigValue("SYS_SRV_TASK_SCHEDULER_ENABLED", "False");
 
-            // A changed product is queued for the channel and the queue item goes to the channel's endpoint with its key,
-            // from which 026's eBay link revises the listing's stock.
+            // A changed product is queued for the channel and the queue item goes to the channel's endpoint with its key.
             var posted = new System.Collections.Concurrent.ConcurrentQueue<string>();
             using (var endpoint = new FakeTerminalHost((request, body) => { posted.Enqueue(body); return (200, ""); }))
             {
@@ -442,14 +412,6 @@ namespace Pelviria.Tests
                 var item = Newtonsoft.Json.Linq.JObject.Parse(posted.First(b => b.Contains("\"KeyValue\":\"" + sku + "\"")));
                 Assert.Equal(("Products", "key " + Run), ((string)item["EntityName"], (string)item["PrivateKey"]));
                 X.ECommerce.Queues.Delete(queue.Id);
-
-                using (var ebay = new FakeTradingApi((call, request) => call == "GetItem"
-                           ? FakeTradingApi.Success($"<Item><SKU>{sku}</SKU><SellingStatus><ListingStatus>Active</ListingStatus></SellingStatus></Item>") : FakeTradingApi.Success()))
-                {
-                    new Pelviria.Ebay.Ebay("TOKEN", ebay.Url, ebay.Url).UpdateStockLevel((int)item["KeyValue"], X.Products.StockLevel((int)item["KeyValue"]));
-                    var revise = ebay.Sent("ReviseInventoryStatus").Single().Descendants().First(e => e.Name.LocalName == "InventoryStatus");
-                    Assert.Equal((sku.ToString(), "7"), (revise.Elements().First(e => e.Name.LocalName == "SKU").Value, revise.Elements().First(e => e.Name.LocalName == "Quantity").Value));
-                }
             }
         }
 

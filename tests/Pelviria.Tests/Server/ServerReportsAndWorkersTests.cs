@@ -98,12 +98,19 @@ namespace Pelviria.Tests
                 ("TradeSales", () => Reports.TradeSales.XML(from, to), () => Reports.TradeSales.HTML(from, to), () => Reports.TradeSales.PDF(from, to)),
             };
             var xml = reports.ToDictionary(r => r.Name, r => r.Xml());
+            var html = reports.ToDictionary(r => r.Name, r => r.Html());
             foreach (var r in reports)
             {
                 Assert.StartsWith("<Report>", xml[r.Name]);
-                Assert.Contains("<html", r.Html());
+                Assert.Contains("<html", html[r.Name]);
                 Assert.Equal("%PDF", Encoding.ASCII.GetString(r.Pdf(), 0, 4));
             }
+            // the stylesheet's page: the rows and the class's totals, with the report's CSS put in
+            Assert.Contains("Ann Report " + Run, html["PaymentsReceived"]);
+            Assert.DoesNotContain("|CSSSTYLE|", html["PaymentsReceived"]);
+            Assert.Contains("border-collapse", html["PaymentsReceived"]);
+            Assert.Contains("Total for Fixings " + Run, html["SalesByProductCategory"]);
+            Assert.Contains("Steel " + Run, html["SalesByProductCategory"]);
 
             Assert.Equal(2, Rows(xml["ActiveJobsList"], "Comments", "Job " + Run).Length);
             Assert.Equal(102m, Value(xml["AgedDebtors"], "CustomerName", "Ann Report " + Run, "TotalOwed"));

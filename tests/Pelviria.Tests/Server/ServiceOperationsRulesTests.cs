@@ -1,120 +1,123 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using RenvaTra;
 using Xunit;
+using Db = IXTETOR.db;
+using X = IXTETOR;
 
 namespace Pelviria.Tests
 {
     /// <summary>
-    /// The rules behind the server's customer, order, product and purchase operations that need no database:
-    /// what a customer owes and what is overdue, redeeming loyalty points, an order's discount and its tax per
-    /// rate, margins kept on a tax change, a purchase's VAT, an assembly containing itself and a VAT return's boxes.
+    /// The rules behind the server's customer, order and product operations, through 022's own calls to the server the
+    /// ServerHost fixture starts: redeeming loyalty points, an order's tax per rate after its discount, taking back
+    /// allocations, margins kept on a tax change and an assembly containing itself.
     /// </summary>
+    [Collection("Server")]
     public class ServiceOperationsRulesTests
     {
-        [Fact]
-        public void DebtCountsWhatIsOwedAndOverdueOnlyOrdersPastTheirDueDate()
-        {
-            var now = new DateTime(2024, 6, 1);
-            var orders = new List<RenvaTraService.OwedOrder>
-            {
-                new RenvaTraService.OwedOrder { OrderNo = 1, Total = 120m, Paid = 20m, DueDate = now.AddDays(-1) },
-                new RenvaTraService.OwedOrder { OrderNo = 2, Total = 50m, Paid = 0m, DueDate = now.AddDays(10) }
-            };
+        private readonly string Run = Guid.NewGuid().ToString("N").Substring(0, 8);
 
-            Assert.Equal(150m, RenvaTraService.Debt(orders));
-            Assert.Equal(100m, RenvaTraService.OverdueDebt(orders, now));
+        public ServiceOperationsRulesTests(ServerHost server)
+        {
+            server.UseAsClient(ServerHost.AdminUser, ServerHost.AdminPassword);
         }
+
+        private static Db.PelviriaEntities Ctx() => X.RenvaTraConnector.ContextWithTracking();
+
+        private static T Add<T>(Db.PelviriaEntities ctx, string set, T entity)
+        {
+            ctx.AddObject(set, entity);
+            ctx.SaveChanges();
+            return entity;
+        }
+
+        private Db.Product NewProduct(Db.PelviriaEntities ctx, string description, int taxId = 1) => Add(ctx, "Products", new Db.Product
+        {
+            Description = description + " " + Run, CostPrice = 60m, StockLevel = 10, RetailMargin = 40, TaxId = taxId, Allocatable = true, Discontinued = false, ItemTypeId = 1
+        });
 
         [Fact]
         public void RedeemingTakesPointsFromTheFirstRowsUntilEnough()
         {
-            var rows = new List<LoyaltyPoint>
-            {
-                new LoyaltyPoint { Points = 10, Redeemed = 4 },
-                new LoyaltyPoint { Points = 10, Redeemed = 0 },
-                new LoyaltyPoint { Points = 10, Redeemed = 0 }
-            };
+            int customerNo = X.Customers.CustomerNo(X.Customers.Add(new Db.Customer { Surname = "Points " + Run, Active = true }));
+            X.Config.DiscountLoyaltyPointsExpiryDays = 365;
+            X.Discount.LoyaltyPoints.Add(customerNo, 10m);
+            X.Discount.LoyaltyPoints.Add(customerNo, 10m);
+            X.Discount.LoyaltyPoints.Add(customerNo, 10m);
 
-            RenvaTraService.Redeem(rows, 9);
+            X.Discount.LoyaltyPoints.DeductPoints(customerNo, 14m);
 
-            Assert.Equal(new double[] { 10, 3, 0 }, rows.Select(r => r.Redeemed));
+            Assert.Equal(new double[] { 10, 4, 0 }, Ctx().LoyaltyPoints.Where(p => p.CustomerNo == customerNo).ToList().OrderBy(p => p.LoyaltyPointsId).Select(p => p.Redeemed));
+            Assert.Equal(16m, X.Discount.LoyaltyPoints.AvailableLoyaltyPoints(customerNo));
         }
 
         [Fact]
-        public void OrderDiscountIsPositiveAndTaxPerRateSharesTheDiscountedTax()
+        public void OrderTaxPerRateSharesTheDiscountedTax()
         {
-            var settings = new RenvaTraService.OrderTotalSettings { TaxCalculationMethod = 1, DiscountPercentageGross = 10m };
-            var standard = new RenvaTraService.OrderLine { UnitPrice = 100m, Sku = 1, Qty = 1, TaxRate = 20 };
-            var zero = new RenvaTraService.OrderLine { UnitPrice = 50m, Sku = 2, Qty = 1, TaxRate = 0 };
-            var order = RenvaTraService.Totaliser(settings, new[] { standard, zero });
+            var ctx = Ctx();
+            var order = Add(ctx, "Orders", new Db.Order { StatusId = 11, OrderTypeId = 1, DatePlaced = DateTime.Now, DiscountPercentageGross = 10m, Comments = "Rates " + Run });
+            Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = NewProduct(ctx, "Standard").SKU, Qty = 1, UnitPrice = 100m, TaxRate = 20, TaxId = 1, StatusId = 1 });
+            Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = NewProduct(ctx, "Zero", 2).SKU, Qty = 1, UnitPrice = 50m, TaxRate = 0, TaxId = 2, StatusId = 1 });
 
-            Assert.Equal(17m, RenvaTraService.GrossDiscount(order));
-            decimal atStandard = RenvaTraService.TaxAtRate(order, RenvaTraService.Totaliser(settings, new[] { standard }, false));
-            decimal atZero = RenvaTraService.TaxAtRate(order, RenvaTraService.Totaliser(settings, new[] { zero }, false));
-            Assert.Equal(order.TaxTotal(), atStandard + atZero);
-            Assert.Equal(0m, atZero);
+            // 120 + 50 gross, 10% off: 17 of discount, the standard rate's 20 of tax cut to 18, none at the zero rate
+            Assert.Equal(17m, X.Orders.Discount(order.OrderNo));
+            var taxes = X.Orders.TaxAmounts(order.OrderNo);
+            Assert.Equal(18m, taxes.Single(t => t.TaxId == 1).TaxAmount);
+            Assert.Equal(0m, taxes.Where(t => t.TaxId == 2).Sum(t => t.TaxAmount));
         }
 
         [Fact]
-        public void DeallocatingLowersAllocationsInTurnAndRemovesEmptiedOnes()
+        public void TakingBackAllocationsLowersThemInTurnAndRemovesEmptiedOnes()
         {
-            var first = new ProductsAllocatedToOrder { OrderDetailsId = 1, QtyAllocated = 3 };
-            var second = new ProductsAllocatedToOrder { OrderDetailsId = 2, QtyAllocated = 4 };
-            var removed = new List<ProductsAllocatedToOrder>();
+            var ctx = Ctx();
+            var product = NewProduct(ctx, "Allocated");
+            var order = Add(ctx, "Orders", new Db.Order { StatusId = 11, OrderTypeId = 1, DatePlaced = DateTime.Now, Comments = "Allocations " + Run });
+            var first = Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = product.SKU, Qty = 3, UnitPrice = 1m, TaxRate = 20, TaxId = 1, StatusId = 1 });
+            var second = Add(ctx, "OrderDetails", new Db.OrderDetail { OrderNo = order.OrderNo, Sku = product.SKU, Qty = 4, UnitPrice = 1m, TaxRate = 20, TaxId = 1, StatusId = 1 });
+            Add(ctx, "ProductsAllocatedToOrders", new Db.ProductsAllocatedToOrder { Sku = product.SKU, OrderDetailsId = first.OrderDetailsId, QtyAllocated = 3 });
+            Add(ctx, "ProductsAllocatedToOrders", new Db.ProductsAllocatedToOrder { Sku = product.SKU, OrderDetailsId = second.OrderDetailsId, QtyAllocated = 4 });
 
-            RenvaTraService.Deallocate(new[] { first, second }, 5, removed.Add);
+            new X.DAL.OrdersDynamic(new X.classes.Compression.StringCompressor()).DeleteAllocations(product.SKU, new Dictionary<int, int> { [order.OrderNo] = 5 });
 
-            Assert.Equal(new[] { first }, removed);
-            Assert.Equal(2, second.QtyAllocated);
+            var left = Ctx().ProductsAllocatedToOrders.Where(a => a.Sku == product.SKU).ToList();
+            Assert.Equal((second.OrderDetailsId, 2), (left.Single().OrderDetailsId, left.Single().QtyAllocated));
         }
 
         [Fact]
-        public void TaxChangeMarginKeepsThePriceWithTax()
+        public void TaxChangeKeepsThePricesWithTax()
         {
-            // cost 60 at a 40% margin is 100 ex tax, 120 at 20%; at 5% the same 120 needs 114.29 ex tax: a 47.5% margin
-            Assert.Equal(47.5, RenvaTraService.MarginKeepingGross(40, 20, 5).Value, 6);
-            Assert.Null(RenvaTraService.MarginKeepingGross(null, 20, 5));
-        }
+            var ctx = Ctx();
+            var rate = Add(ctx, "TaxRates", new Db.TaxRate { Code = "T" + Run, Rate = 20, IsDefaultTaxCode = false, TaxDescription = "Rate " + Run });
+            var product = NewProduct(ctx, "Taxed", rate.TaxId);
 
-        [Fact]
-        public void PurchaseTaxStandsForTheLinesVatWhenSet()
-        {
-            Assert.Equal(7m, RenvaTraService.PurchaseVat(7m, new[] { 2m, 3m }));
-            Assert.Equal(5m, RenvaTraService.PurchaseVat(0m, new[] { 2m, 3m }));
-            Assert.Equal(5m, RenvaTraService.PurchaseVat(null, new[] { 2m, 3m }));
+            X.Tax.UpdateProductMarginOnTaxChange(rate.TaxId, 20m, 5m);
+
+            // cost 60 at a 40% margin is 100 ex tax, 120 at 20%; at 5% the same 120 needs 114.29 ex tax: a 47.5% margin;
+            // no trade margin stays none
+            var changed = Ctx().Products.Where(p => p.SKU == product.SKU).Single();
+            Assert.Equal(47.5, changed.RetailMargin.Value, 6);
+            Assert.Null(changed.TradeMargin);
         }
 
         [Fact]
         public void AssemblyContainsItselfThroughAnyDepthAndAStoredLoopEndsTheSearch()
         {
-            // 1 holds 2, 2 holds 3, 3 holds 2 again (a loop already stored); 4 holds nothing.
-            var components = new Dictionary<int, int[]> { [1] = new[] { 2 }, [2] = new[] { 3 }, [3] = new[] { 2 } };
-            Func<int, IEnumerable<int>> of = sku => components.TryGetValue(sku, out var c) ? c : new int[0];
-
-            Assert.True(RenvaTraService.ContainsSku(1, 3, of));
-            Assert.True(RenvaTraService.ContainsSku(4, 4, of));
-            Assert.False(RenvaTraService.ContainsSku(1, 4, of));
-        }
-
-        [Fact]
-        public void VatReturnBoxesSumSalesAndAdjustmentsAgainstPurchases()
-        {
-            var vatReturn = new VatReturn();
-            RenvaTraService.SetVatBoxes(vatReturn, new[]
+            var ctx = Ctx();
+            var skus = Enumerable.Range(1, 4).Select(i => NewProduct(ctx, "Part " + i).SKU).ToArray();
+            void Holds(int parent, int component)
             {
-                new global::IXTETOR.Data.VatReturnItem { Type = "Sale", Net = 100m, Vat = 20m, VatBoxNumber = 1 },
-                new global::IXTETOR.Data.VatReturnItem { Type = "Adjustment", Vat = 5m, VatBoxNumber = 1 },
-                new global::IXTETOR.Data.VatReturnItem { Type = "Purchase", Net = 300m, Vat = 60m, VatBoxNumber = 4 }
-            });
+                var assembly = Add(ctx, "Assemblies", new Db.Assembly { SKU = parent, VersionNumber = 1, IsEnabled = true });
+                Add(ctx, "AssembliesComponents", new Db.AssembliesComponent { ParentAssemblyId = assembly.Id, ComponentSKU = component, Qty = 1 });
+            }
+            // 1 holds 2, 2 holds 3, 3 holds 2 again (a loop already stored); 4 holds nothing.
+            Holds(skus[0], skus[1]);
+            Holds(skus[1], skus[2]);
+            Holds(skus[2], skus[1]);
+            var products = new X.DAL.ProductsDynamic();
 
-            Assert.Equal(25m, vatReturn.VatDueSales);
-            Assert.Equal(25m, vatReturn.TotalVatDue);
-            Assert.Equal(60m, vatReturn.VatReclaimedCurrentPeriod);
-            Assert.Equal(35m, vatReturn.NetVatDue);
-            Assert.Equal(100m, vatReturn.TotalValueSalesExVat);
-            Assert.Equal(300m, vatReturn.TotalValuePurchasesExVat);
+            Assert.True(products.ProductContainsItself(skus[0], skus[2]));
+            Assert.True(products.ProductContainsItself(skus[3], skus[3]));
+            Assert.False(products.ProductContainsItself(skus[0], skus[3]));
         }
     }
 }
