@@ -1,44 +1,38 @@
 using System;
-using System.IO;
-using System.IO.Pipes;
 using System.Threading.Tasks;
 using Pelviria.ServerManager.IPC;
 using Xunit;
+using Configuration = RenvaTra.Configuration;
 
 namespace Pelviria.Tests.Installers
 {
     /// <summary>
     /// The server manager asks each server for its licence status over the pipe the server names
-    /// "company - description" (008's IPC.PipeServer).
+    /// "company - description": 008's IPC.PipeServer, started by the server of the ServerHost fixture, which runs its trial.
     /// </summary>
+    [Collection("Server")]
     public class ServerManagerPipeTests
     {
-        private static async Task<string> ServeOneRequest(string pipeName, string reply)
+        private readonly ClientNamedPipes Pipes;
+
+        // the server's company name and description, as its start read them from its database
+        public ServerManagerPipeTests(ServerHost server) => Pipes = new ClientNamedPipes(Configuration.CompanyName, Configuration.CompanyDescription);
+
+        [Fact]
+        public async Task LicenceStatusIsTheServersTrialStatus()
         {
-            using (var server = new NamedPipeServerStream(pipeName, PipeDirection.InOut))
-            {
-                await Task.Factory.FromAsync(server.BeginWaitForConnection, server.EndWaitForConnection, null);
-                var request = new StreamReader(server).ReadLine();
-                if (reply != null)
-                {
-                    var writer = new StreamWriter(server);
-                    writer.WriteLine(reply);
-                    writer.Flush();
-                }
-                return request;
-            }
+            Assert.Equal("Trial", await Pipes.GetServerLicenseStatus());
         }
 
         [Fact]
-        public async Task LicenceStatusIsTheServersReplyToLicenseStatus()
+        public async Task AfterALicenceChangeTheServerChecksAgainAndStillAnswers()
         {
-            var company = "Acme" + Guid.NewGuid().ToString("N");
-            var server = ServeOneRequest(company + " - Shop", "OK");
+            Pipes.NotifyServerLicenseChanged();
 
-            var status = await new ClientNamedPipes(company, "Shop").GetServerLicenseStatus();
-
-            Assert.Equal("LicenseStatus", await server);
-            Assert.Equal("OK", status);
+            // the pipe opens again once the check is done
+            string status = null;
+            for (int i = 0; i < 40 && (status = await Pipes.GetServerLicenseStatus()) == "Unknown"; i++) await Task.Delay(250);
+            Assert.Equal("Trial", status);
         }
 
         [Fact]
@@ -47,17 +41,6 @@ namespace Pelviria.Tests.Installers
             var status = await new ClientNamedPipes("Nobody" + Guid.NewGuid().ToString("N"), "Shop").GetServerLicenseStatus();
 
             Assert.Equal("Unknown", status);
-        }
-
-        [Fact]
-        public async Task LicenceChangeIsSentAsLicenseChanged()
-        {
-            var company = "Acme" + Guid.NewGuid().ToString("N");
-            var server = ServeOneRequest(company + " - Shop", null);
-
-            new ClientNamedPipes(company, "Shop").NotifyServerLicenseChanged();
-
-            Assert.Equal("LicenseChanged", await server);
         }
     }
 }

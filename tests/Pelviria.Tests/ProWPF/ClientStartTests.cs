@@ -1,11 +1,10 @@
+extern alias ProWpf;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using System.IO;
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
-using System.Threading;
 using Pelviria.User;
 using Xunit;
 using Fake = Pelviria.Tests.User.InterfaceFake<IXTETOR.DAL.Interfaces.IPermissionsDynamic>;
@@ -14,13 +13,15 @@ namespace Pelviria.Tests
 {
     /// <summary>
     /// The client's start without WPF: the signed-in user's permissions after a logout, and the LAN discovery
-    /// request the client sends, taken by the server's discovery listener on the loopback address only.
+    /// request the client sends, answered by the discovery listener of the server the ServerHost fixture starts.
     /// </summary>
-    // The discovery listener logs where the server's paths point, which other server tests set: run alone.
-    [CollectionDefinition(nameof(ClientStartTests), DisableParallelization = true)]
-    [Collection(nameof(ClientStartTests))]
+    [Collection("Server")]
     public class ClientStartTests
     {
+        private readonly ServerHost Server;
+
+        public ClientStartTests(ServerHost server) => Server = server;
+
         [Fact]
         public void TheNextUserAfterLogoutGetsTheirOwnPermissions()
         {
@@ -40,52 +41,29 @@ namespace Pelviria.Tests
         }
 
         [Fact]
-        public void TheServersDiscoveryListenerTakesTheClientsRequestOnLoopback()
+        public void TheServerAnswersTheClientsDiscoveryFromItsAddressOnTheClientsSubnet()
         {
-            // The listener answers only from an address of its own on the client's subnet, to that subnet's
-            // broadcast address, and never advertises its loopback address: on loopback the request is taken
-            // (and logged) but not answered.
-            var server = typeof(RenvaTra.Configuration).Assembly;
-            var logPath = server.GetType("RenvaTra.Program").GetField("LogPath");
-            // a log of its own, so that no earlier run's lines count
-            var serverLog = logPath.GetValue(null);
-            logPath.SetValue(null, Path.Combine(Path.GetTempPath(), "pelviria-client-start-" + Guid.NewGuid().ToString("N")));
-            var log = (string) logPath.GetValue(null) + "\\RenvaTra.log";
-            var listenerType = server.GetType("Pelviria.Networking.NetworkListener");
-            var listener = Activator.CreateInstance(listenerType, 48123);
-            try
+            // As the client's Discover (005's Connections.DiscoverAsync) asks: each local broadcast address, on every port
+            // of the servers' discovery range, naming the port it listens on for the answers. The server answers to that
+            // subnet's broadcast address with its own address there (never loopback) and its port.
+            using (var client = new UdpClient(new IPEndPoint(IPAddress.Any, 0)) { EnableBroadcast = true })
             {
-                using (var client = new UdpClient(new IPEndPoint(IPAddress.Loopback, 0)))
-                {
-                    // the request the client's Discover sends, naming the port it listens on for answers
-                    var clientPort = ((IPEndPoint) client.Client.LocalEndPoint).Port;
-                    var request = Encoding.ASCII.GetBytes("PelviriaClientDiscoveryRequest" + "|" + clientPort);
+                var clientPort = ((IPEndPoint) client.Client.LocalEndPoint).Port;
+                var request = Encoding.ASCII.GetBytes("PelviriaClientDiscoveryRequest" + "|" + clientPort);
+                foreach (var address in ProWpf::Pelviria.Network.LocalBroadcastAddresses())
+                    for (var port = 5432; port < 5532; port++)
+                        client.Send(request, request.Length, new IPEndPoint(address, port));
 
-                    bool Taken()
-                    {
-                        try { return File.Exists(log) && File.ReadAllLines(log).Any(l => l.Contains("discovery request received from 127.0.0.1")); }
-                        catch (IOException) { return false; }
-                    }
+                // other servers on this machine answer too
+                client.Client.ReceiveTimeout = 10000;
+                var from = new IPEndPoint(IPAddress.Any, 0);
+                global::IXTETOR.Connections.SerialisableConnection answer;
+                do answer = global::IXTETOR.Connections.DeserialiseConnection(Encoding.ASCII.GetString(client.Receive(ref from)));
+                while (answer.GUID != Server.Guid);
 
-                    var taken = false;
-                    for (var attempt = 0; attempt < 50 && !(taken = Taken()); attempt++)
-                    {
-                        // every port of the servers' discovery range, as the client asks it, on the loopback address
-                        for (var port = 5432; port < 5532; port++)
-                            client.Send(request, request.Length, new IPEndPoint(IPAddress.Loopback, port));
-                        Thread.Sleep(200);
-                    }
-
-                    Assert.True(taken);
-                    Assert.Equal(0, client.Available);
-                }
-            }
-            finally
-            {
-                listenerType.GetMethod("Terminate").Invoke(listener, null);
-                Thread.Sleep(100);
-                try { Directory.Delete((string) logPath.GetValue(null), true); } catch (IOException) { }
-                logPath.SetValue(null, serverLog);
+                Assert.Equal(Server.Port, answer.LocalPort);
+                Assert.Contains(answer.LocalIP, ProWpf::Pelviria.Network.IPAddressesAndMasks().Select(a => a.IpAddress.ToString()));
+                Assert.False(IPAddress.IsLoopback(IPAddress.Parse(answer.LocalIP)));
             }
         }
     }
