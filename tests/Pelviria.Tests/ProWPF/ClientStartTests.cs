@@ -43,16 +43,18 @@ namespace Pelviria.Tests
         [Fact]
         public void TheServerAnswersTheClientsDiscoveryFromItsAddressOnTheClientsSubnet()
         {
-            // As the client's Discover (005's Connections.DiscoverAsync) asks: each local broadcast address, on every port
-            // of the servers' discovery range, naming the port it listens on for the answers. The server answers to that
-            // subnet's broadcast address with its own address there (never loopback) and its port.
+            // As the client's Discover (005's Connections.DiscoverAsync) asks: a local broadcast address, on every port of
+            // the servers' discovery range, naming the port it listens on for the answers. The server answers to that
+            // subnet's broadcast address with its own address there (never loopback) and its port. The subnet is the test
+            // network .ci/run makes on this machine (the veth pair pelviria0/pelviria1), so no request or answer leaves it.
+            var lan = ProWpf::Pelviria.Network.IPAddressesAndMasks().Single(a => System.Net.NetworkInformation.NetworkInterface
+                .GetAllNetworkInterfaces().Single(n => n.Name == "pelviria0").GetIPProperties().UnicastAddresses.Any(u => u.Address.Equals(a.IpAddress)));
             using (var client = new UdpClient(new IPEndPoint(IPAddress.Any, 0)) { EnableBroadcast = true })
             {
                 var clientPort = ((IPEndPoint) client.Client.LocalEndPoint).Port;
                 var request = Encoding.ASCII.GetBytes("PelviriaClientDiscoveryRequest" + "|" + clientPort);
-                foreach (var address in ProWpf::Pelviria.Network.LocalBroadcastAddresses())
-                    for (var port = 5432; port < 5532; port++)
-                        client.Send(request, request.Length, new IPEndPoint(address, port));
+                for (var port = 5432; port < 5532; port++)
+                    client.Send(request, request.Length, new IPEndPoint(ProWpf::Pelviria.Network.BroadcastIP(lan), port));
 
                 // other servers on this machine answer too
                 client.Client.ReceiveTimeout = 10000;
@@ -62,8 +64,7 @@ namespace Pelviria.Tests
                 while (answer.GUID != Server.Guid);
 
                 Assert.Equal(Server.Port, answer.LocalPort);
-                Assert.Contains(answer.LocalIP, ProWpf::Pelviria.Network.IPAddressesAndMasks().Select(a => a.IpAddress.ToString()));
-                Assert.False(IPAddress.IsLoopback(IPAddress.Parse(answer.LocalIP)));
+                Assert.Equal(lan.IpAddress.ToString(), answer.LocalIP);
             }
         }
     }
