@@ -17,6 +17,29 @@ namespace Pelviria.Tests
     }
 
     /// <summary>
+    /// A test class of the "Server" collection: 022's connector pointed at the server as the administrator's client, and
+    /// a token of the run that the names of the rows it makes carry (so runs and other tests' rows don't meet).
+    /// </summary>
+    public abstract class ServerClientTests
+    {
+        protected readonly string Run = Guid.NewGuid().ToString("N").Substring(0, 8);
+
+        protected ServerClientTests(ServerHost server)
+        {
+            server.UseAsClient(ServerHost.AdminUser, ServerHost.AdminPassword);
+        }
+
+        protected static global::IXTETOR.db.PelviriaEntities Ctx() => RenvaTraConnector.ContextWithTracking();
+
+        protected static T Add<T>(global::IXTETOR.db.PelviriaEntities ctx, string set, T entity)
+        {
+            ctx.AddObject(set, entity);
+            ctx.SaveChanges();
+            return entity;
+        }
+    }
+
+    /// <summary>
     /// RenvaTra's host started in this process as Program.Start starts it (configuration check, licence, port, SSL
     /// through the netsh stand-in, OData host, queues, task scheduler, ...) on a free port, against the database of the
     /// test's App.config (the tests' own, `pelviria_tests`, which .ci/run creates from the same script as `pelviria`), or the one PELVIRIA_DB_CONNECTION names (a MySQL

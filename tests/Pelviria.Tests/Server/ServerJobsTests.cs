@@ -19,18 +19,14 @@ namespace Pelviria.Tests
     /// ServerHost fixture starts, on data each test makes (names carry a token of the run, so runs don't meet).
     /// </summary>
     [Collection("Server")]
-    public class ServerJobsTests
+    public class ServerJobsTests : ServerClientTests
     {
         private readonly ServerHost Server;
-        private readonly string Run = Guid.NewGuid().ToString("N").Substring(0, 8);
 
-        public ServerJobsTests(ServerHost server)
+        public ServerJobsTests(ServerHost server) : base(server)
         {
             Server = server;
-            server.UseAsClient(ServerHost.AdminUser, ServerHost.AdminPassword);
         }
-
-        private static Db.PelviriaEntities Ctx() => X.RenvaTraConnector.ContextWithTracking();
 
         private int NewProduct(string description, decimal cost, int stock, int? categoryId = null, int? subcategoryId = null) =>
             X.Products.Add(new Db.Product

@@ -15,22 +15,10 @@ namespace Pelviria.Tests
     /// run, so runs and other tests' rows don't meet).
     /// </summary>
     [Collection("Server")]
-    public class ServerReportsAndWorkersTests
+    public class ServerReportsAndWorkersTests : ServerClientTests
     {
-        private readonly string Run = Guid.NewGuid().ToString("N").Substring(0, 8);
-
-        public ServerReportsAndWorkersTests(ServerHost server)
+        public ServerReportsAndWorkersTests(ServerHost server) : base(server)
         {
-            server.UseAsClient(ServerHost.AdminUser, ServerHost.AdminPassword);
-        }
-
-        private static Db.PelviriaEntities Ctx() => X.RenvaTraConnector.ContextWithTracking();
-
-        private static T Add<T>(Db.PelviriaEntities ctx, string set, T entity)
-        {
-            ctx.AddObject(set, entity);
-            ctx.SaveChanges();
-            return entity;
         }
 
         /// <summary>The report's XML body rows whose element (by name) holds the value.</summary>

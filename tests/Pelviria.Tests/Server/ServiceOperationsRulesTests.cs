@@ -13,22 +13,10 @@ namespace Pelviria.Tests
     /// allocations, margins kept on a tax change and an assembly containing itself.
     /// </summary>
     [Collection("Server")]
-    public class ServiceOperationsRulesTests
+    public class ServiceOperationsRulesTests : ServerClientTests
     {
-        private readonly string Run = Guid.NewGuid().ToString("N").Substring(0, 8);
-
-        public ServiceOperationsRulesTests(ServerHost server)
+        public ServiceOperationsRulesTests(ServerHost server) : base(server)
         {
-            server.UseAsClient(ServerHost.AdminUser, ServerHost.AdminPassword);
-        }
-
-        private static Db.PelviriaEntities Ctx() => X.RenvaTraConnector.ContextWithTracking();
-
-        private static T Add<T>(Db.PelviriaEntities ctx, string set, T entity)
-        {
-            ctx.AddObject(set, entity);
-            ctx.SaveChanges();
-            return entity;
         }
 
         private Db.Product NewProduct(Db.PelviriaEntities ctx, string description, int taxId = 1) => Add(ctx, "Products", new Db.Product

@@ -11,9 +11,11 @@ namespace Pelviria.Tests
     /// shows, through 022's calls to the ServerHost fixture's server.
     /// </summary>
     [Collection("Server")]
-    public class KnowledgebaseArticleEditorTests
+    public class KnowledgebaseArticleEditorTests : ServerClientTests
     {
-        public KnowledgebaseArticleEditorTests(ServerHost server) => server.UseAsClient(ServerHost.AdminUser, ServerHost.AdminPassword);
+        public KnowledgebaseArticleEditorTests(ServerHost server) : base(server)
+        {
+        }
 
         private static T Find<T>(Form form, string name) where T : Control => (T)form.Controls.Find(name, true).Single();
 
@@ -36,7 +38,7 @@ namespace Pelviria.Tests
         [Fact]
         public void ArticleBodyIsSavedAndEditedThroughTheEditor()
         {
-            string title = "KB " + System.Guid.NewGuid().ToString("N").Substring(0, 8);
+            string title = "KB " + Run;
             int categoryId = X.Knowledgebase.Categories.Add(title);
 
             Assert.Equal("", Edit(0, categoryId, title, "<p>first</p>", out int articleId));
