@@ -3,9 +3,10 @@ Partial Public Class OptionsForm
 
     ' The designer's parts 2 and 3 are missing from this form: part 2 puts the controls in their
     ' tabs and panels, part 3 lays them out. Both follow the older options form (frmOptions), which
-    ' holds the same controls; controls it lacks keep the settings part 1 gives them. Where the older
-    ' form places nothing (Credit Control, the Orders Advanced page's controls, Assemblies) the pages
-    ' stand where part 1 makes them, and the image resize fields in the panel the code enables.
+    ' holds the same controls, save where its places run into part 1's; controls it lacks keep the
+    ' settings part 1 gives them, or stand clear of their page's others where part 1 gives none. Where
+    ' the older form places nothing (Credit Control, the Orders Advanced page's controls, Assemblies)
+    ' the pages stand where part 1 makes them, and the image resize fields in the panel the code enables.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponentPart2()
         Me.tcMain.Controls.Add(Me.tpCustomers)
@@ -150,14 +151,18 @@ Partial Public Class OptionsForm
         Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.cbPOSPrintPaymentSummaryOnReceipts)
         Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.cbPOSPrintSKUOnReceipts)
         Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.btnReceiptText)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.Label100)
         Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.txtPOSPostPrintCommand)
         Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.btnPOSTestPostPrintCommand)
         Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.btnPOSPrintTestReceipt)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.Label16)
+        Me.tpEPOSOptionsReceiptPrinter.Controls.Add(Me.txtPrinterColumns)
         Me.tcEPOSOptions.Controls.Add(Me.tpEPOSOptionsPoleDisplay)
         Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.cbEnablePoleDisplay)
         Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.nudComPort)
         Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.nudPoleLines)
         Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.nudPoleCharacters)
+        Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.Label7)
         Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.txtPoleInitCommand)
         Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.btnPoleSendInitCommand)
         Me.tpEPOSOptionsPoleDisplay.Controls.Add(Me.txtIdlePoleText)
@@ -169,7 +174,9 @@ Partial Public Class OptionsForm
         Me.tcEPOSOptions.Controls.Add(Me.tpPOSAdvanced)
         Me.tpPOSAdvanced.Controls.Add(Me.cbPOSShowClock)
         Me.tpPOSAdvanced.Controls.Add(Me.cbPOSShowStockLevels)
+        Me.tpPOSAdvanced.Controls.Add(Me.Label6)
         Me.tpPOSAdvanced.Controls.Add(Me.txtTillCurrencySymbol)
+        Me.tpPOSAdvanced.Controls.Add(Me.Label22)
         Me.tpPOSAdvanced.Controls.Add(Me.txtTillOpenString)
         Me.tpPOSAdvanced.Controls.Add(Me.btnPOSTestTillOpenCommand)
         Me.tpPOSAdvanced.Controls.Add(Me.cbEnableAdvancedPrintOptions)
@@ -177,6 +184,8 @@ Partial Public Class OptionsForm
         Me.tpProducts.Controls.Add(Me.tcProducts)
         Me.tcProducts.Controls.Add(Me.tpProductInfo)
         Me.tpProductInfo.Controls.Add(Me.txtSummaryProductInfo)
+        Me.tpProductInfo.Controls.Add(Me.cbProductInfoUseInlineHtmlStyles)
+        Me.tpProductInfo.Controls.Add(Me.btnProductInfoEditCss)
         Me.tpProductInfo.Controls.Add(Me.cbProductInfoResizeImages)
         Me.tpProductInfo.Controls.Add(Me.pnProductsInfoResizeControls)
         Me.pnProductsInfoResizeControls.Controls.Add(Me.rbResizeHeight)
@@ -897,7 +906,7 @@ Partial Public Class OptionsForm
         Me.cbReceiptPrintMultipleLines.Name = "cbReceiptPrintMultipleLines"
         Me.cbReceiptPrintMultipleLines.Size = New System.Drawing.Size(300, 23)
         Me.cbReceiptPrintMultipleLines.Text = "Receipt Print Multiple Lines"
-        Me.btnReceiptText.Location = New System.Drawing.Point(6, 230)
+        Me.btnReceiptText.Location = New System.Drawing.Point(6, 146)
         Me.btnReceiptText.Name = "btnReceiptText"
         Me.btnReceiptText.Size = New System.Drawing.Size(300, 23)
         Me.btnReceiptText.Text = "Receipt Text"
@@ -927,10 +936,10 @@ Partial Public Class OptionsForm
         Me.txtPoleTotalText.Location = New System.Drawing.Point(6, 230)
         Me.txtPoleTotalText.Name = "txtPoleTotalText"
         Me.txtPoleTotalText.Size = New System.Drawing.Size(300, 23)
-        Me.txtPoleAmountDueText.Location = New System.Drawing.Point(6, 258)
+        Me.txtPoleAmountDueText.Location = New System.Drawing.Point(6, 342)
         Me.txtPoleAmountDueText.Name = "txtPoleAmountDueText"
         Me.txtPoleAmountDueText.Size = New System.Drawing.Size(300, 23)
-        Me.txtPoleChangeText.Location = New System.Drawing.Point(6, 286)
+        Me.txtPoleChangeText.Location = New System.Drawing.Point(6, 370)
         Me.txtPoleChangeText.Name = "txtPoleChangeText"
         Me.txtPoleChangeText.Size = New System.Drawing.Size(300, 23)
         Me.txtPoleDisplayCurrencySymbol.Location = New System.Drawing.Point(6, 314)
@@ -968,6 +977,16 @@ Partial Public Class OptionsForm
         Me.txtSummaryProductInfo.Multiline = True
         Me.txtSummaryProductInfo.ReadOnly = True
         Me.txtSummaryProductInfo.Size = New System.Drawing.Size(460, 48)
+        Me.cbProductInfoUseInlineHtmlStyles.Location = New System.Drawing.Point(39, 66)
+        Me.cbProductInfoUseInlineHtmlStyles.Name = "cbProductInfoUseInlineHtmlStyles"
+        Me.cbProductInfoUseInlineHtmlStyles.Size = New System.Drawing.Size(400, 19)
+        Me.cbProductInfoUseInlineHtmlStyles.TabIndex = 70
+        Me.cbProductInfoUseInlineHtmlStyles.Text = "Use inline HTML styles in product descriptions"
+        Me.btnProductInfoEditCss.Location = New System.Drawing.Point(39, 91)
+        Me.btnProductInfoEditCss.Name = "btnProductInfoEditCss"
+        Me.btnProductInfoEditCss.Size = New System.Drawing.Size(120, 23)
+        Me.btnProductInfoEditCss.TabIndex = 71
+        Me.btnProductInfoEditCss.Text = "Edit CSS..."
         Me.pnProductsInfoResizeControls.Location = New System.Drawing.Point(6, 178)
         Me.pnProductsInfoResizeControls.Name = "pnProductsInfoResizeControls"
         Me.pnProductsInfoResizeControls.Size = New System.Drawing.Size(460, 150)
@@ -1012,6 +1031,41 @@ Partial Public Class OptionsForm
         Me.OriginalCategoryId.Visible = False
         Me.ParentCategoryId.Name = "ParentCategoryId"
         Me.ParentCategoryId.Visible = False
+        Me.cbAssembliesAllVersionsUseSameSellPrice.Location = New System.Drawing.Point(3, 3)
+        Me.cbAssembliesAllVersionsUseSameSellPrice.Name = "cbAssembliesAllVersionsUseSameSellPrice"
+        Me.cbAssembliesAllVersionsUseSameSellPrice.Size = New System.Drawing.Size(400, 19)
+        Me.cbAssembliesAllVersionsUseSameSellPrice.TabIndex = 0
+        Me.cbAssembliesAllVersionsUseSameSellPrice.Text = "All versions of an assembly use the same sell price"
+        Me.cbAssembliesUseCalculatedCostPrice.Location = New System.Drawing.Point(3, 28)
+        Me.cbAssembliesUseCalculatedCostPrice.Name = "cbAssembliesUseCalculatedCostPrice"
+        Me.cbAssembliesUseCalculatedCostPrice.Size = New System.Drawing.Size(400, 19)
+        Me.cbAssembliesUseCalculatedCostPrice.TabIndex = 1
+        Me.cbAssembliesUseCalculatedCostPrice.Text = "Use the calculated cost price for assemblies"
+        Me.cbProductsCostPriceAffectsSellPrice.Location = New System.Drawing.Point(94, 290)
+        Me.cbProductsCostPriceAffectsSellPrice.Name = "cbProductsCostPriceAffectsSellPrice"
+        Me.cbProductsCostPriceAffectsSellPrice.Size = New System.Drawing.Size(400, 19)
+        Me.cbProductsCostPriceAffectsSellPrice.TabIndex = 65
+        Me.cbProductsCostPriceAffectsSellPrice.Text = "Changing the cost price keeps the sell price the same"
+        Me.btnProductsApplyCostPriceDefaults.Location = New System.Drawing.Point(94, 315)
+        Me.btnProductsApplyCostPriceDefaults.Name = "btnProductsApplyCostPriceDefaults"
+        Me.btnProductsApplyCostPriceDefaults.Size = New System.Drawing.Size(250, 23)
+        Me.btnProductsApplyCostPriceDefaults.TabIndex = 66
+        Me.btnProductsApplyCostPriceDefaults.Text = "Apply to All Existing Products"
+        Me.ResetTemporaryAllocationsButton.Location = New System.Drawing.Point(94, 390)
+        Me.ResetTemporaryAllocationsButton.Name = "ResetTemporaryAllocationsButton"
+        Me.ResetTemporaryAllocationsButton.Size = New System.Drawing.Size(250, 23)
+        Me.ResetTemporaryAllocationsButton.TabIndex = 67
+        Me.ResetTemporaryAllocationsButton.Text = "Reset Temporary Allocations"
+        Me.cbAutoPurchaseProducts.Location = New System.Drawing.Point(93, 90)
+        Me.cbAutoPurchaseProducts.Name = "cbAutoPurchaseProducts"
+        Me.cbAutoPurchaseProducts.Size = New System.Drawing.Size(400, 19)
+        Me.cbAutoPurchaseProducts.TabIndex = 75
+        Me.cbAutoPurchaseProducts.Text = "Auto purchase products when running automatic stock control"
+        Me.btnPurchasesApplyAutoPurchaseProductsBehaviour.Location = New System.Drawing.Point(93, 115)
+        Me.btnPurchasesApplyAutoPurchaseProductsBehaviour.Name = "btnPurchasesApplyAutoPurchaseProductsBehaviour"
+        Me.btnPurchasesApplyAutoPurchaseProductsBehaviour.Size = New System.Drawing.Size(250, 23)
+        Me.btnPurchasesApplyAutoPurchaseProductsBehaviour.TabIndex = 76
+        Me.btnPurchasesApplyAutoPurchaseProductsBehaviour.Text = "Apply to All Existing Products"
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.OpenFileDialog1.FileName = "OpenFileDialog1"
     End Sub

@@ -5,7 +5,7 @@ Imports Pelviria
 
 ''' <summary>
 ''' Tools > Options shows every page of settings the older options form (frmOptions) shows, and the grids its loaders
-''' fill by column index have their columns.
+''' fill by column index have their columns, and no two controls of a page or panel stand at one place.
 ''' </summary>
 Public Class OptionsFormTests
 
@@ -31,6 +31,13 @@ Public Class OptionsFormTests
                               ({"dgvDefaultMargins", "Description", "TradeMargin", "RetailMargin", "TradeMarkup", "RetailMarkup", "CategoryOptionsId", "IsSubcategory", "OriginalCategoryId", "ParentCategoryId"})}
                 Assert.Equal(grid.Skip(1), CType(Find(grid(0)), DataGridView).Columns.Cast(Of DataGridViewColumn)().Select(Function(column) column.Name))
             Next
+
+            ' No two of a page's or panel's own controls stand at the same place (a TabPage is a Panel).
+            Dim Nested As Func(Of Control, IEnumerable(Of Control)) = Nothing
+            Nested = Function(parent) parent.Controls.Cast(Of Control)().SelectMany(Function(child) Nested(child).Concat({child}))
+            Assert.Empty(From panel In Nested(options).OfType(Of Panel)()
+                         From place In panel.Controls.Cast(Of Control)().GroupBy(Function(child) child.Location) Where place.Count() > 1
+                         Select $"{panel.Name} {place.Key}: {String.Join(", ", place.Select(Function(child) $"{child.GetType().Name} {child.Name}"))}")
         End Using
     End Sub
 
