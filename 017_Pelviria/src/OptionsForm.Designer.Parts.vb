@@ -577,7 +577,7 @@ Partial Public Class OptionsForm
         Me.PelviriaHelpButton10.TabIndex = 38
         Me.PelviriaHelpButton10.TabStop = False
         Me.gbFinanceRegionReceiptCode.Enabled = False
-        Me.gbFinanceRegionReceiptCode.Location = New System.Drawing.Point(78, 276)
+        Me.gbFinanceRegionReceiptCode.Location = New System.Drawing.Point(78, 293)
         Me.gbFinanceRegionReceiptCode.Name = "gbFinanceRegionReceiptCode"
         Me.gbFinanceRegionReceiptCode.Size = New System.Drawing.Size(377, 146)
         Me.gbFinanceRegionReceiptCode.TabIndex = 4
