@@ -142,6 +142,13 @@ Partial Public Class PurchaseForm
                 _initialised = False
                 ' Cached values must be fresh before InitEditPurchase reloads the controls.
                 Await Task.WhenAll(CachePurchaseValuesAsync()) 'Refresh the old values...
+                ' The lines view is built again on the purchase just loaded, the one the form saves, so
+                ' the status its lines save sends, its read-only state and its supplier come from it.
+                ' (The old view's OnKeyUp comes only from its own grid, which leaves the host.)
+                RemoveHandler _purchaseDetailsProductsView.ViewModel.OnLineItemPriceChanged, AddressOf LineItemPriceChanged
+                RemoveHandler _purchaseDetailsProductsView.ViewModel.StatusStateMachine.OnOrdered, AddressOf OnOrdered
+                RemoveHandler _purchaseDetailsProductsView.ViewModel.StatusStateMachine.OnReceived, AddressOf OnReceived
+                InitialiseWpfOrderDetails()
                 InitEditPurchase()
                 ' In VB, RemoveHandler on a handler that isn't attached does nothing, so this pair
                 ' leaves exactly one subscription.
