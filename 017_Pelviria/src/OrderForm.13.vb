@@ -56,6 +56,15 @@ Partial Public Class OrderForm
 
             Await _orderDetailsProductsView.ViewModel.SaveDataToModelAsync(reason)
 
+            ' A loyalty discount from the Discount button goes on the lines just saved, and the
+            ' order's totals are saved again with its loyalty lines.
+            If _loyaltyDiscountToApply.HasValue Then
+                ReApplyLoyaltyPointsHiddenProductsToDataTable(_loyaltyDiscountToApply.Value)
+                _loyaltyDiscountToApply = Nothing
+                UpdateTotals()
+                IXTETOR.Orders.Update(_order.DbOrder, _orderContext)
+            End If
+
             HandleChangesAffectingPayments()
             UpdateOrderHours()
             UpdateJobAssignments()
@@ -84,6 +93,9 @@ Partial Public Class OrderForm
             ' This is cleared only after every step succeeds. If a step throws, the order stays
             ' marked as changed.
             OrderHasChanges = False
+            ' The saved lines, loyalty rows included, are the new baseline DataChanged compares with.
+            _dtOrderDetails?.AcceptChanges()
+            _originalOrderDetails = _dtOrderDetails?.Copy()
 
             Return True
         Finally

@@ -362,7 +362,8 @@ Partial Public Class OrderForm
         End If
 
         Dim totaliser As IXTETOR.Orders.Totaliser = GetTotaliser()
-        Dim loyaltyPointsDiscount As Object = totaliser.LoyaltyPointsDiscountGrossTotal()
+        ' A loyalty discount chosen here and not saved yet is the order's current one.
+        Dim loyaltyPointsDiscount As Object = If(-_loyaltyDiscountToApply, totaliser.LoyaltyPointsDiscountGrossTotal())
         Dim fixedDiscount, percentageDiscount, availableLoyaltyValue As Object
         Dim discountViewModel As DiscountFormViewModel
         Dim loyaltyAmount As Decimal
@@ -388,7 +389,10 @@ Partial Public Class OrderForm
             ' then points for the new amount are deducted. For example, going from a 5.00 discount
             ' to 8.00 adds back the points for 5.00 and then deducts the points for 8.00.
             If discountViewModel.LoyaltyPointsDiscountAmount <> loyaltyPointsDiscount * -1 Then
-                ReApplyLoyaltyPointsHiddenProductsToDataTable(loyaltyAmount)
+                ' The loyalty lines are worked out from the order's lines once they are saved, so the
+                ' discount waits for the save (SaveOrderChanges) and the lines stay as the user left them.
+                _loyaltyDiscountToApply = loyaltyAmount
+                OrderHasChanges = True
                 Dim previousPoints As Object = IXTETOR.Discount.LoyaltyPoints.MoneyValueToPoints(loyaltyPointsDiscount * -1, Nothing)
                 IXTETOR.Discount.LoyaltyPoints.Add(_customerNo, previousPoints, Nothing)
                 IXTETOR.Discount.LoyaltyPoints.DeductPoints(_customerNo, IXTETOR.Discount.LoyaltyPoints.MoneyValueToPoints(loyaltyAmount, Nothing), Nothing)

@@ -107,6 +107,8 @@ Partial Public Class OrderForm
 
     Private _dtOrderDetails As DataTable
     Private _originalOrderDetails As DataTable
+    ' The loyalty discount chosen with the Discount button, put on the order's lines when the order is saved.
+    Private _loyaltyDiscountToApply As Decimal?
 
     Private _tasksForm As frmTasks
 
