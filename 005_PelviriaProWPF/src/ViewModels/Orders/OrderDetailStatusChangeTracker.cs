@@ -27,12 +27,11 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
         /// <param name="originalStatus">The original status</param>
         public void AddOrderDetailStatusChange(int orderDetailId, int originalStatus)
         {
-            // A repeat call overwrites the stored status, so the latest value passed in is what a
+            // A repeat call keeps the stored status, so the first value passed in is what a
             // back-out restores.
             if (OrderDetailStatusesChanges.ContainsKey(orderDetailId))
             {
-                OrderDetailStatusesChanges[orderDetailId] = originalStatus; //Just update the original status
-                return;
+                return; //Keep the first-seen original status
             }
 
             OrderDetailStatusesChanges.Add(orderDetailId, originalStatus);
