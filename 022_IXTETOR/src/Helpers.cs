@@ -362,9 +362,9 @@ namespace IXTETOR
                 {
                     continue;
                 }
-                // GetSetMethod() returns only a public setter. The private case above has already
-                // been filtered out, so the setter checked here is public.
-                if ((targetProperty.GetSetMethod().Attributes & MethodAttributes.Static) != 0) //get set must not be static
+                // GetSetMethod() returns only a public setter, so a protected or internal setter
+                // gives null and the property is skipped like the private case above.
+                if (targetProperty.GetSetMethod() == null || (targetProperty.GetSetMethod().Attributes & MethodAttributes.Static) != 0) //get set must not be static
                 {
                     continue;
                 }
@@ -422,16 +422,13 @@ namespace IXTETOR
 
         private static Type MakeNotNullable(this Type type)
         {
-            // The match is on the lower-cased type name. Any nullable whose name contains "int",
-            // such as Nullable<Int64>, becomes Int32.
+            // The match is on the lower-cased type name. Any other nullable maps to its
+            // underlying type, such as Int64 for Nullable<Int64>.
             if (type.FullName.ToLower().Contains("nullable") && type.FullName.ToLower().Contains("datetime"))
                 return typeof(System.DateTime);
             if (type.FullName.ToLower().Contains("nullable") && type.FullName.ToLower().Contains("boolean"))
                 return typeof(System.Boolean);
-            if (type.FullName.ToLower().Contains("nullable") && type.FullName.ToLower().Contains("int"))
-                return typeof(System.Int32);
-
-            return type;
+            return Nullable.GetUnderlyingType(type) ?? type;
         }
 
         public static bool Equals(DataTable dt1, DataTable dt2)
@@ -452,7 +449,19 @@ namespace IXTETOR
             t1.Merge(t2);
 
             // If any changes, datatables are not the same
-            return (t1.GetChanges() == null);
+            return (t1.GetChanges() == null) && SameRows(dt1, dt2);
+        }
+
+        private static bool SameRows(DataTable a, DataTable b)
+        {
+            if (a.Rows.Count != b.Rows.Count || a.Columns.Count != b.Columns.Count)
+                return false;
+            for (int i = 0; i < a.Rows.Count; i++)
+            {
+                if (!a.Rows[i].ItemArray.SequenceEqual(b.Rows[i].ItemArray))
+                    return false;
+            }
+            return true;
         }
 
         public static bool Equals<T>(this T self, T to) where T : class
