@@ -88,5 +88,22 @@ namespace Pelviria.Tests.IXTETOR
             Assert.Same(plain, Exceptions.TranslatedException(plain));
             Assert.False(Exceptions.IsIXTETORException(plain));
         }
+
+        [Fact]
+        public void OrderLinesCompareUnequalWhenASavedLineDiffers()
+        {
+            // The order form compares its lines with the copy taken at load; both are saved (unchanged) rows.
+            var lines = new Orders.OrderDetailsDataTable();
+            var row = lines.NewRow();
+            row["OrderDetailsId"] = 1; row["ElementDescription"] = "Widget"; row["Quantity"] = 2;
+            lines.Rows.Add(row);
+            lines.AcceptChanges();
+            var original = lines.Copy();
+            Assert.True(Helpers.Equals(lines, original));
+
+            lines.Rows[0]["Quantity"] = 3;
+            lines.AcceptChanges();
+            Assert.False(Helpers.Equals(lines, original));
+        }
     }
 }
