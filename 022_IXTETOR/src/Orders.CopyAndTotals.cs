@@ -27,7 +27,7 @@ namespace IXTETOR
                 // from the tracking context used for the copy.
                 Order sourceOrder = Order(sourceOrderNo);
                 Order newOrder = new Order();
-                newOrder.StatusId = 13; // Quote
+                newOrder.StatusId = (int)Statuses.SystemReservedStatuses.QuoteInProgress;
                 newOrder.RaisedBy = userId;
                 newOrder.DatePlaced = DateTime.Now;
                 newOrder.Invoiced = false;
@@ -98,17 +98,17 @@ namespace IXTETOR
                     if (product.StockLevel.GetValueOrDefault() == 0)
                     {
                         //zero stock product, no scan-through, mark as backorder
-                        newOrderDetail.StatusId = 6;
+                        newOrderDetail.StatusId = (int)OrderDetails.OrderDetailStatuses.Purchasing;
                     }
                     else if (Config.Products.StockControlMode == Config.Products.StockControlModes.scmAutomatic && (Products.Allocatable(i.Sku.GetValueOrDefault()) && Products.StockControl.FreeStockLevel(i.Sku.GetValueOrDefault(), newOrderNo) <= 0))
                     {
                         //no free stock, mark as backorder
-                        newOrderDetail.StatusId = 6;
+                        newOrderDetail.StatusId = (int)OrderDetails.OrderDetailStatuses.Purchasing;
                     }
                     else
                     {
                         //new line added, this must be picked
-                        newOrderDetail.StatusId = 1;
+                        newOrderDetail.StatusId = (int)OrderDetails.OrderDetailStatuses.Picking;
                     };
 
                     //add line
@@ -391,7 +391,7 @@ namespace IXTETOR
 
                 // Payment type 1 is treated as deposit. MoneyOut is subtracted, so refunds lower
                 // the total. For example, 100 in and 20 out gives 80.
-                var payments = ctx.Payments.Where(x => x.OurRef == orderNo && x.PaymentTypeId == 1).ToList();
+                var payments = ctx.Payments.Where(x => x.OurRef == orderNo && x.PaymentTypeId == (int)Payments.PaymentType.Sale).ToList();
                 return payments.Sum(d => (d.MoneyIn ?? 0.0m) + ((d.MoneyOut ?? 0.0m) * -1));
             }
             catch (Exception e)

@@ -27,7 +27,7 @@ namespace IXTETOR
                 // Orders of status type 1 or 2 are included, except the two quote-completed
                 // descriptions, which are matched by exact text. Only orders assigned to userId
                 // are listed. The query is run with ToList before the purchases are added.
-                List<ActiveJobData> sofar = ctx.Orders.Where(o => (o.OrderStatus.OrderStatusTypeId == 2 || o.OrderStatus.OrderStatusTypeId == 1)
+                List<ActiveJobData> sofar = ctx.Orders.Where(o => (o.OrderStatus.OrderStatusTypeId == (int)Statuses.StatusTypes.Active || o.OrderStatus.OrderStatusTypeId == (int)Statuses.StatusTypes.Quote)
                                                             && o.OrderStatus.Description != "Quote Complete"
                                                             && o.OrderStatus.Description != "Quote Completed"
                                                             && o.AssignedUsers.Any(u => u.UserId == userId)
@@ -43,7 +43,7 @@ namespace IXTETOR
                                                                + "- " + o.Comments
                                                                + (o.Scheduled == null || o.DueDate == null ? "" : o.Scheduled == false ? "" : " - Due on " + Convert.ToDateTime(o.DueDate).ToLongDateString())
                                                }).ToList()
-                                               .Concat(ctx.Purchases.Where(p => (p.PurchaseStatusId == 2 || p.PurchaseStatusId == 3) && p.AssignedUsers.Any(u => u.UserId == userId))
+                                               .Concat(ctx.Purchases.Where(p => (p.PurchaseStatusId == (int)Purchases.Statuses.Status.InProgress || p.PurchaseStatusId == (int)Purchases.Statuses.Status.OnOrder) && p.AssignedUsers.Any(u => u.UserId == userId))
                                                .Select(p => new { p.Supplier, p })
                                                .ToList().Select(q =>
                                                {
@@ -101,7 +101,7 @@ namespace IXTETOR
                 // itself is saved separately afterwards.
                 foreach (OrderDetail od in ctx.OrderDetails.Where(o => o.OrderNo == orderNo))
                 {
-                    od.StatusId = 1;
+                    od.StatusId = (int)OrderDetails.OrderDetailStatuses.Picking;
                     ctx.UpdateObject(od);
                 }
                 ctx.SaveChanges();
@@ -109,7 +109,7 @@ namespace IXTETOR
                 // If no order has this number, FirstOrDefault returns null and the next line
                 // throws. By then the line statuses have already been saved.
                 var order = ctx.Orders.Where(o => o.OrderNo == orderNo).FirstOrDefault();
-                order.StatusId = 9;
+                order.StatusId = (int)Statuses.SystemReservedStatuses.Cancelled;
                 ctx.UpdateObject(order);
                 ctx.SaveChanges();
             }
@@ -231,7 +231,7 @@ namespace IXTETOR
                 
                 Order order = Order(orderNo, ctx);
                 // Status 6 is set and saved before any stock is changed.
-                order.StatusId = 6;
+                order.StatusId = (int)Statuses.SystemReservedStatuses.Complete;
                 if (order.DateOrdered == null)
                 {
                     order.DateOrdered = DateTime.Now;
@@ -251,7 +251,7 @@ namespace IXTETOR
                 {
                     foreach (var od in Orders.OrderDetails.List(orderNo))
                     {
-                        if (od.StatusId != 5 && od.StatusId != 7)
+                        if (od.StatusId != (int)Orders.OrderDetails.OrderDetailStatuses.Delivered && od.StatusId != (int)Orders.OrderDetails.OrderDetailStatuses.Returned)
                         {
                             // Sku is coalesced to -1 and a null Qty counts as 0, so a line with no
                             // quantity leaves stock unchanged. Lines already at status 5 or 7 are
@@ -264,7 +264,7 @@ namespace IXTETOR
                 }
                 // This runs after the stock loop, so the loop still sees each line's earlier
                 // status. Afterwards every line is at 5, and a repeat close deducts nothing.
-                Orders.OrderDetails.UpdateStatusAll(orderNo, 5);
+                Orders.OrderDetails.UpdateStatusAll(orderNo, (int)Orders.OrderDetails.OrderDetailStatuses.Delivered);
             }
             catch (Exception e)
             {
@@ -396,7 +396,7 @@ namespace IXTETOR
                 // An order counts as complete only when its status type is 4. An unknown orderNo
                 // gives false.
                 return ((from o in ctx.Orders
-                         where o.OrderNo == orderNo && o.OrderStatus.OrderStatusTypeId == 4
+                         where o.OrderNo == orderNo && o.OrderStatus.OrderStatusTypeId == (int)Statuses.StatusTypes.Complete
                          select o).Count() > 0);
             }
             catch (Exception e)

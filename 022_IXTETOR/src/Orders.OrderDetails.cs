@@ -284,7 +284,7 @@ namespace IXTETOR
                     }
                     item.Qty = item.Qty * -1;
                     // Status 7 is the Returned status, the same value UpdateStatusAll excludes.
-                    item.StatusId = 7; //Returned
+                    item.StatusId = (int)OrderDetailStatuses.Returned;
                     ctx.UpdateObject(item);
                     ctx.SaveChanges();
                     // Stock is deallocated only after the save succeeds, so a failed save leaves
@@ -487,7 +487,7 @@ namespace IXTETOR
                     }
                     // Lines with status 7 (Returned) are skipped so a bulk status change never
                     // un-returns a line.
-                    foreach (var od in ctx.OrderDetails.Where(o => o.OrderNo == orderNo && o.StatusId != 7))
+                    foreach (var od in ctx.OrderDetails.Where(o => o.OrderNo == orderNo && o.StatusId != (int)OrderDetailStatuses.Returned))
                     {
                         od.StatusId = statusId;
                         ctx.UpdateObject(od);

@@ -421,7 +421,7 @@ namespace IXTETOR
                     ctx = RenvaTraConnector.ContextWithTracking();
 
                 var AssocPayments = ctx.Payments
-                    .Where(p => p.OurRef == PurchaseNo && p.PaymentTypeId == 2)
+                    .Where(p => p.OurRef == PurchaseNo && p.PaymentTypeId == (int)Payments.PaymentType.Purchase)
                     .ToList();
 
                 // Incoming money is counted as negative and outgoing money as positive. For

@@ -74,7 +74,7 @@ namespace RenvaTra.ReportEngine
                         // purchase, PaymentTypeId 2) are read apart: the provider cannot join two lists below one row.
                         var purchaseNos = rows.SelectMany(r => r.Purchases).Select(pu => (int?)pu.PurchaseNo).ToList();
                         var purchaseDetails = db.PurchaseDetails.Where(pd => purchaseNos.Contains(pd.PurchaseId)).Select(pd => new { pd.PurchaseId, pd.PriceEach, pd.VatRate, Qty = pd.Qty ?? 0 }).ToList();
-                        var payments = db.Payments.Where(p => purchaseNos.Contains(p.OurRef) && p.PaymentTypeId == 2).Select(p => new { p.OurRef, p.MoneyIn, p.MoneyOut }).ToList();
+                        var payments = db.Payments.Where(p => purchaseNos.Contains(p.OurRef) && p.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Purchase).Select(p => new { p.OurRef, p.MoneyIn, p.MoneyOut }).ToList();
                         // Element names come from nameof on the Instances fields. Renaming a
                         // property on Supplier, Purchase, PurchaseDetail, Payment or the layout
                         // classes therefore renames the XML element, and ReportBody must still

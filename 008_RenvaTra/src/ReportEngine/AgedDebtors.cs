@@ -134,7 +134,7 @@ namespace RenvaTra.ReportEngine
                             o.DateInvoiced,
                             PaymentDays = (int?)o.PaymentTerm.PaymentDays ?? 0,
                             Details = o.OrderDetails.Select(od => new { od.UnitPrice, od.TaxRate, od.Qty }),
-                            Payments = context.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == 1).Select(p => new { p.OurRef, p.MoneyIn, p.MoneyOut })
+                            Payments = context.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Sale).Select(p => new { p.OurRef, p.MoneyIn, p.MoneyOut })
                         }).ToList();
 
                     return new XElement(typeof(Report).Name,

@@ -310,7 +310,7 @@ namespace RenvaTra.ReportEngine
             using (var db = new PelviriaEntities())
             {
                 var payments = (from p in db.Payments
-                                where p.PaymentDate >= start && p.PaymentDate <= end && p.OurRef != null && p.PaymentTypeId == 1
+                                where p.PaymentDate >= start && p.PaymentDate <= end && p.OurRef != null && p.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Sale
                                 join o in db.Orders on p.OurRef equals (int?)o.OrderNo
                                 select new
                                 {

@@ -409,7 +409,7 @@ namespace IXTETOR.DAL
                 order.NetTotal = netTotal;
                 order.TaxTotal = taxTotal;
                 order.GrossTotal = grossTotal;
-                order.TaxCalculationMethod = 1;
+                order.TaxCalculationMethod = (int)Enums.CalculationModes.TAX_PER_LINE_MARGIN_PER_LINE;
                 order.Invoiced = true;
                 order.OrderTypeId = orderTypeId;
                 order.Paid = true;
@@ -662,7 +662,7 @@ namespace IXTETOR.DAL
                 // MoneyIn adds and MoneyOut subtracts, with a missing amount taken as zero. For
                 // example, in 100.00 and out 30.00 gives a deposit of 70.00. No matching payments
                 // gives 0.
-                return Ctx.Payments.Where(x => x.OurRef == orderNo).Where(x => x.PaymentTypeId == 1).ToList().Sum(
+                return Ctx.Payments.Where(x => x.OurRef == orderNo).Where(x => x.PaymentTypeId == (int)Payments.PaymentType.Sale).ToList().Sum(
                     d => (d.MoneyIn ?? 0.0M) + ((d.MoneyOut ?? 0.0M) * -1));
             }
             catch (Exception ex)

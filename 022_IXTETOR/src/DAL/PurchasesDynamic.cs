@@ -158,7 +158,7 @@ namespace IXTETOR.DAL
                     Paid = true,
                     PaymentTermsId = 1,
                     UserId = -1,
-                    PurchaseStatusId = 4,
+                    PurchaseStatusId = (int)PurchaseStatus.Received,
                     Tax = tax
                 };
 
@@ -278,7 +278,7 @@ namespace IXTETOR.DAL
             {
                 return
                     Ctx.Payments
-                        .Where(x => x.OurRef == purchaseNo && x.PaymentTypeId == 2)
+                        .Where(x => x.OurRef == purchaseNo && x.PaymentTypeId == (int)Payments.PaymentType.Purchase)
                         .ToList()
                         .Select(
                             d => d.MoneyIn.GetValueOrDefault(0) * -1 + d.MoneyOut.GetValueOrDefault(0))
