@@ -27,7 +27,7 @@ namespace IXTETOR
                 // Orders of status type 1 or 2 are included, except the two quote-completed
                 // descriptions, which are matched by exact text. Only orders assigned to userId
                 // are listed. The query is run with ToList before the purchases are added.
-                List<ActiveJobData> sofar = ctx.Orders.Where(o => (o.OrderStatus.OrderStatusTypeId == (int)Statuses.StatusTypes.Active || o.OrderStatus.OrderStatusTypeId == (int)Statuses.StatusTypes.Quote)
+                return ctx.Orders.Where(o => (o.OrderStatus.OrderStatusTypeId == (int)Statuses.StatusTypes.Active || o.OrderStatus.OrderStatusTypeId == (int)Statuses.StatusTypes.Quote)
                                                             && o.OrderStatus.Description != "Quote Complete"
                                                             && o.OrderStatus.Description != "Quote Completed"
                                                             && o.AssignedUsers.Any(u => u.UserId == userId)
@@ -63,9 +63,6 @@ namespace IXTETOR
 
                                                     return temp;
                                                })).OrderByDescending(ao => ao.Date).ToList();
-
-
-                return sofar;
             }
             catch (Exception e)
             {
@@ -256,7 +253,7 @@ namespace IXTETOR
                             // Sku is coalesced to -1 and a null Qty counts as 0, so a line with no
                             // quantity leaves stock unchanged. Lines already at status 5 or 7 are
                             // skipped, so they are not deducted twice.
-                            var ns = Products.StockLevel(od.Sku ?? -1) - (int)(od.Qty != null ? (int)od.Qty : 0);
+                            var ns = Products.StockLevel(od.Sku ?? -1) - (od.Qty != null ? (int)od.Qty : 0);
                             Products.UpdateStockLevel(od.Sku ?? -1, ns, false);
                         }
                     }
