@@ -48,7 +48,7 @@ namespace IXTETOR
                     // A fresh entity is built rather than attaching the caller's object, so the
                     // caller's instance stays untracked and System is always forced to false
                     // regardless of the input.
-                    OrderStatus staff = new OrderStatus()
+                    OrderStatus newStatus = new OrderStatus()
                     {
                         DefaultType = orderStatus.DefaultType,
                         Description = orderStatus.Description,
@@ -56,11 +56,11 @@ namespace IXTETOR
                         OrderStatusTypeId = orderStatus.OrderStatusTypeId,
                         System = false
                     };
-                    ctx.AddToOrderStatuses(staff);
+                    ctx.AddToOrderStatuses(newStatus);
                     ctx.SaveChanges();
                     // After SaveChanges the new entity carries the Id assigned by the store, which
                     // is why it is read back from the copy and not from the argument.
-                    return staff.OrderStatusId;
+                    return newStatus.OrderStatusId;
                 }
                 catch (Exception err) { throw IXTETOR.Exceptions.TranslatedException(err); }
             }
