@@ -10,7 +10,7 @@ namespace IXTETOR
         /// </summary>
         public enum PaymentTypes
         {
-            OlderPayment = 1,
+            OrderPayment = 1,
             Supplier = 2,
             Transfer = 3
         }

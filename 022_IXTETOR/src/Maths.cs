@@ -329,7 +329,7 @@ namespace IXTETOR
                 // Money out counts negatively, so refunds give negative tax amounts.
                 decimal paymentValue = p.MoneyIn.GetValueOrDefault() + p.MoneyOut.GetValueOrDefault() * -1.0M;
 
-                if(p.PaymentTypeId.GetValueOrDefault() == (int)Enums.PaymentTypes.OlderPayment )
+                if(p.PaymentTypeId.GetValueOrDefault() == (int)Enums.PaymentTypes.OrderPayment )
                 {
                     // Each rate's order tax is scaled by the payment's share of the order total. A
                     // zero total counts as a full payment.
