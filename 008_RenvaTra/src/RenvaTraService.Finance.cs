@@ -222,9 +222,9 @@ namespace RenvaTra
             var query = CurrentDataSource.Orders.AsQueryable();
             switch (dateType)
             {
-                case 2: query = query.Where(o => o.DateOrdered >= start && o.DateOrdered <= end); break;
-                case 3: query = query.Where(o => o.DateInvoiced >= start && o.DateInvoiced <= end); break;
-                case 4: query = query.Where(o => o.DatePaid >= start && o.DatePaid <= end); break;
+                case (int)IXTETOR.Export.Sales.DateType.DateOrdered: query = query.Where(o => o.DateOrdered >= start && o.DateOrdered <= end); break;
+                case (int)IXTETOR.Export.Sales.DateType.DateInvoiced: query = query.Where(o => o.DateInvoiced >= start && o.DateInvoiced <= end); break;
+                case (int)IXTETOR.Export.Sales.DateType.DatePaid: query = query.Where(o => o.DatePaid >= start && o.DatePaid <= end); break;
                 default: query = query.Where(o => o.DatePlaced >= start && o.DatePlaced <= end); break;
             }
             if (paid != null)
@@ -262,13 +262,13 @@ namespace RenvaTra
             var query = CurrentDataSource.Purchases.AsQueryable();
             switch (dateType)
             {
-                case 2: query = query.Where(p => p.DateOrdered >= start && p.DateOrdered <= end); break;
-                case 3: query = query.Where(p => p.DateReceived >= start && p.DateReceived <= end); break;
-                case 4: query = query.Where(p => p.DateInvoiced >= start && p.DateInvoiced <= end); break;
-                case 5: query = query.Where(p => p.DateRequired >= start && p.DateRequired <= end); break;
-                case 6: query = query.Where(p => p.DateExpected >= start && p.DateExpected <= end); break;
-                case 7: query = query.Where(p => p.DatePaymentDue >= start && p.DatePaymentDue <= end); break;
-                case 8: query = query.Where(p => p.DatePaid >= start && p.DatePaid <= end); break;
+                case (int)IXTETOR.Export.Purchases.DateType.DateOrdered: query = query.Where(p => p.DateOrdered >= start && p.DateOrdered <= end); break;
+                case (int)IXTETOR.Export.Purchases.DateType.DateReceived: query = query.Where(p => p.DateReceived >= start && p.DateReceived <= end); break;
+                case (int)IXTETOR.Export.Purchases.DateType.DateInvoiced: query = query.Where(p => p.DateInvoiced >= start && p.DateInvoiced <= end); break;
+                case (int)IXTETOR.Export.Purchases.DateType.DateRequired: query = query.Where(p => p.DateRequired >= start && p.DateRequired <= end); break;
+                case (int)IXTETOR.Export.Purchases.DateType.DateExpected: query = query.Where(p => p.DateExpected >= start && p.DateExpected <= end); break;
+                case (int)IXTETOR.Export.Purchases.DateType.DatePaymentDue: query = query.Where(p => p.DatePaymentDue >= start && p.DatePaymentDue <= end); break;
+                case (int)IXTETOR.Export.Purchases.DateType.DatePaid: query = query.Where(p => p.DatePaid >= start && p.DatePaid <= end); break;
                 default: query = query.Where(p => p.DateCreated >= start && p.DateCreated <= end); break;
             }
             if (paid != null)
