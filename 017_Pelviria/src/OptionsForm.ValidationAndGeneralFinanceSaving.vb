@@ -394,7 +394,7 @@ Partial Public Class OptionsForm
                         .Description = "Cashback",
                         .Active = True,
                         .OpeningBalance = 0,
-                    .AccountType = 4}, Nothing)
+                    .AccountType = IXTETOR.db.PaymentAccount.AccountTypes.System}, Nothing)
 
                     IXTETOR.Config.Finance.CashBackAccountId = CashBackAccount.PaymentAccountId
                 End If
