@@ -7,7 +7,7 @@ Partial Public Class OptionsForm
 
     Private Async Function LoadSettingsFinance() As Task
 
-        Dim CurrentAML As String = String.Empty
+        Dim receiptCurrencyChar As String = String.Empty
 
         'wait for all completed
         Dim tasks As New List(Of Task)
@@ -19,7 +19,7 @@ Partial Public Class OptionsForm
             ' having finished.
             .Add(Task.Run(Sub() DisplayAccounts()))
             .Add(Task.Run(Sub() DisplayTaxRates()))
-            .Add(Task.Run(Sub() CurrentAML = IXTETOR.Config.EPOS.ReceiptCurrencyChar))
+            .Add(Task.Run(Sub() receiptCurrencyChar = IXTETOR.Config.EPOS.ReceiptCurrencyChar))
             .Add(LoadSettingsFinanceCreditControl())
         End With
 
@@ -53,7 +53,7 @@ Partial Public Class OptionsForm
         txtFinanceRegionTaxName.Text = _OriginalFinanceRegionTaxName
 
         'load receipt printer
-        txtFinanceRegionReceiptPrinterCode.Text = CurrentAML
+        txtFinanceRegionReceiptPrinterCode.Text = receiptCurrencyChar
 
     End Function
 

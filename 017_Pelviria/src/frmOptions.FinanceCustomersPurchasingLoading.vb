@@ -44,15 +44,15 @@ Partial Public Class frmOptions
             Task.Run(AddressOf LoadFinanceAssetSettings) _
         }
 
-        Dim myVariable = String.Empty
+        Dim receiptCurrencyChar = String.Empty
         ' The config value is read on a pool thread into a captured local. It may only be read
         ' after WhenAll below, or it could still be empty.
-        tasks.Add(Task.Run(Sub() myVariable = IXTETOR.Config.EPOS.ReceiptCurrencyChar))
+        tasks.Add(Task.Run(Sub() receiptCurrencyChar = IXTETOR.Config.EPOS.ReceiptCurrencyChar))
 
         Await Task.WhenAll(tasks)
 
-        Dim paymentSenseAccouints = Globals.ToDataTable(Of IXTETOR.db.PaymentAccount)(PaymentSenseAccounts)
-        ddlFinancePaymentSenseAccount.DataSource = paymentSenseAccouints
+        Dim paymentSenseAccountsTable = Globals.ToDataTable(Of IXTETOR.db.PaymentAccount)(PaymentSenseAccounts)
+        ddlFinancePaymentSenseAccount.DataSource = paymentSenseAccountsTable
 
         ddlFinancePaymentSenseAccount.ValueMember = Globals.PropName(Of Int32)(Function() PaymentSenseAccounts(0).PaymentAccountId)
         ddlFinancePaymentSenseAccount.DisplayMember = Globals.PropName(Of String)(Function() PaymentSenseAccounts(0).Description)
@@ -75,7 +75,7 @@ Partial Public Class frmOptions
         txtFinanceRegionISO4217Code.Text = _OriginalFinanceRegionISO4217Code
         txtFinanceRegionTaxName.Text = _OriginalFinanceRegionTaxName
 
-        txtFinanceRegionReceiptPrinterCode.Text = myVariable
+        txtFinanceRegionReceiptPrinterCode.Text = receiptCurrencyChar
 
     End Function
 

@@ -246,8 +246,8 @@ Partial Public Class frmOptions
 
         'Check that each character code entered for receipt printing is below 256
         If txtTillCurrencySymbol.Text <> _OriginalEPOSReceiptCurrencyChar AndAlso Not String.IsNullOrEmpty(txtTillCurrencySymbol.Text) Then
-            Dim SplitThatThing() As String = txtTillCurrencySymbol.Text.Split(","c)
-            For Each character As String In SplitThatThing
+            Dim charCodes() As String = txtTillCurrencySymbol.Text.Split(","c)
+            For Each character As String In charCodes
                 If CInt(character) > 255 Then
                     ' After the finance region tab has been edited, focus goes to that tab's
                     ' receipt printer code field instead of the EPOS field.
