@@ -481,9 +481,9 @@ Partial Public Class frmOrder
                     Return True
                 End If
 
-                Dim buggerMeCustNo As Integer = -999
+                Dim OldCustNo As Integer = -999
                 If OriginalCustomerId <> -999 Then
-                    buggerMeCustNo = IXTETOR.Customers.CustomerNo(OriginalCustomerId, Nothing)
+                    OldCustNo = IXTETOR.Customers.CustomerNo(OriginalCustomerId, Nothing)
                 End If
 
                 Dim NewCustNo = IXTETOR.Customers.CustomerNo(Order.CustomerId.Value, Nothing)
@@ -498,7 +498,7 @@ Partial Public Class frmOrder
 
                     ' A customer number of -1 skips folder handling here and in the customer move
                     ' below.
-                    If buggerMeCustNo = -1 Then
+                    If OldCustNo = -1 Then
                         Return True
                     End If
 
@@ -554,15 +554,15 @@ Partial Public Class frmOrder
 
                 ' The old folder is found by the current comments, so it only matches a folder
                 ' whose name already uses those comments.
-                If buggerMeCustNo <> NewCustNo Then
+                If OldCustNo <> NewCustNo Then
 
                     Dim order_comments = IXTETOR.Helpers.SafeFilePath(Order.Comments)
 
-                    If buggerMeCustNo = -1 Then
+                    If OldCustNo = -1 Then
                         Return True
                     End If
 
-                    Dim OldCustFolderPath = CustomerRootFolderPath(buggerMeCustNo)
+                    Dim OldCustFolderPath = CustomerRootFolderPath(OldCustNo)
                     If OldCustFolderPath = String.Empty Then
                         Return True
                     End If
