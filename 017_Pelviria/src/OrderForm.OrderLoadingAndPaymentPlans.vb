@@ -423,13 +423,13 @@ Partial Public Class OrderForm
     Private Function NonLoyaltyProductsCount() As Integer
         If _orderDetailsProductsView?.ViewModel?.OrderDetails Is Nothing Then Return 0
 
-        Dim loyaltyPointsProducts As Integer = 0
+        Dim nonLoyaltyProducts As Integer = 0
         For Each orderDetailViewModel As IOrderDetail In _orderDetailsProductsView.ViewModel.OrderDetails
             If orderDetailViewModel.Sku = -100 Then Continue For
-            loyaltyPointsProducts += 1
+            nonLoyaltyProducts += 1
         Next
 
-        Return loyaltyPointsProducts
+        Return nonLoyaltyProducts
     End Function
 
 #End Region

@@ -49,7 +49,7 @@ Partial Public Class OrderForm
             ' Kept in a field because only the edit path waits for it; new orders go ahead while
             ' it may still be running.
             _cacheOrderDetailsAsyncTask = CacheOrderDetailsAsync()
-            Dim fetchPresets = CacheOrderValuesAsync()
+            Dim cacheOrderValuesTask = CacheOrderValuesAsync()
             Dim initialOrderValuesTask = CacheInitialOrderValuesAsync()
             Dim cacheConfigValuesTask = CacheConfigValuesAsync()
 
@@ -66,7 +66,7 @@ Partial Public Class OrderForm
             PopulatePaymentTerms()
 #Enable Warning BC42105 ' Function doesn't return a value on all code paths
 
-            Await Task.WhenAll(cacheConfigValuesTask, fetchPresets)
+            Await Task.WhenAll(cacheConfigValuesTask, cacheOrderValuesTask)
 
             If Not _isVatRegistered Then
                 lblTaxCalculationMode.Visible = False

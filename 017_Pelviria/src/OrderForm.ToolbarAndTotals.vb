@@ -227,13 +227,13 @@ Partial Public Class OrderForm
                 Exit Sub
             End If
 
-            Dim FInsert As New Customers.CustomerDetailsForm
-            FInsert.CustomerId = _customerId
-            FInsert.Reason = FormCreateReasons.fcrEdit
+            Dim customerDetailsForm As New Customers.CustomerDetailsForm
+            customerDetailsForm.CustomerId = _customerId
+            customerDetailsForm.Reason = FormCreateReasons.fcrEdit
 
-            Dim dres As DialogResult = FInsert.ShowDialog
+            Dim dres As DialogResult = customerDetailsForm.ShowDialog
             ' Disposed straight after ShowDialog, since a modal form is only hidden on close.
-            FInsert.Dispose()
+            customerDetailsForm.Dispose()
 
             ' Any result other than Cancel reloads the customer details.
             If dres <> DialogResult.Cancel Then
