@@ -149,9 +149,8 @@ Partial Public Class OrderForm
     ''' runs.
     ''' </summary>
     Private Sub HandleOrderDetailStatusChange(ByRef fromControl As DataGridViewRow, ByRef toControl As DataGridViewComboBoxEditingControl)
-        ' Status ids for Returned (7) and Delivered (5). UserCanDeleteRow also treats 5 as
-        ' delivered.
-        Dim returned As Integer = 7, delivered As Integer = 5
+        ' Status ids for Returned and Delivered. UserCanDeleteRow also treats 5 as delivered.
+        Dim returned As Integer = OrderDetailStatuses.Returned, delivered As Integer = OrderDetailStatuses.Delivered
         Dim fromId As Integer, toId As Integer
         fromId = CType(fromControl.Cells("StatusId").Value, Integer)
         toId = CType(CType(toControl.SelectedItem, OrderDetails.StatusData).StatusId, Integer)

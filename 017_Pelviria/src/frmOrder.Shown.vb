@@ -82,7 +82,7 @@ Partial Public Class frmOrder
             End If
 
             If FormCreateReason = Globals.FormCreateReasons.fcrEdit Then
-                If StockControlMode = 3 AndAlso CBool(isActive) Then
+                If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic AndAlso CBool(isActive) Then
                     RecheckAllocations()
                 End If
             End If

@@ -545,7 +545,7 @@ Partial Public Class frmOrder
                 ' This branch runs for every status change that reaches here, not only for
                 ' inactive targets. Allocations are only updated in Automatic stock control mode.
                 If StockControlMode = IXTETOR.Config.Products.StockControlModes.scmAutomatic Then
-                    If (AnyStockLeftToAllocate()) Or newOrderStatus = 9 Then
+                    If (AnyStockLeftToAllocate()) Or newOrderStatus = [Shared].Orders.OrderStatusesSystemReserved.Cancelled Then
                         UpdateAllocationsOnOrderStatusChange(CInt(cbxStatus.SelectedValue))
                     End If
                 End If

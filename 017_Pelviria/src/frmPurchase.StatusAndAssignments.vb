@@ -368,7 +368,7 @@ Partial Public Class frmPurchase
                     Purchase.DateOrdered = Now
                 End If
 
-                Purchase.PurchaseStatusId = 4
+                Purchase.PurchaseStatusId = [Shared].Purchases.PurchaseStatus.Received
 
                 'Finally, we should set the 'PurchaseHasChanged' flag to true so that the form will
                 'save the updated status of this purchase as well as all Purchase Details too.
@@ -443,7 +443,7 @@ Partial Public Class frmPurchase
 
                 'We're ok to change the status to 'Ordered' now :)
                 Purchase.DateOrdered = Now
-                Purchase.PurchaseStatusId = 3
+                Purchase.PurchaseStatusId = [Shared].Purchases.PurchaseStatus.OnOrder
 
                 'Finally, we should set the 'PurchaseHasChanged' flag to true so that the form will
                 'save the updated status of this purchase as well as all Purchase Details too.
