@@ -1,4 +1,0 @@
-Partial Class frmStockEdit
-     Inherits System.Windows.Forms.Form
-
-End Class
