@@ -31,7 +31,7 @@ Partial Public Class frmStock
 
                 ' Add column
                 If c.ColumnVisible Then
-                    If (StockControlMode = 1 Or StockControlMode = 2) Then
+                    If (StockControlMode = IXTETOR.Config.Products.StockControlModes.scmManual Or StockControlMode = IXTETOR.Config.Products.StockControlModes.scmSemiAutomatic) Then
                         Select Case c.Name
                             Case "StockLevel"
                                 ' Enum.Parse ignores case but throws if TextAlignType is not a
@@ -86,7 +86,7 @@ Partial Public Class frmStock
                     MenuItemsSortedList.Add(c.ColumnId, m1)
                 End If
 
-                If (StockControlMode = 1 Or StockControlMode = 2) And m1.Name = "StockLevel" Then
+                If (StockControlMode = IXTETOR.Config.Products.StockControlModes.scmManual Or StockControlMode = IXTETOR.Config.Products.StockControlModes.scmSemiAutomatic) And m1.Name = "StockLevel" Then
                     m1.Text = "Stock Level"
                 End If
             Next

@@ -275,7 +275,7 @@ Partial Public Class frmStock
     Private SortDirection As SortDirections = SortDirections.sdAsc
     Private SortColumn As Integer = 1
     Private IsVatRegistered As Boolean = False
-    Private StockControlMode As IXTETOR.Config.Products.StockControlModes = 1
+    Private StockControlMode As IXTETOR.Config.Products.StockControlModes = IXTETOR.Config.Products.StockControlModes.scmManual
 
 
     ''' <summary>
