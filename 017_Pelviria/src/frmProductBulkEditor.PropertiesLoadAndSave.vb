@@ -454,10 +454,10 @@ Partial Public Class frmProductBulkEditor
 
             ' One context serves every product in this edit and is passed to each Products.Update
             ' call.
-            Dim arh As db.PelviriaEntities = ContextWithTracking(Nothing)
+            Dim trackingContext As db.PelviriaEntities = ContextWithTracking(Nothing)
             ' Every product is loaded into one tracking context before any is changed. A SKU added
             ' twice is loaded, edited and logged twice.
-            Dim productsToUpdate As List(Of db.Product) = (From SKU In _ProductList Select CInt(SKU)).Select(AddressOf arh.GetProduct).ToList()
+            Dim productsToUpdate As List(Of db.Product) = (From SKU In _ProductList Select CInt(SKU)).Select(AddressOf trackingContext.GetProduct).ToList()
 
             ' An exception in this loop, such as from CDec or CDbl on a price or margin box, jumps
             ' to the outer Catch. Calls already made to Products.Update and History for earlier
@@ -657,7 +657,7 @@ Partial Public Class frmProductBulkEditor
 
                 ' History is logged only after Products.Update returns. If Update throws, that
                 ' product gets no history entry and the loop stops.
-                Products.Update(product, arh)
+                Products.Update(product, trackingContext)
 
                 ' Log a history event
                 History.ProductEvent(gCurrentUser.PelviriaUserId, "Bulk Edit", Global.IXTETOR.History.HistoryEventType.htInformation, CInt(product.SKU), ctx:=Nothing)
