@@ -261,7 +261,7 @@ Partial Public Class MainPOSForm
         End Try
     End Sub
 
-    Private Sub ButtonEx1_Click(sender As Object, e As EventArgs) _
+    Private Sub EditNotesButton_Click(sender As Object, e As EventArgs) _
         Handles btnEditNotes.Click
         If PanelDragged Then Exit Sub
 
@@ -499,7 +499,7 @@ Partial Public Class MainPOSForm
         End Try
     End Sub
 
-    Private Sub SearchButton_MouseUp_1(sender As Object, e As MouseEventArgs) _
+    Private Sub SearchButton_MouseUp(sender As Object, e As MouseEventArgs) _
         Handles btnSearch.MouseUp, btnQty.MouseUp
         txtSku.Focus()
 
@@ -566,9 +566,9 @@ Partial Public Class MainPOSForm
                 .PaymentDate = DateTime.Now,
                 .PaymentAccountId = cashBackAccount,
                 .TransactionRef = "",
-                .PaymentMethodId = 3,
+                .PaymentMethodId = IXTETOR.Enums.Payment.PaymentMethodLookup.InternalAccountTransfer,
                 .UserId = gCurrentUser.PelviriaUserId,
-                .PaymentTypeId = 3,
+                .PaymentTypeId = IXTETOR.Enums.PaymentTypes.Transfer,
                 .OurRef = t.PaymentTransfersId,
                 .Comments = "End of day cashback transfer from cashback account.",
                 .MoneyIn = 0,
@@ -581,9 +581,9 @@ Partial Public Class MainPOSForm
                 .PaymentDate = DateTime.Now,
                 .PaymentAccountId = Config.Finance.PaymentSenseCashBackDestinationAccount,
                 .TransactionRef = "",
-                .PaymentMethodId = 3,
+                .PaymentMethodId = IXTETOR.Enums.Payment.PaymentMethodLookup.InternalAccountTransfer,
                 .UserId = gCurrentUser.PelviriaUserId,
-                .PaymentTypeId = 3,
+                .PaymentTypeId = IXTETOR.Enums.PaymentTypes.Transfer,
                 .OurRef = t.PaymentTransfersId,
                 .Comments = "End of day cashback transfer to current account.",
                 .MoneyIn = cashBackBalance,
@@ -827,13 +827,13 @@ Partial Public Class MainPOSForm
             Exit Sub
         End If
 
-        Dim cancelledState As IStatus = _posOrder.Order.StatusContext.Statuses.FirstOrDefault(Function(x) x.Id = 9)
+        Dim cancelledState As IStatus = _posOrder.Order.StatusContext.Statuses.FirstOrDefault(Function(x) x.Id = Pelviria.Shared.Orders.OrderStatusesSystemReserved.Cancelled)
 
         ' The status context can refuse the change. The order is saved and closed only when the
         ' cancelled status was actually accepted.
         _posOrder.Order.StatusContext.SelectedStatus = cancelledState
         If _posOrder.Order.StatusContext.SelectedStatus Is cancelledState Then
-            _posOrder.Order.DbOrder.StatusId = 9
+            _posOrder.Order.DbOrder.StatusId = Pelviria.Shared.Orders.OrderStatusesSystemReserved.Cancelled
             SaveAndCloseOrder()
         End If
 
@@ -891,21 +891,21 @@ Partial Public Class MainPOSForm
             Exit Sub
         End If
 
-        Dim addd As String = String.Empty
+        Dim stockIssuesMore As String = String.Empty
         ' These notes match phrases inside the per-line stock messages. If that wording changes,
         ' the extra advice silently stops appearing.
         If msg.Contains("reserved for another customer") Then
-            addd = "You can still continue to sell the products on this order, but be aware that some of the products were reserved for another customer."
+            stockIssuesMore = "You can still continue to sell the products on this order, but be aware that some of the products were reserved for another customer."
             If msg.Contains("please stock check this product") Then
-                addd &= vbNewLine & vbNewLine
+                stockIssuesMore &= vbNewLine & vbNewLine
             End If
         End If
 
         If msg.Contains("please stock check this product") Then
-            addd &= "Some of the products on this order did not have the correct stock levels, you should stock check these products after the sale is completed."
+            stockIssuesMore &= "Some of the products on this order did not have the correct stock levels, you should stock check these products after the sale is completed."
         End If
 
-        ShowCancellableWarning("The following stock issues were detected with this order:" & vbNewLine & msg & addd,
+        ShowCancellableWarning("The following stock issues were detected with this order:" & vbNewLine & msg & stockIssuesMore,
                                "Stock Issues Detected", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, "POS stock level problems detected when loading order",
                                True, True, "Stock issues detected with order - click here for details", String.Empty, False, Nothing)
     End Sub

@@ -279,8 +279,7 @@ Partial Public Class MainPOSForm
         Dim result = KeyInterop.VirtualKeyFromKey(keyPressed)
 
         ' KeyData packs the virtual key code and the modifier flags into one Keys value.
-        Dim translated = New System.Windows.Forms.KeyEventArgs(result Or modifiers)
-        Return translated
+        Return New System.Windows.Forms.KeyEventArgs(result Or modifiers)
     End Function
 
     Public Function ToWinforms(modifier As ModifierKeys) As Keys
