@@ -5,7 +5,7 @@ Partial Public Class frmPOSMain
 
 	'Holds the OrderNo and CustNo
 
-	Private Sub ButtonEx2_Click(sender As Object, e As System.EventArgs) Handles btnClose.Click
+	Private Sub btnClose_Click(sender As Object, e As System.EventArgs) Handles btnClose.Click
 		If Not PanelDragged Then
 
 			' With no order, or one already committed, there is nothing to save, so only a plain
@@ -176,7 +176,7 @@ Partial Public Class frmPOSMain
 
 			End Select
 
-			If e.KeyCode = 13 Then  'Handle the 'Enter' key
+			If e.KeyCode = Keys.Enter Then  'Handle the 'Enter' key
 				e.SuppressKeyPress = True	'Stop 'ding' system sound
 
 				' Enter on an empty code does nothing.
@@ -197,7 +197,7 @@ Partial Public Class frmPOSMain
 				End If
 			End If
 
-			If e.KeyCode = 38 Then	'Handle the Up key
+			If e.KeyCode = Keys.Up Then	'Handle the Up key
 				_KeyHandled = True
 				Dim iIndex As Integer
 
@@ -221,7 +221,7 @@ Partial Public Class frmPOSMain
 
 			End If
 
-			If e.KeyCode = 40 Then 'Handle the Down key
+			If e.KeyCode = Keys.Down Then 'Handle the Down key
 				_KeyHandled = True
 				Dim iIndex As Integer
 
@@ -1090,12 +1090,12 @@ Partial Public Class frmPOSMain
         ' Both rows carry the transfer's id in OurRef; the debit is recorded before the credit.
         IXTETOR.Payments.Add(New IXTETOR.db.Payment With {
             .PaymentDate = DateTime.Now, .PaymentAccountId = cashBackAccount, .TransactionRef = "",
-            .PaymentMethodId = 3, .UserId = gCurrentUser.PelviriaUserId, .PaymentTypeId = 3,
+            .PaymentMethodId = IXTETOR.Enums.Payment.PaymentMethodLookup.InternalAccountTransfer, .UserId = gCurrentUser.PelviriaUserId, .PaymentTypeId = IXTETOR.Enums.PaymentTypes.Transfer,
             .OurRef = t.PaymentTransfersId, .Comments = "End of day cashback transfer from cashback account.",
             .MoneyIn = 0, .MoneyOut = cashBackBalance}, Nothing)
         IXTETOR.Payments.Add(New IXTETOR.db.Payment With {
             .PaymentDate = DateTime.Now, .PaymentAccountId = IXTETOR.Config.Finance.PaymentSenseCashBackDestinationAccount, .TransactionRef = "",
-            .PaymentMethodId = 3, .UserId = gCurrentUser.PelviriaUserId, .PaymentTypeId = 3,
+            .PaymentMethodId = IXTETOR.Enums.Payment.PaymentMethodLookup.InternalAccountTransfer, .UserId = gCurrentUser.PelviriaUserId, .PaymentTypeId = IXTETOR.Enums.PaymentTypes.Transfer,
             .OurRef = t.PaymentTransfersId, .Comments = "End of day cashback transfer to current account.",
             .MoneyIn = cashBackBalance, .MoneyOut = 0}, Nothing)
     End Sub
