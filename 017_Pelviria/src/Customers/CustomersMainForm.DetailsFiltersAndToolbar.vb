@@ -304,7 +304,7 @@ Partial Public Class CustomersMainForm
 
 
     Private Sub tstxtSearch_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles tstxtSearch.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             'prevent the beep!
             e.Handled = True
             _searchString = tstxtSearch.Text

@@ -230,7 +230,7 @@ Partial Public Class CustomersMainForm
         Else
             ' The new direction depends only on the previous one, not on whether the same column
             ' was clicked again.
-            If _sortDirection = 0 Then
+            If _sortDirection = SortDirections.Descending Then
                 _sortDirection = SortDirections.Ascending
             Else
                 _sortDirection = SortDirections.Descending
@@ -290,7 +290,7 @@ Partial Public Class CustomersMainForm
         End If
 
         Dim CF As New CustomerDetailsForm
-        CF.Owner = CType(Me, Form)
+        CF.Owner = Me
         CF.CustomerId = customerId
         CF.Reason = Globals.FormCreateReasons.fcrEdit
         CF.ShowDialog()
@@ -315,7 +315,7 @@ Partial Public Class CustomersMainForm
         End If
         Dim CF As New CustomerDetailsForm
         With CF
-            .Owner = CType(Me, Form)
+            .Owner = Me
             .Reason = Globals.FormCreateReasons.fcrNew
             ' A cancelled dialog leaves gCustomersPresent and the list as they were.
             If .ShowDialog = DialogResult.Cancel Then
