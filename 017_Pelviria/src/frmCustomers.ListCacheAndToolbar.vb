@@ -90,8 +90,7 @@ Partial Public Class frmCustomers
                 lvi.UseItemStyleForSubItems = False
                 ' The customer id and number travel with the row in Tag, so the row can still be
                 ' identified when the CustomerNo column is hidden.
-                Dim info As New CustomerInfo With {.CustomerId = a.CustomerId, .CustomerNo = a.CustomerNo}
-                lvi.Tag = info
+                lvi.Tag = New CustomerInfo With {.CustomerId = a.CustomerId, .CustomerNo = a.CustomerNo}
                 _ColouringCustomer = a
                 ' The first visible column becomes the item's own text (column 0); every later
                 ' visible column is added as a subitem. Subitems follow the order of Columns, so
@@ -916,7 +915,7 @@ Partial Public Class frmCustomers
 
     ''' <summary>Enter in the search box searches, without the beep.</summary>
     Private Sub tstxtSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tstxtSearch.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             e.Handled = True
             SearchCustomers()
         End If

@@ -95,7 +95,7 @@ Partial Public Class frmCustomers
 			MessageBox.Show("It is not possible to sort the Notes column.")
 			Return
 		End If
-		If SortDirection = 0 Then
+		If SortDirection = SortDirections.sdDesc Then
 			SortDirection = SortDirections.sdAsc
 		Else
 			SortDirection = SortDirections.sdDesc
