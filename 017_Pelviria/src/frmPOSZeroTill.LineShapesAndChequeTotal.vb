@@ -40,13 +40,13 @@ Partial Public Class frmPOSZeroTill
         Get
             ' Returns whatever was last stored. Before any assignment, that is the Decimal default
             ' of zero.
-            Return newPropertyValue
+            Return _TotalChequeValue
         End Get
         Set(ByVal Value As Decimal)
             ' The value is stored as given, with no rounding, range check or change event.
             ' Negative or fractional-cent amounts are kept as they are, and setting this does not
             ' update any discrepancy label on its own.
-            newPropertyValue = Value
+            _TotalChequeValue = Value
         End Set
     End Property
 

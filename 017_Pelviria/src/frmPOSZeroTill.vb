@@ -137,7 +137,7 @@ Partial Public Class frmPOSZeroTill
     Friend WithEvents Label40 As System.Windows.Forms.Label
     Friend WithEvents Label41 As System.Windows.Forms.Label
 
-    Private newPropertyValue As Decimal
+    Private _TotalChequeValue As Decimal
 
     ''' <summary>
     ''' A Dim at class level is Private. Both of these are Nothing until assigned, so anything that
