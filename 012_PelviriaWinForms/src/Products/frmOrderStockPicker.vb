@@ -136,8 +136,7 @@ Public Class frmOrderStockPicker
 
     Private Sub SetListViewSize()
         Try
-            Dim Count As Integer = IXTETOR.Products.VirtualListViewItemsBriefCount(txtSearch.Text, Nothing)
-            lvStock.VirtualListSize = Count
+            lvStock.VirtualListSize = IXTETOR.Products.VirtualListViewItemsBriefCount(txtSearch.Text, Nothing)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -147,7 +146,7 @@ Public Class frmOrderStockPicker
     ''' The cache is keyed by virtual row index. A Nothing cache means the search has changed, so it
     ''' is recreated and the row count is re-read before any rows are fetched.
     ''' </summary>
-    Private Sub ListView1_CacheVirtualItems(ByVal sender As Object, ByVal e As System.Windows.Forms.CacheVirtualItemsEventArgs) Handles lvStock.CacheVirtualItems
+    Private Sub lvStock_CacheVirtualItems(ByVal sender As Object, ByVal e As System.Windows.Forms.CacheVirtualItemsEventArgs) Handles lvStock.CacheVirtualItems
         Try
             If (ListviewCache Is Nothing) Then
                 ListviewCache = New Dictionary(Of Integer, ListViewItem)
@@ -211,11 +210,11 @@ Public Class frmOrderStockPicker
     ''' The list asks for one row at a time. A row missing from the cache triggers a fetch of just
     ''' that index. Even rows are LightGoldenrodYellow and odd rows are Ivory.
     ''' </summary>
-    Private Sub ListView1_RetrieveVirtualItem(ByVal sender As Object, ByVal e As System.Windows.Forms.RetrieveVirtualItemEventArgs) Handles lvStock.RetrieveVirtualItem
+    Private Sub lvStock_RetrieveVirtualItem(ByVal sender As Object, ByVal e As System.Windows.Forms.RetrieveVirtualItemEventArgs) Handles lvStock.RetrieveVirtualItem
 
         Try
             If ((ListviewCache Is Nothing) OrElse Not (ListviewCache.ContainsKey(e.ItemIndex))) Then
-                ListView1_CacheVirtualItems(Me, New System.Windows.Forms.CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
+                lvStock_CacheVirtualItems(Me, New System.Windows.Forms.CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
             End If
 
             e.Item = Me.ListviewCache(e.ItemIndex)
@@ -238,8 +237,8 @@ Public Class frmOrderStockPicker
         If (Not (Me.ListviewCache Is Nothing)) AndAlso (Me.ListviewCache.TryGetValue(e.ItemIndex, CacheItem)) Then
             e.Item = CacheItem
         Else
-            ' Cache does not have it, so we use ListView1_CacheVirtualItems to do a data fetch and store the range we want, This should never happen
-            ListView1_CacheVirtualItems(Me, New System.Windows.Forms.CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
+            ' Cache does not have it, so we use lvStock_CacheVirtualItems to do a data fetch and store the range we want, This should never happen
+            lvStock_CacheVirtualItems(Me, New System.Windows.Forms.CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
             If (Me.ListviewCache.TryGetValue(e.ItemIndex, CacheItem)) Then
                 e.Item = CacheItem
             Else
@@ -255,8 +254,6 @@ Public Class frmOrderStockPicker
     ''' </summary>
     Private Function GetDummyListViewItem(ByVal StartIndex As Integer) As ListViewItem
         Dim lvi As New ListViewItem
-        Dim idx As Integer = StartIndex
-
         lvi.Tag = 0
         lvi.UseItemStyleForSubItems = False
         lvi.Text = ""
@@ -265,7 +262,7 @@ Public Class frmOrderStockPicker
         lvi.SubItems.Add("").Name = "StockLevel"
         lvi.SubItems.Add("").Name = "IncTaxPrice"
 
-        Me.ListviewCache.Add(idx, lvi)
+        Me.ListviewCache.Add(StartIndex, lvi)
         Return lvi
     End Function
 
