@@ -35,7 +35,7 @@ Public Class frmManufacturers
 
 #Region " Methods "
 
-    Private Sub frmDeliveryMethods_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmManufacturers_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ctx = RenvaTraConnector.ContextWithTracking(Nothing)
         RefreshListView()
 
@@ -181,7 +181,7 @@ Public Class frmManufacturers
         ManufacturerEvent(_pelviriaUser.UserId, "Rename from (" & currentManufacturerName & ") to (" & newManufacturerName & ")", HistoryEventType.htInformation, renamedManufacturerId, Nothing)
     End Sub
 
-    Private Sub frmDeliveryMethods_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+    Private Sub frmManufacturers_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         ' If nothing is selected, SelectedValue is Nothing and this converts to 0, not -1.
         ManufacturerId = CType(lbManufacturers.SelectedValue, Integer)
     End Sub
