@@ -14,7 +14,7 @@ Public Class frmManufacturers
         InitializeComponent()
     End Sub
 
-    Private Sub frmDeliveryMethods_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmManufacturers_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This one context is shared by the list, add, rename and delete calls below.
         ctx = IXTETOR.RenvaTraConnector.ContextWithTracking
 
@@ -161,7 +161,7 @@ Public Class frmManufacturers
 
     End Sub
 
-    Private Sub frmDeliveryMethods_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+    Private Sub frmManufacturers_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         ' The caller reads the selection through ManufacturerId after the form closes.
         ManufacturerId = lbManufacturers.SelectedValue
     End Sub

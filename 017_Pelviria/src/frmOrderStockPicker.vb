@@ -143,7 +143,7 @@ Public Class frmOrderStockPicker
         End Try
     End Sub
 
-    Private Sub ListView1_CacheVirtualItems(sender As Object, e As CacheVirtualItemsEventArgs) Handles lvStock.CacheVirtualItems
+    Private Sub lvStock_CacheVirtualItems(sender As Object, e As CacheVirtualItemsEventArgs) Handles lvStock.CacheVirtualItems
         Try
             ' A missing cache means a reset happened, so the count is refreshed before any row is
             ' fetched.
@@ -199,11 +199,11 @@ Public Class frmOrderStockPicker
         End Try
     End Sub
 
-    Private Sub ListView1_RetrieveVirtualItem(sender As Object, e As RetrieveVirtualItemEventArgs) Handles lvStock.RetrieveVirtualItem
+    Private Sub lvStock_RetrieveVirtualItem(sender As Object, e As RetrieveVirtualItemEventArgs) Handles lvStock.RetrieveVirtualItem
         Try
             If ListviewCache Is Nothing OrElse
                 ListviewCache.ContainsKey(e.ItemIndex) = False Then
-                ListView1_CacheVirtualItems(Me, New CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
+                lvStock_CacheVirtualItems(Me, New CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
             End If
             ' If the fetch returned fewer rows than asked, this lookup throws. The handler below
             ' then substitutes a blank row, because the ListView needs an item for every index.
@@ -226,7 +226,7 @@ Public Class frmOrderStockPicker
         If ListviewCache IsNot Nothing AndAlso ListviewCache.TryGetValue(e.ItemIndex, item) Then
             e.Item = item
         Else
-            ListView1_CacheVirtualItems(Me, New CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
+            lvStock_CacheVirtualItems(Me, New CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
             If ListviewCache.TryGetValue(e.ItemIndex, item) Then
                 e.Item = item
             Else
