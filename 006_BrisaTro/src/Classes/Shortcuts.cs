@@ -14,7 +14,7 @@ namespace BrisaTro.Classes
         {
             await Task.Run(() =>
             {
-                object shDesktop = (object)"Desktop";
+                object shDesktop = "Desktop";
                 // This is the CLSID of WshShell. Resolving it at runtime makes the late-bound
                 // calls below possible.
                 dynamic ws = Activator.CreateInstance(Marshal.GetTypeFromCLSID(new Guid("72C24DD5-D70A-438B-8A42-98424B88AFB8")));
