@@ -4,7 +4,6 @@ using System.ServiceProcess;
 using System.Text;
 using System.Threading;
 using System.Threading.Tasks;
-using Pelviria.MessageBus;
 using Pelviria.Processes;
 
 namespace Pelviria.Installation
@@ -20,11 +19,11 @@ namespace Pelviria.Installation
 
         public ServerService()
         {
-            Process = new Processes.ProcessExecutor((IMessageBus)null);
+            Process = new Processes.ProcessExecutor(null);
         }
         public ServerService(string companyName, string companyDescription)
         {
-            Process = new Processes.ProcessExecutor((IMessageBus)null);
+            Process = new Processes.ProcessExecutor(null);
             // The service name is built from company name and description, so the same pair always
             // maps to the same service. SetServiceName must build it the same way.
             ServiceName = "Pelviria Server (" + companyName + " - " + companyDescription + ")";
@@ -150,7 +149,7 @@ namespace Pelviria.Installation
         {
             VerifyServiceNameSet();
 
-            var process = new Processes.ProcessExecutor((IMessageBus)null);
+            var process = new Processes.ProcessExecutor(null);
 
             // Any mode other than Disabled, including Manual, is created as auto-start.
             if (startMode == ServiceStartMode.Disabled)
@@ -169,7 +168,7 @@ namespace Pelviria.Installation
         public async Task DeleteService()
         {
             VerifyServiceNameSet();
-            var process = new Processes.ProcessExecutor((IMessageBus)null);
+            var process = new Processes.ProcessExecutor(null);
             await process.ExecuteCommandLineAsync("sc.exe", "delete " + QuoteArgument(ServiceName));
         }
     }

@@ -1,7 +1,6 @@
 using System.Threading.Tasks;
 using System.Windows;
 using Pelviria.ClientSetup.Classes;
-using Pelviria.MessageBus;
 using Pelviria.Processes;
 
 namespace Pelviria.ClientSetup.ViewModels
@@ -51,7 +50,7 @@ namespace Pelviria.ClientSetup.ViewModels
                     pelviriaProExecutablePath = $@"{PageContainer.ClientPathInfoPage.ClientInstallPath}\Pelviria.exe";
                 }
 
-                var process = new ProcessExecutor((IMessageBus)null);
+                var process = new ProcessExecutor(null);
                 
                 Task.Run(() =>
                 {
