@@ -13,16 +13,15 @@ namespace BrisaTro.Classes
     {
         public static string GetDocumentRtf(DependencyObject obj)
         {
-            // The field name says Xaml, but the registered name and content are RTF.
-            return (string)obj.GetValue(DocumentXamlProperty);
+            return (string)obj.GetValue(DocumentRtfProperty);
         }
 
         public static void SetDocumentRtf(DependencyObject obj, string value)
         {
-            obj.SetValue(DocumentXamlProperty, value);
+            obj.SetValue(DocumentRtfProperty, value);
         }
 
-        public static readonly DependencyProperty DocumentXamlProperty =
+        public static readonly DependencyProperty DocumentRtfProperty =
             DependencyProperty.RegisterAttached(
                 "DocumentRtf", typeof(string), typeof(RichTextBoxHelper),
                 new FrameworkPropertyMetadata
