@@ -9,7 +9,7 @@ using Pelviria.PaymentSense.API;
 using static Pelviria.PaymentSense.Common.Exceptions;
 using static Pelviria.PaymentSense.Common.Reports;
 using Pelviria.PaymentSense.UI;
-using Classes = Pelviria.PaymentSense.API.Server;
+using ApiServer = Pelviria.PaymentSense.API.Server;
 
 namespace Pelviria.PaymentSense
 {
@@ -44,7 +44,7 @@ namespace Pelviria.PaymentSense
         /// starts.
         /// </summary>
         private ProcessTransaction ProgressWindow;
-        private Classes Server;
+        private ApiServer Server;
 
         #endregion
 
@@ -97,7 +97,7 @@ namespace Pelviria.PaymentSense
         /// Overwritten on every poll. Receipt text and the final outcome are read from the most
         /// recent status.
         /// </summary>
-        public Classes.TransactionStatus LastTransactionsStatus { get; set; }
+        public ApiServer.TransactionStatus LastTransactionsStatus { get; set; }
         /// <summary>
         /// Identifier returned by PostSale or PostRefund. Status polling, cancellation and
         /// signature replies all go to this request.
@@ -112,7 +112,7 @@ namespace Pelviria.PaymentSense
         {
             CardPaymentTracer.TraceInformation("Pelviria.PaymentSense.Terminal.Terminal()");
 
-            Server = new Classes(this.HostAddress, this.APIKey);
+            Server = new ApiServer(this.HostAddress, this.APIKey);
             this.CancellationSource = new CancellationTokenSource();
         }
 
@@ -753,7 +753,7 @@ namespace Pelviria.PaymentSense
         /// before rethrowing. A fully failing call therefore takes about 9 seconds. These delays
         /// are not cancellable.
         /// </summary>
-        private async Task<Classes.TransactionStatus> GetLastTransactionStatus(string terminalId, string requestId)
+        private async Task<ApiServer.TransactionStatus> GetLastTransactionStatus(string terminalId, string requestId)
         {
             if (CancellationSource.Token.IsCancellationRequested)
                 throw new OperationCanceledException();
