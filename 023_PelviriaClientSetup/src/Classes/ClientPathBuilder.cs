@@ -13,9 +13,9 @@ namespace Pelviria.ClientSetup.Classes
         /// </summary>
         private string ClientPath => "\\Pelviria\\Client\\";
 
-        public ClientPathBuilder(IInstallerRegistry mockInstallerRegistry)
+        public ClientPathBuilder(IInstallerRegistry installerRegistry)
         {
-            _installerRegistry = mockInstallerRegistry;
+            _installerRegistry = installerRegistry;
         }
 
         /// <summary>
