@@ -222,8 +222,7 @@ namespace Pelviria.PaymentSense.API
                     var response = await SafeGetAsync(client,$"/retail/terminals/{terminalId}/transactions/{requestId}");
                     if (response.IsSuccessStatusCode)
                     {
-                        TransactionStatus terminal = await response.Content.ReadAsAsync<TransactionStatus>();
-                        return terminal;
+                        return await response.Content.ReadAsAsync<TransactionStatus>();
                     }
                     throw GenerateHttpResponseException(response);
                 }
@@ -421,8 +420,7 @@ namespace Pelviria.PaymentSense.API
                     var response = await SafeGetAsync(client,$"/retail/terminals/{terminalId}");
                     if (response.IsSuccessStatusCode)
                     {
-                        GetTerminalsResponse.Terminal terminal = await response.Content.ReadAsAsync<GetTerminalsResponse.Terminal>();
-                        return terminal;
+                        return await response.Content.ReadAsAsync<GetTerminalsResponse.Terminal>();
                     }
                     throw GenerateHttpResponseException(response);
                 }
@@ -592,8 +590,7 @@ namespace Pelviria.PaymentSense.API
                     var response = await SafeGetAsync(client,$"/retail/terminals/{terminalId}/reports/{requestId}");
                     if (response.IsSuccessStatusCode)
                     {
-                        ReportResponse transactionResponse = await response.Content.ReadAsAsync<ReportResponse>();
-                        return transactionResponse;
+                        return await response.Content.ReadAsAsync<ReportResponse>();
                     }
                     throw GenerateHttpResponseException(response);
                 }
