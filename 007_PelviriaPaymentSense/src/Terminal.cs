@@ -449,8 +449,7 @@ namespace Pelviria.PaymentSense
                     // This is set before the check so the refund path will not print a second
                     // merchant copy, even if the verification then fails.
                     this.SignatureReceiptPrinted = true;
-                    var signatureResult = await DoSignatureVerification();
-                    return signatureResult;
+                    return await DoSignatureVerification();
                 }
 
                 // A cancel during this delay throws OperationCanceledException instead of reaching
@@ -765,8 +764,7 @@ namespace Pelviria.PaymentSense
                 try
                 {
                     this.CardPaymentTracer.TraceInformation($"Terminal.GetLastTransactionStatus(tid:{terminalId}, rqid:{requestId}) - Attempt {i}");
-                    var response = await Server.GetTransactionStatus(terminalId, requestId);
-                    return response;
+                    return await Server.GetTransactionStatus(terminalId, requestId);
                 }
                 catch (Exception ex)
                 {
@@ -787,8 +785,7 @@ namespace Pelviria.PaymentSense
             if (CancellationSource.Token.IsCancellationRequested)
                 throw new OperationCanceledException();
 
-            var response = await Server.PostSale(terminalId, amount);
-            return response;
+            return await Server.PostSale(terminalId, amount);
         }
 
         private async Task<string> RequestRefund(string terminalId, decimal amount)
@@ -796,8 +793,7 @@ namespace Pelviria.PaymentSense
             if (CancellationSource.Token.IsCancellationRequested)
                 throw new OperationCanceledException();
 
-            var response = await Server.PostRefund(terminalId, amount);
-            return response;
+            return await Server.PostRefund(terminalId, amount);
         }
 
         /// <summary>
