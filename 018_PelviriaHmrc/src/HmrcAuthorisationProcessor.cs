@@ -34,8 +34,7 @@ namespace Pelviria.Hmrc
 
                 // HTTP errors from the exchange propagate as exceptions thrown by
                 // HmrcApiErrorHandler, not as a null return.
-                var tokens = await _hmrcTokens.GetHmrcTokens(response.AuthorisationCode, cancellationToken);
-                return tokens;
+                return await _hmrcTokens.GetHmrcTokens(response.AuthorisationCode, cancellationToken);
             }
             catch (TaskCanceledException)
             {
@@ -47,8 +46,7 @@ namespace Pelviria.Hmrc
         {
             try
             {
-                var tokens = await _hmrcTokens.RefreshHmrcTokens(refreshToken, cancellationToken);
-                return tokens;
+                return await _hmrcTokens.RefreshHmrcTokens(refreshToken, cancellationToken);
             }
             catch (TaskCanceledException)
             {

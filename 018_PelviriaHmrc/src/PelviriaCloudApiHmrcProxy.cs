@@ -26,8 +26,7 @@ namespace Pelviria.Hmrc
                     if (response.IsSuccessStatusCode)
                     {
                         var hmrcAuthorisationResponseJson = response.Content.ReadAsStringAsync().Result;
-                        var hmrcAuthorisationResponse = JsonConvert.DeserializeObject<HmrcAuthorisationResponse>(hmrcAuthorisationResponseJson);
-                        return hmrcAuthorisationResponse;
+                        return JsonConvert.DeserializeObject<HmrcAuthorisationResponse>(hmrcAuthorisationResponseJson);
                     }
                 }
             }
