@@ -36,9 +36,16 @@ namespace Pelviria.Uninstaller.Classes
                 UpdateStatus.Invoke($"Deleting files...");
                 if (Directory.Exists(InstallationItem.Path))
                 {
-                    // The whole install folder is deleted recursively; any locked file throws here
-                    // and stops the rest of this item.
-                    Directory.Delete(InstallationItem.Path, recursive: true);
+                    // The whole install folder is deleted recursively; any locked file is reported
+                    // and the rest of this item still runs.
+                    try
+                    {
+                        Directory.Delete(InstallationItem.Path, recursive: true);
+                    }
+                    catch (Exception ex) when (ex is IOException || ex is UnauthorizedAccessException)
+                    {
+                        UpdateStatus.Invoke($"Some files could not be deleted: {ex.Message}");
+                    }
                 }
                 await Task.Delay(500);
             }
