@@ -147,6 +147,11 @@ namespace Telerik.Windows.Data
         }
     }
 
+    public class CountFunction : AggregateFunction
+    {
+        public override object Calculate(IEnumerable values) => values.Cast<object>().Count();
+    }
+
     public class FirstFunction : AggregateFunction
     {
         public override object Calculate(IEnumerable values) => values.Cast<object>().FirstOrDefault();

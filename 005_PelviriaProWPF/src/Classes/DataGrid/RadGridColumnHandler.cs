@@ -143,17 +143,18 @@ namespace Pelviria.Pro.WPF.Classes.DataGrid
                     radColumn.AggregateFunctions.Add(avgFunction);
                     break;
 
-                // The count options add a FirstFunction, so the footer shows the first value and
-                // not a count.
+                // The count options add a CountFunction, so the footer shows the number of rows,
+                // formatted as a plain number rather than with the column's format.
                 case AggregationMethods.CountWithCaption:
-                    var countFunctionWithCaption = new FirstFunction();
-                    countFunctionWithCaption.ResultFormatString = "{0:" + radColumn.DataFormatString + "}";
+                    var countFunctionWithCaption = new CountFunction();
+                    countFunctionWithCaption.Caption = "Count: ";
+                    countFunctionWithCaption.ResultFormatString = "{0}";
                     radColumn.AggregateFunctions.Add(countFunctionWithCaption);
                     break;
 
                 case AggregationMethods.CountNoCaption:
-                    var countFunction = new FirstFunction();
-                    countFunction.ResultFormatString = "{0:" + radColumn.DataFormatString + "}";
+                    var countFunction = new CountFunction();
+                    countFunction.ResultFormatString = "{0}";
                     radColumn.AggregateFunctions.Add(countFunction);
                     break;
 
