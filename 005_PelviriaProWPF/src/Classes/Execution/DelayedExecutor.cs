@@ -62,9 +62,14 @@ namespace Pelviria.Pro.WPF.Classes.Execution
             }
 
             // The caller's token is passed to the action only; it does not cut the delay short.
-            action.Invoke(viewModel, cancellationToken);
-
-            ExecutionInProgress = false;
+            try
+            {
+                action.Invoke(viewModel, cancellationToken);
+            }
+            finally
+            {
+                ExecutionInProgress = false;
+            }
         }
     }
 }
