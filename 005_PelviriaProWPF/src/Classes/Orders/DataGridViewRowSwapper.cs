@@ -83,8 +83,12 @@ namespace Pelviria.Pro.WPF.Classes.Orders
                 int indexOfOtherRecord = selectedRowSortOrder + 10;
 
                 // Null if no live row has that SortOrder, as with gaps or duplicates in the
-                // sequence; the log line and the swap then throw.
+                // sequence; the swap is then skipped.
                 DataRow otherDataRow = GetDataRowBySortOrderValue(indexOfOtherRecord);
+                if (otherDataRow == null)
+                {
+                    return;
+                }
                 Console.WriteLine($@"SwapSelectedRow() drSelected.SortOrder {drSelected["SortOrder"]}, otherDataRow.SortOrder {otherDataRow["SortOrder"]}");
                 
                 drSelected["SortOrder"] = (int)drSelected["SortOrder"] + 10;
@@ -96,6 +100,10 @@ namespace Pelviria.Pro.WPF.Classes.Orders
                 int indexOfOtherRecord = selectedRowSortOrder - 10;
                 
                 DataRow otherDataRow = GetDataRowBySortOrderValue(indexOfOtherRecord);
+                if (otherDataRow == null)
+                {
+                    return;
+                }
                 Console.WriteLine($@"SwapSelectedRow() drSelected.SortOrder {drSelected["SortOrder"]}, otherDataRow.SortOrder {otherDataRow["SortOrder"]}");
                 
                 drSelected["SortOrder"] = (int)drSelected["SortOrder"] - 10;
