@@ -78,6 +78,12 @@ namespace Pelviria.Pro.WPF.Classes
             }
         }
 
+        protected override void ClearItems()
+        {
+            InstalmentsOnCollectionChanged(this, new NotifyCollectionChangedEventArgs(NotifyCollectionChangedAction.Remove, new List<T>(this)));
+            base.ClearItems();
+        }
+
         /// <summary>
         /// Records the first change to a saved item; items already in Added or Modified are not
         /// listed twice.
