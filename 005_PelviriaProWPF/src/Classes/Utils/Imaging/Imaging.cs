@@ -40,10 +40,10 @@ namespace Pelviria.Pro.WPF.Classes.Utils.Imaging
         /// <returns></returns>
         public string GetNextImageName(List<string> imageNames)
         {
-            // Ordinal string ordering is used, so for example "10" sorts before "9" and the
-            // largest name is not always the highest number.
+            // Names are ordered by their sequence number, so for example "10" sorts after "9" and the
+            // largest name is the highest number.
             string largestImageName = imageNames
-                .OrderBy(x => x)
+                .OrderBy(x => IXTETOR.Products.Info.Images.GetImageSequenceNumberFromName(x))
                 .LastOrDefault();
 
             int imageNumber = IXTETOR.Products.Info.Images.GetImageSequenceNumberFromName(largestImageName);
