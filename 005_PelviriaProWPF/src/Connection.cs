@@ -529,22 +529,22 @@ namespace Pelviria.Pro.WPF
                 RegistryKey ConnKey = Key.OpenSubKey(this.RegistryKeyName, RegistryKeyPermissionCheck.ReadWriteSubTree);
                 if (ConnKey != null)
                 {
-                    ConnKey.SetValue(PropName(() => GUID), this.GUID);
-                    ConnKey.SetValue(PropName(() => CompanyName), this.CompanyName);
-                    ConnKey.SetValue(PropName(() => CompanyDescription), this.CompanyDescription);
+                    ConnKey.SetValue(PropName(() => GUID), this.GUID ?? string.Empty);
+                    ConnKey.SetValue(PropName(() => CompanyName), this.CompanyName ?? string.Empty);
+                    ConnKey.SetValue(PropName(() => CompanyDescription), this.CompanyDescription ?? string.Empty);
 
-                    ConnKey.SetValue(PropName(() => OriginalServerName), this.OriginalServerName);
-                    ConnKey.SetValue(PropName(() => CurrentServerName), this.CurrentServerName);
+                    ConnKey.SetValue(PropName(() => OriginalServerName), this.OriginalServerName ?? string.Empty);
+                    ConnKey.SetValue(PropName(() => CurrentServerName), this.CurrentServerName ?? string.Empty);
 
                     // LocalIP must be set before saving, or this line throws.
                     ConnKey.SetValue(PropName(() => LocalIP), this.LocalIP.ToString());
-                    ConnKey.SetValue(PropName(() => LocalPort), this.LocalPort);
+                    ConnKey.SetValue(PropName(() => LocalPort), this.LocalPort ?? 0);
                     // The public address and port are only written when a public IP exists. A
                     // stale PublicPort value from an earlier save is left in place otherwise.
                     if (PublicIP != null)
                     {
                         ConnKey.SetValue(PropName(() => PublicIP), this.PublicIP.ToString());
-                        ConnKey.SetValue(PropName(() => PublicPort), this.PublicPort); 
+                        ConnKey.SetValue(PropName(() => PublicPort), this.PublicPort ?? 0); 
                     }
 
                     // The date is stored in the invariant culture so that LoadFromRegistry can
@@ -559,8 +559,8 @@ namespace Pelviria.Pro.WPF
                     // The status is stored as its underlying integer, so renumbering
                     // Server.Statuses changes the meaning of values that are already saved.
                     ConnKey.SetValue(PropName(() => Status), (int)this.Status);
-                    ConnKey.SetValue(PropName(() => OriginalRootPath), this.OriginalRootPath);
-                    ConnKey.SetValue(PropName(() => CurrentRootPath), this.CurrentRootPath);
+                    ConnKey.SetValue(PropName(() => OriginalRootPath), this.OriginalRootPath ?? string.Empty);
+                    ConnKey.SetValue(PropName(() => CurrentRootPath), this.CurrentRootPath ?? string.Empty);
 
                     Key.Close();
                 }
@@ -770,9 +770,8 @@ namespace Pelviria.Pro.WPF
 
             if (PropertyHasChanged(PropName(() => PublicIP)))
             {
-                // This needs PublicIP to be non-null if it has changed, since ToString is called
-                // on it.
-                IXTETOR.Config.Server.UpdatePublicIP(this.PublicIP.ToString(), Ctx);
+                // A cleared PublicIP is sent as null.
+                IXTETOR.Config.Server.UpdatePublicIP(this.PublicIP?.ToString(), Ctx);
             }
 
             if (PropertyHasChanged(PropName(() => PublicPort)))
@@ -786,7 +785,7 @@ namespace Pelviria.Pro.WPF
             {
                 if (PropertyHasChanged(PropName(() => PublicIP)) || PropertyHasChanged(PropName(() => PublicPort)) || PropertyHasChanged(PropName(() => AuthorisedCloud)))
                 {
-                    CloudDiscoveryServerProxy.RegisterServer(this.GUID, this.PublicIP.ToString(), this.PublicPort ?? 0, this.CompanyName, this.CompanyDescription);
+                    CloudDiscoveryServerProxy.RegisterServer(this.GUID, this.PublicIP?.ToString(), this.PublicPort ?? 0, this.CompanyName, this.CompanyDescription);
                 }
             }
             catch (Exception)
