@@ -115,6 +115,10 @@ namespace Pelviria.Pro.WPF
         public Uri FirstActiveConnectionUri()
         {
             Connection Conn = this.Where(c => c.IsActive).OrderBy(c => c.DateFirstRun).FirstOrDefault();
+            if (Conn == null)
+            {
+                return null;
+            }
             return GetUri(Conn);
         }
 
