@@ -105,7 +105,7 @@ namespace Pelviria.Pro.WPF.Connections
                  .OrderBy(c => c.DateFirstRun)
                  .FirstOrDefault();
 
-      return GetUri(conn);
+      return conn == null ? null : GetUri(conn);
     }
 
     public Connection FirstActiveConnection()
