@@ -8,7 +8,7 @@ namespace Pelviria.Pro.WPF
     {
         public object Convert(object[] values, Type targetType, object parameter, CultureInfo culture)
         {
-            return !String.IsNullOrEmpty((string)values[0]) && !String.IsNullOrEmpty((string)values[1]) ? true : false;
+            return !String.IsNullOrEmpty(values[0] as string) && !String.IsNullOrEmpty(values[1] as string) ? true : false;
         }
 
         public object[] ConvertBack(object value, Type[] targetTypes, object parameter, CultureInfo culture)
