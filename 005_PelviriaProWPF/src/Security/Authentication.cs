@@ -70,7 +70,7 @@ namespace Pelviria.Pro.WPF.Security
             if (IXTETOR.Helpers.IsEmailAddress(username) && this.IsAuthenticatedAgainstPelviriaWebsite == false)
             {
                 IXTETOR.RenvaTraConnector.SetCredentials(username, password, serverGUIDMiddleChars);
-                if(IXTETOR.Users.Authenticate(username, IXTETOR.Users.MakeHash(password)) != 0)
+                if(IXTETOR.Users.Authenticate(username, IXTETOR.Users.MakeHash(password)) > 0)
                 {
                     this.IsAuthenticatedAgainstPelviriaWebsite = true;
 
