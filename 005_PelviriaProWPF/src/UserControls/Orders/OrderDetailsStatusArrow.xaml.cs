@@ -57,21 +57,21 @@ public partial class OrderDetailsStatusArrow : UserControl
           CurrentArrowMode = new UpAndRightArrow(this);
           break;
       }
-      // A value outside the enum leaves the previous strategy, or null the first time, which
-      // throws here.
+      // A value outside the enum leaves the previous strategy.
       CurrentArrowMode.DrawDefault();
     }
   }
 
   /// <summary>
-  /// Null until ArrowMode is set; the mouse handlers below use it without a check, so ArrowMode
-  /// must be set before any mouse input.
+  /// Starts as the strategy for the default mode; setting ArrowMode replaces it. The mouse
+  /// handlers below use it without a check.
   /// </summary>
   private IArrow CurrentArrowMode { get; set; }
 
   public OrderDetailsStatusArrow()
   {
     InitializeComponent();
+    CurrentArrowMode = new PlainArrow(this);
   }
 
   private void UserControl_Loaded(object sender, RoutedEventArgs e)
