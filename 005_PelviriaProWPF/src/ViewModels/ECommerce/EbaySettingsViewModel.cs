@@ -693,7 +693,7 @@ namespace Pelviria.Pro.WPF.ViewModels.ECommerce
             SerialisedShippingOptions.OnReverted += OnReverted;
             // Stored JSON is kept escaped, and unescaping it is required before
             // BuildShippingOptions can deserialise it.
-            SerialisedShippingOptions.SetValueFromCode(Regex.Unescape(SerialisedShippingOptions.Value));
+            SerialisedShippingOptions.SetValueFromCode(SerialisedShippingOptions.Value == null ? null : Regex.Unescape(SerialisedShippingOptions.Value));
 
             await BuildShippingOptions();
 
@@ -804,6 +804,7 @@ namespace Pelviria.Pro.WPF.ViewModels.ECommerce
             ShippingOptions?.Clear();
 
             ShippingOptions = new ObservableCollection<ShippingOptionViewModel>();
+            OnPropertyChanged(nameof(ShippingOptions));
 
             foreach (var shippingOption in ConfigShippingOptions)
             {
