@@ -661,6 +661,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                 {
                     if (value == _net) { return; }
                     Parent.AttributeValidator.ValidateProperty(this, nameof(Net), value, Parent.IsInDesignMode);
+                    if (value != null && !decimal.TryParse(value, out _)) { return; }
                     _net = value;
                     InstalmentPropertyChanged();
 
@@ -699,6 +700,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                 {
                     if (value == _gross) { return; }
                     Parent.AttributeValidator.ValidateProperty(this, nameof(Gross), value, Parent.IsInDesignMode);
+                    if (value != null && !decimal.TryParse(value, out _)) { return; }
                     _gross = value;
                     InstalmentPropertyChanged();
 
@@ -846,8 +848,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
 
                 if(!HasVatRoundingError()) { return; }
                 // Only differences of up to 0.02 after rounding are treated as rounding. The
-                // largest signed difference is compared, so a negative difference does not by
-                // itself exceed this limit.
+                // largest absolute difference is compared, so a negative difference counts by
+                // its size.
                 if(MaxVatRoundingError() > 0.02m ) { return; }
 
                 // idx1 walks forward from the first instalment, and idx2 is always the last one.
@@ -856,6 +858,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                 var idx1 = 0;
                 var idx2 = Parent.Instalments.Count - 1;
                 var quit = false;
+                var originalGross = Parent.Instalments.Select(i => i.Gross).ToList();
 
                 while(!quit)
                 {
@@ -895,6 +898,10 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
                     //This function was not successfull in eliminating the error
                     if(f <= 0)
                     {
+                        for(var i = 0; i < originalGross.Count; i++)
+                        {
+                            Parent.Instalments[i].Gross = originalGross[i];
+                        }
                         Parent.UserNotification.PresentErrorMessageToUser("Could Not Adjust VAT Difference", "Could not eliminate small value VAT rounding difference, please manually resolve the issue.");
                         break;
                     }
@@ -917,16 +924,15 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.PaymentPlans
 
             private decimal MaxVatRoundingError()
             {
-                // The result is the largest of the three rounded signed differences, not the
-                // largest absolute one. For example, differences of -0.05, 0.01 and 0.00 give
-                // 0.01.
-                var maxRoundingError = Math.Round(Parent.NetDifference, 2);
-                if(Math.Round(Parent.VatDifference, 2) > maxRoundingError) {
-                    maxRoundingError = Math.Round(Parent.VatDifference, 2);
+                // The result is the largest of the three rounded absolute differences. For
+                // example, differences of -0.05, 0.01 and 0.00 give 0.05.
+                var maxRoundingError = Math.Abs(Math.Round(Parent.NetDifference, 2));
+                if(Math.Abs(Math.Round(Parent.VatDifference, 2)) > maxRoundingError) {
+                    maxRoundingError = Math.Abs(Math.Round(Parent.VatDifference, 2));
                 }
-                if(Math.Round(Parent.GrossDifference, 2) > maxRoundingError)
+                if(Math.Abs(Math.Round(Parent.GrossDifference, 2)) > maxRoundingError)
                 {
-                    maxRoundingError = Math.Round(Parent.GrossDifference, 2);
+                    maxRoundingError = Math.Abs(Math.Round(Parent.GrossDifference, 2));
                 }
 
                 return maxRoundingError;
