@@ -314,6 +314,11 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
 
         public override bool ManualValidation()
         {
+            if (!IsDecimal(StartingBalance) || !IsDecimal(EndingBalance) || !IsDecimal(Interest) || !IsDecimal(BankFees))
+            {
+                UserNotification.PresentErrorMessageToUser("Invalid Value", "Please enter valid numbers for the balances, interest and bank fees.");
+                return false;
+            }
             // Posting interest or fees needs a customer and supplier set on the account, so a
             // non-zero amount cannot be saved without both.
             if (Convert.ToDecimal(Interest) != 0.0m ||
@@ -364,6 +369,12 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
                 return false;
             }
             return true;
+        }
+
+        private static bool IsDecimal(string value)
+        {
+            decimal parsed;
+            return value == null || decimal.TryParse(value, out parsed);
         }
 
         protected override void OnDataSaved()
