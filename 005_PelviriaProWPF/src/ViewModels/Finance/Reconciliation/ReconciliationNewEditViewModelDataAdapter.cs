@@ -107,6 +107,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
             // The id returned is written back so that saving the same window again updates this
             // record instead of adding a second one.
             viewModel.ReconciliationId = _reconciliationModel.AddOrUpdate(reconciliation);
+            viewModel.InterestPaymentId = reconciliation.InterestPaymentId;
+            viewModel.BankFeesPaymentId = reconciliation.BankFeesPaymentId;
 
             // Clears the flags so a second save does not post the same payment update again.
             ResetViewmodelChangeFlags(viewModel);
