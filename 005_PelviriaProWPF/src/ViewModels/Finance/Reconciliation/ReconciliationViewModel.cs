@@ -281,9 +281,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
 
         private void PaymentsIncomingViewModelOnCollectionChanged(object sender, NotifyCollectionChangedEventArgs e)
         {
-            // NewItems is null for Reset and Remove notifications, so this loop only runs safely
-            // when items are added.
-            foreach (var oo in e.NewItems)
+            // NewItems is null for Reset and Remove notifications, so an empty list is used then
+            // and only the totals are recalculated.
+            foreach (var oo in e.NewItems ?? new List<object>())
             {
                 if (oo is PaymentViewModel paymentViewModel)
                 {
@@ -321,7 +321,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
 
         private void PaymentsOutgoingViewModelOnCollectionChanged(object sender, NotifyCollectionChangedEventArgs e)
         {
-            foreach (var oo in e.NewItems)
+            foreach (var oo in e.NewItems ?? new List<object>())
             {
                 if (oo is PaymentViewModel paymentViewModel)
                 {
@@ -360,12 +360,17 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
 
             // The save runs on a worker thread so the wait cursor can be shown. The adapter
             // therefore reads this view model's properties off the UI thread.
-            await Task.Run(() =>
+            try
             {
-                _viewModelDataAdapter.SaveDataToModel(this);
-            });
-
-            UseWaitCursor = false;
+                await Task.Run(() =>
+                {
+                    _viewModelDataAdapter.SaveDataToModel(this);
+                });
+            }
+            finally
+            {
+                UseWaitCursor = false;
+            }
         }
 
 
@@ -652,7 +657,14 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
 
             if (result)
             {
-                await SaveDataToModelAsync();
+                try
+                {
+                    await SaveDataToModelAsync();
+                }
+                catch (Exception)
+                {
+                    UserNotification.PresentErrorMessageToUser("Save Changes", "The changes to this reconciliation could not be saved.");
+                }
             }
         }
 
@@ -721,7 +733,16 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.Reconciliation
             Completed = true;
 
 
-            await SaveDataToModelAsync();
+            try
+            {
+                await SaveDataToModelAsync();
+            }
+            catch (Exception)
+            {
+                Completed = false;
+                UserNotification.PresentErrorMessageToUser("Complete Reconciliation", "This reconciliation could not be saved.");
+                return;
+            }
 
             // Posted only after the save has finished, so listeners that reload will see the
             // completed state.
