@@ -648,17 +648,28 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.VatReturns
         private async void GenerateVatReturn()
         { 
             UseWaitCursor = true;
-            // Generation works on the stored record by id, and the results are read back through
-            // LoadDataFromModel. Any box values in this view model are replaced by what the model
-            // now holds.
-            await Task.Run(() =>
+            try
             {
-                _taxModel.GenerateVatReturn(VatReturnId);
-            });
-            // Reloading sets the bound properties again. Fields with change-tracking setters can
-            // set HasChanges this way.
-            LoadDataFromModel();
-            UseWaitCursor = false;
+                // Generation works on the stored record by id, and the results are read back through
+                // LoadDataFromModel. Any box values in this view model are replaced by what the model
+                // now holds.
+                await Task.Run(() =>
+                {
+                    _taxModel.GenerateVatReturn(VatReturnId);
+                });
+                // Reloading sets the bound properties again. Fields with change-tracking setters can
+                // set HasChanges this way.
+                LoadDataFromModel();
+            }
+            catch (Exception e)
+            {
+                Trace.TraceError("VatReturnNewEditViewModel.GenerateVatReturn - Exception: " + Exceptions.ToString(e));
+                UserNotification.PresentErrorMessageToUser("Could Not Generate VAT Return", "Could not generate VAT Return." + System.Environment.NewLine + System.Environment.NewLine + "EXCEPTION: " + Exceptions.ToString(e));
+            }
+            finally
+            {
+                UseWaitCursor = false;
+            }
         }
                 
         public ICommand SaveVatReturnCommand
@@ -827,15 +838,26 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.VatReturns
                 if (view.ShowDialog() == true) // ... Show Confirmation View.
                 {
                     UseWaitCursor = true;
-
+                    try
+                    {
                         // The manual path stores the return data and closes the return, but does
                         // not call SaveDataToModelAsync. This path posts the edited notification
                         // itself.
                         await _viewModelDataAdapter.SaveVatReturnData(this);
                         await _viewModelDataAdapter.CloseVatReturn(this);
                         _messageBus.PostNotification(nameof(Messages.VatReturnEditedMessage), VatReturnId.ToString());
-                 
-                    UseWaitCursor = false;
+                    }
+                    catch (System.Exception e)
+                    {
+                        UseWaitCursor = false;
+                        Trace.TraceError("VatReturnNewEditViewModel.SubmitVatReturn - Exception: " + Exceptions.ToString(e));
+                        UserNotification.PresentErrorMessageToUser("Could Not Complete VAT Return", "Could not complete VAT Return." + System.Environment.NewLine + System.Environment.NewLine + "EXCEPTION: " + Exceptions.ToString(e));
+                        return;
+                    }
+                    finally
+                    {
+                        UseWaitCursor = false;
+                    }
 
                     UserNotification.PresentInformationMessageToUser("VAT Return Completed", "VAT Return Completed OK.");
                 }
