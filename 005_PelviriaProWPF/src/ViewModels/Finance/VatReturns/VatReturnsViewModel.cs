@@ -170,7 +170,16 @@ namespace Pelviria.Pro.WPF.ViewModels.Finance.VatReturns
             }
 
             UseWaitCursor = true;
-            await Task.Run(() => { _viewModelDataAdapter.DeleteVatReturn(vatReturnId); });
+            try
+            {
+                await Task.Run(() => { _viewModelDataAdapter.DeleteVatReturn(vatReturnId); });
+            }
+            catch (System.Exception ex)
+            {
+                UseWaitCursor = false;
+                UserNotification.PresentErrorMessageToUser("Delete Selected VAT Return", "The selected VAT Return could not be deleted.\r\n\r\n" + ex.Message);
+                return;
+            }
 
             // Only the local row is removed, with no reload; other views learn of the deletion
             // through the notification posted afterwards.
