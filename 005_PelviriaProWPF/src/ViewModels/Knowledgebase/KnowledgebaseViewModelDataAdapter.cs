@@ -136,9 +136,14 @@ namespace Pelviria.Pro.WPF.ViewModels.Knowledgebase
         public void AddArticle(int articleId, KnowledgebaseViewModel viewModel)
         {
             var article = _knowledgebaseDynamic.Article(articleId);
-            // Assumes the article's category is in the tree; under a filter that hides it,
-            // category is null and this throws.
+            // Under a filter that hides the article's category, category is null and the tree is
+            // left as it is.
             var category = viewModel.CategoryNodes.FirstOrDefault(x => x.Id == article.CategoryId);
+            if (category == null)
+            {
+                return;
+            }
+
             if (category.ArticleNodes == null)
             {
                 category.ArticleNodes = new ObservableCollection<KnowledgebaseViewModel.ArticleNode>();
