@@ -104,9 +104,19 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.LineStatus.Guards
         protected bool IsQuote() => _order.StatusContext.IsQuote();
 
         /// <summary>
-        /// Convert.ToInt32 returns 0 for a null Allocated and throws when the text is not a number.
+        /// Convert.ToInt32 returns 0 for a null Allocated; text that is not a number counts as not allocated.
         /// </summary>
-        protected bool HasTotalQtyBeenAllocated() => _orderDetail.Qty == System.Convert.ToInt32(_orderDetail.Allocated);
+        protected bool HasTotalQtyBeenAllocated()
+        {
+            try
+            {
+                return _orderDetail.Qty == System.Convert.ToInt32(_orderDetail.Allocated);
+            }
+            catch (System.FormatException)
+            {
+                return false;
+            }
+        }
 
 
     }
