@@ -367,6 +367,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails
 
                 _selectedVatRate = value;
                 UpdateIncTaxPriceEach();
+                UpdateLineTotal();
                 OnPropertyChanged(true, nameof(SelectedVatRate));
                 OnLineItemPriceChanged?.Invoke(this, null);
             }
