@@ -230,12 +230,13 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State
             // full delivered quantity.
             var from = StatusContext.GetStatusById((int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered);
             var to = StatusContext.GetStatusById((int)Pelviria.Shared.Orders.OrderDetailStatus.Returned);
-            var result = from.TransitionTo(to, QtyDelivered.Qty);
+            var qty = QtyDelivered.Qty;
+            var result = from.TransitionTo(to, qty);
             // Getting the source status back means no transition happened, and then no event is
             // raised.
             if (result == from) return;
 
-            OnStateQtyTransitionCommand?.Invoke(DeliveredToReturnedCommand, new StateQtyTransitionCommandArgs(DeliveredToReturnedCommand, backwards, 999));
+            OnStateQtyTransitionCommand?.Invoke(DeliveredToReturnedCommand, new StateQtyTransitionCommandArgs(DeliveredToReturnedCommand, backwards, qty));
         }
         public ICommand DeliveredToReturnedCommand =>
             _deliveredToReturnedCommand ??
