@@ -45,7 +45,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StatusStateMachine
         public void SetSelectedStatusBypassLogic(IStatus status)
         {
             _selectedStatus = status;
-            OnPropertyChanged(nameof(SetSelectedStatusBypassLogic));
+            OnPropertyChanged(nameof(SelectedStatus));
         }
 
         public IStatus GetStatusById(int id)
