@@ -43,8 +43,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
             }
 
             var children = _observableCollectionHierarchy.GetFirstLevelChildren(orderDetail, orderDetails);
-            // With no children count stays int.MaxValue and that becomes the assembling qty.
-            var count = int.MaxValue;
+            // With no children the assembling qty is zero.
+            var count = children.Any() ? int.MaxValue : 0;
             foreach (var child in children)
             {
                 // Integer division drops part sets. Example: kitted 7 with base qty 3 makes 2
