@@ -43,7 +43,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
                 {
                     Tracer.Log("Not enough purchasing to reduce, reducing picking qty.");
                     NewPickingQty = (orderDetail.StateQtyCollection.QtyPicking?.Qty ?? 0) - delta;
-                    IXTETOR.Helpers.ClampAtZero(NewPickingQty);
+                    NewPickingQty = IXTETOR.Helpers.ClampAtZero(NewPickingQty);
                     DescriptionOfChange = "Picking";
                     Severity = StockControlSeverity.Info;
                     HasChanges = true;
