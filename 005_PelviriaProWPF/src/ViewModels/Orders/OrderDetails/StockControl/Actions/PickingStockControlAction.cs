@@ -53,9 +53,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
             }
 
             DescriptionOfChange = "Product can be picked";
-            DescriptionOfAction = $"Increase picking from {TestOrderDetail.StateQtyCollection.QtyPicking.Qty} to {NewPickingQty}";
-            // Always proposes a change, even when picking already equals the new qty.
-            HasChanges = true;
+            DescriptionOfAction = $"Change picking from {TestOrderDetail.StateQtyCollection.QtyPicking.Qty} to {NewPickingQty}";
+            // Only proposes a change when picking differs from the new qty.
+            HasChanges = NewPickingQty != TestOrderDetail.StateQtyCollection.QtyPicking.Qty;
         }
 
         public override void ApplyChange()
