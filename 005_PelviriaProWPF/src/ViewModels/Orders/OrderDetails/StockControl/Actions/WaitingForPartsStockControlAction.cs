@@ -62,9 +62,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
                                         childStateQtyCollection.QtyPicking.Qty;
                 }
 
-                // Converted to assembly units by base qty; whole units only. Example: 5 left with
-                // base qty 2 counts as 2.
-                childQtyToProceed = childQtyToProceed / child.BaseQty;
+                // Converted to assembly units by base qty, rounded up to whole units. Example: 5 left with
+                // base qty 2 counts as 3.
+                childQtyToProceed = (childQtyToProceed + child.BaseQty - 1) / child.BaseQty;
                 // The slowest child sets the figure; with no children it is zero.
                 maxStepsToGo = Math.Max(childQtyToProceed, maxStepsToGo);
             }
