@@ -100,7 +100,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl
                 if (!detail.IsRootItem) 
                     continue;
                 // Lines holding any returned quantity are left untouched.
-                if (detail.StateQtyCollection.QtyReturned.Qty != 0) 
+                if ((detail.StateQtyCollection.QtyReturned?.Qty ?? 0) != 0) 
                     continue;
                 // Lines without a delivered state are skipped, since there is no state to add the
                 // quantity to.
@@ -130,7 +130,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl
             {
                 if (!detail.IsRootItem) 
                     continue;
-                if (detail.StateQtyCollection.QtyReturned.Qty != 0) 
+                if ((detail.StateQtyCollection.QtyReturned?.Qty ?? 0) != 0) 
                     continue;
                 if (!IsOrderDetailDeliverableOrReturned(detail))
                     continue;
