@@ -111,9 +111,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl
                     action.ApplyChange();
                 }
 
-                // This recomputes the status of the line the walk started from, not the visited
-                // node.
-                SetStatus(orderDetail);
+                // This recomputes the status of the visited node.
+                SetStatus(o);
             };
         }
         
@@ -368,6 +367,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl
                     child.StateQtyCollection.QtyFulfilled.Qty -= eventArgs.Qty * child.BaseQty;
                 }
             }
+            
+            var rootParent = _observableCollectionHierarchy.GetRootParent(orderDetail, orderDetails);
+            DoStockControl(rootParent, orderDetails);
         }
 
         private void SetInitialQuantity(IOrderDetail orderDetail, ObservableCollection<IOrderDetail> orderDetails)
