@@ -25,8 +25,11 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.Validation
 
         public bool AllConditionsMet(ConstantTotalEditorViewModel viewModel)
         {
-            // AllConditionsMet checks only that the source and target states differ.
+            // AllConditionsMet checks that the source and target states differ, then runs the
+            // subtracting and adding checks.
             if (TryingToMoveQtyToSameState(viewModel)) return false;
+            if (!AllConditionsMetForSubtractingQty(viewModel)) return false;
+            if (!AllConditionsMetForAddingQty(viewModel)) return false;
 
             return true;
         }
