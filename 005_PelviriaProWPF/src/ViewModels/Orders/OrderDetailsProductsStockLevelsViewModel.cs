@@ -112,7 +112,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
         /// </summary>
         private DataGridViewRow GetDataGridViewRowByDataTableRow(DataRow dataTableRow)
         {
-            var productDetailIndex = ProductsDataTable.Rows.IndexOf(dataTableRow);
+            var productDetailIndex = ProductsDataTable.Rows.Cast<DataRow>()
+                .TakeWhile(r => r != dataTableRow)
+                .Count(r => r.RowState != DataRowState.Deleted);
             return ProductsDataGridView.Rows[productDetailIndex];
         }
 
@@ -274,7 +276,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
             
             // Set the colour of the quantity value based on the allocated value
             Row.Cells["Quantity"].Style.ForeColor =
-                Convert.ToInt32(Row.Cells["Allocated"].Value) < Convert.ToInt32(Row.Cells["Quantity"].Value) ? Color.Red : Color.Green;
+                (Convert.ToString(Row.Cells["Allocated"].Value) == "N/A" ? 0 : Convert.ToInt32(Row.Cells["Allocated"].Value))
+                    < Convert.ToInt32(Row.Cells["Quantity"].Value) ? Color.Red : Color.Green;
 
             // Check if delivered - if so apply strikethrough and gray it out...
             if (IsElementsStatusDelivered(Row))
