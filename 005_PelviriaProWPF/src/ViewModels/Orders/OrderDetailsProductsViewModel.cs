@@ -80,7 +80,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
             // Set the product status to Delivered:
             foreach(DataRow ProductRow in ProductsDataTable.Rows)
             {
-                if (ProductRow.RowState != DataRowState.Deleted)
+                if (ProductRow.RowState != DataRowState.Deleted && (int)ProductRow["StatusId"] != 5 && (int)ProductRow["StatusId"] != 7)
                 {
                     ProductRow["StatusId"] = 5; // Delivered
 
@@ -100,6 +100,15 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
         /// <returns>System.Windows.Forms.DataGridViewRow</returns>
         private DataGridViewRow GetDataGridViewRowByDataTableRow(DataRow dataTableRow)
         {
+            foreach (DataGridViewRow gridRow in ProductsDataGridView.Rows)
+            {
+                DataRowView rowView = gridRow.DataBoundItem as DataRowView;
+                if (rowView != null && rowView.Row == dataTableRow)
+                {
+                    return gridRow;
+                }
+            }
+
             int index = ProductsDataTable.Rows.IndexOf(dataTableRow);
             return ProductsDataGridView.Rows[index];
         }
@@ -241,7 +250,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
                         
             Row.Cells["Free"].Value = (freeStock - AmountOfStockAllocatedToThisOrderBySku((int)Row.Cells["StockCode"].Value)) + "/" + stockLevel;
 
-            if (System.Convert.ToInt32(Row.Cells["Allocated"].Value) < System.Convert.ToInt32(Row.Cells["Quantity"].Value))
+            if ((Row.Cells["Allocated"].Value?.ToString() == "N/A" ? 0 : System.Convert.ToInt32(Row.Cells["Allocated"].Value)) < System.Convert.ToInt32(Row.Cells["Quantity"].Value))
             {
                 Row.Cells["Quantity"].Style.ForeColor = System.Drawing.Color.Red;
             }
