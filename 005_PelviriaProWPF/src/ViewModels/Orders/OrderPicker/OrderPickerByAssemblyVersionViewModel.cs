@@ -84,7 +84,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderPicker
 
         private void OpenSelectedOrder()
         {
-            // Throws if no order is selected, since SelectedOrder is read without a check.
+            // Does nothing if no order is selected.
+            if (SelectedOrder == null)
+                return;
             _messageBus.PostNotification("ViewLaunchOrderDetailsMessage", SelectedOrder.OrderNo);
         }
 
