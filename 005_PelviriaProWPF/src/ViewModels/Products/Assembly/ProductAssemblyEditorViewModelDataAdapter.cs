@@ -310,11 +310,12 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
         private void RemoveChildAssemblyItems(int parentId, ProductAssemblyEditorViewModel viewModel)
 		{
 			// The Ids are copied into a list first, because removing items while enumerating the
-			// live collection would throw. Only direct children are removed here.
+			// live collection would throw. Each child's own children are removed first.
 			var children = viewModel.SharedPricingViewModel.SelectedAssemblyVersion.AssemblyItems.Where(x => x.ParentId == parentId).Select(child => new { childId = child.Id }).ToList();
 
 			foreach (var child in children)
 			{
+				RemoveChildAssemblyItems(child.childId, viewModel);
 				var childToRemove = viewModel.SharedPricingViewModel.SelectedAssemblyVersion.AssemblyItems.FirstOrDefault(x => x.Id == child.childId);
 				viewModel.SharedPricingViewModel.SelectedAssemblyVersion.AssemblyItems.Remove(childToRemove);
 			}
@@ -574,7 +575,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Assembly
 	        // itself was deleted, this becomes null.
 	        if (viewModel.SharedPricingViewModel.AssemblyVersions.Count > 1)
 	        {
-		        var defaultVersion = viewModel.SharedPricingViewModel.AssemblyVersions.FirstOrDefault(x => x.IsDefault);
+		        var defaultVersion = viewModel.SharedPricingViewModel.AssemblyVersions.FirstOrDefault(x => x.IsDefault && x != selectedAssembly);
 		        viewModel.SharedPricingViewModel.SelectedAssemblyVersion = defaultVersion;
 	        }
 	        else
