@@ -218,8 +218,14 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info.Editor.Images
                 OnImageDeleting?.Invoke(this, null);
 
                 ProductImages.Remove(productImage);
-                // IsFirstImage and IsLastImage are not recalculated here, so deleting the first or
-                // last image leaves no flagged end.
+                // IsFirstImage and IsLastImage are recalculated here, and the collection is rebuilt
+                // so the view picks up the new ends.
+                if (ProductImages.Count > 0)
+                {
+                    ProductImages.First().IsFirstImage = true;
+                    ProductImages.Last().IsLastImage = true;
+                }
+                ProductImages = new ObservableCollection<ProductImage>(ProductImages);
                 SelectedImage = null;
                 HasChanges = true;
             }
