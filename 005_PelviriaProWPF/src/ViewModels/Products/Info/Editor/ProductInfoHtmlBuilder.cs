@@ -23,9 +23,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info.Editor
 
         public string StripStyle(string html)
         {
-            const string styleTagPattern = "(<style\\s).*(<\\/style>)";
-            // Line breaks are removed first because "." does not match a newline; the greedy match
-            // then removes everything from the first style tag to the last closing one.
+            const string styleTagPattern = "(<style(\\s[^>]*)?>).*?(<\\/style>)";
+            // Line breaks are removed first because "." does not match a newline; the lazy match
+            // then removes each style block up to its own closing tag.
             var output = Regex.Replace(html.Replace("\n", ""), styleTagPattern, string.Empty);
 
             // Removes a style attribute up to the end of its double-quoted value; single-quoted or
@@ -36,7 +36,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info.Editor
 
         public string StripClassTags(string html)
         {
-            const string pattern = "(\\sclass)[^\"]*\"[^\"]*\"";
+            const string pattern = "(\\sclass\\s*=\\s*)\"[^\"]*\"";
             return Regex.Replace(html, pattern, string.Empty);
         }
         public string StripSpanTags(string html)
@@ -51,10 +51,10 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Info.Editor
 
         public string StripAlignStyles(string html)
         {
-            const string alignPattern = "(\\salign)[^\"]*\"[^\"]*\"";
+            const string alignPattern = "(\\salign\\s*=\\s*)\"[^\"]*\"";
             var output = Regex.Replace(html, alignPattern, string.Empty);
 
-            const string vAlignPattern = "(\\svalign)[^\"]*\"[^\"]*\"";
+            const string vAlignPattern = "(\\svalign\\s*=\\s*)\"[^\"]*\"";
             return Regex.Replace(output, vAlignPattern, string.Empty);
         }
 
