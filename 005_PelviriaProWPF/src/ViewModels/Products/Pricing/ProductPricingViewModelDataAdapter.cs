@@ -51,7 +51,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Pricing
             GetAssemblyData(viewModel);
 
             // If the product's TaxId is not in the list, no VAT rate is selected, and
-            // SaveDataToModel will then fail when it reads the selected rate.
+            // SaveDataToModel then keeps the product's existing TaxId.
             viewModel.SharedViewModel.SelectedVatRate = viewModel.VatRates.FirstOrDefault(x => x.TaxId == viewModel.Product.TaxId);
             viewModel.SharedViewModel.TradeMargin = viewModel.Product.TradeMargin.ToString();
             viewModel.SharedViewModel.RetailMargin = viewModel.Product.RetailMargin.ToString();
@@ -145,8 +145,8 @@ namespace Pelviria.Pro.WPF.ViewModels.Products.Pricing
             viewModel.Product.TradeMargin = viewModel.SharedViewModel.TradeMargin.ToDoubleSafe();
             viewModel.Product.RetailMargin = viewModel.SharedViewModel.RetailMargin.ToDoubleSafe();
 
-            // Throws if no VAT rate is selected.
-            viewModel.Product.TaxId = viewModel.SharedViewModel.SelectedVatRate.TaxId;
+            // Keeps the existing TaxId if no VAT rate is selected.
+            viewModel.Product.TaxId = viewModel.SharedViewModel.SelectedVatRate?.TaxId ?? viewModel.Product.TaxId;
 
             viewModel.Product.PriceChangeDate = viewModel.PriceCheckDate;
             viewModel.Product.LoyaltyPoints = viewModel.LoyaltyPoints.ToInteger();
