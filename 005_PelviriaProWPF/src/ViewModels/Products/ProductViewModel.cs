@@ -169,7 +169,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Products
             catch (System.Exception e)
             {
                 // A concurrency conflict shows a message and stops before change notifications are
-                // posted; any other exception is swallowed and the method carries on to the
+                // posted; any other exception is reported to the user and also stops before the
                 // notifications.
                 if (Exceptions.IsIXTETORException(e) &&
                     Exceptions.ExceptionType(e) == typeof(Exceptions.IXTETOROptimisticConcurrencyViolationException))
@@ -178,6 +178,10 @@ namespace Pelviria.Pro.WPF.ViewModels.Products
                         "The product has been modified by someone else since you started editing it.\r\n\r\nCould not save changes to product.");
                     return;
                 }
+
+                UserNotification.PresentErrorMessageToUser("Save Failed",
+                    "Could not save changes to product.\r\n\r\n" + e.Message);
+                return;
             }
 
             // ProductStockLevelsViewModel must have been registered by now or this dereference
