@@ -44,6 +44,8 @@ public class ProductEditorPricingLogic : IProductEditorPricingLogic
 
         UpdatesSuspended = true;
 
+        try
+        {
         switch (source)
         {
             case PriceChangeSource.CostPrice:
@@ -86,9 +88,12 @@ public class ProductEditorPricingLogic : IProductEditorPricingLogic
                 VatRateChanged();
                 break;
         }
-
+        }
+        finally
+        {
         // Cleared before the final gross profit pass so the next user edit is handled.
         UpdatesSuspended = false;
+        }
 
         RecalculateGrossProfits();
     }
