@@ -48,6 +48,7 @@ public class ProductEditorPricingMaths : IProductEditorPricingMaths
         {
             // The VAT is removed first, then the margin is worked out, e.g. inc-VAT 15 at 20% is
             // 12.50 ex-VAT; against cost 10 that gives 20.
+            if (incVatPrice.ToDoubleSafe() == 0) return "0";
             return
                 (100.0 -
                 (costPrice.ToDoubleSafe() /
