@@ -36,15 +36,15 @@ namespace Pelviria.Pro.WPF.ViewModels.Purchases.PurchaseDetails.Receiver
                     // already full.
                     if (detail.QtyReceived - detail.QtyRequired == 0) continue;
 
-                    if (remainngOutstanding < detail.QtyRequired)
+                    if (remainngOutstanding < detail.QtyRequired - detail.QtyReceived)
                     {
                         detail.QtyReceived += remainngOutstanding;
                         remainngOutstanding = 0;
                         continue;
                     }
 
-                    detail.QtyReceived += detail.QtyRequired;
-                    remainngOutstanding -= detail.QtyRequired;
+                    remainngOutstanding -= detail.QtyRequired - detail.QtyReceived;
+                    detail.QtyReceived = detail.QtyRequired;
                 }
             }
 
