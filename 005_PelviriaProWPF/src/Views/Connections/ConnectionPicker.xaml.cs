@@ -198,8 +198,8 @@ namespace Pelviria.Pro.WPF.Views.Connections
             if (e.Key == Key.Up)
             {
                 // Stops at the top instead of wrapping; with nothing selected, SelectedIndex is -1
-                // and Up moves to -2.
-                if (lbCompanies.SelectedIndex == 0) return;
+                // and Up does nothing.
+                if (lbCompanies.SelectedIndex <= 0) return;
                 lbCompanies.SelectedIndex = lbCompanies.SelectedIndex - 1;
                 lbCompanies.ScrollIntoView(lbCompanies.SelectedItem);
                 e.Handled = true;
