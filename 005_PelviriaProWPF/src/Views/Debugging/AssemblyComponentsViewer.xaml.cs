@@ -30,6 +30,9 @@ namespace Pelviria.Pro.WPF.Views.Debugging
             var dynamicDataSource = IoC.Container.Resolve<IProductsDynamic>();
 
             AssemblyComponents = dynamicDataSource.GetAssembliesComponents();
+
+            DataContext = null;
+            DataContext = this;
         }
     }
 }
