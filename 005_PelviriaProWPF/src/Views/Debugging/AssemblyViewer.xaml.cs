@@ -27,9 +27,10 @@ namespace Pelviria.Pro.WPF.Views.Debugging
         {
             var dynamicDataSource = IoC.Container.Resolve<IProductsDynamic>();
 
-            // Each refresh replaces the property with a fresh collection instead of editing the
-            // existing one.
-            Assemblies = new ObservableCollection<Assembly>(dynamicDataSource.GetAssemblies());
+            // Each refresh edits the existing collection so the bound grid sees the changes.
+            Assemblies.Clear();
+            foreach (var assembly in dynamicDataSource.GetAssemblies())
+                Assemblies.Add(assembly);
         }
     }
 }
