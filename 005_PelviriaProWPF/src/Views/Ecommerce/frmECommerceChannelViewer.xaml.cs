@@ -44,6 +44,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             // One second by default, matching the text box's starting value of 1.
             AutoRefreshTimer.Interval = new TimeSpan(0, 0, 1);
             AutoRefreshTimer.Tick += AutoRefreshTimer_Tick;
+            Closed += (s, e) => AutoRefreshTimer.Stop();
 
             UpdateToolbarButtons();
         }
@@ -89,12 +90,20 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             {
                 if (!string.IsNullOrEmpty(e.Text))
                 {
-                    AutoRefreshTimer.Stop();
-                    // Whole seconds from that one digit, e.g. typing 5 gives a five-second
-                    // interval. Starting the timer here turns auto refresh on even when the
-                    // checkbox is unchecked.
-                    AutoRefreshTimer.Interval = new TimeSpan(0, 0, Convert.ToInt32(e.Text));
-                    AutoRefreshTimer.Start();
+                    TextBox box = (TextBox)sender;
+                    string text = box.Text.Remove(box.SelectionStart, box.SelectionLength).Insert(box.SelectionStart, e.Text);
+                    int seconds;
+                    // Whole seconds from the box's resulting content; a zero interval is ignored,
+                    // and the timer restarts only when auto refresh is checked.
+                    if (int.TryParse(text, out seconds) && seconds > 0)
+                    {
+                        AutoRefreshTimer.Stop();
+                        AutoRefreshTimer.Interval = new TimeSpan(0, 0, seconds);
+                        if (cbAutoRefresh.IsChecked.GetValueOrDefault())
+                        {
+                            AutoRefreshTimer.Start();
+                        }
+                    }
                 }
             }
             else
