@@ -35,6 +35,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             AutoRefreshTimer = new DispatcherTimer();
             AutoRefreshTimer.Interval = new TimeSpan(0, 0, 1);
             AutoRefreshTimer.Tick += AutoRefreshTimer_Tick;
+            Closed += (sender, args) => AutoRefreshTimer.Stop();
 
             // Order matters: selection rules run first, then DoPermissions. With nothing selected
             // at startup, the permission pass turns Resume, Pause and Purge on even though no
@@ -79,7 +80,14 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
         private void AutoRefreshTimer_Tick(object sender, EventArgs e)
         {
             AutoRefreshTimer.Stop();
-            Queues.Refresh();
+            try
+            {
+                Queues.Refresh();
+            }
+            catch (Exception ex)
+            {
+                Trace.TraceError("frmECommerceManager.AutoRefreshTimer_Tick: EXCEPTION: " + Exceptions.ToString(ex));
+            }
             AutoRefreshTimer.Start();
         }
 
@@ -176,7 +184,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             // timer, e.g. 9 gives nine seconds.
             if (regex.IsMatch(e.Text))
             {
-                if (!string.IsNullOrEmpty(e.Text))
+                if (!string.IsNullOrEmpty(e.Text) && Convert.ToInt32(e.Text) > 0)
                 {
                     AutoRefreshTimer.Stop();
                     AutoRefreshTimer.Interval = new TimeSpan(0, 0, Convert.ToInt32(e.Text));
