@@ -25,7 +25,11 @@ namespace Pelviria.Pro.WPF.Views.Knowledgebase
         /// </summary>
         private void PrintButton_Click(object sender, RoutedEventArgs e)
         {
-            (this.WebBrowser.Document as IHTMLDocument2).execCommand("Print", false, null);
+            var document = this.WebBrowser.Document as IHTMLDocument2;
+            if (document != null)
+            {
+                document.execCommand("Print", false, null);
+            }
         }
     }
 }
