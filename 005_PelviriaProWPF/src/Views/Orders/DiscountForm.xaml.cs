@@ -94,6 +94,13 @@ namespace Pelviria.Pro.WPF.Views.Orders
                     LoyaltyDiscountTextBox.SelectAll();
                     return;
                 }
+                else if (ViewModel.LoyaltyPointsDiscountAmount < 0)
+                {
+                    MessageBox.Show("The loyalty points discount cannot be less than zero.", "Loyalty Points Error", MessageBoxButton.OK, MessageBoxImage.Warning);
+                    LoyaltyDiscountTextBox.Focus();
+                    LoyaltyDiscountTextBox.SelectAll();
+                    return;
+                }
             }
 
             if (!decimal.TryParse(FixedDiscountTextBox.Text, out number))
