@@ -6,6 +6,7 @@ using System.Windows.Controls;
 using System.Windows.Data;
 using System.Windows.Media;
 using System.Windows.Input;
+using System.Windows.Interop;
 using Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails;
 using Pelviria.Pro.WPF.Views.Orders.OrderEditor.Templates;
 using Pelviria.Pro.WPF.Views.TelerikCustom;
@@ -38,6 +39,7 @@ namespace Pelviria.Pro.WPF.Views.Orders.OrderEditor
             // Lets the view model ask the grid to commit a cell still in edit mode before focus
             // leaves the editor.
             viewModel.OnLostFocus += ViewModelOnOnLostFocus;
+            Loaded += OrderDetailsProductsView_OnLoaded;
 
             GenericRowReorderBehavior.SetIsEnabled(this.RadGridView, true);
             // AfterRowMoved is subscribed as a static event, so it must be removed on Unload or
@@ -60,6 +62,36 @@ namespace Pelviria.Pro.WPF.Views.Orders.OrderEditor
 
 
         public event EventHandler<KeyEventArgs> KeyReleased;
+
+        private bool handlersDetached;
+
+        // The host's window source: the WinForms ElementHost's, or a WPF window's. It is disposed
+        // when the host form or window closes.
+        private HwndSource hostSource;
+
+        private void OrderDetailsProductsView_OnLoaded(object sender, RoutedEventArgs e)
+        {
+            if (hostSource == null)
+            {
+                hostSource = PresentationSource.FromVisual(this) as HwndSource;
+                if (hostSource != null)
+                {
+                    hostSource.Disposed += HostSourceOnDisposed;
+                }
+            }
+
+            if (!handlersDetached) return;
+            handlersDetached = false;
+            GenericRowReorderBehavior.AfterRowMoved += RowReorderBehaviorOnAfterRowMoved;
+            DragDropManager.AddDropHandler(this.RadGridView, OnDrop);
+            DragDropManager.AddDragOverHandler(this.RadGridView, OnDragOver);
+        }
+
+        private void HostSourceOnDisposed(object sender, EventArgs e)
+        {
+            hostSource.Disposed -= HostSourceOnDisposed;
+            ViewModel.Dispose();
+        }
 
         private void ViewModelOnOnLostFocus(object sender, EventArgs e)
         {
@@ -398,9 +430,9 @@ namespace Pelviria.Pro.WPF.Views.Orders.OrderEditor
             GenericRowReorderBehavior.AfterRowMoved -= RowReorderBehaviorOnAfterRowMoved;
             DragDropManager.RemoveDropHandler(this.RadGridView, OnDrop);
             DragDropManager.RemoveDragOverHandler(this.RadGridView, OnDragOver);
-            // Unload can fire again if the control is re-added to the tree, after which the view
-            // model has already been disposed.
-            ViewModel.Dispose();
+            // Unload can fire again if the control is re-added to the tree; the handlers are
+            // attached again on Load and the view model is disposed when the host form or window closes.
+            handlersDetached = true;
         }
 
         private void OrderDetailsProductsView_OnLostFocus(object sender, RoutedEventArgs e)
