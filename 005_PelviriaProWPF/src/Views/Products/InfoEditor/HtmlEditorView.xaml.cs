@@ -106,7 +106,7 @@ public partial class HtmlEditorView
                     if (child is Paragraph)
                     {
                         var inlines = child as Paragraph;
-                        foreach (var child2 in inlines.Inlines)
+                        foreach (var child2 in inlines.Inlines.ToList())
                         {
                             if (child2 is ImageInline || child2 is FloatingImageBlock)
                             {
