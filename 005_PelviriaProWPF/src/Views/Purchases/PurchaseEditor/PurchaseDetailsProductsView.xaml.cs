@@ -384,6 +384,8 @@ namespace Pelviria.Pro.WPF.Views.Purchases.PurchaseEditor
         {
             // Double-clicking the QtyReceived cell edits the received quantity. Double-clicking
             // any other cell in the nested grid opens the order.
+            e.Cell.RemoveHandler(PreviewMouseDoubleClickEvent, new MouseButtonEventHandler(QtyReceivedCellDoubleClick));
+            e.Cell.RemoveHandler(PreviewMouseDoubleClickEvent, new MouseButtonEventHandler(OrderNoCellDoubleClick));
             if (e.Cell is GridViewCell && e.Cell.Column.UniqueName == "QtyReceived")
             {
                 e.Cell.AddHandler(PreviewMouseDoubleClickEvent, new MouseButtonEventHandler(QtyReceivedCellDoubleClick));
