@@ -55,7 +55,7 @@ namespace Pelviria.Pro.WPF.Views.Purchases.Receiver
 
         /// <summary>
         /// Acts as a keyboard-wedge barcode reader: every key press in the window is appended to
-        /// KeyBuffer until Return submits it. Keys that map to no character add '\0' to the buffer.
+        /// KeyBuffer until Return submits it. Keys that map to no character are not added to the buffer.
         /// </summary>
         private void Window_PreviewKeyDown(object sender, KeyEventArgs e)
         {
@@ -85,7 +85,11 @@ namespace Pelviria.Pro.WPF.Views.Purchases.Receiver
                     return;
             }
 
-            KeyBuffer += KeyToChar(e.Key);
+            var keyChar = KeyToChar(e.Key);
+            if (keyChar != '\0')
+            {
+                KeyBuffer += keyChar;
+            }
         }
 
         /// <summary>
