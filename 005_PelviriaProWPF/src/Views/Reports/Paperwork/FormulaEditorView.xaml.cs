@@ -55,6 +55,8 @@ namespace Pelviria.Pro.WPF.Views.Reports.Paperwork
 		{
 			// Handlers go on EditorPresenter, which is only ready once the editor has loaded.
 			this.SyntaxEditor.EditorPresenter.AllowDrop = true;
+			DragDropManager.RemoveDragOverHandler(this.SyntaxEditor.EditorPresenter, OnDragOver);
+			DragDropManager.RemoveDropHandler(this.SyntaxEditor.EditorPresenter, OnDrop);
 			DragDropManager.AddDragOverHandler(this.SyntaxEditor.EditorPresenter, OnDragOver);
 			DragDropManager.AddDropHandler(this.SyntaxEditor.EditorPresenter, OnDrop);
 		}
