@@ -27,7 +27,7 @@ namespace BrisaTro.Classes
         {
             // Port appears twice in the format arguments, once in the rule name and once as
             // localport.
-            var arguments = string.Format("advfirewall firewall add rule name=\"Pelviria allow TCP Port {0} IN\" dir=in action=allow protocol=\"TCP\" localport = {1} enable=yes profile=any", port, port);
+            var arguments = string.Format("advfirewall firewall add rule name=\"Pelviria allow TCP Port {0} IN\" dir=in action=allow protocol=\"TCP\" localport={1} enable=yes profile=any", port, port);
             await Executor.Execute("netsh", arguments, false, null);
         }
     }
