@@ -303,12 +303,12 @@ namespace BrisaTro.Classes
         {
             try
             {
-                // Allow SQL Server write permissions to the temp folder.
+                // Allow SQL Server write permissions to the backup folder under the temp folder.
                 Log.WriteLine($"V3Upgrader.AllowSQLAccessTempFolder() - Attempting to set temp folder permissions.");
 
-                DirectoryInfo directoryInfo = new DirectoryInfo(Path.GetTempPath());
+                DirectoryInfo directoryInfo = Directory.CreateDirectory(GetV3DatabaseBackupDirectory(null));
                 DirectorySecurity directorySecurity = directoryInfo.GetAccessControl(AccessControlSections.Access);
-                // The rule is added to the whole temp folder and is inherited by its files and
+                // The rule is added to the backup folder only and is inherited by its files and
                 // subfolders. It is not removed afterwards.
                 directorySecurity.AddAccessRule(new FileSystemAccessRule(@"NT Service\MSSQL$PELVIRIA", FileSystemRights.Modify, InheritanceFlags.ObjectInherit | InheritanceFlags.ContainerInherit, PropagationFlags.None, AccessControlType.Allow));
                 directoryInfo.SetAccessControl(directorySecurity);
