@@ -145,8 +145,10 @@ namespace BrisaTro.ViewModels
             var registry = new InstallerRegistry();
 
             // Setting ServerRootInstallPath also rebuilds ServerInstallpath from the current name
-            // and description.
-            if (string.IsNullOrWhiteSpace(ServerInstallpath) || !string.IsNullOrEmpty(CompanyName))
+            // and description. The root is only defaulted while unset (a V3 upgrade sets the name
+            // first, which builds a path without a root) or while the path is empty, so a path the
+            // user edited survives leaving and re-entering the page.
+            if (string.IsNullOrWhiteSpace(ServerRootInstallPath) || string.IsNullOrWhiteSpace(ServerInstallpath))
             {
                 ServerRootInstallPath = registry.DefaultInstallationPath();
             }
