@@ -103,10 +103,14 @@ namespace Pelviria.Networking
                         {
                             // The request is expected to carry the client's reply port after the
                             // first '|', e.g. "PelviriaClientDiscoveryRequest|50000" gives 50000.
-                            // A request without a '|' throws here, which ends the listening loop.
-                            int clientPort = Convert.ToInt32(receivedData.Split('|')[1]);
-                            RenvaTra.Log.WriteLine(String.Format("Pelviria client discovery request received from {0}, sending response.", clientIPAddress.ToString()));
-                            SendDiscoveryResponseBroadcast(clientIPAddress, clientPort);
+                            // A request without a '|' or without a valid port is ignored.
+                            string[] requestParts = receivedData.Split('|');
+                            int clientPort;
+                            if (requestParts.Length > 1 && int.TryParse(requestParts[1], out clientPort))
+                            {
+                                RenvaTra.Log.WriteLine(String.Format("Pelviria client discovery request received from {0}, sending response.", clientIPAddress.ToString()));
+                                SendDiscoveryResponseBroadcast(clientIPAddress, clientPort);
+                            }
                         }
                     } // while
                 }
