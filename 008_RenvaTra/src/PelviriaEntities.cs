@@ -11,6 +11,9 @@ namespace RenvaTra
         /// <summary>List to hold the list of entities involved in the change - taken after saving, so the KeyValue of new entity is known.</summary>
         private List<QueueNotificationData> EntityChangeList;
 
+        /// <summary>Tracked entity objects, in the same order as EntityChangeList, so each entry can be matched to its entity after saving.</summary>
+        private List<object> EntityChangeObjects;
+
         /// <summary>
         /// Uses the named connection string, so the model comes from the EDMX mapping it points to
         /// rather than from Code First.
@@ -179,6 +182,7 @@ namespace RenvaTra
                 // A fresh list on every save, so entries from an earlier save on the same context
                 // are not sent again.
                 EntityChangeList = new List<QueueNotificationData>();
+                EntityChangeObjects = new List<object>();
 
                 if (ChangeTracker.Entries().Count() > 0)
                 {
@@ -193,6 +197,7 @@ namespace RenvaTra
                         {
                             //Note: Can't get the key value for an inserted entity until after the insert has happened
                             EntityChangeList.Add(new QueueNotificationData() { EntityName = GetEntityName(this, ent), KeyValue = GetEntityKey(this, ent), State = ent.State });
+                            EntityChangeObjects.Add(ent.Entity);
                         }
                     }
                 }
@@ -219,13 +224,14 @@ namespace RenvaTra
                         if ((ent.Entity is EcommerceQueue == false)
                         && (ent.Entity is EcommerceQueueItem == false))
                         {
-                            // The match is by entity set name, so the first captured entry for
-                            // that set is the one updated.
-                            QueueNotificationData QNLD = EntityChangeList.Find((ecl => ecl.EntityName == GetEntityName(this, ent)));
+                            // The match is by the entity object itself, so each captured entry is
+                            // updated from its own entity.
+                            int Idx = EntityChangeObjects.FindIndex(o => ReferenceEquals(o, ent.Entity));
+                            QueueNotificationData QNLD = Idx >= 0 ? EntityChangeList[Idx] : null;
 
                             // Only Added entries need a new key; modified and deleted ones already
                             // had their real key before the save.
-                            if (QNLD.State == EntityState.Added)
+                            if (QNLD != null && QNLD.State == EntityState.Added)
                             {
                                 QNLD.KeyValue = GetEntityKey(this, ent);
                             }
