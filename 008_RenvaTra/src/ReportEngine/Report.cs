@@ -240,7 +240,7 @@ namespace RenvaTra.ReportEngine
                                            IXTETOR.Maths.RoundedIncTaxPrice(pr, 0.00, q)
                                            :
                                            IXTETOR.Maths.RoundedIncTaxPrice(pr, vr, q))
-                                      .Sum() + (!tax.IsEmpty ? ((decimal?)tax ?? 0.0m) : 0.0m))
+                                      .Sum() + (tax != null && !tax.IsEmpty ? ((decimal?)tax ?? 0.0m) : 0.0m))
                                       .Sum() : 0.0m;
 
             }
@@ -257,7 +257,7 @@ namespace RenvaTra.ReportEngine
 
             if (!y.Any()) return 0.0m;
 
-            // Here any non-empty Tax element, even one holding 0, switches the lines to a 0 rate.
+            // Here any non-empty Tax element holding a non-zero value switches the lines to a 0 rate.
             // The Tax value then counts as the purchase's whole tax amount.
             return (from pu in y
                     let tax = pu.Element("Tax")
@@ -273,11 +273,11 @@ namespace RenvaTra.ReportEngine
                              pi.Element("Qty").Value) ?
                                  0 : (int?)pi.Element("Qty")
                          select
-                             !tax.IsEmpty ?
+                             tax != null && !tax.IsEmpty && (decimal?)tax != 0.0m ?
                              IXTETOR.Maths.RoundedTaxAmount(pr, 0.00, q)
                              :
                              IXTETOR.Maths.RoundedTaxAmount(pr, vr, q))
-                    .Sum() + (!tax.IsEmpty ? ((decimal?)tax ?? 0.0m) : 0.0m)
+                    .Sum() + (tax != null && !tax.IsEmpty ? ((decimal?)tax ?? 0.0m) : 0.0m)
                         ).Sum();
         }
 
