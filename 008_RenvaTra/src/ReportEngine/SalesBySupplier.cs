@@ -152,7 +152,7 @@ namespace RenvaTra.ReportEngine
                 // A row counts as trade only when UseTradeMargins is present, non-empty and true;
                 // an empty value is treated as retail rather than failing the bool cast, which
                 // would throw on an empty string.
-                return g.Select(r => new { r, use_trade = (!string.IsNullOrEmpty(r.Element(pn(() => Order.UseTradeMargins)).Value) && (bool)r.Element(pn(() => Order.UseTradeMargins))) })
+                return g.Select(r => new { r, use_trade = (!string.IsNullOrEmpty((string)r.Element(pn(() => Order.UseTradeMargins))) && (bool)r.Element(pn(() => Order.UseTradeMargins))) })
                         .Sum(a => !(trade ^ a.use_trade) ? (decimal)a.r.Element(s) : 0.0M);
             });
             // Sums the rounded ex-tax line price over a group, with the same null, false and true
@@ -166,7 +166,7 @@ namespace RenvaTra.ReportEngine
                                         (decimal)x.Element(pn(() => OrderDetail.UnitPrice)) , 
                                         (float)(int)x.Element(pn(() => OrderDetail.Qty)) ));
                 bool trade = is_trade ?? true;
-                return g.Select(r => new { r, use_trade = (!string.IsNullOrEmpty(r.Element(pn(() => Order.UseTradeMargins)).Value) && (bool)r.Element(pn(() => Order.UseTradeMargins))) })
+                return g.Select(r => new { r, use_trade = (!string.IsNullOrEmpty((string)r.Element(pn(() => Order.UseTradeMargins))) && (bool)r.Element(pn(() => Order.UseTradeMargins))) })
                         .Sum(a => !(trade ^ a.use_trade) ? Maths.RoundedExTaxPrice(
                                                             (decimal)a.r.Element(pn(() => OrderDetail.UnitPrice)), 
                                                             (float)(int)a.r.Element(pn(() => OrderDetail.Qty))) : 0.0M);
@@ -181,7 +181,7 @@ namespace RenvaTra.ReportEngine
                                         (decimal)x.Element(pn(() => OrderDetail.BuyPrice)) , 
                                         (float) (int)x.Element(pn(() => OrderDetail.Qty)) ));
                 bool trade = is_trade ?? true;
-                return g.Select(r => new { r, use_trade = (!string.IsNullOrEmpty(r.Element(pn(() => Order.UseTradeMargins)).Value) && (bool)r.Element(pn(() => Order.UseTradeMargins))) })
+                return g.Select(r => new { r, use_trade = (!string.IsNullOrEmpty((string)r.Element(pn(() => Order.UseTradeMargins))) && (bool)r.Element(pn(() => Order.UseTradeMargins))) })
                         .Sum(a => !(trade ^ a.use_trade) ? Maths.RoundedGrossProfit(
                                                             (decimal)a.r.Element(pn(() => OrderDetail.UnitPrice)), 
                                                             (decimal)a.r.Element(pn(() => OrderDetail.BuyPrice)), 
@@ -208,7 +208,7 @@ namespace RenvaTra.ReportEngine
                       let group_trade_gross_profit = sum_profit(supplier_group, true)
                       let group_average_margin = Maths.RoundedAverageMargin(group_gross_profit , group_ex_tax_price)
                       select new XElement(pn(() => Body.Group)
-                                , new XAttribute(pn(() => Body.Group.GroupName), supplier_group.Key)
+                                , new XAttribute(pn(() => Body.Group.GroupName), supplier_group.Key ?? string.Empty)
                                 , new XElement(pn(() => Body.Group.AverageMargin), group_average_margin)
                                 , new XElement(pn(() => Body.Group.Quantity), group_qty)
                                 , new XElement(pn(() => Body.Group.ExTaxPrice), group_ex_tax_price)
