@@ -110,7 +110,7 @@ namespace IXTETOR
 
         private static bool ValidateRemoteCertificate(object sender, System.Security.Cryptography.X509Certificates.X509Certificate cert, System.Security.Cryptography.X509Certificates.X509Chain chain, System.Net.Security.SslPolicyErrors error)
         {
-            // The server's certificate is self-issued (by Pelviria Ltd, for its listening address) and no machine trusts
+            // The server's certificate is self-issued (for its listening address) and no machine trusts
             // its issuer, so it is accepted as it is, as RenvaTraConnectorDynamic does.
             return true;
         }

@@ -47,7 +47,7 @@ namespace Netsh
                 }
                 catch (IOException)
                 {
-                    // the caller no longer reads the output (RenvaTra's BindToPort starts netsh and never reads it)
+                    // the caller no longer reads the output
                 }
                 return 1;
             }

@@ -64,14 +64,14 @@ namespace RenvaTra.Security.SSL
             gen.SetSerialNumber(serialNumber);
 
             gen.SetSubjectDN(name);         // Who is the cert issued to? (who I am giving this to)
-            gen.SetIssuerDN(new X509Name("CN=Pelviria Ltd"));        // Who issued this cert? (who made this)
+            gen.SetIssuerDN(name);        // Who issued this cert? (who made this)
 
             // Validity starts a week in the past so that clock differences between machines do not
             // make the certificate "not yet valid".
             gen.SetNotAfter(DateTime.Now.AddYears(100));
             gen.SetNotBefore(DateTime.Now.Subtract(new TimeSpan(7, 0, 0, 0)));
 
-            gen.SetSignatureAlgorithm("SHA1withRSA");
+            gen.SetSignatureAlgorithm("SHA256withRSA");
             gen.SetPublicKey(kp.Public);
 
             // The key identifier is built from the certificate's own public key, subject name and
@@ -149,6 +149,10 @@ namespace RenvaTra.Security.SSL
             process.StartInfo.RedirectStandardOutput = true;
             process.StartInfo.CreateNoWindow = false;
             process.Start();
+            string output = process.StandardOutput.ReadToEnd();
+            process.WaitForExit();
+            if (process.ExitCode != 0)
+                throw new InvalidOperationException(output);
         }
 
         public static bool Exists(IPAddress ipAddress, int port)
