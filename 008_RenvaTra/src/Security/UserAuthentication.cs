@@ -101,7 +101,7 @@ namespace RenvaTra.Security
 
             using (db.PelviriaEntities ctx = new db.PelviriaEntities()) {
                 if (ctx.Users.Where(u => u.PelviriaCloudEmailAddress == userName &&
-                                           (u.PelviriaCloudPassword == password || u.PelviriaCloudPassword == hashedPassword) && u.Active == true).Any())
+                                           u.PelviriaCloudPassword == hashedPassword && u.Active == true).Any())
                     return true;
                 else
                 {
