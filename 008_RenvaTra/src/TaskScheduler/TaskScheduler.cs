@@ -71,7 +71,9 @@ namespace RenvaTra.TaskScheduler
 
                     Log.WriteLine($"Task Scheduler - Processing {activeTasks.Count()} tasks...");
 
-                    GetActiveTasks().ForEach((t) => { t.Execute(); });
+                    activeTasks.ForEach((t) => { t.Execute(); });
+
+                    cancellationToken.WaitHandle.WaitOne(SCHEDULER_POLL_TIME_MS * Math.Max(1, IXTETOR.Config.SysSrvTaskSchedulerInterval));
                 }
                 while(!cancellationToken.IsCancellationRequested);
                
