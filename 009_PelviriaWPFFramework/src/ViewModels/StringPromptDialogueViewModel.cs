@@ -13,6 +13,7 @@ namespace Pelviria.WPF.Framework.ViewModels
         private readonly int _maxLength;
         private readonly IStringPromptDialogueValidator _stringPromptDialogueValidator;
         private string _value;
+        private bool _isLoaded;
 
         /// <summary>
         /// Both validators and the notifier are stored before Value is set, and Value is assigned
@@ -27,6 +28,7 @@ namespace Pelviria.WPF.Framework.ViewModels
             UserNotification = userNotification; 
                 
             Value = value;
+            _isLoaded = true;
             WindowTitle = title;
             Message = label;
         }
@@ -54,9 +56,9 @@ namespace Pelviria.WPF.Framework.ViewModels
                     return;
                 }
 
-                // The first assignment from null is treated as loading, not editing; only later
-                // edits set HasChanges.
-                if (_value != null)
+                // Until the constructor has loaded the initial value, the first assignment from null
+                // is treated as loading, not editing; only later edits set HasChanges.
+                if (_value != null || _isLoaded)
                 {
                     HasChanges = true;
                 }
