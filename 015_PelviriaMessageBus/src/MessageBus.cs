@@ -76,7 +76,7 @@ namespace Pelviria.MessageBus
 				return;
 			// Iterate through the subscriber list and update each one
 			var removeCandidates = new List<IMessageBusSubscriber>();
-			foreach (var subscriber in list)
+			foreach (var subscriber in list.ToList())
 			{
 				try
 				{
@@ -85,8 +85,7 @@ namespace Pelviria.MessageBus
 				catch (Exception e)
 				{
 					System.Diagnostics.Trace.TraceError("MessageBus.PostNotification EXCEPTION: " + e);
-					// A failing subscriber is only collected here; removing it inside this loop
-					// would modify the list being enumerated and throw.
+					// A failing subscriber is only collected here and removed after this loop.
 					removeCandidates.Add(subscriber);
 				}
 			}
