@@ -69,7 +69,7 @@ namespace Pelviria.ServerManager.ViewModels
                 if (Application.Current.MainWindow.WindowState != WindowState.Minimized)
                 {
                     // The timer is paused while the awaited refreshes run so ticks don't overlap;
-                    // it turns back on only when every server has refreshed.
+                    // it turns back on once the refreshes have finished, whether or not they succeeded.
                     Timer.IsEnabled = false;
 
                     if (Servers == null)
@@ -85,9 +85,12 @@ namespace Pelviria.ServerManager.ViewModels
             }
             catch (Exception ex)
             {
-                // An exception after the timer was paused also leaves it disabled, ending further
-                // refreshes.
+                // An exception after the timer was paused is traced; the timer is re-enabled below.
                 Trace.TraceError($"ServerManagerViewModel.DispatcherTimerOnTick() - {ex}");
+            }
+            finally
+            {
+                Timer.IsEnabled = true;
             }
         }
     }
