@@ -110,14 +110,17 @@ namespace Pelviria.Installation
             if (!DoesServiceExist()) return;
 
             var sc = new ServiceController(ServiceName);
+            var cts = new CancellationTokenSource();
             await Task.WhenAny(Task.Run(() =>
             {
-                while (sc.Status != serviceState)
+                while (sc.Status != serviceState && !cts.IsCancellationRequested)
                 {
                     Thread.Sleep(250);
                     sc.Refresh();
                 }
+                sc.Dispose();
             }), Task.Delay(ServiceTimeout));
+            cts.Cancel();
 
             // The extra 8 s delay after Stopped runs even when the wait timed out.
             if (serviceState == ServiceControllerStatus.Stopped)
