@@ -2732,6 +2732,7 @@ namespace IXTETOR
                         case "false":
                             return true;
                         case null:
+                        case "":
                             return false;
                         default:
                             throw new Exception("Could not cast IsVATRegistered() to Boolean - config value must be 'True' or 'False'");
@@ -2842,6 +2843,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
