@@ -718,8 +718,7 @@ namespace IXTETOR
                 if (MasterCustomer.CustomerNo == null) return;
                 foreach (Customer Customer in Customers.List(MasterCustomer.CustomerNo ?? -1, ctx))
                 {
-                    // Each row gets the master's CustomerId as well.
-                    Customer.CustomerId = MasterCustomer.CustomerId;
+                    // Each row keeps its own CustomerId.
                     Customer.Title = MasterCustomer.Title ?? string.Empty;
                     Customer.FirstName = MasterCustomer.FirstName ?? string.Empty;
                     Customer.Surname = MasterCustomer.Surname ?? string.Empty;
@@ -872,6 +871,10 @@ namespace IXTETOR
                                 Customer = DataRowToEntity(dr);
                                 //SET THE CUSTOMERID TO THE ORIGINAL VALUE, SO WE CAN BE UPDATING THE CORRECT ONE
                                 Customer.CustomerId = customerId;
+                                //TAKE ONSTOP AND PAYMENT TERMS FROM THE ROW WHEN IT HAS THEM, OTHERWISE KEEP THE STORED VALUES
+                                Customer stored = Customers.Customer(customerId, ctx);
+                                Customer.OnStop = dr.Table.Columns.Contains(Helpers.PropName(() => stored.OnStop)) ? (Helpers.IsDBNull(dr[Helpers.PropName(() => stored.OnStop)]) ? false : (bool?)dr[Helpers.PropName(() => stored.OnStop)]) : stored.OnStop;
+                                Customer.DefaultPaymentTerms = dr.Table.Columns.Contains(Helpers.PropName(() => stored.DefaultPaymentTerms)) ? (Helpers.IsDBNull(dr[Helpers.PropName(() => stored.DefaultPaymentTerms)]) ? null : (int?)dr[Helpers.PropName(() => stored.DefaultPaymentTerms)]) : stored.DefaultPaymentTerms;
                                 //UPDATE
                                 Update(Customer, ctx);
                                 break;
