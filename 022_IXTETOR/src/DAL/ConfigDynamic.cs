@@ -272,8 +272,8 @@ namespace IXTETOR.DAL
 
 
         /// <summary>
-        /// The match is case-insensitive. Null gives false, but an empty string is not null and
-        /// reaches the default branch, where it throws. A key with no row reads as empty.
+        /// The match is case-insensitive. Null or an empty string gives false. A key with no row
+        /// reads as empty.
         /// </summary>
         protected bool StringToBool(string value)
         {
@@ -283,6 +283,7 @@ namespace IXTETOR.DAL
                     return true;
                 case "false":
                 case null:
+                case "":
                     return false;
                 default:
                     throw new Exception("StringToBool() - value must be 'True' or 'False'");
