@@ -14,7 +14,7 @@ namespace IXTETOR.DAL
         { }
         // Conditional Dependency Injection...used for the UnitTesting project
         public CustomersDynamic(PelviriaEntities ctx)
-            : base(null)
+            : base(ctx)
         { }
 
         public void SetCustomerRelationshipToActiveByCustomerId(int customerId)
