@@ -28,6 +28,7 @@ namespace IXTETOR.DAL
         // Conditional Dependency Injection...used for the UnitTesting project
         public DalBase(PelviriaEntities ctx)
         {
+            Ctx = ctx;
         }
 
         protected PelviriaEntities GetContextNoTracking()
