@@ -21,11 +21,10 @@ namespace IXTETOR.DAL
         { }
 
         /// <summary>
-        /// The context argument is never stored, and null is passed to the base constructor, so
-        /// this overload behaves like the parameterless one.
+        /// The supplied context is passed to the base constructor so operations use it.
         /// </summary>
         public KnowledgebaseDynamic(PelviriaEntities ctx) 
-            : base(null)
+            : base(ctx)
         {
         }
 
@@ -83,11 +82,15 @@ namespace IXTETOR.DAL
             var list = new List<ArticleTitle>();
             try
             {
-                // A row matches when either search term is found. With the default empty strings
-                // both Contains tests are true, so every article in the category is returned.
+                // A row matches when either non-empty search term is found. When both terms are
+                // empty, every article in the category is returned.
+                var hasTitle = !string.IsNullOrEmpty(titleSearch);
+                var hasKeyword = !string.IsNullOrEmpty(keywordSearch);
                 list = (from a in Ctx.KnowledgebaseArticles
                         where a.CategoryId == categoryId
-                        && (a.Title.Contains(titleSearch) || a.Keywords.Contains(keywordSearch))
+                        && ((!hasTitle && !hasKeyword)
+                            || (hasTitle && a.Title.Contains(titleSearch))
+                            || (hasKeyword && a.Keywords.Contains(keywordSearch)))
                         orderby a.Title
                         select new ArticleTitle
                         {
