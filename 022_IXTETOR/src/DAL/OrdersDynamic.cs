@@ -195,12 +195,13 @@ namespace IXTETOR.DAL
         {
             try
             {
-                // The map is created before it is filled. If the query then fails, the empty map
-                // stays in place and is not reloaded on later calls.
+                // The map is filled before it is stored. If the query fails, nothing is stored and
+                // a later call loads it again.
                 if (_orderStatusTypeCache == null)
                 {
-                    _orderStatusTypeCache = new Dictionary<int, int>();
-                    Ctx.OrderStatuses.ToList().ForEach(x => _orderStatusTypeCache.Add(x.OrderStatusId, x.OrderStatusTypeId));
+                    var cache = new Dictionary<int, int>();
+                    Ctx.OrderStatuses.ToList().ForEach(x => cache.Add(x.OrderStatusId, x.OrderStatusTypeId));
+                    _orderStatusTypeCache = cache;
                 }
             }
             catch (Exception ex)
