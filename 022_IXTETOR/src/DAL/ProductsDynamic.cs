@@ -84,12 +84,11 @@ namespace IXTETOR.DAL
             try
             {
                 var iSku = Helpers.ToInteger(anySku);
-                // Because && binds tighter than ||, the Discontinued filter applies only to the
-                // EAN match. A match on SKU or on any of the other stock codes is returned even
-                // when the product is discontinued. iSku comes from Helpers.ToInteger, so
+                // The Discontinued filter applies to every match, whether on SKU, on any of the
+                // stock codes or on EAN. iSku comes from Helpers.ToInteger, so
                 // non-numeric input compares SKU against whatever that helper returns.
-                return Ctx.Products.Where(p => p.SKU == iSku || p.OurStockCode == anySku || p.ManufacturerStockCode == anySku ||
-                                         p.SupplierStockCode == anySku || p.EANCode == anySku && p.Discontinued == false).ToList();
+                return Ctx.Products.Where(p => (p.SKU == iSku || p.OurStockCode == anySku || p.ManufacturerStockCode == anySku ||
+                                         p.SupplierStockCode == anySku || p.EANCode == anySku) && p.Discontinued == false).ToList();
             }
             catch (Exception ex)
             {
@@ -1008,8 +1007,8 @@ namespace IXTETOR.DAL
             {
                 return Ctx.Products
                     .OrderBy(p => p.Description)
-                    .Where(p => p.SubcategoryId == subcategoryId && (p.Discontinued == includeDiscontinued || 
-                    (p.Discontinued == null && !includeDiscontinued)))
+                    .Where(p => p.SubcategoryId == subcategoryId && (includeDiscontinued || p.Discontinued == false || 
+                    p.Discontinued == null))
                     .ToList();
             }
             catch (Exception ex)
