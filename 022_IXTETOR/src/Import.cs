@@ -226,7 +226,7 @@ namespace IXTETOR
                 public string ImportStatus { get { return (string)this["ImportStatus"]; } set { this["ImportStatus"] = value; } }
                 public string ExistingProductSKU { get { return TextOrEmpty("ExistingProductSKU"); } set { this["ExistingProductSKU"] = value; } }
                 public string Description { get { return TextOrEmpty("Description"); } set { this["Description"] = value; } }
-                public decimal? CostPrice { get { return ValueOrNull<decimal>("CostPrice"); } set { this["CostPrice"] = value; } }
+                public decimal? CostPrice { get { return ValueOrNull<decimal>("CostPrice"); } set { this["CostPrice"] = (object)value ?? DBNull.Value; } }
                 public int? StockLevel { get { return ValueOrNull<int>("StockLevel"); } set { this["StockLevel"] = value; } }
                 public string Category { get { return TextOrEmpty("Category"); } set { this["Category"] = value; } }
                 public string Subcategory { get { return TextOrEmpty("Subcategory"); } set { this["Subcategory"] = value; } }
@@ -261,11 +261,11 @@ namespace IXTETOR
                 public bool Discontinued { get { return FlagOrFalse("Discontinued"); } set { this["Discontinued"] = value; } }
                 public string DiscontinuedSource { get { return Source("DiscontinuedSource"); } set { this["DiscontinuedSource"] = value; } }
                 /// <summary>
-                /// Read with a direct cast, unlike the other numeric fields, so DBNull here throws.
+                /// Read like the other numeric fields, so DBNull here gives null.
                 /// </summary>
-                public int? MinStockLevel { get { return (int?)this["MinStockLevel"]; } set { this["MinStockLevel"] = value; } }
+                public int? MinStockLevel { get { return ValueOrNull<int>("MinStockLevel"); } set { this["MinStockLevel"] = value; } }
                 public string MinStockLevelSource { get { return Source("MinStockLevelSource"); } set { this["MinStockLevelSource"] = value; } }
-                public int? ReorderAmount { get { return (int?)this["ReorderAmount"]; } set { this["ReorderAmount"] = value; } }
+                public int? ReorderAmount { get { return ValueOrNull<int>("ReorderAmount"); } set { this["ReorderAmount"] = value; } }
                 public string ReorderAmountSource { get { return Source("ReorderAmountSource"); } set { this["ReorderAmountSource"] = value; } }
                 public bool ReorderWhenLow { get { return FlagOrFalse("ReorderWhenLow"); } set { this["ReorderWhenLow"] = value; } }
                 public string ReorderWhenLowSource { get { return Source("ReorderWhenLowSource"); } set { this["ReorderWhenLowSource"] = value; } }
@@ -280,7 +280,7 @@ namespace IXTETOR
                 /// </summary>
                 public string Weight { get { return TextOrEmpty("Weight"); } set { this["Weight"] = value; } }
                 public string WeightSource { get { return Source("WeightSource"); } set { this["WeightSource"] = value; } }
-                public int? LoyaltyPoints { get { return (int?)this["LoyaltyPoints"]; } set { this["LoyaltyPoints"] = value; } }
+                public int? LoyaltyPoints { get { return ValueOrNull<int>("LoyaltyPoints"); } set { this["LoyaltyPoints"] = value; } }
                 public string LoyaltyPointsSource { get { return Source("LoyaltyPointsSource"); } set { this["LoyaltyPointsSource"] = value; } }
                 public bool? DiscontinueWhenOut { get { return (bool?)this["DiscontinueWhenOut"]; } set { this["DiscontinueWhenOut"] = value; } }
                 public string DiscontinueWhenOutSource { get { return Source("DiscontinueWhenOutSource"); } set { this["DiscontinueWhenOutSource"] = value; } }
