@@ -181,7 +181,7 @@ namespace IXTETOR
                     if (ctx == null)
                         ctx = RenvaTraConnector.ContextWithTracking();
 
-                    ctx.UpdateObject(ImportMappings);
+                    foreach (var importMapping in ImportMappings) ctx.UpdateObject(importMapping);
                     ctx.SaveChanges();
                 }
 
@@ -203,7 +203,7 @@ namespace IXTETOR
                         ctx = RenvaTraConnector.ContextWithTracking();
 
 
-                    var productImportMapping = ctx.ProductImportMappings.Where(x => x.ProductImportMappingsId == ImportMapping.ProductImportMappingsId).FirstOrDefault();
+                    var productImportMapping = Mapping(ImportMapping.ProductImportMappingsId, ctx);
                     if (productImportMapping == null)
                         return;
 
