@@ -435,7 +435,8 @@ namespace IXTETOR
 
                         // Names sort as text, so "z" would come after "aa"; the order is redone
                         // below using the decoded numbers.
-                        List<ProductInfoImage> image = (from pi in ctx.ProductInfoImages where pi.ImageName.StartsWith(match.Value) orderby pi.ImageName select pi).ToList<ProductInfoImage>();
+                        List<ProductInfoImage> image = (from pi in ctx.ProductInfoImages where pi.ImageName.StartsWith(match.Value) orderby pi.ImageName select pi).ToList<ProductInfoImage>()
+                            .Where(pi => rgx.Match(pi.ImageName.ToLower()).Value == match.Value).ToList();
                         if (image.Count() < 1)
                             return match.Value + "a";
 
