@@ -223,8 +223,22 @@ namespace IXTETOR
                         ctx = RenvaTraConnector.ContextWithTracking();
                     }
 
-                    return ctx.KnowledgebaseArticles
-                        .Where(kba => kba.CategoryId == CategoryId && (kba.Title.Contains(TitleSearch) || kba.Keywords.Contains(KeywordSearch)))
+                    IQueryable<KnowledgebaseArticle> query = ctx.KnowledgebaseArticles;
+
+                    if (!string.IsNullOrEmpty(TitleSearch) && string.IsNullOrEmpty(KeywordSearch))
+                    {
+                        query = query.Where(kba => kba.CategoryId == CategoryId && kba.Title.Contains(TitleSearch));
+                    }
+                    else if (string.IsNullOrEmpty(TitleSearch) && !string.IsNullOrEmpty(KeywordSearch))
+                    {
+                        query = query.Where(kba => kba.CategoryId == CategoryId && kba.Keywords.Contains(KeywordSearch));
+                    }
+                    else
+                    {
+                        query = query.Where(kba => kba.CategoryId == CategoryId && (kba.Title.Contains(TitleSearch) || kba.Keywords.Contains(KeywordSearch)));
+                    }
+
+                    return query
                         .OrderBy(kba => kba.Title)
                         .Select(kba => new ArticleTitle() { Id = kba.ArticleId, Title = kba.Title }).ToList();
                 }
