@@ -280,9 +280,8 @@ namespace IXTETOR
                 return 0.0M;
             if (OrderDetails.Count == 0)
                 return 0.0M;
-            // Qty.Value throws when any line has a null quantity, whereas the line-totals sum
-            // below treats null as 0.
-            decimal SumLineItemdTax = OrderDetails.Sum(x => ((Maths.RoundedIncTaxPrice(x.UnitPrice, x.TaxRate, 1)) - Maths.RoundedExTaxPrice(x.UnitPrice, 1)) * (int)x.Qty.Value);
+            // A null quantity counts as 0 here, as in the line-totals sum below.
+            decimal SumLineItemdTax = OrderDetails.Sum(x => ((Maths.RoundedIncTaxPrice(x.UnitPrice, x.TaxRate, 1)) - Maths.RoundedExTaxPrice(x.UnitPrice, 1)) * ((int?)x.Qty ?? 0));
             decimal SumLineTotals = OrderDetails.Sum(x => Round(x.UnitPrice.GetValueOrDefault() * ((int?)x.Qty ?? 0)));
             decimal ProportionOfTotalPaid = (SumLineItemdTax) * (AmountPaid.GetValueOrDefault());
             decimal DeliveryRelatedTax = (SumLineTotals + SumLineItemdTax);
