@@ -33,8 +33,8 @@ namespace IXTETOR
                 newOrder.Invoiced = false;
                 newOrder.Paid = false;
                 newOrder.Comments = "Copy of " + sourceOrderNo;
-                // Trade margins follow the customer's current trade flag, but the line prices
-                // below follow the source order's UseTradeMargins. The two can differ.
+                // Trade margins follow the customer's current trade flag, and the line prices
+                // below follow the same flag.
                 newOrder.UseTradeMargins = Customers.IsTradeCustomer(sourceOrder.CustomerId.GetValueOrDefault());
 
                 Customer newCustomer = Customers.ActiveCustomer(Customers.CustomerNo(sourceOrder.CustomerId.GetValueOrDefault()));
@@ -80,7 +80,7 @@ namespace IXTETOR
                     newOrderDetail.Spare = i.Spare;
 
                     //determine which RRP to apply - retail or trade - and calculate the unitprice accordingly
-                    if (sourceOrder.UseTradeMargins.GetValueOrDefault())
+                    if (newOrder.UseTradeMargins.GetValueOrDefault())
                     {
                         newOrderDetail.UnitPrice = Maths.SellPrice(product.CostPrice.GetValueOrDefault(0.0m),
                             product.TradeMargin.GetValueOrDefault(), true);
