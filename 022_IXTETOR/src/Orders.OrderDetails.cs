@@ -81,6 +81,10 @@ namespace IXTETOR
                     ctx = RenvaTraConnector.ContextWithTracking();
                 }
 
+                if (ctx.GetEntityDescriptor(order) == null)
+                {
+                    ctx.AttachTo("Orders", order);
+                }
                 ctx.DeleteObject(order);
                 ctx.SaveChanges();
             }
@@ -240,10 +244,10 @@ namespace IXTETOR
             {
                 var itm = new IXTETOR.Orders.Totaliser.GenericItem
                 {
-                    Quantity = (decimal)od.Qty.Value,
+                    Quantity = (decimal)od.Qty.GetValueOrDefault(),
                     Price = od.UnitPrice ?? 0.0M,
                     SKU = od.Sku ?? 0,
-                    TaxPercentage = (decimal)od.TaxRate.Value
+                    TaxPercentage = (decimal)od.TaxRate.GetValueOrDefault()
                 };
                 Total.AddItem(itm);
             }

@@ -128,6 +128,13 @@ namespace System.Data.Services.Client
             return true;
         }
 
+        /// <summary>The tracking record of an entity, or null when the context does not track it.</summary>
+        public EntityDescriptor GetEntityDescriptor(object entity)
+        {
+            if (entity == null) throw new ArgumentNullException(nameof(entity));
+            return _entries.ContainsKey(entity) ? new EntityDescriptor() : null;
+        }
+
         public void AddLink(object source, string sourceProperty, object target) => Link(source, sourceProperty, target, true);
 
         public void DeleteLink(object source, string sourceProperty, object target) => Link(source, sourceProperty, target, false);

@@ -33,6 +33,14 @@ namespace System.Data.Services.Client
         }
     }
 
+    /// <summary>Returned for an entity that a context tracks.</summary>
+    public sealed class EntityDescriptor
+    {
+        internal EntityDescriptor()
+        {
+        }
+    }
+
     /// <summary>An error answer (HTTP status >= 400) of the data service; Message is the answer's body.</summary>
     public sealed class DataServiceClientException : InvalidOperationException
     {
