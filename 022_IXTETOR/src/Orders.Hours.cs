@@ -66,7 +66,7 @@ namespace IXTETOR
                     {
                         // Rows with no UserId are ignored entirely, including when deleted or
                         // modified, so such rows are never saved.
-                        if (row.RowState != DataRowState.Unchanged && !IXTETOR.Helpers.IsDBNull(row["UserId"]))
+                        if (row.RowState != DataRowState.Unchanged && !IXTETOR.Helpers.IsDBNull(row["UserId", row.RowState == DataRowState.Deleted ? DataRowVersion.Original : DataRowVersion.Current]))
                         {
                             JobHours hours = new JobHours();
                             switch (row.RowState)
@@ -77,7 +77,7 @@ namespace IXTETOR
                                     hours.OrderNo = orderNo;
                                     hours.UserId = (int?)row[Helpers.PropName(() => hours.UserId)];
                                     hours.ClockOnTime = (DateTime?)row[Helpers.PropName(() => hours.ClockOnTime)];
-                                    hours.ClockOffTime = (DateTime?)row[Helpers.PropName(() => hours.ClockOffTime)];
+                                    hours.ClockOffTime = row[Helpers.PropName(() => hours.ClockOffTime)] as DateTime?;
                                     // Add is called without ctx and uses its own context; the new
                                     // Id is written back to the row.
                                     row[Helpers.PropName(() => hours.JobHoursId)] = Add(hours);
@@ -96,7 +96,7 @@ namespace IXTETOR
                                     updatedHours.OrderNo = orderNo;
                                     updatedHours.UserId = (int?)row[Helpers.PropName(() => updatedHours.UserId)];
                                     updatedHours.ClockOnTime = (DateTime?)row[Helpers.PropName(() => updatedHours.ClockOnTime)];
-                                    updatedHours.ClockOffTime = (DateTime?)row[Helpers.PropName(() => updatedHours.ClockOffTime)];
+                                    updatedHours.ClockOffTime = row[Helpers.PropName(() => updatedHours.ClockOffTime)] as DateTime?;
                                     Update(updatedHours, ctx);
                                     break;
                             }
