@@ -15,8 +15,8 @@ namespace IXTETOR
             }
             public int? OrderNo
             {
-                get { return (int?)this["OrderNo"]; }
-                set { this["OrderNo"] = value; }
+                get { return IsNull("OrderNo") ? (int?)null : (int?)this["OrderNo"]; }
+                set { this["OrderNo"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public string Manufacturer
             {
@@ -117,15 +117,16 @@ namespace IXTETOR
             internal OrderDetailDataRow(global::System.Data.DataRowBuilder builder)
                 : base(builder)
             {
-                // Every string column starts as an empty string. A (string) cast on DBNull throws,
+                // Every string column that holds no value starts as an empty string. A (string) cast on DBNull throws,
                 // so these defaults let the getters be read on a new row before anything is
-                // assigned.
-                Manufacturer = string.Empty;
-                ElementDescription = string.Empty;
-                Spare = string.Empty;
-                Comments = string.Empty;               
-                TaxCode = string.Empty;
-                Free = string.Empty;                
+                // assigned. A row built without a record yet has no values to keep.
+                bool hasRecord = HasVersion(global::System.Data.DataRowVersion.Default);
+                if (!hasRecord || IsNull("Manufacturer")) Manufacturer = string.Empty;
+                if (!hasRecord || IsNull("ElementDescription")) ElementDescription = string.Empty;
+                if (!hasRecord || IsNull("Spare")) Spare = string.Empty;
+                if (!hasRecord || IsNull("Comments")) Comments = string.Empty;               
+                if (!hasRecord || IsNull("TaxCode")) TaxCode = string.Empty;
+                if (!hasRecord || IsNull("Free")) Free = string.Empty;                
             }
         }
 
