@@ -284,8 +284,8 @@ namespace IXTETOR
               if (!Helpers.IsDBNull(dr[Helpers.PropName(() => Payment.MoneyIn)])) { Payment.MoneyIn = (decimal)dr[Helpers.PropName(() => Payment.MoneyIn)]; }
               if (!Helpers.IsDBNull(dr[Helpers.PropName(() => Payment.MoneyOut)])) { Payment.MoneyOut = (decimal)dr[Helpers.PropName(() => Payment.MoneyOut)]; }
               // Add is called without ctx, so the insert runs on its own new context. The value
-              // written back to the row is the Payment object returned by Add.
-              dr[Helpers.PropName(() => Payment.PaymentId)] = Add(Payment);
+              // written back to the row is the PaymentId of the Payment returned by Add.
+              dr[Helpers.PropName(() => Payment.PaymentId)] = Add(Payment).PaymentId;
               break;
 
             case DataRowState.Deleted:
@@ -673,18 +673,18 @@ namespace IXTETOR
                   if (!Helpers.IsDBNull(dr[Helpers.PropName(() => PaymentAccount.Active)])) { PaymentAccount.Active = (bool)dr[Helpers.PropName(() => PaymentAccount.Active)]; }
                   if (!Helpers.IsDBNull(dr[Helpers.PropName(() => PaymentAccount.AccountType)])) { PaymentAccount.AccountType = (int?)dr[Helpers.PropName(() => PaymentAccount.AccountType)]; }
                   if (!Helpers.IsDBNull(dr[Helpers.PropName(() => PaymentAccount.OpeningBalance)])) { PaymentAccount.OpeningBalance = (decimal?)dr[Helpers.PropName(() => PaymentAccount.OpeningBalance)]; }
-                  // The value written back to the row is the PaymentAccount object returned by
-                  // Add, not its id.
-                  dr[Helpers.PropName(() => PaymentAccount.PaymentAccountId)] = Add(PaymentAccount);
+                  // The value written back to the row is the id of the PaymentAccount returned by
+                  // Add.
+                  dr[Helpers.PropName(() => PaymentAccount.PaymentAccountId)] = Add(PaymentAccount).PaymentAccountId;
                   break;
                 case DataRowState.Deleted:
                   Delete((int)dr[Helpers.PropName(() => PaymentAccount.PaymentAccountId), DataRowVersion.Original]);
                   break;
                 default:
                   var UpdatedPaymentAccount = Account((int)dr[Helpers.PropName(() => PaymentAccount.PaymentAccountId)], ctx);
-                  // Description is cast before the DBNull check, so a null description throws
-                  // here. The guarded line that follows repeats the same assignment.
-                  UpdatedPaymentAccount.Description = (string)dr[Helpers.PropName(() => UpdatedPaymentAccount.Description)];
+                  // Description is only cast when the cell is not DBNull. The guarded line that
+                  // follows repeats the same assignment.
+                  if (!Helpers.IsDBNull(dr[Helpers.PropName(() => UpdatedPaymentAccount.Description)])) { UpdatedPaymentAccount.Description = (string)dr[Helpers.PropName(() => UpdatedPaymentAccount.Description)]; }
                   if (!Helpers.IsDBNull(dr[Helpers.PropName(() => UpdatedPaymentAccount.Description)])) { UpdatedPaymentAccount.Description = (string)dr[Helpers.PropName(() => UpdatedPaymentAccount.Description)]; }
                   if (!Helpers.IsDBNull(dr[Helpers.PropName(() => UpdatedPaymentAccount.Active)])) { UpdatedPaymentAccount.Active = (bool)dr[Helpers.PropName(() => UpdatedPaymentAccount.Active)]; }
                   if (!Helpers.IsDBNull(dr[Helpers.PropName(() => UpdatedPaymentAccount.AccountType)])) { UpdatedPaymentAccount.AccountType = (int?)dr[Helpers.PropName(() => UpdatedPaymentAccount.AccountType)]; }
