@@ -911,6 +911,7 @@ namespace IXTETOR
                 var assembly = ctx.Assemblies.Where(x => x.SKU == SKU).FirstOrDefault();
 
                 // Remove the assembly components
+                if (assembly != null)
                 foreach (var assemblyComponent in ctx.AssembliesComponents.Where(x => x.ParentAssemblyId == assembly.Id))
                 {
                     // Components of this product's own assembly are removed before the assembly is
@@ -1102,9 +1103,8 @@ namespace IXTETOR
                 if (count > 1)
                     return -1;
 
-                // The final lookup matches the code against every code field and skips
-                // discontinued products, so it can return 0 even though the count above was 1.
-                return GetSKUFromAnyOtherSKU(SupplierSKU);
+                // The final lookup uses the same supplier code match as the count above.
+                return (from p in ctx.Products where p.SupplierStockCode == SupplierSKU select p.SKU).FirstOrDefault();
             }
 
             catch (Exception ex)
@@ -1221,7 +1221,7 @@ namespace IXTETOR
                 newProduct.DateAddedToPelviria = DateTime.Now;
                 // The suffix is only added when the description is under 248 characters, so the
                 // copy stays within 255 characters.
-                newProduct.Description = originalProduct.Description + (originalProduct.Description.Length < 248 ? " (Copy)" : string.Empty);
+                newProduct.Description = originalProduct.Description + ((originalProduct.Description?.Length ?? 0) < 248 ? " (Copy)" : string.Empty);
                 newProduct.Discontinued = false;
                 newProduct.DiscontinueWhenDepleted = originalProduct.DiscontinueWhenDepleted;
                 newProduct.EANCode = originalProduct.EANCode;
