@@ -76,7 +76,7 @@ namespace IXTETOR
             context.Format.UseJson();
 
             NetworkCredential sourceCredentials = (NetworkCredential)sourceContext.Credentials.GetCredential(sourceContext.BaseUri, "Basic");            
-            context.Credentials = new NetworkCredential(sourceCredentials.UserName, sourceCredentials.Password);
+            context.Credentials = new NetworkCredential(sourceCredentials.UserName, sourceCredentials.Password, sourceCredentials.Domain);
             context.Timeout = sourceContext.Timeout;
 
             return context;
