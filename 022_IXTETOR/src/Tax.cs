@@ -16,7 +16,8 @@ namespace IXTETOR
                     ctx = RenvaTraConnector.ContextWithTracking(600);
 
                 ctx.Execute<string>(new Uri(@"Tax_UpdateProductMarginOnTaxChange?TaxId=" + TaxId
-                    + "&OldRate=" + OldRate + "m&NewRate=" + NewRate + "m", UriKind.Relative));
+                    + "&OldRate=" + OldRate.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                    + "m&NewRate=" + NewRate.ToString(System.Globalization.CultureInfo.InvariantCulture) + "m", UriKind.Relative));
             }
             catch (Exception x) { throw IXTETOR.Exceptions.TranslatedException(x); }
         }
