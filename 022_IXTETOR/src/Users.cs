@@ -270,7 +270,7 @@ namespace IXTETOR
                  * NOTE: We use a single validation method to authenticate, as this reduces the chance that an attacker will know
                  * which value was incorrect and thus which they are supporting in a brute-force dictionary attack.
                  */
-                db.User mUser = ctx.Users.Where(u => (u.UserName == Username && u.Password == Password) || (u.PelviriaCloudEmailAddress == Username && u.PelviriaCloudPassword == Password && u.Active == true)).SingleOrDefault();
+                db.User mUser = ctx.Users.Where(u => ((u.UserName == Username && u.Password == Password) || (u.PelviriaCloudEmailAddress == Username && u.PelviriaCloudPassword == Password)) && u.Active == true).SingleOrDefault();
                 if (mUser == null)
                 {
                     return 0;
@@ -457,13 +457,13 @@ namespace IXTETOR
                         ctx = RenvaTraConnector.ContextWithTracking();
                     }
 
-                    if (Permission(PermissionMnemonic) != null)
+                    db.ReportType mReportType = Paperwork.Types.Type(TypeId);
+                    string dynamicMnemonic = "ALLOW_PRINT_" + mReportType.ReportTypeDescription.ToUpper() + "_" + Description.ToUpper().Replace(" ", "_").Replace("(", "").Replace(")", "");
+                    if (Permission(dynamicMnemonic) != null)
                     {
                         return;
                     }
                     //We need to add the permission
-                    db.ReportType mReportType = Paperwork.Types.Type(TypeId);
-                    string dynamicMnemonic = "ALLOW_PRINT_" + mReportType.ReportTypeDescription.ToUpper() + "_" + Description.ToUpper().Replace(" ", "_").Replace("(", "").Replace(")", "");
                     db.Permission mPermission = db.Permission.CreatePermission(0, dynamicMnemonic, Description, CategoryId);
                     ctx.AddToPermissions(mPermission);
                     ctx.SaveChanges();
