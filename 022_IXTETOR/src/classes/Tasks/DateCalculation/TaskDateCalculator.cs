@@ -138,14 +138,15 @@ namespace IXTETOR.classes.Tasks.DateCalculation
             if ((int) difference.TotalDays == 0 && IsNewTask)
                 return true;
 
-            double differenceInDaysMinusTheInterval = difference.TotalDays;
+            double differenceInDaysMinusTheInterval = (dateToTest.Date - CurrentTaskExecutionDate.Date.AddDays(-(int)CurrentTaskExecutionDate.DayOfWeek)).TotalDays;
 
-            // Days that must pass before the next allowed week. Example: Interval 2 gives (2 - 1)
-            // * 7 = 7, so dates up to 7 days after the current run are skipped. A null Interval
-            // makes this null, the comparison false, and any matching weekday is accepted.
+            // Days of skipped weeks after the week of the current run. Example: Interval 2 gives
+            // (2 - 1) * 7 = 7, so the week following the current run's week is skipped, while
+            // other weekdays in the current run's week are accepted. A null Interval makes this
+            // null, the comparison false, and any matching weekday is accepted.
             double? IntervalTakenAwayNumberOfDaysPerWeek = (Task.Interval -1) * NUMBER_OF_DAYS_IN_A_WEEK;
 
-            if (differenceInDaysMinusTheInterval <= IntervalTakenAwayNumberOfDaysPerWeek)
+            if (differenceInDaysMinusTheInterval >= NUMBER_OF_DAYS_IN_A_WEEK && differenceInDaysMinusTheInterval < IntervalTakenAwayNumberOfDaysPerWeek + NUMBER_OF_DAYS_IN_A_WEEK)
                 return false;
 
             return true;
