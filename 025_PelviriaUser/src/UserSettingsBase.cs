@@ -54,7 +54,7 @@ namespace Pelviria.User
                             propertyValue = Helpers.SerialiseToJson(p.GetValue(this));
                         }
 
-                        ConfigDynamic.SaveUserSetting((int) _userId, p.Name, propertyValue.ToString());
+                        ConfigDynamic.SaveUserSetting((int) _userId, p.Name, Convert.ToString(propertyValue));
                     }
                     catch (KeyNotFoundException)
                     {
