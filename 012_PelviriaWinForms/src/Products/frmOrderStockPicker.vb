@@ -217,7 +217,7 @@ Public Class frmOrderStockPicker
                 lvStock_CacheVirtualItems(Me, New System.Windows.Forms.CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
             End If
 
-            e.Item = Me.ListviewCache(e.ItemIndex)
+            If Me.ListviewCache.ContainsKey(e.ItemIndex) Then e.Item = Me.ListviewCache(e.ItemIndex)
 
             If e.Item IsNot Nothing Then
                 If (e.ItemIndex Mod 2 = 0) Then
@@ -322,7 +322,9 @@ Public Class frmOrderStockPicker
     ''' Example: 120 dpi gives 1.25, so a 55-pixel column becomes CInt(68.75) = 69.
     ''' </summary>
     Private Function GetScreenScaling() As Double
-        Return CreateGraphics().DpiX / 96
+        Using g As Graphics = CreateGraphics()
+            Return g.DpiX / 96
+        End Using
     End Function
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
