@@ -58,11 +58,6 @@ Public Class frmManufacturers
 
     Private Sub RefreshListView()
         _manufacturers = IXTETOR.Manufacturers.List(ctx)
-        ' An empty result leaves the list box's current binding unchanged.
-        If _manufacturers.Count = 0 Then
-            Exit Sub
-        End If
-
         lbManufacturers.DataSource = _manufacturers
         lbManufacturers.DisplayMember = "Name"
         lbManufacturers.ValueMember = "ManufacturerId"
@@ -160,6 +155,7 @@ Public Class frmManufacturers
         End If
 
         If MessageBox.Show("Are you sure you want to rename the selected manufacturer?" & vbNewLine & vbNewLine & "This will change the name of this manufacturer wherever it has been used!", "Rename Manufacturer", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+            MyForm.Dispose()
             Exit Sub
         End If
 
