@@ -151,11 +151,10 @@ Public Class AccountsForm
 
          Try
             IXTETOR.Payments.Accounts.Delete(selectedAccountId, Nothing)
-            ' Any exception from the delete or the reload lands here and shows the payment-records
-            ' message.
+            ' Any exception from the delete or the reload lands here and is shown with its details.
             InitialiseAccounts()
          Catch ex1 As Exception
-            MessageBox.Show("Cannot not delete an account if it contains payment records.", "Cannot Delete Account", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Failed to delete the account. An account cannot be deleted if it contains payment records." & vbCrLf & vbCrLf & IXTETOR.Exceptions.ToString(ex1), "Cannot Delete Account", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
          End Try
       Catch ex As Exception
