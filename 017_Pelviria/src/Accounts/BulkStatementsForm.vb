@@ -464,6 +464,7 @@ Public Class BulkStatementsForm
           Dim bulkInvoicingSelectPrinters As New frmBulkInvoicingSelectPrinters
           bulkInvoicingSelectPrinters.ShowDialog()
           Me._invoicePrinter = bulkInvoicingSelectPrinters.InvoicePrinter
+          bulkInvoicingSelectPrinters.Dispose()
         Else
           Me._invoicePrinter = _invoicePrinter
         End If
@@ -827,6 +828,7 @@ Public Class BulkStatementsForm
     ck.Resizable = DataGridViewTriState.False
     dgvBulkStatements.Columns.Add(ck)
 
+    InitialiseCheckBoxes()
     PositionColumnDependents()
 
   End Sub
