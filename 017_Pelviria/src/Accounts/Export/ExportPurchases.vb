@@ -124,12 +124,13 @@ Public Class ExportPurchases
             Next
 
             ' remove the trailing line break
-            csv = csv.TrimEnd(vbCr)
+            csv = csv.TrimEnd(ControlChars.Cr, ControlChars.Lf)
 
-            Dim csvwriter As New StreamWriter(txtFilename.Text)
+            Using csvwriter As New StreamWriter(txtFilename.Text)
 
-            csvwriter.Write(csv)
-            csvwriter.Close()
+                csvwriter.Write(csv)
+                csvwriter.Close()
+            End Using
 
             btnOk.Enabled = False
             btnCancel.Text = "&Close"
