@@ -26,6 +26,7 @@ Public Class ExportSales
   Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
 
     Dim bus = DirectCast(Pelviria.Pro.WPF.IoC.Container.Resolve(Of IMessageBus)(), MessageBus.MessageBus)
+    Dim progressWindow As Pelviria.Pro.WPF.Views.Generic.GenericProgressWindow = Nothing
     Try
 
       'performance monitoring
@@ -34,7 +35,7 @@ Public Class ExportSales
       sw.Start()
 
       Cursor = Cursors.WaitCursor
-      Dim progressWindow = Pelviria.Pro.WPF.IoC.Container.Resolve(Of Pelviria.Pro.WPF.Views.ViewFactory.IViewFactory)().CreateGenericProgressWindow("Exporting Sales Data to CSV", "Exporting Sales Data to CSV File - Please wait...", CInt(Me.Handle))
+      progressWindow = Pelviria.Pro.WPF.IoC.Container.Resolve(Of Pelviria.Pro.WPF.Views.ViewFactory.IViewFactory)().CreateGenericProgressWindow("Exporting Sales Data to CSV", "Exporting Sales Data to CSV File - Please wait...", CInt(Me.Handle))
       progressWindow.Show()
 
       ' While subscribed, Update sets Cancelled during the row loop; Finally unsubscribes on every
@@ -141,7 +142,6 @@ Public Class ExportSales
       sw2.Write(sb)
       sw2.Close()
 
-      progressWindow.Close()
       btnOk.Enabled = False
       btnCancel.Text = "&Close"
 
@@ -153,6 +153,7 @@ Public Class ExportSales
       Exit Sub
     Finally
       bus.Unsubscribe(ExportSalesCancelledMessage, Me)
+      If progressWindow IsNot Nothing Then progressWindow.Close()
       Cursor = Cursors.Default
     End Try
 
