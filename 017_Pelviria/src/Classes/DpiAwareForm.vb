@@ -69,6 +69,7 @@ Namespace Classes
 			' Determine the current windows Dpi values.
 			Dim dpiGraphics As Graphics = CreateGraphics()
 			Tracer.Log($"   DpiFromGraphics(): {dpiGraphics.DpiX}")
+			dpiGraphics.Dispose()
 
 			StartupMonitorDpi = GetDisplayDpi(windowLocation)
 			Tracer.Log($"   DpiFromScreens(): {StartupMonitorDpi}")
@@ -85,7 +86,7 @@ Namespace Classes
 			' We need to manually adjust the size and location.
 			' First, adjust the size of the form with a scale factor.
 			' Second, adjust the location of the form so that its center stays where it was.
-			Dim changeFactor As Double = CDbl(currentDpi) / CDbl(DeviceDpi)
+			Dim changeFactor As Double = CDbl(StartupMonitorDpi) / CDbl(currentDpi)
 
 			Dim newWidth As Integer = CInt(Size.Width * changeFactor)
 			Dim newHeight As Integer = CInt(Size.Height * changeFactor)
@@ -148,6 +149,8 @@ Namespace Classes
 
 			Dim g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
 			Dim desktop As IntPtr = g.GetHdc()
+			g.ReleaseHdc(desktop)
+			g.Dispose()
 			'https://msdn.microsoft.com/en-us/library/windows/desktop/dn280510%28v=vs.85%29.aspx
 
 			Dim dpi As Integer
