@@ -19,6 +19,7 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
     Public Property Reason As Globals.FormCreateReasons
     Public Property CustomerId As Integer
     Private _formShown As Boolean = False
+    Private _customerSaved As Boolean = False
 
     ''' <summary>
     ''' Pre-edit values, compared on save to decide which history entries and point adjustments to
@@ -147,7 +148,7 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
         ' open keeps the designer layout.
         If My.Settings.CustomerDetailsFormSavedForFirstTime Then
             Dim formWindowSizer As New WPF.Framework.Views.WinFormsWindowSizer
-            formWindowSizer.Restore(Me, Me.Size, My.Settings.CustomerDetailsFormWindowLocation, My.Settings.CustomerDetailsFormWindowState)
+            formWindowSizer.Restore(Me, My.Settings.CustomerDetailsFormWindowSize, My.Settings.CustomerDetailsFormWindowLocation, My.Settings.CustomerDetailsFormWindowState)
         End If
     End Sub
 
@@ -389,7 +390,7 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
             If Not (ValidateEmails()) Then Exit Sub
 
             UpdateCustomer()
-            Me.DialogResult = System.Windows.Forms.DialogResult.OK
+            If _customerSaved Then Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Catch Ex As Exception
             MessageBox.Show(Ex.Message)
         Finally
@@ -485,6 +486,7 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
         If Reason = Globals.FormCreateReasons.fcrNew Then
             'Just add the new customer
             CustomerId = IXTETOR.Customers.Add(_customer, Nothing, True)
+            _customerSaved = True
             Exit Sub
         Else
             'Only proceed if changes to details have been made, or loyalty points have changed
@@ -523,14 +525,14 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
                         End If
                     End If
                 Else
-                    'Check for a customer name change, and sort out their DMS folder if configured
-                    If Not HandleCustomerNameChange() Then Exit Sub
-
                     Dim customerNo As Integer = IXTETOR.Customers.CustomerNo(CustomerId, Nothing)
 
                     Dim editCustomerForm As New frmSaveCustomerDetails
                     editCustomerForm.CustomerHasOrders = IXTETOR.Customers.HasOrders(CustomerId, Nothing)
                     If editCustomerForm.ShowDialog() <> DialogResult.OK Then Exit Sub
+
+                    'Check for a customer name change, and sort out their DMS folder if configured
+                    If Not HandleCustomerNameChange() Then Exit Sub
 
                     If editCustomerForm.cbApplyToOtherOrdersAndQuotes.Checked Then
                         UpdateCustomerDetailsAllRecords()
@@ -577,6 +579,7 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
                 End If
             End If
         End If
+        _customerSaved = True
         Me.Close()
         Exit Sub
 
@@ -629,6 +632,8 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
                 ' Clear removes every error icon on the form, not just this field's.
                 ErrorProvider1.Clear()
             End If
+        Else
+            ErrorProvider1.SetError(txtEmail, "")
         End If
     End Sub
 
@@ -1004,6 +1009,8 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
             ErrorProvider1.SetError(txtLoyaltyPoints, "")
             ErrorProvider1.SetIconAlignment(txtLoyaltyPoints, Windows.Forms.ErrorIconAlignment.MiddleLeft)
             ErrorProvider1.SetError(txtLoyaltyPoints, "Customer loyalty points must be a number.")
+        Else
+            ErrorProvider1.SetError(txtLoyaltyPoints, "")
         End If
 
 
