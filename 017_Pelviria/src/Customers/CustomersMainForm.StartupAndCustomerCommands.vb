@@ -366,11 +366,13 @@ Partial Public Class CustomersMainForm
                 .lvCustomers = ListView1
                 .FailList = faillist
                 .ShowDialog()
+                .Dispose()
             End With
             ' The delete dialog fills faillist with the customers it could not delete.
             If faillist.Count > 0 Then
                 Dim frm As New frmCustomerDeleteFailure(faillist)
                 frm.ShowDialog()
+                frm.Dispose()
             End If
             ' The selection still holds the deleted rows at this point; several deletions are
             ' logged once with customer number 0.
@@ -433,7 +435,7 @@ Partial Public Class CustomersMainForm
         ' An order that is already open is brought forward instead of opening a second window for
         ' it.
         For Each childForm As Form In gMainForm.OwnedForms
-            If childForm.Text.Contains("Order") And childForm.Text.Contains(lvItem.Text) Then
+            If childForm.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(childForm.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(lvItem.Text) & "(?!\d)") Then
                 If childForm.WindowState = FormWindowState.Minimized Then
                     childForm.WindowState = FormWindowState.Normal
                 End If
