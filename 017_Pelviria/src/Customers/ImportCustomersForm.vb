@@ -290,10 +290,10 @@ Public Class ImportCustomersForm
         ' Wipe and re-bind the preview data.
         BindControls()
 
-        ' Row 0 is the header, so previewing starts at 1. The loop stops one short of _numRows, so
-        ' the last split piece is never previewed; when the file ends with a line break, that
-        ' piece is the empty remainder.
-        For nr As Integer = 1 To CInt(_numRows - 1)
+        ' Row 0 is the header, so previewing starts at 1. The last split piece is previewed
+        ' unless it is blank; when the file ends with a line break, that piece is the empty
+        ' remainder.
+        For nr As Integer = 1 To CInt(If(_strarray(CInt(_numRows), 0) Is Nothing, _numRows - 1, _numRows))
             Dim dr As IXTETOR.db.Customer = Nothing
             ' Add a record for each CSV row into the preview data table using the appropriate mappings.
             For nc As Integer = 0 To CInt(_numCols)
@@ -426,7 +426,7 @@ Public Class ImportCustomersForm
     Private Function ImportField(ByVal fieldName As String, ByVal value As String, ByVal dr As IXTETOR.db.Customer) As String
         ' Cells left Nothing by blank or skipped file lines arrive here.
         If value Is Nothing Then
-            dr.GetType.GetProperty(fieldName).SetValue(dr, DBNull.Value, Nothing)
+            dr.GetType.GetProperty(fieldName).SetValue(dr, Nothing, Nothing)
             Return String.Empty
         End If
 
@@ -635,7 +635,12 @@ Public Class ImportCustomersForm
                 dr.GetType.GetProperty(fieldName).SetValue(dr, blnVal, Nothing)
 
             Case "CreditLimit"
-                dr.GetType.GetProperty(fieldName).SetValue(dr, CDec(value), Nothing)
+                Dim decLimit As Decimal = 0
+                If Not Decimal.TryParse(value, decLimit) Then
+                    Return "Credit Limit not a valid number."
+                Else
+                    dr.GetType.GetProperty(fieldName).SetValue(dr, decLimit, Nothing)
+                End If
 
             Case "DelTitle"
                 If value.Length > 50 Then
@@ -906,7 +911,7 @@ Public Class ImportCustomersForm
             ' Load the array
             For r As Integer = 0 To _numRows
                 ' Trim out blank lines.
-                lines(r) = lines(r).Trim
+                lines(r) = lines(r).Trim(ControlChars.Cr, ControlChars.Lf, " "c)
                 ' Blank lines leave their cells in _strarray as Nothing rather than as empty
                 ' strings.
                 If lines(r) <> String.Empty Then
