@@ -165,21 +165,23 @@ Public Class DragDropProcess
             ' The buffer is sized exactly to the length Stat reports, and the same length drives
             ' the read and the copy.
             Dim i As IntPtr = Marshal.AllocHGlobal(CInt(stgStat.cbSize)) ' grab correctly sized HGLOBAL
-
-            NativeMethods.GlobalLock(New HandleRef(Me, i)) ' lock it so we can copy into it
-            stream.Read(i, CInt(stgStat.cbSize)) ' write raw data out to newly locked buffer
-            ' read from it as before
             Dim arr(CInt(stgStat.cbSize) - 1) As Byte
-            Marshal.Copy(i, arr, 0, CInt(stgStat.cbSize))
-            NativeMethods.GlobalUnlock(New HandleRef(Me, i)) 'unlock it
-            ' Once the bytes are in arr the buffer is freed, and only arr is used after this.
-            Marshal.FreeHGlobal(i)
+            Try
+                NativeMethods.GlobalLock(New HandleRef(Me, i)) ' lock it so we can copy into it
+                stream.Read(i, CInt(stgStat.cbSize)) ' write raw data out to newly locked buffer
+                ' read from it as before
+                Marshal.Copy(i, arr, 0, CInt(stgStat.cbSize))
+            Finally
+                NativeMethods.GlobalUnlock(New HandleRef(Me, i)) 'unlock it
+                ' Once the bytes are in arr the buffer is freed, and only arr is used after this.
+                Marshal.FreeHGlobal(i)
+            End Try
 
 
             'write to TEMP folder
-            Dim fsTemp As New FileStream(GetTempFilePath(filename), FileMode.Create)
-            fsTemp.Write(arr, 0, arr.Length)
-            fsTemp.Close()
+            Using fsTemp As New FileStream(GetTempFilePath(filename), FileMode.Create)
+                fsTemp.Write(arr, 0, arr.Length)
+            End Using
 
             'fire event with data stream
             RaiseEvent DroppedByteArrayAvailable(Me, filename, arr)
@@ -221,6 +223,7 @@ Public Class DragDropProcess
 
             'Get a pointer to the HGlobal memory block
             pointer = NativeMethods.GlobalLock(New HandleRef(Me, hGlobal))
+            Try
 
             'read pointer to memory block into array
             Dim pbyDocument(CInt(stgStats.cbSize) - 1) As Byte
@@ -237,14 +240,16 @@ Public Class DragDropProcess
             'fire event with data stream
             RaiseEvent DroppedByteArrayAvailable(Me, filename, pbyDocument)
 
-            'Release pointer to HGlobal memory block
-            NativeMethods.GlobalUnlock(New HandleRef(Me, hGlobal))
+            Finally
+                'Release pointer to HGlobal memory block
+                NativeMethods.GlobalUnlock(New HandleRef(Me, hGlobal))
 
-            'release storage
-            Marshal.ReleaseComObject(stgDocument)
+                'release storage
+                Marshal.ReleaseComObject(stgDocument)
 
-            'release bytes
-            Marshal.ReleaseComObject(lckDocument)
+                'release bytes
+                Marshal.ReleaseComObject(lckDocument)
+            End Try
 
         Catch ex As Exception
             Console.WriteLine(ex)
