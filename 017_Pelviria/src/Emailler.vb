@@ -17,12 +17,13 @@ Public Class Emailler
         ' Only the sending step is guarded. A malformed sender or recipient address fails in the
         ' MailAddress constructors above and reaches the caller instead of this dialog.
         Try
-            Dim mailClient = New System.Net.Mail.SmtpClient(IXTETOR.Config.SmtpServerName, IXTETOR.Config.SmtpPort)
+            Using mailClient As New System.Net.Mail.SmtpClient(IXTETOR.Config.SmtpServerName, IXTETOR.Config.SmtpPort)
             If IXTETOR.Config.SmtpAuthentication = True Then
                 Dim loginInfo As New System.Net.NetworkCredential(IXTETOR.Config.SmtpUsername, IXTETOR.Config.SmtpPassword)
                 mailClient.Credentials = loginInfo
             End If
             mailClient.Send(MailMsg)
+            End Using
         Catch ex As Exception
             Dim remarks As String = ""
             Try
