@@ -687,13 +687,11 @@ Public Class frmTask
     End Function
 
     ''' <summary>
-    ''' Takes the text before the first space of the date picker and the text after it from the time
-    ''' picker. This assumes the culture's general format has a date with no spaces, then a space,
-    ''' then the time.
+    ''' Takes the date from the date picker and the time of day from the time
+    ''' picker.
     ''' </summary>
     Private Function GetExpireDate() As Date
-        Dim d As String = Me.dtpExpireDate.Value.ToString.Split(" ")(0) & " " & dtpExpireTime.Value.ToString.Split(" ")(1)
-        Return IIf(IsDate(d), CDate(d), Nothing)
+        Return Me.dtpExpireDate.Value.Date.Add(dtpExpireTime.Value.TimeOfDay)
     End Function
 
     Private Function GetExpires() As String
@@ -712,8 +710,7 @@ Public Class frmTask
     End Function
 
     Private Function GetStartDate() As DateTime
-        Dim d As String = Me.dtpStartDate.Value.ToString.Split(" ")(0) & " " & dtpStarTime.Value.ToString.Split(" ")(1)
-        Return IIf(IsDate(d), CDate(d), Nothing)
+        Return Me.dtpStartDate.Value.Date.Add(dtpStarTime.Value.TimeOfDay)
     End Function
 
     ''' <summary>
@@ -1276,6 +1273,9 @@ Public Class frmTask
     End Sub
 
     Private Sub btnExDate_Click(sender As System.Object, e As System.EventArgs) Handles btnExDate.Click
+        If PelviriaTask IsNot Nothing AndAlso PelviriaTask.DateNext.HasValue Then
+            _DateNext = PelviriaTask.DateNext.Value
+        End If
         lblExDate.Text = _DateNext
     End Sub
 End Class
