@@ -349,6 +349,8 @@ Public Module Globals
                 Return GetParentFormName(CType(parent, ToolStripDropDownMenu).OwnerItem)
             ElseIf TypeOf (parent) Is ToolStripDropDownButton Then
                 Return GetParentFormName(CType(parent, ToolStripDropDownButton).Owner)
+            ElseIf TypeOf (parent) Is ToolStripItem Then
+                Return GetParentFormName(CType(parent, ToolStripItem).Owner)
             ElseIf TypeOf (parent) Is ToolStrip Then
 
                 Return GetParentFormName(CType(parent, ToolStrip).Parent)
@@ -481,7 +483,7 @@ Public Module Globals
             ' Reports sharing a ReportTypeDescription are grouped under one header, which is
             ' matched by its text. The header is added where the first report of that type
             ' appears.
-            If CBool(If(dr(PropName(Function() menuItems(0).FlyOutMenu)), False)) Then
+            If IsFlagSet(dr(PropName(Function() menuItems(0).FlyOutMenu))) Then
 
                 Dim flyoutHeaderName = CStr(dr(PropName(Function() menuItems(0).ReportTypeDescription)))
                 Dim flyoutHeader As ToolStripMenuItem = Nothing
@@ -498,16 +500,16 @@ Public Module Globals
                     Menu.DropDownItems.Add(flyoutHeader)
                 End If
 
-                If CBool(If(dr(PropName(Function() menuItems(0).DividerBefore)), False)) Then flyoutHeader.DropDownItems.Add(New ToolStripSeparator)
+                If IsFlagSet(dr(PropName(Function() menuItems(0).DividerBefore))) Then flyoutHeader.DropDownItems.Add(New ToolStripSeparator)
                 flyoutHeader.DropDownItems.Add(mi)
-                If CBool(If(dr(PropName(Function() menuItems(0).DividerAfter)), False)) Then flyoutHeader.DropDownItems.Add(New ToolStripSeparator)
+                If IsFlagSet(dr(PropName(Function() menuItems(0).DividerAfter))) Then flyoutHeader.DropDownItems.Add(New ToolStripSeparator)
 
 
             Else
 
-                If CBool(If(dr(PropName(Function() menuItems(0).DividerBefore)), False)) Then Menu.DropDownItems.Add(New ToolStripSeparator)
+                If IsFlagSet(dr(PropName(Function() menuItems(0).DividerBefore))) Then Menu.DropDownItems.Add(New ToolStripSeparator)
                 Menu.DropDownItems.Add(mi)
-                If CBool(dr(PropName(Function() menuItems(0).DividerAfter))) Then Menu.DropDownItems.Add(New ToolStripSeparator)
+                If IsFlagSet(dr(PropName(Function() menuItems(0).DividerAfter))) Then Menu.DropDownItems.Add(New ToolStripSeparator)
 
             End If
         Next
@@ -522,16 +524,28 @@ Public Module Globals
 
                 Dim y = CType(x, ToolStripDropDownItem)
 
-                If y.DropDownItems.Count > 0 Then y.DropDownItems.Clear()
+                If y.DropDownItems.Count > 0 Then DisposeMenuItems(y.DropDownItems)
 
             End If
 
 
         Next
 
-        menu.DropDownItems.Clear()
+        DisposeMenuItems(menu.DropDownItems)
 
     End Sub
+
+    Private Sub DisposeMenuItems(items As ToolStripItemCollection)
+        For Each x In items.Cast(Of ToolStripItem)().ToList()
+            If TypeOf x Is ToolStripDropDownItem Then DisposeMenuItems(CType(x, ToolStripDropDownItem).DropDownItems)
+            items.Remove(x)
+            x.Dispose()
+        Next
+    End Sub
+
+    Private Function IsFlagSet(value As Object) As Boolean
+        Return value IsNot Nothing AndAlso Not Convert.IsDBNull(value) AndAlso CBool(value)
+    End Function
 
     ''' <summary>
     ''' Populates the Reports (paperwork) Run menu with the paperwork that can be printed
@@ -560,7 +574,7 @@ Public Module Globals
 
             mi.Tag = dr
 
-            If CBool(dr("IsInvoice")) Then
+            If IsFlagSet(dr("IsInvoice")) Then
                 Dim plans = Pelviria.Pro.WPF.IoC.Container.Resolve(Of Pelviria.Pro.WPF.Classes.Finance.IPaymentPlansMenuGetter)().GetInstalments(pk)
 
                 If plans.Count > 0 Then
@@ -599,7 +613,7 @@ Public Module Globals
             End If
 
 
-            If CBool(If(dr("FlyOutMenu"), False)) Then
+            If IsFlagSet(dr("FlyOutMenu")) Then
 
                 Dim flyoutHeaderName = CStr(dr("ReportTypeDescription"))
                 Dim flyoutHeader As ToolStripMenuItem = Nothing
@@ -616,16 +630,16 @@ Public Module Globals
                     menu.DropDownItems.Add(flyoutHeader)
                 End If
 
-                If CBool(If(dr("DividerBefore"), False)) Then flyoutHeader.DropDownItems.Add(New ToolStripSeparator)
+                If IsFlagSet(dr("DividerBefore")) Then flyoutHeader.DropDownItems.Add(New ToolStripSeparator)
                 flyoutHeader.DropDownItems.Add(mi)
-                If CBool(If(dr("DividerAfter"), False)) Then flyoutHeader.DropDownItems.Add(New ToolStripSeparator)
+                If IsFlagSet(dr("DividerAfter")) Then flyoutHeader.DropDownItems.Add(New ToolStripSeparator)
 
 
             Else
 
-                If CBool(If(dr("DividerBefore"), False)) Then menu.DropDownItems.Add(New ToolStripSeparator)
+                If IsFlagSet(dr("DividerBefore")) Then menu.DropDownItems.Add(New ToolStripSeparator)
                 menu.DropDownItems.Add(mi)
-                If CBool(If(dr("DividerAfter"), False)) Then menu.DropDownItems.Add(New ToolStripSeparator)
+                If IsFlagSet(dr("DividerAfter")) Then menu.DropDownItems.Add(New ToolStripSeparator)
 
             End If
         Next
@@ -670,8 +684,10 @@ Public Module Globals
                 EventLog.CreateEventSource(esd)
             End If
             m_EventLog = New EventLog(log, compName, source)
-            ' Event IDs must be in the range 0 to 65535. Every EventId value fits.
-            m_EventLog.WriteEntry(EventText, LogType, CInt(EventId))
+            Using m_EventLog
+                ' Event IDs must be in the range 0 to 65535. Every EventId value fits.
+                m_EventLog.WriteEntry(EventText, LogType, CInt(EventId))
+            End Using
 
             Return True
 
@@ -720,7 +736,7 @@ Public Module Globals
                       Optional ByVal HidementWarningMessage As String = "", _
                       Optional ByVal HelpTopicURL As String = "") As System.Windows.Forms.DialogResult
 
-            Dim PelviriaDlg As New frmPelviriaDlg(text, caption, buttons, icon, _
+            Using PelviriaDlg As New frmPelviriaDlg(text, caption, buttons, icon, _
                                               DialogueId, _
                                               AllowDontShowAgain, _
                                               AllowPrintText, _
@@ -733,6 +749,7 @@ Public Module Globals
             Catch ex As ObjectDisposedException
                 'Drop through to return result 
             End Try
+            End Using
 
             Return Windows.Forms.DialogResult.None
 
