@@ -76,11 +76,11 @@ Public Class ListViewColumnSorter
                     compareResult = ObjectCompare.Compare(Decimal.Parse(xText, System.Globalization.NumberStyles.Currency), Decimal.Parse(yText, System.Globalization.NumberStyles.Currency))
                 Case "FileSize"
                     If xText = String.Empty Then
-                        xText = "0"
+                        xText = "0 KB"
                     End If
 
                     If yText = String.Empty Then
-                        yText = "0"
+                        yText = "0 KB"
                     End If
 
                     ' Drops the last three characters before converting, e.g. "512 KB" becomes
