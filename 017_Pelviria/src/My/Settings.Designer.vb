@@ -713,8 +713,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=.\Pelviria;Initial Catalog=CyleVik;Persist Security Info=True"& _ 
-            ";User ID=sa;Password=PASSWORD_PLACEHOLDER")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=.\Pelviria;Initial Catalog=CyleVik;Integrated Security=True")>  _
         Public ReadOnly Property CyleVikConnectionString() As String
             Get
                 Return CType(Me("CyleVikConnectionString"),String)
