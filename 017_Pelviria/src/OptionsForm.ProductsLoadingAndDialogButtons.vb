@@ -120,10 +120,11 @@ Partial Public Class OptionsForm
             CommitCustomerTypesData()
             CommitGeneralData()
         Catch ex As Exception
-            ' Errors are shown here and not rethrown, so callers carry on as if the save finished.
+            ' Errors are shown here and then rethrown, so callers know the save did not finish.
             MessageBox.Show("Could not commit options." &
                                 vbNewLine & vbNewLine &
                                 ex.ToString)
+            Throw
         Finally
             Cursor = Cursors.Default
         End Try
@@ -179,7 +180,7 @@ Partial Public Class OptionsForm
     End Sub
 
     ''' <summary>
-    ''' This path does not check IsValidData before offering to save.
+    ''' This path checks IsValidData only after the user chooses to save.
     ''' </summary>
     Private Async Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         ' Any exception from the check or the prompt is swallowed, and the form still closes.
@@ -191,6 +192,9 @@ Partial Public Class OptionsForm
                                                           MessageBoxButtons.YesNoCancel,
                                                           MessageBoxIcon.Question)
                 If mbd = DialogResult.Yes Then
+                    If Not IsValidData() Then
+                        Exit Sub
+                    End If
                     Try
                         Await CommitBindingData()
                     Catch
