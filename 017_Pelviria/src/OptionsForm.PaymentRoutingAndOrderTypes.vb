@@ -29,6 +29,7 @@ Partial Public Class OptionsForm
     Private Async Sub btnAddPaymentRouting_Click(sender As Object, e As EventArgs) Handles btnAddPaymentRouting.Click
         Dim addEditFinanceComputer = New frmEditComputer With {.CreateReason = frmEditComputer.CreateReasons.crAdd}
         Dim res = addEditFinanceComputer.ShowDialog()
+        addEditFinanceComputer.Dispose()
         ' Only Cancel skips the reload. Any other dialog result refreshes the list.
         If res = DialogResult.Cancel Then
             Return
@@ -50,6 +51,7 @@ Partial Public Class OptionsForm
             .ComputerId = DirectCast(Me.lvPaymentRouting.SelectedItems(0).Tag, IXTETOR.db.Computer).ComputerId
         }
         Dim res = addEditFinanceComputer.ShowDialog()
+        addEditFinanceComputer.Dispose()
 
         If res = DialogResult.Cancel Then
             Return
@@ -71,10 +73,12 @@ Partial Public Class OptionsForm
             ' Read the Tag before RemoveAt, because removing the item also removes it from
             ' SelectedItems.
             Dim computer As IXTETOR.db.Computer = CType(Me.lvPaymentRouting.SelectedItems(0).Tag, IXTETOR.db.Computer)
-            Me.lvPaymentRouting.Items.RemoveAt(Me.lvPaymentRouting.SelectedItems(0).Index)
             IXTETOR.Computers.Delete(computer, Me.ctx)
+            Me.lvPaymentRouting.Items.RemoveAt(Me.lvPaymentRouting.SelectedItems(0).Index)
             Me.Computers.Remove(computer)
             Await PopulateFinanceComputerListView()
+        Catch ex As Exception
+            MessageBox.Show("Could not delete the computer." & vbNewLine & vbNewLine & ex.Message, "Delete Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Restores the cursor even when Delete throws.
             Cursor = Cursors.Default
