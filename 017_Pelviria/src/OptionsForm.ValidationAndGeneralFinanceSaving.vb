@@ -265,7 +265,7 @@ Partial Public Class OptionsForm
         If txtTillCurrencySymbol.Text <> _OriginalEPOSReceiptCurrencyChar AndAlso Not String.IsNullOrEmpty(txtTillCurrencySymbol.Text) Then
             Dim charCodes() As String = txtTillCurrencySymbol.Text.Split(","c)
             For Each charCode As String In charCodes
-                If CInt(charCode) > 255 Then
+                If Not IsNumeric(charCode) OrElse CInt(charCode) > 255 Then
                     ' When the finance regional tab has been edited, focus goes to its receipt
                     ' printer code box instead of the EPOS currency symbol box.
                     If _FinanceRegionTabEdited Then
@@ -339,10 +339,13 @@ Partial Public Class OptionsForm
     Private Sub CommitDocumentManagementData()
         Try
             ' Controls are read and written through Invoke, so this can run off the UI thread.
-            ' Invoke blocks until the delegate finishes, so each original is set before the
+            ' Invoke blocks until the delegate finishes, so each value is captured before the
             ' background writes below read it.
+            Dim dmEnabled As Boolean
+            Dim dmRootPath As String = Nothing
+            Dim dmEnableOutlook As Boolean
             Me.Invoke(Sub()
-                          _OriginalDocumentManagementEnabled = cbDocumentManagementEnabled.Checked
+                          dmEnabled = cbDocumentManagementEnabled.Checked
                       End Sub)
 
             ' The slash must be added before the next step records the path. This way the saved
@@ -353,25 +356,29 @@ Partial Public Class OptionsForm
                       End Sub)
 
             Me.Invoke(Sub()
-                          _OriginalDocumentManagementRootPath = txtDocumentPath.Text
+                          dmRootPath = txtDocumentPath.Text
                       End Sub)
 
             Me.Invoke(Sub()
-                          _OriginalDocumentManagementEnableOutlook = cbDocumentEnableOutlook.Checked
+                          dmEnableOutlook = cbDocumentEnableOutlook.Checked
                       End Sub)
 
             ' The three writes run in parallel with no order between them. If any throws, WaitAll
             ' raises an AggregateException, which the Catch below reports. The originals are
-            ' already updated by then, so the form no longer sees those fields as changed.
+            ' updated only after all writes return, so the form still sees those fields as changed.
             Task.WaitAll({
                 Task.Run(Sub()
-                             IXTETOR.Config.SetConfigValue("DOCUMENT_MANAGEMENT_ENABLED", _OriginalDocumentManagementEnabled, Nothing)
+                             IXTETOR.Config.SetConfigValue("DOCUMENT_MANAGEMENT_ENABLED", dmEnabled, Nothing)
                          End Sub),
-                Task.Run(Sub() _userSettings.DmsRootPath = _OriginalDocumentManagementRootPath),
+                Task.Run(Sub() _userSettings.DmsRootPath = dmRootPath),
                 Task.Run(Sub()
-                             IXTETOR.Config.DocumentManagementOutlookEnabled = _OriginalDocumentManagementEnableOutlook
+                             IXTETOR.Config.DocumentManagementOutlookEnabled = dmEnableOutlook
                          End Sub)
             }.ToArray)
+
+            _OriginalDocumentManagementEnabled = dmEnabled
+            _OriginalDocumentManagementRootPath = dmRootPath
+            _OriginalDocumentManagementEnableOutlook = dmEnableOutlook
 
         Catch ex As Exception
             MessageBox.Show("Could not save changes to document management options." & vbCrLf & vbCrLf & ex.Message, "Save Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -401,30 +408,50 @@ Partial Public Class OptionsForm
 
             End If
 
-            ' Every control value is captured into its original field on the UI thread first. The
-            ' tasks below then read only those fields, never the controls.
-            Invoke(Sub() _OriginalFinanceRegionCountryId = ddlFinanceRegionalCountries.SelectedValue)
-            Invoke(Sub() _OriginalFinanceRegionCurrencySymbol = txtFinanceRegionCurrencySymbol.Text)
-            Invoke(Sub() _OriginalFinanceRegionTaxName = txtFinanceRegionTaxName.Text)
-            Invoke(Sub() _OriginalFinanceRegionISO4217Code = txtFinanceRegionISO4217Code.Text)
-            Invoke(Sub() _OriginalFinancePaymentSenseAPIKey = txtFinancePaymentSenseAPIKey.Text)
-            Invoke(Sub() _OriginalFinancePaymentSenseHostAddress = txtFinancePaymentSenseHostAddress.Text)
-            Invoke(Sub() _OriginalFinancePaymentSenseAccount = ddlFinancePaymentSenseAccount.SelectedValue)
-            Invoke(Sub() _OriginalFinancePaymentSenseEnabled = cbFinanceEnablePaymentSense.Checked)
-            Invoke(Sub() _OriginalFinancePaymentSenseTerminalId = ddlPaymentSenseTerminalId.Text)
+            ' Every control value is captured into a local on the UI thread first. The tasks
+            ' below then read only those locals, never the controls. The originals are updated
+            ' only after all writes return.
+            Dim regionCountryId As Integer
+            Dim regionCurrencySymbol As String = Nothing
+            Dim regionTaxName As String = Nothing
+            Dim regionISO4217Code As String = Nothing
+            Dim paymentSenseAPIKey As String = Nothing
+            Dim paymentSenseHostAddress As String = Nothing
+            Dim paymentSenseAccount As Integer
+            Dim paymentSenseEnabled As Boolean
+            Dim paymentSenseTerminalId As String = Nothing
+            Invoke(Sub() regionCountryId = ddlFinanceRegionalCountries.SelectedValue)
+            Invoke(Sub() regionCurrencySymbol = txtFinanceRegionCurrencySymbol.Text)
+            Invoke(Sub() regionTaxName = txtFinanceRegionTaxName.Text)
+            Invoke(Sub() regionISO4217Code = txtFinanceRegionISO4217Code.Text)
+            Invoke(Sub() paymentSenseAPIKey = txtFinancePaymentSenseAPIKey.Text)
+            Invoke(Sub() paymentSenseHostAddress = txtFinancePaymentSenseHostAddress.Text)
+            Invoke(Sub() paymentSenseAccount = ddlFinancePaymentSenseAccount.SelectedValue)
+            Invoke(Sub() paymentSenseEnabled = cbFinanceEnablePaymentSense.Checked)
+            Invoke(Sub() paymentSenseTerminalId = ddlPaymentSenseTerminalId.Text)
 
             ' The nine finance settings are written in parallel and waited on together. No write
             ' may rely on another having finished.
             Task.WaitAll({
-                        Task.Run(Sub() IXTETOR.Config.Finance.RegionCountryId = _OriginalFinanceRegionCountryId),
-                        Task.Run(Sub() IXTETOR.Config.Finance.RegionCurrencySymbol = _OriginalFinanceRegionCurrencySymbol),
-                        Task.Run(Sub() IXTETOR.Config.Finance.RegionCurrencyTaxName = _OriginalFinanceRegionTaxName),
-                        Task.Run(Sub() IXTETOR.Config.Finance.RegionISO4217Code = _OriginalFinanceRegionISO4217Code),
-                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseAPIKey = _OriginalFinancePaymentSenseAPIKey),
-                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseHostAddress = _OriginalFinancePaymentSenseHostAddress),
-                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseCashBackDestinationAccount = _OriginalFinancePaymentSenseAccount),
-                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseEnabled = _OriginalFinancePaymentSenseEnabled),
-                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseTerminalId = _OriginalFinancePaymentSenseTerminalId)}.ToArray)
+                        Task.Run(Sub() IXTETOR.Config.Finance.RegionCountryId = regionCountryId),
+                        Task.Run(Sub() IXTETOR.Config.Finance.RegionCurrencySymbol = regionCurrencySymbol),
+                        Task.Run(Sub() IXTETOR.Config.Finance.RegionCurrencyTaxName = regionTaxName),
+                        Task.Run(Sub() IXTETOR.Config.Finance.RegionISO4217Code = regionISO4217Code),
+                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseAPIKey = paymentSenseAPIKey),
+                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseHostAddress = paymentSenseHostAddress),
+                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseCashBackDestinationAccount = paymentSenseAccount),
+                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseEnabled = paymentSenseEnabled),
+                        Task.Run(Sub() IXTETOR.Config.Finance.PaymentSenseTerminalId = paymentSenseTerminalId)}.ToArray)
+
+            _OriginalFinanceRegionCountryId = regionCountryId
+            _OriginalFinanceRegionCurrencySymbol = regionCurrencySymbol
+            _OriginalFinanceRegionTaxName = regionTaxName
+            _OriginalFinanceRegionISO4217Code = regionISO4217Code
+            _OriginalFinancePaymentSenseAPIKey = paymentSenseAPIKey
+            _OriginalFinancePaymentSenseHostAddress = paymentSenseHostAddress
+            _OriginalFinancePaymentSenseAccount = paymentSenseAccount
+            _OriginalFinancePaymentSenseEnabled = paymentSenseEnabled
+            _OriginalFinancePaymentSenseTerminalId = paymentSenseTerminalId
         Catch ex As Exception
             MessageBox.Show("Could not save changes to finance options." & vbCrLf & vbCrLf & ex.Message, "Save Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
