@@ -94,15 +94,19 @@ Partial Public Class OptionsForm
             ' only sees committed rows.
             If CInt(dgvCustomerTypes.Rows(e.RowIndex).Cells(PropName(Function() CustomerTypes(0).CustomerTypeId)).Value) = ddlDefaultCustomerType.SelectedValue Then
                 With dgvCustomerTypes.DefaultCellStyle
-                    Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                    dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
+                    If dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing OrElse Not dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                        Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                        dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
+                    End If
                 End With
             Else
                 ' Resetting to regular is needed so a row that was the default loses its bold once
                 ' another type is chosen.
                 With dgvCustomerTypes.DefaultCellStyle
-                    Dim newFontDefault As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
-                    dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontDefault
+                    If dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font IsNot Nothing AndAlso dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                        Dim newFontDefault As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
+                        dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontDefault
+                    End If
                 End With
             End If
         End If
@@ -111,9 +115,8 @@ Partial Public Class OptionsForm
 
     Private Sub dgvCustomerTypes_UserDeletingRow(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvCustomerTypes.UserDeletingRow
 
-        ' The ID is read from the first selected row, which is the row being deleted when one row
-        ' is selected.
-        Dim TypeId As Integer = CInt(dgvCustomerTypes.SelectedRows(0).Cells("CustomerTypeId").Value)
+        ' The ID is read from the row being deleted.
+        Dim TypeId As Integer = CInt(e.Row.Cells("CustomerTypeId").Value)
 
         'Stop any attempt to delete the default customer type
         If TypeId = ddlDefaultCustomerType.SelectedValue Then
@@ -141,7 +144,7 @@ Partial Public Class OptionsForm
         End If
 
         'Ask the user is they really want to delete this record
-        If MessageBox.Show(("Are you sure you want to delete Customer Type" & " '") & dgvCustomerTypes.SelectedRows(0).Cells("CustomerType").Value & "'?",
+        If MessageBox.Show(("Are you sure you want to delete Customer Type" & " '") & e.Row.Cells("CustomerType").Value & "'?",
                            "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
             ' Only a No cancels; Yes lets the grid remove the row.
             e.Cancel = True
@@ -303,6 +306,12 @@ Partial Public Class OptionsForm
             ' System statuses are read-only for the same reason they cannot be deleted.
             dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = True
 
+        Else
+
+            ' Any other row returns to the inherited font and can be edited again.
+            dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = Nothing
+            dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = False
+
         End If
 
     End Sub
@@ -332,7 +341,7 @@ Partial Public Class OptionsForm
     Private Sub dgvOrderStatuses_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvOrderStatuses.UserDeletingRow
 
         ' Column 0 holds the status ID.
-        Dim StatusId As Integer = CInt(dgvOrderStatuses.SelectedRows(0).Cells(0).Value)
+        Dim StatusId As Integer = CInt(e.Row.Cells(0).Value)
 
         'Stop any attempt to delete the default or system status
         If (StatusId = ddlDefaultOrderStatus.SelectedValue Or IsSystemOrderStatus(StatusId)) Then
@@ -357,7 +366,7 @@ Partial Public Class OptionsForm
         End If
 
         'Ask the user is they really want to delete this record
-        If MessageBox.Show(("Are you sure you want to delete" & " Order Status " & "'") & dgvOrderStatuses.SelectedRows(0).Cells(1).Value & "'?",
+        If MessageBox.Show(("Are you sure you want to delete" & " Order Status " & "'") & e.Row.Cells(1).Value & "'?",
                            "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
             e.Cancel = True
             Exit Sub
