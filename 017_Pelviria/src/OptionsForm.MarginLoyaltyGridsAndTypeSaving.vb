@@ -235,11 +235,13 @@ Partial Public Class OptionsForm
     Private Sub dgvDefaultMargins_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgvDefaultMargins.RowPostPaint
 
         ' Top-level categories are shown bold on a PeachPuff background. This runs on every
-        ' repaint of the row and builds a new Font each time.
+        ' repaint of the row; the bold Font is built only the first time.
         If CBool(dgvDefaultMargins.Rows(e.RowIndex).Cells("IsSubcategory").Value) = False Then
-            Dim dgvcs As DataGridViewCellStyle = dgvDefaultMargins.DefaultCellStyle
-            Dim f As New Font(dgvcs.Font.FontFamily, dgvcs.Font.Size, FontStyle.Bold)
-            dgvDefaultMargins.Rows(e.RowIndex).DefaultCellStyle.Font = f
+            If dgvDefaultMargins.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing Then
+                Dim dgvcs As DataGridViewCellStyle = dgvDefaultMargins.DefaultCellStyle
+                Dim f As New Font(dgvcs.Font.FontFamily, dgvcs.Font.Size, FontStyle.Bold)
+                dgvDefaultMargins.Rows(e.RowIndex).DefaultCellStyle.Font = f
+            End If
             dgvDefaultMargins.Rows(e.RowIndex).DefaultCellStyle.BackColor = System.Drawing.Color.PeachPuff
         End If
 
@@ -355,9 +357,11 @@ Partial Public Class OptionsForm
         ' In this grid column 2 holds the subcategory flag; top-level categories are highlighted
         ' the same way as in the margins grid.
         If CBool(dgvLoyaltyPoints.Rows(e.RowIndex).Cells(2).Value) = False Then
-            Dim dgvcs As DataGridViewCellStyle = dgvLoyaltyPoints.DefaultCellStyle
-            Dim f As New Font(dgvcs.Font.FontFamily, dgvcs.Font.Size, FontStyle.Bold)
-            dgvLoyaltyPoints.Rows(e.RowIndex).DefaultCellStyle.Font = f
+            If dgvLoyaltyPoints.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing Then
+                Dim dgvcs As DataGridViewCellStyle = dgvLoyaltyPoints.DefaultCellStyle
+                Dim f As New Font(dgvcs.Font.FontFamily, dgvcs.Font.Size, FontStyle.Bold)
+                dgvLoyaltyPoints.Rows(e.RowIndex).DefaultCellStyle.Font = f
+            End If
             dgvLoyaltyPoints.Rows(e.RowIndex).DefaultCellStyle.BackColor = System.Drawing.Color.PeachPuff
         End If
     End Sub
