@@ -112,8 +112,10 @@ Partial Public Class OptionsForm
         ' DBNull.
         If dgvOrderTypes.Rows(e.RowIndex).Cells("OrderTypeIdDataGridViewTextBoxColumn").Value IsNot System.DBNull.Value AndAlso dgvOrderTypes.Rows(e.RowIndex).Cells("OrderTypeIdDataGridViewTextBoxColumn").Value = IXTETOR.Config.Orders.ShopSaleTypeId Then
             With dgvOrderTypes.DefaultCellStyle
-                Dim ft As New Drawing.Font(.Font.FontFamily, .Font.Size, Drawing.FontStyle.Bold)
-                dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font = ft
+                If dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing OrElse Not dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                    Dim ft As New Drawing.Font(.Font.FontFamily, .Font.Size, Drawing.FontStyle.Bold)
+                    dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font = ft
+                End If
             End With
         End If
     End Sub
@@ -431,7 +433,7 @@ Partial Public Class OptionsForm
     Private Sub txtTillCurrencySymbol_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtTillCurrencySymbol.KeyUp
         ' Set sync the two currency boxes...
         txtFinanceRegionReceiptPrinterCode.Text = txtTillCurrencySymbol.Text
-        _FinanceRegionTabEdited = False
+        _FinanceRegionTabEdited = True
     End Sub
 
     Private Sub txtFinanceRegionReceiptPrinterCode_TextChanged(sender As Object, e As EventArgs) Handles txtFinanceRegionReceiptPrinterCode.TextChanged
@@ -533,8 +535,8 @@ Partial Public Class OptionsForm
     End Sub
 
     Private Sub OrderStatusDataGridDoFontStyle(StatusId As Integer)
-        Dim dr As DataGridViewRow = (From r In dgvOrderStatuses.Rows
-                 Where r.Index = StatusId Select r).FirstOrDefault
+        Dim dr As DataGridViewRow = (From r As DataGridViewRow In dgvOrderStatuses.Rows
+                 Where r.Cells(0).Value IsNot Nothing AndAlso r.Cells(0).Value IsNot System.DBNull.Value AndAlso CInt(r.Cells(0).Value) = StatusId Select r).FirstOrDefault
         With dgvOrderTypes.DefaultCellStyle
             ' The name cell is reset to regular first so a row that is no longer the default
             ' or a system status does not keep its old bold or italic style.
