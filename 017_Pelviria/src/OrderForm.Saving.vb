@@ -75,6 +75,7 @@ Partial Public Class OrderForm
             ' The flags are cleared after the notification so the next save does not post it
             ' again.
             _assignedUsersChanged = False
+            _ScheduleChanged = False
             _internalNotesChanged = False
 
             ' The plan counts as committed only when it has a nonzero id.
