@@ -178,9 +178,10 @@ Partial Public Class OrderForm
                         "Invoice Customer", _
                         MessageBoxButtons.YesNo, _
                         MessageBoxIcon.Question) = DialogResult.No) Then
-                    ' Declining restores only the order flag, and the Return also skips the
-                    ' write-back at the end.
+                    ' Declining restores the order flag and the checkbox, and the Return also
+                    ' skips the write-back at the end.
                     _order.DbOrder.Invoiced = False
+                    cbInvoiced.Checked = False
                     Return
                 End If
             ElseIf (cbInvoiced.Checked = False) Then
@@ -189,6 +190,7 @@ Partial Public Class OrderForm
                     MessageBoxButtons.YesNo, _
                     MessageBoxIcon.Question) = DialogResult.No) Then
                     _order.DbOrder.Invoiced = True
+                    cbInvoiced.Checked = True
                     Return
                 End If
             End If
