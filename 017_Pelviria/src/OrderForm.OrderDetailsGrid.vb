@@ -177,6 +177,7 @@ Partial Public Class OrderForm
                     Select Case MessageBox.Show("You are setting this product to be 'Returned'." + ControlChars.NewLine + ControlChars.NewLine + "Do you want to add the returned product back into stock?" + ControlChars.NewLine + ControlChars.NewLine + "Clicking [Yes] will immediately increase the stock level of '" & fromControl.Cells("ElementDescription").Value & "' by " & fromControl.Cells("Quantity").Value & "." & ControlChars.NewLine & ControlChars.NewLine & "Clicking [No] will set the product as returned but will not change its stock levels.", "Confirm Return Product", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                         Case DialogResult.Cancel
                             toControl.SelectedValue = fromId
+                            Exit Sub
                         Case DialogResult.Yes
                             ' The tracker is given the old status (Delivered) before the database
                             ' status is set to Returned.
