@@ -606,7 +606,7 @@ Partial Public Class OrderForm
                     ' 17:30 gives 8.5. An end before the start gives a negative value, which
                     ' lowers the total.
                     row.Cells(3).Value = CType(endDate, Date).Subtract(CType(startDate, Date)).TotalHours
-                    runningTotal += endDate.Subtract(CType(startDate, Date)).TotalHours
+                    runningTotal += CType(endDate, Date).Subtract(CType(startDate, Date)).TotalHours
                 End If
             End If
 
