@@ -18,8 +18,8 @@ Partial Public Class OrderForm
                 Dim StatusText As String = CType(cbxStatus.Items(e.Index), IStatus).Description
                 Dim fg As New SolidBrush(cbxStatus.ForeColor)
                 If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-                    e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)  'background
-                    fg = New SolidBrush(Color.White)
+                    e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)  'background
+                    fg.Color = Color.White
                 Else
                     Dim drawingBrush As Brush
                     ' Even rows are white and odd rows AliceBlue when not selected.
@@ -35,6 +35,7 @@ Partial Public Class OrderForm
                 If cbxStatus.DroppedDown Then o = 4
                 'Draw the text 
                 e.Graphics.DrawString(StatusText, e.Font, fg, e.Bounds.X, e.Bounds.Y + o)
+                fg.Dispose()
                 e.DrawFocusRectangle()
             End If
         Catch ex As Exception
@@ -59,8 +60,8 @@ Partial Public Class OrderForm
                 Dim OrderTypeText As String = CType(cbxOrderTypes.Items(e.Index), OrderType).Description
                 Dim fg As New SolidBrush(cbxOrderTypes.ForeColor)
                 If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-                    e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)  'background
-                    fg = New SolidBrush(Color.White)
+                    e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)  'background
+                    fg.Color = Color.White
                 Else
                     Dim drawingBrush As Brush
                     If (e.Index Mod 2) = 0 Then
@@ -74,6 +75,7 @@ Partial Public Class OrderForm
                 If cbxOrderTypes.DroppedDown Then o = 4
                 'Draw the text 
                 e.Graphics.DrawString(OrderTypeText, e.Font, fg, e.Bounds.X, e.Bounds.Y + o)
+                fg.Dispose()
                 e.DrawFocusRectangle()
             End If
         Catch ex As Exception
