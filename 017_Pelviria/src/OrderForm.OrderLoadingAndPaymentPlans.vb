@@ -57,7 +57,7 @@ Partial Public Class OrderForm
                     ' The old path is rebuilt from the comments as they were on load, keeping only
                     ' letters, digits, underscores, whitespace, "@" and "-". For example, order
                     ' 1042 with comments "Smith/Jones wedding!" gives "1042 - SmithJones wedding".
-                    Dim oldFolderName As String = CustomerRootFolderPath(orderCustomerNo) & "\" & _order.DbOrder.OrderNo.ToString & " - " & System.Text.RegularExpressions.Regex.Replace(If(_originalComments, String.Empty), "[^\w\s@-]", "")
+                    Dim oldFolderName As String = CustomerRootFolderPath(originalCustomerNo) & "\" & _order.DbOrder.OrderNo.ToString & " - " & System.Text.RegularExpressions.Regex.Replace(If(_originalComments, String.Empty), "[^\w\s@-]", "")
 
                     If IO.Directory.Exists(oldFolderName) Then
 
@@ -81,9 +81,9 @@ Partial Public Class OrderForm
                                 ' changes.
                                 FileIO.FileSystem.RenameDirectory(oldFolderName, newFolderName)
                                 loop1 = False
-                                ' A successful rename returns here, so the customer move below is
-                                ' not reached in the same call.
-                                Return True
+                                ' A successful rename leaves the loop, so the customer move below
+                                ' can still run in the same call.
+                                Exit While
                             Catch ex As IO.IOException
                                 If MessageBox.Show("Could not rename order folder. This can happen if someone has files within the folder open in another application." & vbNewLine2 &
                                                    "Close any open files and retry.", "Cannot Rename Folder", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then
