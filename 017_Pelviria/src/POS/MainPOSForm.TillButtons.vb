@@ -762,7 +762,7 @@ Partial Public Class MainPOSForm
 
         ' Pre-rendered receipt text goes straight to the receipt printer. Otherwise the receipt is
         ' built through PaymentForm.
-        If lr IsNot String.Empty Then
+        If Not String.IsNullOrEmpty(lr) Then
             RawPrinterHelper.SendStringToPrinter(Config.EPOS.ReceiptPrinterName, lr)
             Exit Sub
         End If
@@ -809,6 +809,7 @@ Partial Public Class MainPOSForm
                 ' applied.
                 UpdateSelectedProductQty(mFrm.QtyDelta)
             End If
+            mFrm.Dispose()
 
         End If
     End Sub
