@@ -45,9 +45,9 @@ Partial Public Class MainPOSForm
 
         For Each lineItem As IOrderDetail In _orderDetailsProductsView.ViewModel.OrderDetails
             If lineItem.Sku = orderDetailToTest.Sku Then
-                Dim tmp As Integer = ProductsDal.StockControl.AllocatedStockLevel(orderDetailToTest.Sku, orderDetailToTest.Id, Nothing)
+                Dim tmp As Integer = ProductsDal.StockControl.AllocatedStockLevel(lineItem.Sku, lineItem.Id, Nothing)
                 qtyFulfilled += tmp
-                qtyUAC += orderDetailToTest.Qty - tmp
+                qtyUAC += lineItem.Qty - tmp
             End If
         Next
 
@@ -67,7 +67,7 @@ Partial Public Class MainPOSForm
 
         Dim qtyAllocated As Integer = 0
         For Each checkoutLineItem As IOrderDetail In _orderDetailsProductsView.ViewModel.OrderDetails
-            If (checkoutLineItem.Sku = orderDetailToTest.Sku) Then qtyAllocated += orderDetailToTest.Qty
+            If (checkoutLineItem.Sku = orderDetailToTest.Sku) Then qtyAllocated += checkoutLineItem.Qty
         Next
 
         qtyAllocated += stockLevelChange
