@@ -320,6 +320,7 @@ Partial Public Class MainPOSForm
     ''' </summary>
     ''' <param name="qtyDelta"></param>
     Private Async Sub UpdateSelectedProductQty(qtyDelta As Integer)
+        Try
 
         ' Changes the selected line's quantity by qtyDelta, checking stock first for allocatable
         ' products. Nothing happens when no line is selected.
@@ -385,6 +386,9 @@ Partial Public Class MainPOSForm
             Await reallocator.DoAutoStockControlAsync()
         End If
 
+        Catch ex As Exception
+            ShowWarning(ex.Message)
+        End Try
 
     End Sub
 
