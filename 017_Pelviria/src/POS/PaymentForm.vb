@@ -253,7 +253,7 @@ Public Class PaymentForm
     ''' cash, card, cheque or other amount was recorded.
     ''' </summary>
     Private Sub AwardLoyaltyPointsToCustomer()
-        If (_posOrder.Order.DbOrder.CustomerId <= 0) Then
+        If (_posOrder.Order.DbOrder.CustomerId.GetValueOrDefault() <= 0) Then
             Return
         End If
 
@@ -288,8 +288,10 @@ Public Class PaymentForm
                 If loyaltyDifference > 0.0 Then
                     points = loyaltyDifference * pointsPerPound
                 Else
-                    points = ((loyaltyDifference * pointsPerPound) * -1)
+                    points = loyaltyDifference * pointsPerPound
                 End If
+            Else
+                points = 0
             End If
         End If
 
@@ -421,7 +423,10 @@ Public Class PaymentForm
                             frm.Permission = "ALLOW_USER_OVERRIDE_CREDIT_CONTROL_WARNING"
                             frm.DescriptionOfAction = "authorise credit"
 
-                            Return frm.ShowDialog() = DialogResult.OK
+                            Dim authorised As Boolean = frm.ShowDialog() = DialogResult.OK
+                            frm.Dispose()
+
+                            Return authorised
                         Else
                             MessageBox.Show(creditControlManager.FailingCreditCheck.Warning, "Credit Check Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -442,7 +447,10 @@ Public Class PaymentForm
                                 frm.Permission = "ALLOW_USER_OVERRIDE_CREDIT_CONTROL_WARNING"
                                 frm.DescriptionOfAction = "authorise credit"
 
-                                If frm.ShowDialog() = DialogResult.OK Then
+                                Dim authorised As Boolean = frm.ShowDialog() = DialogResult.OK
+                                frm.Dispose()
+
+                                If authorised Then
                                     Return True
 
                                 Else
@@ -508,6 +516,10 @@ Public Class PaymentForm
                 End If
             End If
 
+            If Not LoyaltyPointsCoverAmount() Then
+                Return
+            End If
+
             If Not (String.IsNullOrEmpty(txtCard.Text)) Then
                 If Not Await ProcessCardPayment() Then
                     Return
@@ -536,6 +548,10 @@ Public Class PaymentForm
                 MessageBox.Show("The total tendered by the customer is less than the total amount of the sale." & vbCrLf & vbCrLf & "Is this a deposit for an order?",
                                 "Is this a deposit?",
                                 MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+                Return
+            End If
+
+            If Not LoyaltyPointsCoverAmount() Then
                 Return
             End If
 
@@ -706,6 +722,26 @@ Public Class PaymentForm
             'Deduct points from the customer's account.
 
             IXTETOR.Discount.LoyaltyPoints.DeductPoints(_customerNo, IXTETOR.Discount.LoyaltyPoints.MoneyValueToPoints(_totalLoyaltyPoints))
+        End If
+
+        Return True
+    End Function
+
+    Private Function LoyaltyPointsCoverAmount() As Boolean
+        If IsNotShopSaleCustomer() And Not (txtLoyaltyPoints.Text = String.Empty) And IsNotRefund() Then
+            Dim pointValue As Decimal = IXTETOR.Config.DiscountLoyaltyPointsEarnValue
+
+            If ((IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(_customerNo) * pointValue) - _totalLoyaltyPoints < 0) Then
+                MessageBox.Show("This customer doesn't have enough loyalty points to cover this transaction." & vbCrLf & vbCrLf & "Cannot complete this sale", "Loyalty Points Exceeded", MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+                Return False
+            End If
+
+            If _posOrder.Order.DbOrder.GrossTotal - _totalLoyaltyPoints < 0 Then
+                MessageBox.Show("The customer has overpaid for their order" & vbCrLf & vbCrLf & "Please amend the transaction", "Overpayment", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+
+                Return False
+            End If
         End If
 
         Return True
@@ -1042,6 +1078,11 @@ Public Class PaymentForm
         btnCancel.Enabled = False
     End Sub
 
+    Private Sub EnableOkAndCancel()
+        btnOk.Enabled = True
+        btnCancel.Enabled = True
+    End Sub
+
 
 
 #Region " Take Payment Screen Events "
@@ -1054,7 +1095,7 @@ Public Class PaymentForm
     ''' Setting DialogResult to None keeps the dialog open after a failed card payment.
     ''' </summary>
     Private Async Function ProcessCardPayment() As Task(Of Boolean)
-        If Not Await ProcessCardPayment(CDec(txtCard.Text)) Then
+        If Not Await ProcessCardPayment(If(IsNumeric(txtCard.Text), CDec(txtCard.Text), 0D)) Then
             CardPaymentTracer.TraceEvent(TraceEventType.Information, 0, "frmPayment.Checkout() - ProcessCardPayment returned false, payment not taken.")
             Me.DialogResult = DialogResult.None
 
@@ -1226,6 +1267,7 @@ Public Class PaymentForm
         System.Threading.Thread.Sleep(300)
 
         Await Checkout()
+        Me.EnableOkAndCancel()
     End Sub
 
     Private Async Sub btnCardPayment_Click(sender As Object, e As EventArgs) Handles btnCardPayment.Click
@@ -1238,6 +1280,7 @@ Public Class PaymentForm
         Me.UpdateTotals()
 
         Await Checkout()
+        Me.EnableOkAndCancel()
     End Sub
 
     Private Async Sub btnChequePayment_Click(sender As Object, e As EventArgs) Handles btnChequePayment.Click
@@ -1250,6 +1293,7 @@ Public Class PaymentForm
         Me.UpdateTotals()
 
         Await Checkout()
+        Me.EnableOkAndCancel()
     End Sub
 
     Private Async Sub btnOtherPayment_Click(sender As Object, e As EventArgs) Handles btnOtherPayment.Click
@@ -1262,6 +1306,7 @@ Public Class PaymentForm
         Me.UpdateTotals()
 
         Await Checkout()
+        Me.EnableOkAndCancel()
     End Sub
 
     Private Async Sub btnAccountPayment_Click(sender As Object, e As EventArgs) Handles btnAccountPayment.Click
@@ -1274,6 +1319,7 @@ Public Class PaymentForm
         Me.UpdateTotals()
 
         Await Checkout()
+        Me.EnableOkAndCancel()
     End Sub
 
     Private Async Sub btnLoyaltyPoints_Click(sender As Object, e As EventArgs) Handles btnLoyaltyPoints.Click
@@ -1286,6 +1332,7 @@ Public Class PaymentForm
         Me.UpdateTotals()
 
         Await Checkout()
+        Me.EnableOkAndCancel()
     End Sub
 
 #End Region
