@@ -4,11 +4,16 @@ Public Class PelviriaReportControlBox
     Inherits PelviriaReportControlBase
 
     ''' <summary>
-    ''' Printing reuses the on-screen paint path, so printed output matches the designer; the paint
-    ''' handler reads only e.Graphics, so a null clip rectangle is harmless.
+    ''' Printing reuses the on-screen paint path, so printed output matches the designer apart from
+    ''' the selection marks; the paint handler reads only e.Graphics, so a null clip rectangle is harmless.
     ''' </summary>
     Public Overrides Sub RenderToGraphics(ByVal g As System.Drawing.Graphics)
-        PelviriaDesignerPictureBox_Paint(Nothing, New PaintEventArgs(g, Nothing))
+        _IsPrintjob = True
+        Try
+            PelviriaDesignerPictureBox_Paint(Nothing, New PaintEventArgs(g, Nothing))
+        Finally
+            _IsPrintjob = False
+        End Try
     End Sub
 
     Private _IsPrintjob As Boolean = False
@@ -95,11 +100,13 @@ Public Class PelviriaReportControlBox
     Private Sub PelviriaDesignerPictureBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         DrawControlBackground(e.Graphics)
         DrawControlBorder(e.Graphics)
-        If ControlSelected Then
+        If ControlSelected AndAlso Not _IsPrintjob Then
             DrawResizeHandles(e.Graphics)
         End If
         ' Drawn last so it sits over the border and the handles.
-        DrawBorderHighlight(e.Graphics)
+        If Not _IsPrintjob Then
+            DrawBorderHighlight(e.Graphics)
+        End If
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
