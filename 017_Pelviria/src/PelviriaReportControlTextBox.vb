@@ -12,6 +12,8 @@ Public Class PelviriaReportControlTextBox
 
     Private _IsPrintjob As Boolean = False
 
+    Private _EditorFont As Font = Nothing
+
     Private _TextBox As TextBox = Nothing
     Public Property TextBox() As TextBox
         Get
@@ -99,6 +101,8 @@ Public Class PelviriaReportControlTextBox
             ' Replaces the pixel-unit font set in the constructor.
             TextBox.Font = f
             TextBox.ForeColor = ForeColor
+            If _EditorFont IsNot Nothing Then _EditorFont.Dispose()
+            _EditorFont = f
         End If
 
         Dim stringBrush As New SolidBrush(ForeColor)
@@ -130,6 +134,10 @@ Public Class PelviriaReportControlTextBox
         End If
 
         DrawBorderHighlight(e.Graphics)
+
+        stringBrush.Dispose()
+        theStringFormat.Dispose()
+        If f IsNot _EditorFont Then f.Dispose()
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
