@@ -297,6 +297,11 @@ Public Class PelviriaReportSection
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
         Me.Zoom = 1
+        Me.Data.SectionId = SectionId
+        Me.PrimaryKey = PrimaryKey
+        Using g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+            Me.ScreenDPM = g.DpiY / 25.4
+        End Using
     End Sub
 
     Private Sub frmReportSection_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -371,6 +376,7 @@ Public Class PelviriaReportSection
             Case PelviriaReportControlBase.ReportElementTypes.retMergefield
                 ctrlNew = New PelviriaReportControlMergeField(Me.Zoom, Me.ScreenDPM)
         End Select
+        If ctrlNew Is Nothing Then Exit Sub
         Try
             AddHandler CType(ctrlNew, PelviriaReportControlBase).OnControlSelected, AddressOf ControlSelected
             AddHandler CType(ctrlNew, PelviriaReportControlBase).OnControlHasChanged, Sub(x) ReportDesignerForm.ControlHasChanged()
@@ -484,8 +490,11 @@ Public Class PelviriaReportSection
             newReportDataControl.FontName = ReportDesignerForm.ddlFonts.Text
         End If
         If ReportDesignerForm.ddlFontSize.Text <> String.Empty Then
-            ' CDbl throws if the size box holds text that is not a number.
-            newReportDataControl.FontSize = CDbl(ReportDesignerForm.ddlFontSize.Text)
+            ' Text in the size box that is not a number leaves the default font size.
+            Dim typedFontSize As Double
+            If Double.TryParse(ReportDesignerForm.ddlFontSize.Text, typedFontSize) Then
+                newReportDataControl.FontSize = typedFontSize
+            End If
         End If
         AddHandler CType(newReportDataControl, PelviriaReportControlBase).OnControlSelected, AddressOf ControlSelected
         AddHandler CType(newReportDataControl, PelviriaReportControlBase).OnControlHasChanged, AddressOf ReportDesignerForm.ControlHasChanged
