@@ -458,7 +458,7 @@ Public Class PrintReport
             Next
 
             'Render Page Footers
-            VerticalCursorPosition = (PageHeight - BottomMargin) * _DotsPerMillimeter * Zoom
+            VerticalCursorPosition = (PageHeight - TopMargin - BottomMargin) * _DotsPerMillimeter * Zoom
             For Each o As PrintSection In s.Sections
                 If o.Info.ReportSectionTypeId = 5 Then
                     If o.Info.Visible Then
@@ -515,17 +515,21 @@ Public Class PrintReport
                                                               RE.Info("Width") * _DotsPerMillimeter * _Zoom, _
                                                               RE.Info("Height") * _DotsPerMillimeter * _Zoom)
                     g.DrawString(CType(RE.Info("Text"), String), MyFont, myBrush, MyRectangle, sf)
+                    sf.Dispose()
+                    myBrush.Dispose()
+                    MyFont.Dispose()
                 End If
 
                 If RE.Info("ReportElementTypeId") = 2 Then
                     Dim bytes As Byte() = CType(RE.Info("Image"), [Byte]())
                     ' The picture is decoded from the stored bytes on every paint.
-                    Dim image__1 As Drawing.Image = Drawing.Image.FromStream(New System.IO.MemoryStream(bytes))
+                    Using ms As New System.IO.MemoryStream(bytes), image__1 As Drawing.Image = Drawing.Image.FromStream(ms)
 
-                    g.DrawImage(image__1, RE.Info("Left") * _DotsPerMillimeter * _Zoom, _
-                                (RE.Info("Top") * _DotsPerMillimeter * _Zoom) + VerticalCursorPosition, _
-                                RE.Info("Width") * _DotsPerMillimeter * _Zoom, _
-                                RE.Info("Height") * _DotsPerMillimeter * _Zoom)
+                        g.DrawImage(image__1, RE.Info("Left") * _DotsPerMillimeter * _Zoom, _
+                                    (RE.Info("Top") * _DotsPerMillimeter * _Zoom) + VerticalCursorPosition, _
+                                    RE.Info("Width") * _DotsPerMillimeter * _Zoom, _
+                                    RE.Info("Height") * _DotsPerMillimeter * _Zoom)
+                    End Using
                 End If
             Catch ex As NullReferenceException
                 ' Only null references are caught per element. Any other error leaves this loop
@@ -613,6 +617,8 @@ Public Class PrintReport
                 ' to 90 bottom-right.
                 gp.AddArc(TopLeftRect, 180, 90)
                 g.FillPath(MyBrush, gp)
+                gp.Dispose()
+                p.Dispose()
             End If
             'BottomLeft Rounded Corner
             If BottomLeftRadius > 0 Then
@@ -632,6 +638,8 @@ Public Class PrintReport
                 gp.AddLine(BottomLeftRect.Right, BottomLeftRect.Top, BottomLeftRect.Right, BottomLeftRect.Bottom)
                 gp.AddArc(BottomLeftRect, 90, 90)
                 g.FillPath(MyBrush, gp)
+                gp.Dispose()
+                p.Dispose()
             End If
 
             'TopRight Rounded Corner
@@ -652,6 +660,8 @@ Public Class PrintReport
                 gp.AddLine(TopRightRect.Left, TopRightRect.Bottom, TopRightRect.Left, TopRightRect.Top)
                 gp.AddArc(TopRightRect, 270, 90)
                 g.FillPath(MyBrush, gp)
+                gp.Dispose()
+                p.Dispose()
             End If
 
             'BottomRight Rounded Corner
@@ -672,6 +682,8 @@ Public Class PrintReport
                 gp.AddLine(BottomRightRect.Left, BottomRightRect.Top, BottomRightRect.Right, BottomRightRect.Top)
                 gp.AddArc(BottomRightRect, 0, 90)
                 g.FillPath(MyBrush, gp)
+                gp.Dispose()
+                p.Dispose()
             End If
 
 
@@ -683,6 +695,7 @@ Public Class PrintReport
                 ' Straight sides are shortened by the radius at each rounded end, so they meet the
                 ' arcs instead of crossing the corner.
                 g.DrawLine(p, MyNoBorderRectangle.Left + p.Width / 2, MyNoBorderRectangle.Top + TopLeftRadius, MyNoBorderRectangle.Left + p.Width / 2, MyNoBorderRectangle.Bottom - BottomLeftRadius)
+                p.Dispose()
             End If
 
             'TopBorderColour
@@ -691,6 +704,7 @@ Public Class PrintReport
                 p.DashStyle = e.Info("TopBorderStyle")
                 p.Width = e.Info("TopBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
                 g.DrawLine(p, MyNoBorderRectangle.Left + TopLeftRadius, MyNoBorderRectangle.Top + p.Width / 2, MyNoBorderRectangle.Right - TopRightRadius, MyNoBorderRectangle.Top + p.Width / 2)
+                p.Dispose()
             End If
 
 
@@ -701,6 +715,7 @@ Public Class PrintReport
                 p.Width = e.Info("RightBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
 
                 g.DrawLine(p, MyNoBorderRectangle.Right - p.Width / 2, MyNoBorderRectangle.Top + TopRightRadius, MyNoBorderRectangle.Right - p.Width / 2, MyNoBorderRectangle.Bottom - BottomRightRadius)
+                p.Dispose()
             End If
 
             'BottomBorderColour
@@ -709,6 +724,7 @@ Public Class PrintReport
                 p.DashStyle = e.Info("BottomBorderStyle")
                 p.Width = e.Info("BottomBorderSize") * _DotsPerMillimeter * _Zoom / POINTS_TO_MM
                 g.DrawLine(p, MyNoBorderRectangle.Left + BottomLeftRadius, MyNoBorderRectangle.Bottom - p.Width / 2, MyNoBorderRectangle.Right - BottomRightRadius, MyNoBorderRectangle.Bottom - p.Width / 2)
+                p.Dispose()
             End If
 
             'TopLeft Rounded Corner
@@ -724,6 +740,7 @@ Public Class PrintReport
                 TopLeftRadius * 2)
                 '--------------------------------------
                 g.DrawArc(p, TopLeftRect, 180, 90)
+                p.Dispose()
             End If
             'BottomLeft Rounded Corner
             If BottomLeftRadius > 0 Then
@@ -738,6 +755,7 @@ Public Class PrintReport
                 BottomLeftRadius * 2)
                 '--------------------------------------
                 g.DrawArc(p, BottomLeftRect, 90, 90)
+                p.Dispose()
             End If
 
             'TopRight Rounded Corner
@@ -753,6 +771,7 @@ Public Class PrintReport
                 TopRightRadius * 2)
                 '--------------------------------------
                 g.DrawArc(p, TopRightRect, 270, 90)
+                p.Dispose()
             End If
 
             'BottomRight Rounded Corner
@@ -768,7 +787,9 @@ Public Class PrintReport
                 BottomRightRadius * 2)
                 '--------------------------------------
                 g.DrawArc(p, BottomRightRect, 0, 90)
+                p.Dispose()
             End If
+            MyBrush.Dispose()
         Catch ex As System.Exception
             ' Rethrows with the original stack trace. RenderSectionElements catches only null
             ' references, so other errors reach GetPageGraphics.
@@ -844,7 +865,7 @@ Public Class PrintReport
         Next
 
         'Render Page Footers
-        VerticalCursorPosition = (PageHeight - BottomMargin) * _DotsPerMillimeter * _Zoom
+        VerticalCursorPosition = (PageHeight - TopMargin - BottomMargin) * _DotsPerMillimeter * _Zoom
         For Each o As PrintSection In s.Sections
             If o.Info.ReportSectionTypeId = 5 Then
                 If o.Info.Visible Then
