@@ -110,14 +110,9 @@ Public Class PrintReportElement
 					Else If Info("DataTypeId") = DataTypes.Decimal Or Info("DataTypeId") = DataTypes.Number Then
 						If Not String.IsNullOrEmpty(Info("Text")) Then
 							If IsNumeric(Info("Text")) Then
-								' Text with a "." goes through CDec and other text through CInt,
-								' so "12.5" formats as Decimal 12.5 and "12" as Integer 12; a
-								' whole number beyond Int32 range throws into the outer handler.
-								If Info("Text").Contains(".") Then
-									Info("Text") = String.Format(Info("FormatString"), CDec(Info("Text")))
-								Else
-									Info("Text") = String.Format(Info("FormatString"), CInt(Info("Text")))
-								End If
+								' Text goes through CDec whether or not it has a ".", so "12.5"
+								' formats as Decimal 12.5 and "12" as Decimal 12.
+								Info("Text") = String.Format(Info("FormatString"), CDec(Info("Text")))
 							Else
 								Info("Text") = String.Empty
 							End If
