@@ -122,9 +122,8 @@ Public Class PrintSection
 
 			'Check if the printsection can take the element, even though the element hasn't been pulled from the database
 			'If not, overflow the element.
-			If CDbl(Element.Info("Height")) <= Me.Page.AvailableDetailsHeight(Me) Then
-				' Only the element's own height is compared with the space left, not its Top
-				' plus its height.
+			If CDbl(Element.Info("Top")) + CDbl(Element.Info("Height")) <= Me.Page.AvailableDetailsHeight(Me) Then
+				' The element's Top plus its height is compared with the space left.
 				PaperworkTracer.TraceEvent(Diagnostics.TraceEventType.Information, 0, "PrintSection.AddReportElement() - Element will fit section - add it as-is.")
 				Me.ReportElements.Add(Element)
 			Else
@@ -146,8 +145,8 @@ Public Class PrintSection
 					Exit Sub
 				End If
 
-				' The section takes all the remaining space before its text is split at that
-				' height.
+				' The section takes all the remaining space before its text is split to fit
+				' between the element's Top and that height.
 				Me.Height = Me.Page.AvailableDetailsHeight(Me)
 				PaperworkTracer.TraceEvent(Diagnostics.TraceEventType.Information, 0, "PrintSection.AddReportElement() - Section height set to " & CStr(Me.Height))
 
@@ -205,8 +204,8 @@ Public Class PrintSection
 					' SplitText cuts the original element's text down in place and returns the
 					' remainder, so it must run before the height is pinned and before the
 					' copy is added.
-					OverFlowElement.Info("Text") = Me.SplitText(Element, Me.Height)
-					Element.Info("Height") = Me.Height
+					OverFlowElement.Info("Text") = Me.SplitText(Element, Me.Height - CDbl(Element.Info("Top")))
+					Element.Info("Height") = Me.Height - CDbl(Element.Info("Top"))
 					' The copy goes through AddReportElement again, so text that still does
 					' not fit carries onto further pages.
 					OverFlowSection.AddReportElement(OverFlowElement)
@@ -220,6 +219,8 @@ Public Class PrintSection
 
 			End If
 
+		Catch ex As PrintPage.TooManyPrintPagesException
+			Throw
 		Catch ex As Exception
 			' The element's name is read inside its own Try, because Element.Info may be the
 			' source of the failure.
@@ -287,10 +288,14 @@ Public Class PrintSection
 			' caller leaves the section and element heights alone.
 			If CInt(Element.Info("ReportElementTypeId")) = 3 Or CInt(Element.Info("ReportElementTypeId")) = 1 Then
 				If String.IsNullOrEmpty(CType(Element.Info("Text"), String)) Then
+					DisposeAll(g, bm, ReportElementFont, reportforecolorBrush, stringalign)
 					Return 0
 				End If
-				Return g.MeasureString(CStr(Element.Info("Text")), ReportElementFont, CInt(Element.Info("Width") * SngDpi), stringalign).Height / SngDpi
+				Dim MeasuredHeight As Double = g.MeasureString(CStr(Element.Info("Text")), ReportElementFont, CInt(Element.Info("Width") * SngDpi), stringalign).Height / SngDpi
+				DisposeAll(g, bm, ReportElementFont, reportforecolorBrush, stringalign)
+				Return MeasuredHeight
 			Else
+				DisposeAll(g, bm, ReportElementFont, reportforecolorBrush, stringalign)
 				Return CDbl(Element.Info("Height"))
 			End If
 		Catch ex As Exception
@@ -354,6 +359,8 @@ Public Class PrintSection
 
 			Next
 
+			DisposeAll(g, bm, ReportElementFont, reportforecolorBrush, stringalign)
+
 			If SplitTextHasOccured = True Then
 				Dim ReturnText As String = String.Empty
 
@@ -373,12 +380,18 @@ Public Class PrintSection
 				Return ReturnText
 			End If
 
-			Return "Should not have got text here - call for a developer!"
+			Return String.Empty
 		Catch ex As Exception
 			MessageBox.Show(ex.ToString)
 			Return Nothing
 		End Try
 	End Function
+
+	Private Sub DisposeAll(ByVal ParamArray Items As IDisposable())
+		For Each Item As IDisposable In Items
+			If Item IsNot Nothing Then Item.Dispose()
+		Next
+	End Sub
 
 	Private Function HasData(ByVal dt As DataTable) As Boolean
 		Try
