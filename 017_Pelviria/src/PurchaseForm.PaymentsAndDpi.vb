@@ -109,10 +109,9 @@ Partial Public Class PurchaseForm
 
         Dim hasChanged = False
 
-        ' Both dates are nullable, so if either is Nothing the comparison gives Nothing and the If
-        ' treats it as False. Setting a first date or clearing one therefore never counts as a
-        ' change here.
-        If dtSupplierInvoiceDate.Value <> _originalInvoiceDate Then
+        ' Both dates are nullable, so they are compared with Object.Equals, which also handles
+        ' Nothing. Setting a first date or clearing one therefore counts as a change here.
+        If Not Object.Equals(dtSupplierInvoiceDate.Value, _originalInvoiceDate) Then
             hasChanged = True
         End If
 
@@ -514,6 +513,7 @@ Partial Public Class PurchaseForm
 
                 'Check reconciliation status
                 If Not DoReconciledPaymentWarning() Then
+                    cbPaid.Checked = True
                     _originalPaidStatus = cbPaid.Checked
                     Exit Sub
                 End If
@@ -582,9 +582,9 @@ Partial Public Class PurchaseForm
                     Exit Sub
                 End If
 
-                ' Reconciled and Reconciling are compared with = True or = False, so Nothing
-                ' matches neither.
-                If thisPayment.Reconciled = True AndAlso thisPayment.Reconciling = False Then
+                ' For the completed reconciliation check, Nothing in Reconciled or Reconciling is
+                ' read as False.
+                If thisPayment.Reconciled.GetValueOrDefault() AndAlso Not thisPayment.Reconciling.GetValueOrDefault() Then
                     MessageBox.Show("This payment is part of a completed reconciliation and cannot be deleted.",
                                     "Delete Payment", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
@@ -603,13 +603,12 @@ Partial Public Class PurchaseForm
                     MessageBox.Show(
                         "Cannot delete this payment because it is associated with account/bank fees related to an order.",
                         "Cannot Delete Payment", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    cbPaid.Checked = True
                     Exit Sub
                 End If
 
                 ' In-progress payments were already confirmed above, so they are not asked about
                 ' twice.
-                If thisPayment.Reconciled = False Then
+                If Not thisPayment.Reconciled.GetValueOrDefault() Then
                     If MessageBox.Show("Are you sure you want to delete the selected transaction?", "Confirm Delete",
                            MessageBoxButtons.YesNo, MessageBoxIcon.Question) = _
                         Windows.Forms.DialogResult.No Then Exit Sub
