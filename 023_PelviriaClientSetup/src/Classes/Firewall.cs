@@ -40,7 +40,7 @@ namespace Pelviria.ClientSetup.Classes
         /// </summary>
         public async Task AllowPort(int port)
         {
-            var arguments = string.Format(@"advfirewall firewall add rule name=""Pelviria allow TCP Port {0} IN"" dir=in action=allow protocol=""TCP"" localport = {1} enable=yes profile=any", port, port);
+            var arguments = string.Format(@"advfirewall firewall add rule name=""Pelviria allow TCP Port {0} IN"" dir=in action=allow protocol=""TCP"" localport={1} enable=yes profile=any", port, port);
             await Executor.ExecuteCommandLineAsync("netsh", arguments);
         }
     }
