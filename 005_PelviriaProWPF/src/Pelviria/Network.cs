@@ -160,7 +160,7 @@ namespace Pelviria
             var processExecutor = new ProcessExecutor(null);
 
             var commandLine = string.Format(
-                @"advfirewall firewall add rule name=""Pelviria allow TCP Port {0} IN"" dir=in action=allow protocol=""TCP"" localport = {1} enable=yes profile=any",
+                @"advfirewall firewall add rule name=""Pelviria allow TCP Port {0} IN"" dir=in action=allow protocol=""TCP"" localport={1} enable=yes profile=any",
                 port, port);
             // The call is not awaited and its result is ignored. The method returns before netsh
             // finishes, and the caller never sees a failure.
