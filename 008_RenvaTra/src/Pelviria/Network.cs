@@ -128,7 +128,7 @@ namespace Pelviria
         {
             var executor = new ProcessExecutor();
 
-            var arguments = $"advfirewall firewall add rule name=\"Pelviria allow TCP Port {port} IN\" dir=in action=allow protocol=\"TCP\" localport = {port} enable=yes profile=any";
+            var arguments = $"advfirewall firewall add rule name=\"Pelviria allow TCP Port {port} IN\" dir=in action=allow protocol=\"TCP\" localport={port} enable=yes profile=any";
 
             executor.Execute("netsh", arguments, false).ContinueWith(result => { });
         }
