@@ -37,12 +37,9 @@ Public Class frmManufacturers
     Private Sub RefreshListView()
         Manufacturers = IXTETOR.Manufacturers.List(ctx)
 
-        ' The binding and its members are set only when at least one manufacturer exists.
-        If Manufacturers.Count <> 0 Then
-            lbManufacturers.DataSource = Manufacturers
-            lbManufacturers.DisplayMember = PropName(Function() Manufacturers(0).Name)
-            lbManufacturers.ValueMember = PropName(Function() Manufacturers(0).ManufacturerId)
-        End If
+        lbManufacturers.DataSource = Manufacturers
+        lbManufacturers.DisplayMember = PropName(Function() Manufacturers(0).Name)
+        lbManufacturers.ValueMember = PropName(Function() Manufacturers(0).ManufacturerId)
     End Sub
 
 
@@ -157,6 +154,8 @@ Public Class frmManufacturers
 
             ' This logs, for example, "Rename from (A) to (B)".
             IXTETOR.History.ManufacturerEvent(Globals.gCurrentUser.PelviriaUserId, "Rename from (" & oldName & ") to (" & goodName & ")", Global.IXTETOR.History.HistoryEventType.htInformation, selectedId)
+        Else
+            frmNameEdit.Dispose()
         End If
 
     End Sub
