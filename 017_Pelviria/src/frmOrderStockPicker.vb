@@ -205,9 +205,9 @@ Public Class frmOrderStockPicker
                 ListviewCache.ContainsKey(e.ItemIndex) = False Then
                 lvStock_CacheVirtualItems(Me, New CacheVirtualItemsEventArgs(e.ItemIndex, e.ItemIndex))
             End If
-            ' If the fetch returned fewer rows than asked, this lookup throws. The handler below
-            ' then substitutes a blank row, because the ListView needs an item for every index.
-            e.Item = ListviewCache(e.ItemIndex)
+            ' If the fetch returned fewer rows than asked, the code below substitutes a blank row,
+            ' because the ListView needs an item for every index.
+            If ListviewCache.ContainsKey(e.ItemIndex) Then e.Item = ListviewCache(e.ItemIndex)
             If e.Item IsNot Nothing Then
                 ' Shading follows the row index, not build order, so stripes stay consistent
                 ' however rows are fetched.
