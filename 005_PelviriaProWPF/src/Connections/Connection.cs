@@ -456,18 +456,18 @@ namespace Pelviria.Pro.WPF.Connections
 
       var ConnKey = RegKey.OpenSubKey(RegistryKeyName, RegistryKeyPermissionCheck.ReadWriteSubTree);
 
-      ConnKey?.SetValue("Guid", Guid);
-      ConnKey?.SetValue("CompanyName", CompanyName);
-      ConnKey?.SetValue("CompanyDescription", CompanyDescription);
-      ConnKey?.SetValue("OriginalServerName", OriginalServerName);
-      ConnKey?.SetValue("CurrentServerName", CurrentServerName);
+      ConnKey?.SetValue("Guid", Guid ?? string.Empty);
+      ConnKey?.SetValue("CompanyName", CompanyName ?? string.Empty);
+      ConnKey?.SetValue("CompanyDescription", CompanyDescription ?? string.Empty);
+      ConnKey?.SetValue("OriginalServerName", OriginalServerName ?? string.Empty);
+      ConnKey?.SetValue("CurrentServerName", CurrentServerName ?? string.Empty);
       ConnKey?.SetValue("LocalIp", LocalIp.ToString());
-      ConnKey?.SetValue("LocalPort", LocalPort);
+      ConnKey?.SetValue("LocalPort", LocalPort ?? 0);
 
       if (PublicIp != null)
       {
         ConnKey?.SetValue("PublicIp", PublicIp.ToString());
-        ConnKey?.SetValue("PublicPort", PublicPort);
+        ConnKey?.SetValue("PublicPort", PublicPort ?? 0);
       }
       
       ConnKey?.SetValue("DateFirstRun", DateFirstRun.ToString(CultureInfo.InvariantCulture));
@@ -476,8 +476,8 @@ namespace Pelviria.Pro.WPF.Connections
       ConnKey?.SetValue("AuthorisedLocal", AuthorisedLocal);
       ConnKey?.SetValue("AuthorisedCloud", AuthorisedCloud);
       ConnKey?.SetValue("Status", (int)Status);
-      ConnKey?.SetValue("OriginalRootPath", OriginalRootPath);
-      ConnKey?.SetValue("CurrentRootPath", CurrentRootPath);
+      ConnKey?.SetValue("OriginalRootPath", OriginalRootPath ?? string.Empty);
+      ConnKey?.SetValue("CurrentRootPath", CurrentRootPath ?? string.Empty);
       ConnKey?.SetValue("Style", Style);
 
       RegKey.Close();
@@ -620,7 +620,7 @@ namespace Pelviria.Pro.WPF.Connections
 
       if (PropertyHasChanged("PublicIp"))
       {
-        IXTETOR.Config.Server.UpdatePublicIP(PublicIp.ToString(), ctx);
+        IXTETOR.Config.Server.UpdatePublicIP(PublicIp?.ToString(), ctx);
       }
 
       if (PropertyHasChanged("PublicPort"))
@@ -632,7 +632,7 @@ namespace Pelviria.Pro.WPF.Connections
       {
         if (PropertyHasChanged("PublicIp") || PropertyHasChanged("PublicPort") || PropertyHasChanged("AuthorisedCloud"))
         {
-          CloudDiscoveryServerProxy.RegisterServer(Guid, PublicIp.ToString(), PublicPort.GetValueOrDefault(),
+          CloudDiscoveryServerProxy.RegisterServer(Guid, PublicIp?.ToString(), PublicPort.GetValueOrDefault(),
             CompanyName, CompanyDescription);
         }
       }
