@@ -180,15 +180,26 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
         {
             Regex regex = new Regex("[0-9]?[0-9]");
 
-            // Same one-character check as the viewer window: any typed digit sets and starts the
-            // timer, e.g. 9 gives nine seconds.
+            // Same check as the viewer window: the interval is the box's resulting content in
+            // whole seconds, e.g. 12 gives twelve seconds.
             if (regex.IsMatch(e.Text))
             {
-                if (!string.IsNullOrEmpty(e.Text) && Convert.ToInt32(e.Text) > 0)
+                if (!string.IsNullOrEmpty(e.Text))
                 {
-                    AutoRefreshTimer.Stop();
-                    AutoRefreshTimer.Interval = new TimeSpan(0, 0, Convert.ToInt32(e.Text));
-                    AutoRefreshTimer.Start();
+                    TextBox box = (TextBox)sender;
+                    string text = box.Text.Remove(box.SelectionStart, box.SelectionLength).Insert(box.SelectionStart, e.Text);
+                    int seconds;
+                    // A zero interval is ignored, and the timer restarts only when auto refresh is
+                    // checked.
+                    if (int.TryParse(text, out seconds) && seconds > 0)
+                    {
+                        AutoRefreshTimer.Stop();
+                        AutoRefreshTimer.Interval = new TimeSpan(0, 0, seconds);
+                        if (cbAutoRefresh.IsChecked.GetValueOrDefault())
+                        {
+                            AutoRefreshTimer.Start();
+                        }
+                    }
                 }
             }
             else
