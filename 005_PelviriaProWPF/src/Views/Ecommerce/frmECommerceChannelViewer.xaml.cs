@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.Text.RegularExpressions;
 using System.Windows;
 using System.Windows.Controls;
@@ -56,7 +57,14 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
         private void AutoRefreshTimer_Tick(object sender, EventArgs e)
         {
             AutoRefreshTimer.Stop();
-            ViewModel.Refresh();
+            try
+            {
+                ViewModel.Refresh();
+            }
+            catch (Exception ex)
+            {
+                Trace.TraceError("frmECommerceChannelViewer.AutoRefreshTimer_Tick: EXCEPTION: " + Exceptions.ToString(ex));
+            }
             AutoRefreshTimer.Start();
         }
 
