@@ -42,5 +42,11 @@ namespace Pelviria.Tests.ProWPF
             // A zero sell price would be an infinite margin.
             Assert.Equal("0", _maths.CalcMarginFromExVatPrice("0", "60"));
         }
+
+        [Fact]
+        public void ZeroIncVatPriceGivesZeroMarginNotInfinity()
+        {
+            Assert.Equal("0", _maths.CalcMarginFromIncVatPrice("0", "60", 20));
+        }
     }
 }
