@@ -649,6 +649,8 @@ Public Class CustomerDetailsForm : Inherits Classes.DpiAwareForm
             Else
                 ErrorProvider1.Clear()
             End If
+        Else
+            ErrorProvider1.SetError(txtDelEmail, "")
         End If
     End Sub
 
