@@ -286,10 +286,12 @@ Partial Public Class OptionsForm
         If dgvOrderStatuses.Rows(e.RowIndex).Cells("StatusIdDataGridViewTextBoxColumn").Value IsNot DBNull.Value AndAlso
         CInt(dgvOrderStatuses.Rows(e.RowIndex).Cells("StatusIdDataGridViewTextBoxColumn").Value) = ddlDefaultOrderStatus.SelectedValue Then
 
-            With dgvOrderTypes.DefaultCellStyle
-                Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newFontBold
-            End With
+            If dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font Is Nothing OrElse Not dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font.Bold Then
+                With dgvOrderTypes.DefaultCellStyle
+                    Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                    dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newFontBold
+                End With
+            End If
 
             ' The default status is read-only so its name cannot be changed in the grid.
             dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = True
@@ -298,10 +300,12 @@ Partial Public Class OptionsForm
         ElseIf dgvOrderStatuses.Rows(e.RowIndex).Cells("StatusIdDataGridViewTextBoxColumn").Value IsNot DBNull.Value AndAlso
             IsSystemOrderStatus(CInt(dgvOrderStatuses.Rows(e.RowIndex).Cells("StatusIdDataGridViewTextBoxColumn").Value)) Then
 
-            With dgvOrderTypes.DefaultCellStyle
-                Dim newFontItalic As New Font(.Font.FontFamily, .Font.Size, FontStyle.Italic)
-                dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newFontItalic
-            End With
+            If dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font Is Nothing OrElse Not dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font.Italic Then
+                With dgvOrderTypes.DefaultCellStyle
+                    Dim newFontItalic As New Font(.Font.FontFamily, .Font.Size, FontStyle.Italic)
+                    dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newFontItalic
+                End With
+            End If
 
             ' System statuses are read-only for the same reason they cannot be deleted.
             dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = True
@@ -464,7 +468,7 @@ Partial Public Class OptionsForm
 
     Private Sub dgvOrderTypes_UserDeletingRow(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvOrderTypes.UserDeletingRow
 
-        Dim TypeId As Integer = CInt(dgvOrderTypes.SelectedRows(0).Cells("OrderTypeIdDataGridViewTextBoxColumn").Value)
+        Dim TypeId As Integer = CInt(e.Row.Cells("OrderTypeIdDataGridViewTextBoxColumn").Value)
 
         'Stop any attempt to delete EPOS shop order type
         If TypeId = IXTETOR.Config.Orders.ShopSaleTypeId Then
@@ -491,7 +495,7 @@ Partial Public Class OptionsForm
         End If
 
         'Ask the user is they really want to delete this record
-        If MessageBox.Show(("Are you sure you want to delete Order Type" & " '") & dgvOrderTypes.SelectedRows(0).Cells("DescriptionDataGridViewTextBoxColumn2").Value & "'?",
+        If MessageBox.Show(("Are you sure you want to delete Order Type" & " '") & e.Row.Cells("DescriptionDataGridViewTextBoxColumn2").Value & "'?",
                            "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
             e.Cancel = True
             Exit Sub
@@ -675,18 +679,22 @@ Partial Public Class OptionsForm
             (dgvPurchaseTypes.Rows(e.RowIndex).Cells("PurchaseTypeId").Value = ddlPurchasesDefaultPurchaseTypeID.SelectedValue) Then
 
             ' Font family and size come from dgvOrderTypes' default cell style.
-            With dgvOrderTypes.DefaultCellStyle
-                Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
-            End With
+            If dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing OrElse Not dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                With dgvOrderTypes.DefaultCellStyle
+                    Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                    dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
+                End With
+            End If
 
         Else
 
             ' Resetting to regular removes the bold from a row that is no longer the default.
-            With dgvOrderTypes.DefaultCellStyle
-                Dim newFontDefault As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
-                dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontDefault
-            End With
+            If dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font IsNot Nothing AndAlso dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                With dgvOrderTypes.DefaultCellStyle
+                    Dim newFontDefault As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
+                    dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontDefault
+                End With
+            End If
 
         End If
 
@@ -696,7 +704,7 @@ Partial Public Class OptionsForm
 
 
         ' Relies on an implicit conversion of the cell value to Integer.
-        Dim PurchaseTypeId As Integer = dgvPurchaseTypes.SelectedRows(0).Cells("PurchaseTypeId").Value
+        Dim PurchaseTypeId As Integer = e.Row.Cells("PurchaseTypeId").Value
 
         'Stop any attempt to delete the default Purchase Type.
         If PurchaseTypeId = ddlPurchasesDefaultPurchaseTypeID.SelectedValue Then
@@ -721,7 +729,7 @@ Partial Public Class OptionsForm
         End If
 
         'Ask the user is they really want to delete this record
-        If MessageBox.Show(("Are you sure you want to delete Purchase Type" & " '") & dgvPurchaseTypes.SelectedRows(0).Cells("Description").Value & "'?",
+        If MessageBox.Show(("Are you sure you want to delete Purchase Type" & " '") & e.Row.Cells("Description").Value & "'?",
                            "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
             e.Cancel = True
             Exit Sub
