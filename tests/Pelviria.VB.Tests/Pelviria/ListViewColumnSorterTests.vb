@@ -29,6 +29,11 @@ Public Class ListViewColumnSorterTests
     End Sub
 
     <Fact>
+    Public Sub FileSizeColumnSortsBlankAsZero()
+        Assert.Equal({"", "64 KB"}, SortedTexts("FileSize", SortOrder.Ascending, "64 KB", ""))
+    End Sub
+
+    <Fact>
     Public Sub UnsortedOrUnknownTypeLeavesRowsEqual()
         Dim sorter As New ListViewColumnSorter()
         sorter.ColumnTypes.Add("Int")
