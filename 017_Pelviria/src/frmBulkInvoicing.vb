@@ -305,7 +305,7 @@ Public Class frmBulkInvoicing
             For Each mdiForm In MdiParent.MdiChildren
                 ' Matches by substring of the window title. Any child whose text contains "Order"
                 ' and the number is treated as this order.
-                If mdiForm.Text.Contains("Order") And mdiForm.Text.Contains(dgvBulkInvoicing.SelectedRows(0).Cells("OrderNo").Value) Then
+                If mdiForm.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(mdiForm.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(CStr(dgvBulkInvoicing.SelectedRows(0).Cells("OrderNo").Value)) & "(?!\d)") Then
                     If mdiForm.WindowState = FormWindowState.Minimized Then
                         mdiForm.WindowState = FormWindowState.Normal
                     End If

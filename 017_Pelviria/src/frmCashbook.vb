@@ -858,7 +858,7 @@ Public Class frmCashbook
                     For Each childForm As Form In Me.MdiChildren
                         ' An open window is matched by substring of its title, then restored and
                         ' brought forward instead of opening a second one.
-                        If childForm.Text.Contains("Order") And childForm.Text.Contains(DataGridView1.Rows(RowIndex).Cells("OurRef").Value) Then
+                        If childForm.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(childForm.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(CStr(DataGridView1.Rows(RowIndex).Cells("OurRef").Value)) & "(?!\d)") Then
 
                             If childForm.WindowState = FormWindowState.Minimized Then
                                 childForm.WindowState = FormWindowState.Normal

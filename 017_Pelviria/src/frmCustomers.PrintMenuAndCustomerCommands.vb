@@ -276,7 +276,7 @@ Partial Public Class frmCustomers
         ' An open order window whose title contains "Order" and this order number is restored and
         ' brought forward instead of opening a second one.
         For Each f As Form In Me.MdiParent.MdiChildren
-            If f.Text.Contains("Order") And f.Text.Contains(lvis.Text) Then
+            If f.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(f.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(lvis.Text) & "(?!\d)") Then
                 If f.WindowState = FormWindowState.Minimized Then
                     f.WindowState = FormWindowState.Normal
                 End If

@@ -234,7 +234,7 @@ Partial Public Class frmMain
                 frmPurc.Show()
             Else ' ActiveJobsListItem.ItemType = "ORDER"
                 For Each ownedForm As Form In Me.OwnedForms
-                    If ownedForm.Text.Contains("Order") And ownedForm.Text.Contains(CType(lvActiveJobs.SelectedItems(0).Tag, ActiveJobsListItem).ItemNo) Then
+                    If ownedForm.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(ownedForm.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(CStr(CType(lvActiveJobs.SelectedItems(0).Tag, ActiveJobsListItem).ItemNo)) & "(?!\d)") Then
                         If ownedForm.WindowState = FormWindowState.Minimized Then
                             ownedForm.WindowState = FormWindowState.Normal
                         End If

@@ -641,7 +641,7 @@ Public Class frmOrders
             For Each form In Application.OpenForms
                 ' An order already open is brought forward instead of opening a second window. A
                 ' form matches when its title contains "Order" and this row's order number.
-                If (form.Text.Contains("Order") And form.Text.Contains(ListviewCache(_SelectedItem).Tag)) Then
+                If (form.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(form.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(CStr(ListviewCache(_SelectedItem).Tag)) & "(?!\d)")) Then
                     If form.WindowState = FormWindowState.Minimized Then form.WindowState = FormWindowState.Normal
                     form.BringToFront()
                     Exit Sub

@@ -49,7 +49,7 @@ Public Class frmViewStockAllocations
             ' The order number is always read from column 0, whichever link column was clicked.
             Dim OrderNo As Integer = DataGridView1.Rows(e.RowIndex).Cells(0).Value
             For Each frm As Form In gMainForm.OwnedForms
-                If frm.Text.Contains("Order") And frm.Text.Contains(OrderNo) Then
+                If frm.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(frm.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(CStr(OrderNo)) & "(?!\d)") Then
                     ' An open order window is restored and brought forward instead of opening a
                     ' second one.
                     If frm.WindowState = FormWindowState.Minimized Then frm.WindowState = FormWindowState.Normal

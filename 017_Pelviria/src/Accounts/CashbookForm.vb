@@ -854,7 +854,7 @@ Public Class CashbookForm : Inherits Pelviria.Classes.DpiAwareForm
                     ' An open window whose title contains "Order" and the reference is brought
                     ' forward instead of opening a second copy.
                     For Each frm As Form In gMainForm.OwnedForms
-                        If frm.Text.Contains("Order") And frm.Text.Contains(DataGridView1.Rows(SelectedRowIndex).Cells("OurRef").Value) Then
+                        If frm.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(frm.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(CStr(DataGridView1.Rows(SelectedRowIndex).Cells("OurRef").Value)) & "(?!\d)") Then
                             If frm.WindowState = FormWindowState.Minimized Then frm.WindowState = FormWindowState.Normal
                             frm.BringToFront()
                             Exit Sub
