@@ -763,10 +763,10 @@ Public Class PaymentForm
     End Function
 
     ''' <summary>
-    ''' Any CustomerId of 0 or less is the walk-in shop sale.
+    ''' No CustomerId, or one of 0 or less, is the walk-in shop sale.
     ''' </summary>
     Private Function IsShopSaleCustomer()
-        Return _posOrder.Order.DbOrder.CustomerId <= 0
+        Return _posOrder.Order.DbOrder.CustomerId.GetValueOrDefault() <= 0
     End Function
 
     Private Sub UpdatePaidStatus()
