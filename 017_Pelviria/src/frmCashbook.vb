@@ -1208,7 +1208,7 @@ Public Class frmCashbook
 
                 Next
 
-                strHeader.TrimEnd(vbCr)
+                strHeader = strHeader.TrimEnd(ControlChars.Cr, ControlChars.Lf)
 
                 ' Encoding.UTF8 writes a byte order mark at the start of the file.
                 Dim strmWriter As New StreamWriter(Me.SaveFileDialog1.FileName, False, Encoding.UTF8)
