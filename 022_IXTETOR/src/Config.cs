@@ -2751,6 +2751,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -2951,6 +2952,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -2974,6 +2976,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -2997,6 +3000,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -3020,6 +3024,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
