@@ -227,7 +227,7 @@ namespace IXTETOR
                 public string ExistingProductSKU { get { return TextOrEmpty("ExistingProductSKU"); } set { this["ExistingProductSKU"] = value; } }
                 public string Description { get { return TextOrEmpty("Description"); } set { this["Description"] = value; } }
                 public decimal? CostPrice { get { return ValueOrNull<decimal>("CostPrice"); } set { this["CostPrice"] = (object)value ?? DBNull.Value; } }
-                public int? StockLevel { get { return ValueOrNull<int>("StockLevel"); } set { this["StockLevel"] = value; } }
+                public int? StockLevel { get { return ValueOrNull<int>("StockLevel"); } set { this["StockLevel"] = (object)value ?? DBNull.Value; } }
                 public string Category { get { return TextOrEmpty("Category"); } set { this["Category"] = value; } }
                 public string Subcategory { get { return TextOrEmpty("Subcategory"); } set { this["Subcategory"] = value; } }
                 public string OurSKU { get { return TextOrEmpty("OurSKU"); } set { this["OurSKU"] = value; } }
@@ -236,10 +236,10 @@ namespace IXTETOR
                 public string ManufacturerSKU { get { return TextOrEmpty("ManufacturerSKU"); } set { this["ManufacturerSKU"] = value; } }
                 public string Supplier { get { return TextOrEmpty("Supplier"); } set { this["Supplier"] = value; } }
                 public string SupplierSKU { get { return TextOrEmpty("SupplierSKU"); } set { this["SupplierSKU"] = value; } }
-                public decimal? RetailMargin { get { return ValueOrNull<decimal>("RetailMargin"); } set { this["RetailMargin"] = value; } }
-                public decimal? TradeMargin { get { return ValueOrNull<decimal>("TradeMargin"); } set { this["TradeMargin"] = value; } }
+                public decimal? RetailMargin { get { return ValueOrNull<decimal>("RetailMargin"); } set { this["RetailMargin"] = (object)value ?? DBNull.Value; } }
+                public decimal? TradeMargin { get { return ValueOrNull<decimal>("TradeMargin"); } set { this["TradeMargin"] = (object)value ?? DBNull.Value; } }
                 public string TaxCode { get { return TextOrEmpty("TaxCode"); } set { this["TaxCode"] = value; } }
-                public int? ImportedProductId { get { return ValueOrNull<int>("ImportedProductId"); } set { this["ImportedProductId"] = value; } }
+                public int? ImportedProductId { get { return ValueOrNull<int>("ImportedProductId"); } set { this["ImportedProductId"] = (object)value ?? DBNull.Value; } }
                 public string Notes { get { return TextOrEmpty("Notes"); } set { this["Notes"] = value; } }
 
                 public string DescriptionSource { get { return Source("DescriptionSource"); } set { this["DescriptionSource"] = value; } }
@@ -263,9 +263,9 @@ namespace IXTETOR
                 /// <summary>
                 /// Read like the other numeric fields, so DBNull here gives null.
                 /// </summary>
-                public int? MinStockLevel { get { return ValueOrNull<int>("MinStockLevel"); } set { this["MinStockLevel"] = value; } }
+                public int? MinStockLevel { get { return ValueOrNull<int>("MinStockLevel"); } set { this["MinStockLevel"] = (object)value ?? DBNull.Value; } }
                 public string MinStockLevelSource { get { return Source("MinStockLevelSource"); } set { this["MinStockLevelSource"] = value; } }
-                public int? ReorderAmount { get { return ValueOrNull<int>("ReorderAmount"); } set { this["ReorderAmount"] = value; } }
+                public int? ReorderAmount { get { return ValueOrNull<int>("ReorderAmount"); } set { this["ReorderAmount"] = (object)value ?? DBNull.Value; } }
                 public string ReorderAmountSource { get { return Source("ReorderAmountSource"); } set { this["ReorderAmountSource"] = value; } }
                 public bool ReorderWhenLow { get { return FlagOrFalse("ReorderWhenLow"); } set { this["ReorderWhenLow"] = value; } }
                 public string ReorderWhenLowSource { get { return Source("ReorderWhenLowSource"); } set { this["ReorderWhenLowSource"] = value; } }
@@ -280,19 +280,19 @@ namespace IXTETOR
                 /// </summary>
                 public string Weight { get { return TextOrEmpty("Weight"); } set { this["Weight"] = value; } }
                 public string WeightSource { get { return Source("WeightSource"); } set { this["WeightSource"] = value; } }
-                public int? LoyaltyPoints { get { return ValueOrNull<int>("LoyaltyPoints"); } set { this["LoyaltyPoints"] = value; } }
+                public int? LoyaltyPoints { get { return ValueOrNull<int>("LoyaltyPoints"); } set { this["LoyaltyPoints"] = (object)value ?? DBNull.Value; } }
                 public string LoyaltyPointsSource { get { return Source("LoyaltyPointsSource"); } set { this["LoyaltyPointsSource"] = value; } }
-                public bool? DiscontinueWhenOut { get { return (bool?)this["DiscontinueWhenOut"]; } set { this["DiscontinueWhenOut"] = value; } }
+                public bool? DiscontinueWhenOut { get { return ValueOrNull<bool>("DiscontinueWhenOut"); } set { this["DiscontinueWhenOut"] = (object)value ?? DBNull.Value; } }
                 public string DiscontinueWhenOutSource { get { return Source("DiscontinueWhenOutSource"); } set { this["DiscontinueWhenOutSource"] = value; } }
 
                 public string RetailPriceIncVATSource { get { return Source("RetailPriceIncVATSource"); } set { this["RetailPriceIncVATSource"] = value; } }
                 public string TradePriceIncVATSource { get { return Source("TradePriceIncVATSource"); } set { this["TradePriceIncVATSource"] = value; } }
                 public string RetailPriceExVATSource { get { return Source("RetailPriceExVATSource"); } set { this["RetailPriceExVATSource"] = value; } }
                 public string TradePriceExVATSource { get { return Source("TradePriceExVATSource"); } set { this["TradePriceExVATSource"] = value; } }
-                public decimal? TradePriceExVAT { get { return ValueOrNull<decimal>("TradePriceExVAT"); } set { this["TradePriceExVAT"] = value; } }
-                public decimal? TradePriceIncVAT { get { return ValueOrNull<decimal>("TradePriceIncVAT"); } set { this["TradePriceIncVAT"] = value; } }
-                public decimal? RetailPriceExVAT { get { return ValueOrNull<decimal>("RetailPriceExVAT"); } set { this["RetailPriceExVAT"] = value; } }
-                public decimal? RetailPriceIncVAT { get { return ValueOrNull<decimal>("RetailPriceIncVAT"); } set { this["RetailPriceIncVAT"] = value; } }
+                public decimal? TradePriceExVAT { get { return ValueOrNull<decimal>("TradePriceExVAT"); } set { this["TradePriceExVAT"] = (object)value ?? DBNull.Value; } }
+                public decimal? TradePriceIncVAT { get { return ValueOrNull<decimal>("TradePriceIncVAT"); } set { this["TradePriceIncVAT"] = (object)value ?? DBNull.Value; } }
+                public decimal? RetailPriceExVAT { get { return ValueOrNull<decimal>("RetailPriceExVAT"); } set { this["RetailPriceExVAT"] = (object)value ?? DBNull.Value; } }
+                public decimal? RetailPriceIncVAT { get { return ValueOrNull<decimal>("RetailPriceIncVAT"); } set { this["RetailPriceIncVAT"] = (object)value ?? DBNull.Value; } }
 
                 public string Condition { get { return TextOrEmpty("Condition"); } set { this["Condition"] = value; } }
                 public string ConditionSource { get { return Source("ConditionSource"); } set { this["ConditionSource"] = value; } }
