@@ -30,13 +30,13 @@ namespace IXTETOR
             }
             public int? StockCode
             {
-                get { return (int?)this["StockCode"]; }
-                set { this["StockCode"] = value; }
+                get { return IsNull("StockCode") ? (int?)null : (int?)this["StockCode"]; }
+                set { this["StockCode"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public int? Quantity
             {
-                get { return (int?)this["Quantity"]; }
-                set { this["Quantity"] = value; }
+                get { return IsNull("Quantity") ? (int?)null : (int?)this["Quantity"]; }
+                set { this["Quantity"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public string Free
             {
@@ -45,18 +45,18 @@ namespace IXTETOR
             }
             public int? StockLevel
             {
-                get { return (int?)this["StockLevel"]; }
-                set { this["StockLevel"] = value; }
+                get { return IsNull("StockLevel") ? (int?)null : (int?)this["StockLevel"]; }
+                set { this["StockLevel"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public decimal? UnitPrice
             {
-                get { return (decimal?)this["UnitPrice"]; }
-                set { this["UnitPrice"] = value; }
+                get { return IsNull("UnitPrice") ? (decimal?)null : (decimal?)this["UnitPrice"]; }
+                set { this["UnitPrice"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public decimal? BuyPrice
             {
-                get { return (decimal?)this["BuyPrice"]; }
-                set { this["BuyPrice"] = value; }
+                get { return IsNull("BuyPrice") ? (decimal?)null : (decimal?)this["BuyPrice"]; }
+                set { this["BuyPrice"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public int StatusId
             {
@@ -75,13 +75,13 @@ namespace IXTETOR
             }
             public int? TaxId
             {
-                get { return (int?)this["TaxId"]; }
-                set { this["TaxId"] = value; }
+                get { return IsNull("TaxId") ? (int?)null : (int?)this["TaxId"]; }
+                set { this["TaxId"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public decimal? TaxRate
             {
-                get { return (decimal?)this["TaxRate"]; }
-                set { this["TaxRate"] = value; }
+                get { return IsNull("TaxRate") ? (decimal?)null : (decimal?)this["TaxRate"]; }
+                set { this["TaxRate"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public string Comments
             {
@@ -90,28 +90,28 @@ namespace IXTETOR
             }
             public bool? Allocatable
             {
-                get { return (bool?)this["Allocatable"]; }
-                set { this["Allocatable"] = value; }
+                get { return IsNull("Allocatable") ? (bool?)null : (bool?)this["Allocatable"]; }
+                set { this["Allocatable"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public int? ParentId
             {
-                get { return (int?)this["ParentId"]; }
-                set { this["ParentId"] = value; }
+                get { return IsNull("ParentId") ? (int?)null : (int?)this["ParentId"]; }
+                set { this["ParentId"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public int? ExParentId
             {
-                get { return (int?)this["ExParentId"]; }
-                set { this["ExParentId"] = value; }
+                get { return IsNull("ExParentId") ? (int?)null : (int?)this["ExParentId"]; }
+                set { this["ExParentId"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public int? ExOrderDetailsId
             {
-                get { return (int?)this["ExOrderDetailsId"]; }
-                set { this["ExOrderDetailsId"] = value; }
+                get { return IsNull("ExOrderDetailsId") ? (int?)null : (int?)this["ExOrderDetailsId"]; }
+                set { this["ExOrderDetailsId"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
             public int? SortOrder
             {
-                get { return (int?)this["SortOrder"]; }
-                set { this["SortOrder"] = value; }
+                get { return IsNull("SortOrder") ? (int?)null : (int?)this["SortOrder"]; }
+                set { this["SortOrder"] = value.HasValue ? (object)value.Value : global::System.DBNull.Value; }
             }
 
             internal OrderDetailDataRow(global::System.Data.DataRowBuilder builder)
