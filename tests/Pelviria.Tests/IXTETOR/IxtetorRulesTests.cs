@@ -44,6 +44,17 @@ namespace Pelviria.Tests.IXTETOR
         }
 
         [Fact]
+        public void FortnightlyTaskRunsOnTheOtherWeekdaysOfItsWeekAndSkipsTheNextWeek()
+        {
+            // Ran Monday 1 January 2024; runs Mondays (2) and Wednesdays (4) every second week.
+            var task = new PelviriaTask { TaskScheduleTypeId = (int)Tasks.TaskScheduleTypeLookup.Weekly, DateStart = new DateTime(2023, 12, 1), DateNext = new DateTime(2024, 1, 1), Interval = 2 };
+            var week = new TaskScheduleWeek { WeekDay = "{2,4}" };
+            Assert.Equal(new DateTime(2024, 1, 3), Tasks.NextExecuteDate(task, null, week, null));
+            task.DateNext = new DateTime(2024, 1, 3);
+            Assert.Equal(new DateTime(2024, 1, 15), Tasks.NextExecuteDate(task, null, week, null));
+        }
+
+        [Fact]
         public void MonthlyTaskOnTheLastMondayFindsItInEveryMonth()
         {
             var months = new TaskScheduleMonth { Month = "{1,2,3,4,5,6,7,8,9,10,11,12}" };
