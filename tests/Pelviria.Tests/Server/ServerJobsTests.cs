@@ -346,6 +346,46 @@ namespace Pelviria.Tests
         }
 
         [Fact]
+        public void CustomerGroupUpdateKeepsEachRecordsOwnId()
+        {
+            int first = NewCustomer("Group " + Run, 0m);
+            int customerNo = X.Customers.CustomerNo(first);
+            int second = X.Customers.Add(new Db.Customer { CustomerNo = customerNo, FirstName = "Bob", Surname = "Group " + Run, Active = true }, null, false);
+            var master = X.Customers.Customer(first);
+            master.Surname = "Regrouped " + Run;
+
+            X.Customers.UpdateGroup(master);
+
+            var rows = X.Customers.List(customerNo).OrderBy(c => c.CustomerId).ToList();
+            Assert.Equal(new[] { (first, "Regrouped " + Run), (second, "Regrouped " + Run) }, rows.Select(c => (c.CustomerId, c.Surname)));
+        }
+
+        [Fact]
+        public void InactiveUserIsRefusedAtSignIn()
+        {
+            int user = X.Users.Add(new Db.User { UserName = "i" + Run, Password = X.Users.MakeHash("pw"), Active = true });
+            X.Users.SetActiveStatus(user, false);
+            Assert.Equal(0, X.Users.Authenticate("i" + Run, X.Users.MakeHash("pw")));
+        }
+
+        [Fact]
+        public void CashbookRowAddedTakesItsNewPaymentId()
+        {
+            // The cashbook's payments table as frmCashbook saves it: a new row is inserted and gets the payment's id.
+            var payments = new System.Data.DataTable();
+            foreach (var (name, type) in new[] { ("PaymentId", typeof(int)), ("PaymentDate", typeof(DateTime)), ("PaymentAccountId", typeof(int)), ("TransactionRef", typeof(string)),
+                                                  ("PaymentMethodId", typeof(int)), ("UserId", typeof(int)), ("Reconciled", typeof(bool)), ("VatReturnId", typeof(int)),
+                                                  ("PaymentTypeId", typeof(int)), ("OurRef", typeof(int)), ("Comments", typeof(string)), ("MoneyIn", typeof(decimal)), ("MoneyOut", typeof(decimal)) })
+                payments.Columns.Add(name, type);
+            payments.Rows.Add(DBNull.Value, DateTime.Now, 1, "C" + Run, 1, 1, false, DBNull.Value, 1, DBNull.Value, "cashbook " + Run, 12.5m, 0m);
+
+            X.Payments.Update(payments);
+
+            int paymentId = (int)payments.Rows[0]["PaymentId"];
+            Assert.Equal("cashbook " + Run, Ctx().Payments.Where(p => p.PaymentId == paymentId).Single().Comments);
+        }
+
+        [Fact]
         public void SystemJobs()
         {
             int user = X.Users.Add(new Db.User { UserName = "u" + Run, Password = X.Users.MakeHash("pw"), Active = true });
