@@ -17,6 +17,13 @@ namespace Pelviria.Tests.Base
             }
         }
 
+        class Leaver : IMessageBusSubscriber
+        {
+            private readonly IMessageBus Bus;
+            public Leaver(IMessageBus bus) { Bus = bus; }
+            public void Update(string message, object parm) => Bus.Unsubscribe(message, this);
+        }
+
         [Fact]
         public void PostedMessageReachesItsSubscriberOnce()
         {
@@ -39,6 +46,19 @@ namespace Pelviria.Tests.Base
             bus.PostNotification("A", null);
             Assert.Equal(0, bus.SubscriberCount("A"));
             Assert.Equal(0, bus.SubscriberCount("B"));
+        }
+
+        [Fact]
+        public void SubscriberLeavingDuringAPostLetsTheOthersReceiveIt()
+        {
+            var bus = new MessageBus.MessageBus();
+            var leaving = new Leaver(bus);
+            var staying = new Recorder();
+            bus.Subscribe("Closed", leaving);
+            bus.Subscribe("Closed", staying);
+            bus.PostNotification("Closed", "form");
+            Assert.Equal(new object[] { "form" }, staying.Received);
+            Assert.Equal(1, bus.SubscriberCount("Closed"));
         }
     }
 }

@@ -46,6 +46,16 @@ namespace Pelviria.Tests
         }
 
         [Fact]
+        public void PurchaseTaxOfZeroKeepsTheLineVatInTheTaxAmount()
+        {
+            // 10.00 x2 at 20%: the tax amount is the 4.00 that the inc-tax total (24.00) holds
+            var purchase = new XElement("Purchase", new XElement("Tax", "0"),
+                new XElement("PurchaseDetail", new XElement("PriceEach", "10.00"), new XElement("VatRate", "20"), new XElement("Qty", "2")));
+
+            Assert.Equal(4.00M, Report.PurchaseTotalTaxAmount(new[] { purchase }));
+        }
+
+        [Fact]
         public void ClientUserIsRegisteredOnOneMachineOnly()
         {
             UserLicenseManager.UserLicenses.Clear();
