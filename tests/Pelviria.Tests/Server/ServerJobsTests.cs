@@ -640,5 +640,32 @@ namespace Pelviria.Tests
             X.Products.Reseed(next);
             Assert.Equal(next, NewProduct("Reseed " + Run, 1m, 0));
         }
+
+        [Fact]
+        public void ProductsAddedInOneSaveAreQueuedEachWithItsOwnKey()
+        {
+            var posted = new System.Collections.Concurrent.ConcurrentQueue<string>();
+            using (var endpoint = new FakeTerminalHost((request, body) => { posted.Enqueue(body); return (200, ""); }))
+            {
+                var ctx = Ctx();
+                var queue = new Db.EcommerceQueue { Description = "Copies " + Run, EndpointUri = endpoint.BaseAddress + "api/Ebay", Enabled = true, RetryDelaySeconds = 1, PrivateKey = "key " + Run, HttpUsername = "shop", HttpPassword = "pw" };
+                X.ECommerce.Queues.Add(queue, ctx);
+                try
+                {
+                    X.ECommerce.Queues.SetEntityNames(queue, X.ECommerce.ECommerceEntityNames.List(ctx).Where(e => e.EntityName == "Products").ToList(), ctx);
+
+                    // The copies of products without product info are added in one save.
+                    X.Products.Copy(new List<int> { NewProduct("Copied A " + Run, 5m, 1), NewProduct("Copied B " + Run, 5m, 1) });
+                    var copies = Ctx().Products.Where(p => p.Description == "Copied A " + Run + " (Copy)" || p.Description == "Copied B " + Run + " (Copy)").ToList().Select(p => p.SKU).ToList();
+
+                    Assert.Equal(2, copies.Count);
+                    Assert.True(Eventually(() => copies.All(sku => posted.Any(b => b.Contains("\"KeyValue\":\"" + sku + "\"")))));
+                }
+                finally
+                {
+                    X.ECommerce.Queues.Delete(queue.Id);
+                }
+            }
+        }
     }
 }
