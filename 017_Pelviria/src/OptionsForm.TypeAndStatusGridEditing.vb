@@ -94,15 +94,19 @@ Partial Public Class OptionsForm
             ' only sees committed rows.
             If CInt(dgvCustomerTypes.Rows(e.RowIndex).Cells(PropName(Function() CustomerTypes(0).CustomerTypeId)).Value) = ddlDefaultCustomerType.SelectedValue Then
                 With dgvCustomerTypes.DefaultCellStyle
-                    Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                    dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
+                    If dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing OrElse Not dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                        Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                        dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
+                    End If
                 End With
             Else
                 ' Resetting to regular is needed so a row that was the default loses its bold once
                 ' another type is chosen.
                 With dgvCustomerTypes.DefaultCellStyle
-                    Dim newFontDefault As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
-                    dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontDefault
+                    If dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font IsNot Nothing AndAlso dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                        Dim newFontDefault As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
+                        dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontDefault
+                    End If
                 End With
             End If
         End If
@@ -111,9 +115,8 @@ Partial Public Class OptionsForm
 
     Private Sub dgvCustomerTypes_UserDeletingRow(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvCustomerTypes.UserDeletingRow
 
-        ' The ID is read from the first selected row, which is the row being deleted when one row
-        ' is selected.
-        Dim TypeId As Integer = CInt(dgvCustomerTypes.SelectedRows(0).Cells("CustomerTypeId").Value)
+        ' The ID is read from the row being deleted.
+        Dim TypeId As Integer = CInt(e.Row.Cells("CustomerTypeId").Value)
 
         'Stop any attempt to delete the default customer type
         If TypeId = ddlDefaultCustomerType.SelectedValue Then
@@ -141,7 +144,7 @@ Partial Public Class OptionsForm
         End If
 
         'Ask the user is they really want to delete this record
-        If MessageBox.Show(("Are you sure you want to delete Customer Type" & " '") & dgvCustomerTypes.SelectedRows(0).Cells("CustomerType").Value & "'?",
+        If MessageBox.Show(("Are you sure you want to delete Customer Type" & " '") & e.Row.Cells("CustomerType").Value & "'?",
                            "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
             ' Only a No cancels; Yes lets the grid remove the row.
             e.Cancel = True
@@ -283,10 +286,12 @@ Partial Public Class OptionsForm
         If dgvOrderStatuses.Rows(e.RowIndex).Cells("StatusIdDataGridViewTextBoxColumn").Value IsNot DBNull.Value AndAlso
         CInt(dgvOrderStatuses.Rows(e.RowIndex).Cells("StatusIdDataGridViewTextBoxColumn").Value) = ddlDefaultOrderStatus.SelectedValue Then
 
-            With dgvOrderTypes.DefaultCellStyle
-                Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newFontBold
-            End With
+            If dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font Is Nothing OrElse Not dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font.Bold Then
+                With dgvOrderTypes.DefaultCellStyle
+                    Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                    dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newFontBold
+                End With
+            End If
 
             ' The default status is read-only so its name cannot be changed in the grid.
             dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = True
@@ -295,13 +300,21 @@ Partial Public Class OptionsForm
         ElseIf dgvOrderStatuses.Rows(e.RowIndex).Cells("StatusIdDataGridViewTextBoxColumn").Value IsNot DBNull.Value AndAlso
             IsSystemOrderStatus(CInt(dgvOrderStatuses.Rows(e.RowIndex).Cells("StatusIdDataGridViewTextBoxColumn").Value)) Then
 
-            With dgvOrderTypes.DefaultCellStyle
-                Dim newFontItalic As New Font(.Font.FontFamily, .Font.Size, FontStyle.Italic)
-                dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newFontItalic
-            End With
+            If dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font Is Nothing OrElse Not dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font.Italic Then
+                With dgvOrderTypes.DefaultCellStyle
+                    Dim newFontItalic As New Font(.Font.FontFamily, .Font.Size, FontStyle.Italic)
+                    dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newFontItalic
+                End With
+            End If
 
             ' System statuses are read-only for the same reason they cannot be deleted.
             dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = True
+
+        Else
+
+            ' Any other row returns to the inherited font and can be edited again.
+            dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = Nothing
+            dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = False
 
         End If
 
@@ -332,7 +345,7 @@ Partial Public Class OptionsForm
     Private Sub dgvOrderStatuses_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvOrderStatuses.UserDeletingRow
 
         ' Column 0 holds the status ID.
-        Dim StatusId As Integer = CInt(dgvOrderStatuses.SelectedRows(0).Cells(0).Value)
+        Dim StatusId As Integer = CInt(e.Row.Cells(0).Value)
 
         'Stop any attempt to delete the default or system status
         If (StatusId = ddlDefaultOrderStatus.SelectedValue Or IsSystemOrderStatus(StatusId)) Then
@@ -357,7 +370,7 @@ Partial Public Class OptionsForm
         End If
 
         'Ask the user is they really want to delete this record
-        If MessageBox.Show(("Are you sure you want to delete" & " Order Status " & "'") & dgvOrderStatuses.SelectedRows(0).Cells(1).Value & "'?",
+        If MessageBox.Show(("Are you sure you want to delete" & " Order Status " & "'") & e.Row.Cells(1).Value & "'?",
                            "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
             e.Cancel = True
             Exit Sub
@@ -455,7 +468,7 @@ Partial Public Class OptionsForm
 
     Private Sub dgvOrderTypes_UserDeletingRow(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvOrderTypes.UserDeletingRow
 
-        Dim TypeId As Integer = CInt(dgvOrderTypes.SelectedRows(0).Cells("OrderTypeIdDataGridViewTextBoxColumn").Value)
+        Dim TypeId As Integer = CInt(e.Row.Cells("OrderTypeIdDataGridViewTextBoxColumn").Value)
 
         'Stop any attempt to delete EPOS shop order type
         If TypeId = IXTETOR.Config.Orders.ShopSaleTypeId Then
@@ -482,7 +495,7 @@ Partial Public Class OptionsForm
         End If
 
         'Ask the user is they really want to delete this record
-        If MessageBox.Show(("Are you sure you want to delete Order Type" & " '") & dgvOrderTypes.SelectedRows(0).Cells("DescriptionDataGridViewTextBoxColumn2").Value & "'?",
+        If MessageBox.Show(("Are you sure you want to delete Order Type" & " '") & e.Row.Cells("DescriptionDataGridViewTextBoxColumn2").Value & "'?",
                            "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
             e.Cancel = True
             Exit Sub
@@ -666,18 +679,22 @@ Partial Public Class OptionsForm
             (dgvPurchaseTypes.Rows(e.RowIndex).Cells("PurchaseTypeId").Value = ddlPurchasesDefaultPurchaseTypeID.SelectedValue) Then
 
             ' Font family and size come from dgvOrderTypes' default cell style.
-            With dgvOrderTypes.DefaultCellStyle
-                Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
-            End With
+            If dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing OrElse Not dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                With dgvOrderTypes.DefaultCellStyle
+                    Dim newFontBold As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                    dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontBold
+                End With
+            End If
 
         Else
 
             ' Resetting to regular removes the bold from a row that is no longer the default.
-            With dgvOrderTypes.DefaultCellStyle
-                Dim newFontDefault As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
-                dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontDefault
-            End With
+            If dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font IsNot Nothing AndAlso dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                With dgvOrderTypes.DefaultCellStyle
+                    Dim newFontDefault As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
+                    dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFontDefault
+                End With
+            End If
 
         End If
 
@@ -687,7 +704,7 @@ Partial Public Class OptionsForm
 
 
         ' Relies on an implicit conversion of the cell value to Integer.
-        Dim PurchaseTypeId As Integer = dgvPurchaseTypes.SelectedRows(0).Cells("PurchaseTypeId").Value
+        Dim PurchaseTypeId As Integer = e.Row.Cells("PurchaseTypeId").Value
 
         'Stop any attempt to delete the default Purchase Type.
         If PurchaseTypeId = ddlPurchasesDefaultPurchaseTypeID.SelectedValue Then
@@ -712,7 +729,7 @@ Partial Public Class OptionsForm
         End If
 
         'Ask the user is they really want to delete this record
-        If MessageBox.Show(("Are you sure you want to delete Purchase Type" & " '") & dgvPurchaseTypes.SelectedRows(0).Cells("Description").Value & "'?",
+        If MessageBox.Show(("Are you sure you want to delete Purchase Type" & " '") & e.Row.Cells("Description").Value & "'?",
                            "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
             e.Cancel = True
             Exit Sub

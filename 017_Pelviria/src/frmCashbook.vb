@@ -858,7 +858,7 @@ Public Class frmCashbook
                     For Each childForm As Form In Me.MdiChildren
                         ' An open window is matched by substring of its title, then restored and
                         ' brought forward instead of opening a second one.
-                        If childForm.Text.Contains("Order") And childForm.Text.Contains(DataGridView1.Rows(RowIndex).Cells("OurRef").Value) Then
+                        If childForm.Text.Contains("Order") AndAlso System.Text.RegularExpressions.Regex.IsMatch(childForm.Text, "(?<!\d)" & System.Text.RegularExpressions.Regex.Escape(CStr(DataGridView1.Rows(RowIndex).Cells("OurRef").Value)) & "(?!\d)") Then
 
                             If childForm.WindowState = FormWindowState.Minimized Then
                                 childForm.WindowState = FormWindowState.Normal
@@ -1208,7 +1208,7 @@ Public Class frmCashbook
 
                 Next
 
-                strHeader.TrimEnd(vbCr)
+                strHeader = strHeader.TrimEnd(ControlChars.Cr, ControlChars.Lf)
 
                 ' Encoding.UTF8 writes a byte order mark at the start of the file.
                 Dim strmWriter As New StreamWriter(Me.SaveFileDialog1.FileName, False, Encoding.UTF8)

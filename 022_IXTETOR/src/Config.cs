@@ -2732,6 +2732,7 @@ namespace IXTETOR
                         case "false":
                             return true;
                         case null:
+                        case "":
                             return false;
                         default:
                             throw new Exception("Could not cast IsVATRegistered() to Boolean - config value must be 'True' or 'False'");
@@ -2750,6 +2751,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -2842,6 +2844,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -2949,6 +2952,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -2972,6 +2976,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -2995,6 +3000,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:
@@ -3018,6 +3024,7 @@ namespace IXTETOR
                         case "true":
                             return true;
                         case null:
+                        case "":
                         case "false":
                             return false;
                         default:

@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.Text.RegularExpressions;
 using System.Windows;
 using System.Windows.Controls;
@@ -44,6 +45,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             // One second by default, matching the text box's starting value of 1.
             AutoRefreshTimer.Interval = new TimeSpan(0, 0, 1);
             AutoRefreshTimer.Tick += AutoRefreshTimer_Tick;
+            Closed += (s, e) => AutoRefreshTimer.Stop();
 
             UpdateToolbarButtons();
         }
@@ -55,7 +57,14 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
         private void AutoRefreshTimer_Tick(object sender, EventArgs e)
         {
             AutoRefreshTimer.Stop();
-            ViewModel.Refresh();
+            try
+            {
+                ViewModel.Refresh();
+            }
+            catch (Exception ex)
+            {
+                Trace.TraceError("frmECommerceChannelViewer.AutoRefreshTimer_Tick: EXCEPTION: " + Exceptions.ToString(ex));
+            }
             AutoRefreshTimer.Start();
         }
 
@@ -89,12 +98,20 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             {
                 if (!string.IsNullOrEmpty(e.Text))
                 {
-                    AutoRefreshTimer.Stop();
-                    // Whole seconds from that one digit, e.g. typing 5 gives a five-second
-                    // interval. Starting the timer here turns auto refresh on even when the
-                    // checkbox is unchecked.
-                    AutoRefreshTimer.Interval = new TimeSpan(0, 0, Convert.ToInt32(e.Text));
-                    AutoRefreshTimer.Start();
+                    TextBox box = (TextBox)sender;
+                    string text = box.Text.Remove(box.SelectionStart, box.SelectionLength).Insert(box.SelectionStart, e.Text);
+                    int seconds;
+                    // Whole seconds from the box's resulting content; a zero interval is ignored,
+                    // and the timer restarts only when auto refresh is checked.
+                    if (int.TryParse(text, out seconds) && seconds > 0)
+                    {
+                        AutoRefreshTimer.Stop();
+                        AutoRefreshTimer.Interval = new TimeSpan(0, 0, seconds);
+                        if (cbAutoRefresh.IsChecked.GetValueOrDefault())
+                        {
+                            AutoRefreshTimer.Start();
+                        }
+                    }
                 }
             }
             else
