@@ -284,15 +284,7 @@ Public Class PaymentForm
         If Not OriginalOrderTotal = 0.0 Then
             Dim loyaltyDifference As Decimal = (orderTotal - OriginalOrderTotal) - _totalLoyaltyPoints
 
-            If Not loyaltyDifference = 0 Then
-                If loyaltyDifference > 0.0 Then
-                    points = loyaltyDifference * pointsPerPound
-                Else
-                    points = loyaltyDifference * pointsPerPound
-                End If
-            Else
-                points = 0
-            End If
+            points = loyaltyDifference * pointsPerPound
         End If
 
         ' A positive figure is added. Zero or a negative figure is passed to DeductPoints as its
@@ -691,26 +683,15 @@ Public Class PaymentForm
     End Sub
 
     ''' <summary>
-    ''' Returns True with no changes when there is no customer, no points amount, or the sale is a
-    ''' refund. Otherwise the points must cover the amount, and the amount must not exceed the gross
-    ''' total. For example, 300 points at 0.01 is worth 3.00, so spending 3.50 is blocked.
+    ''' Returns False with no changes when the points no longer cover the amount (see
+    ''' LoyaltyPointsCoverAmount); otherwise applies the points as a discount and deducts them.
     ''' </summary>
     Private Function ApplyLoyaltyPointsDiscount()
+        If Not LoyaltyPointsCoverAmount() Then
+            Return False
+        End If
+
         If IsNotShopSaleCustomer() And Not (txtLoyaltyPoints.Text = String.Empty) And IsNotRefund() Then
-            Dim pointValue As Decimal = IXTETOR.Config.DiscountLoyaltyPointsEarnValue
-
-            If ((IXTETOR.Discount.LoyaltyPoints.AvailableLoyaltyPoints(_customerNo) * pointValue) - _totalLoyaltyPoints < 0) Then
-                MessageBox.Show("This customer doesn't have enough loyalty points to cover this transaction." & vbCrLf & vbCrLf & "Cannot complete this sale", "Loyalty Points Exceeded", MessageBoxButtons.OK, MessageBoxIcon.Error)
-
-                Return False
-            End If
-
-            If _posOrder.Order.DbOrder.GrossTotal - _totalLoyaltyPoints < 0 Then
-                MessageBox.Show("The customer has overpaid for their order" & vbCrLf & vbCrLf & "Please amend the transaction", "Overpayment", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-
-                Return False
-            End If
-
             ' The money value is rounded to 2 places, with halves going away from zero, and added
             ' to both the loyalty and fixed discount totals.
             Dim points As Object = Math.Round(_totalLoyaltyPoints, 2, MidpointRounding.AwayFromZero)
@@ -727,6 +708,11 @@ Public Class PaymentForm
         Return True
     End Function
 
+    ''' <summary>
+    ''' Returns True when there is no customer, no points amount, or the sale is a refund.
+    ''' Otherwise the points must cover the amount, and the amount must not exceed the gross
+    ''' total. For example, 300 points at 0.01 is worth 3.00, so spending 3.50 is blocked.
+    ''' </summary>
     Private Function LoyaltyPointsCoverAmount() As Boolean
         If IsNotShopSaleCustomer() And Not (txtLoyaltyPoints.Text = String.Empty) And IsNotRefund() Then
             Dim pointValue As Decimal = IXTETOR.Config.DiscountLoyaltyPointsEarnValue
