@@ -123,7 +123,7 @@ Public Class RawPrinterHelper
     Shared Function SendFileToPrinter(ByVal szPrinterName As String, ByVal szFileName As String) As Boolean
 
         ' Open the file:
-        Dim fs As FileStream = New FileStream(szFileName, FileMode.Open)
+        Dim fs As FileStream = New FileStream(szFileName, FileMode.Open, FileAccess.Read)
         ' Create a BinaryReader on the file:
         Dim br As BinaryReader = New BinaryReader(fs)
         ' Dim an array of bytes large enough to hold the file's contents:
@@ -156,7 +156,7 @@ Public Class RawPrinterHelper
 
     ''' <summary>
     ''' The string is converted with the system ANSI code page. The byte count passed on is the
-    ''' string's character count.
+    ''' byte length of the converted ANSI text.
     ''' </summary>
     Shared Sub SendStringToPrinter(ByVal szPrinterName As String, ByVal szString As String)
 
@@ -165,12 +165,12 @@ Public Class RawPrinterHelper
 
             Dim pBytes As IntPtr
 
-            ' How many characters are in the string?
-            dwCount = szString.Length()
-
             ' Assume that the printer is expecting ANSI text, and then convert
             ' the string to ANSI text.
             pBytes = Marshal.StringToCoTaskMemAnsi(szString)
+
+            ' How many bytes are in the converted ANSI text?
+            dwCount = AnsiByteCount(pBytes, szString)
             ' Send the converted ANSI string to the printer.
 
             SendBytesToPrinter(szPrinterName, pBytes, dwCount)
@@ -182,6 +182,22 @@ Public Class RawPrinterHelper
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Counts the bytes of the ANSI block before its terminator. Each null character of the
+    ''' string converts to one zero byte, so those are stepped over.
+    ''' </summary>
+    Private Shared Function AnsiByteCount(ByVal pBytes As IntPtr, ByVal szString As String) As Int32
+        Dim nZeros As Integer = szString.Split(ChrW(0)).Length - 1
+        Dim n As Int32 = 0
+        Do
+            If Marshal.ReadByte(pBytes, n) = 0 Then
+                If nZeros = 0 Then Return n
+                nZeros -= 1
+            End If
+            n += 1
+        Loop
+    End Function
 
 
 End Class
