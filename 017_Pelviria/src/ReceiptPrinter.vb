@@ -424,7 +424,7 @@ Public Class ReceiptPrinter
         If PseudoReceipt Then
             For Each line As LineItem In Me.LineItems
                 ' Lines whose Sku is -100 are left out of the summary.
-                If line.Sku <> -100 Then
+                If line.Sku <> "-100" Then
                     ' Lines are merged per TaxId. TaxCode and TaxRate come from the first line
                     ' seen for that id, and SortedList prints the rows in ascending TaxId order.
                     If SummaryCol.ContainsKey(line.TaxId) = False Then
@@ -695,7 +695,7 @@ Public Class ReceiptPrinter
                     Next
                     y += 24
                     ' The CR/LF advances the paper by one band.
-                    obj.Write(vbCrLf)
+                    obj.Write(vbCrLf.ToCharArray())
                 End While
 
                 obj.Write(CByte(27)) ' esc
@@ -706,14 +706,18 @@ Public Class ReceiptPrinter
                 s.Position = 0
                 Dim sr As New System.IO.StreamReader(s)
                 Dim bytes As Byte() = New [Byte]((s.Length) + 1 - 1) {}
-                bytes = s.GetBuffer()
+                bytes = s.ToArray()
                 Dim hUnmanagedBytes As GCHandle
                 ' The array is pinned so its address stays valid while unmanaged code reads it.
                 hUnmanagedBytes = GCHandle.Alloc(bytes, GCHandleType.Pinned)
-                'Send the logo data for printing
-                RawPrinterHelper.SendBytesToPrinter(IXTETOR.Config.EPOS.ReceiptPrinterName, _
-                                              hUnmanagedBytes.AddrOfPinnedObject(), _
-                                              bytes.Length)
+                Try
+                    'Send the logo data for printing
+                    RawPrinterHelper.SendBytesToPrinter(IXTETOR.Config.EPOS.ReceiptPrinterName, _
+                                                  hUnmanagedBytes.AddrOfPinnedObject(), _
+                                                  bytes.Length)
+                Finally
+                    hUnmanagedBytes.Free()
+                End Try
             End If
         Catch ex As Exception
             Throw ex
@@ -744,6 +748,8 @@ Public Class ReceiptPrinter
             Next
         Next
 
-        Return New BitmapData With {.Dots = dots, .Height = bm.Height, .Width = bm.Width}
+        Dim result As New BitmapData With {.Dots = dots, .Height = bm.Height, .Width = bm.Width}
+        bm.Dispose()
+        Return result
     End Function
 End Class
