@@ -19,11 +19,12 @@ Public Class ReportDebugger
     End Sub
 
     ''' <summary>
-    ''' The main form's event holds a reference to this form through this handler.
+    ''' The main form's event holds a reference to this form through this handler until this form is disposed.
     ''' </summary>
     Private Sub BindToSelectedControls()
         ' Subscribe to the SelectedControlsChanged event
         AddHandler _mainForm.SelectedControlsChanged, AddressOf MainForm_SelectedControlsChanged
+        AddHandler Me.Disposed, AddressOf ReportDebugger_Disposed
 
         ' Initial update
         RefreshListView()
@@ -31,6 +32,10 @@ Public Class ReportDebugger
 
     Private Sub MainForm_SelectedControlsChanged(sender As Object, e As EventArgs)
         RefreshListView()
+    End Sub
+
+    Private Sub ReportDebugger_Disposed(sender As Object, e As EventArgs)
+        RemoveHandler _mainForm.SelectedControlsChanged, AddressOf MainForm_SelectedControlsChanged
     End Sub
 
     Private Sub RefreshListView()
