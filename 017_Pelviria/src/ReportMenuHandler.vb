@@ -124,27 +124,27 @@ Public Class ReportMenuHandler
                         ' CheckBox value True becomes true.
                         Select Case CType(mf.DataTypeId.Value, IXTETOR.Paperwork.DataTypes)
                             Case IXTETOR.Paperwork.DataTypes.Text
-                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", "'" & fv & "'")
+                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", JsQuote(fv))
                             Case IXTETOR.Paperwork.DataTypes.Number
                                 prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", fv)
                             Case IXTETOR.Paperwork.DataTypes.MultilineText
                                 ' A null multiline value becomes the empty literal '' rather than
                                 ' being concatenated as DBNull.
                                 If fv IsNot DBNull.Value Then
-                                    prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", "'" & fv & "'")
+                                    prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", JsQuote(fv))
                                 Else
                                     prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", "''")
                                 End If
                             Case IXTETOR.Paperwork.DataTypes.LookupCode
-                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", "'" & fv & "'")
+                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", JsQuote(fv))
                             Case IXTETOR.Paperwork.DataTypes.Currency
                                 prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", fv)
                             Case IXTETOR.Paperwork.DataTypes.CheckBox
-                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", CStr(fv).ToLower)
+                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", If(fv Is Nothing OrElse fv Is DBNull.Value, "false", CStr(fv).ToLower))
                             Case IXTETOR.Paperwork.DataTypes.Formula
                                 prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", fv)
                             Case Else
-                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", "'" & fv & "'")
+                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", JsQuote(fv))
                         End Select
                     End If
                 Next
@@ -175,6 +175,10 @@ Public Class ReportMenuHandler
         End Try
     End Function
 
+    Private Shared Function JsQuote(ByVal v As Object) As String
+        Return "'" & ("" & v).Replace("\", "\\").Replace("'", "\'").Replace(vbCr, "\r").Replace(vbLf, "\n") & "'"
+    End Function
+
     ''' <summary>
     ''' Collects pre-print formula outcomes across several keys, grouping the keys that produced the
     ''' same message text.
@@ -201,8 +205,8 @@ Public Class ReportMenuHandler
         End Sub
 
         ''' <summary>
-        ''' Messages are matched by exact text. A repeat only appends its key to the existing entry,
-        ''' for example "12, 15", and the type of the first occurrence is kept.
+        ''' Messages are matched by exact text and type. A repeat only appends its key to the existing entry,
+        ''' for example "12, 15".
         ''' BlockingMessagePresent is set only when a new entry is added.
         ''' </summary>
         Public Sub Add(Type As FormulaReturnTypes, PK As Integer, Message As String)
@@ -210,7 +214,7 @@ Public Class ReportMenuHandler
 
             Dim bdnFoudnExistingMessage As Boolean = False
             For Each ret In ReturnValues
-                If ret.Message = Message Then
+                If ret.Message = Message AndAlso ret.Type = Type Then
                     bdnFoudnExistingMessage = True
                     If String.IsNullOrEmpty(ret.PKs) Then
                         ret.PKs = PK.ToString
@@ -307,15 +311,16 @@ Public Class ReportMenuHandler
 
         ''   No printer? prompt the user
         If Not PrinterFound Then
-            Dim f As New frmReportPrinterPromptDialogue
-            If f.ShowDialog = DialogResult.Cancel Then
-                Return String.Empty
-            Else
-                ReportPrinterName = f.ddlPrinter.Text
-                ' The chosen printer replaces the saved setting, so later prints of this report
-                ' use it without asking.
-                IXTETOR.Config.SetConfigValue(DefaultPrinterConfigName, ReportPrinterName, True, Nothing)
-            End If
+            Using f As New frmReportPrinterPromptDialogue
+                If f.ShowDialog = DialogResult.Cancel Then
+                    Return String.Empty
+                Else
+                    ReportPrinterName = f.ddlPrinter.Text
+                    ' The chosen printer replaces the saved setting, so later prints of this report
+                    ' use it without asking.
+                    IXTETOR.Config.SetConfigValue(DefaultPrinterConfigName, ReportPrinterName, True, Nothing)
+                End If
+            End Using
         End If
         Return ReportPrinterName
     End Function
@@ -328,7 +333,7 @@ Public Class ReportMenuHandler
         Try
             Return DateAdd(DateInterval.Day, DaysValue, DateValue)
         Catch ex As Exception
-            Globals.PelviriaDlg.Show("Error executing formula(DateAddDays) " + vbCrLf + vbCrLf + "Error: " + ex.Message.ToString + vbCrLf + vbCrLf + "Additional Info: " + ex.InnerException.ToString, "Formula Error", MessageBoxButtons.OK, MessageBoxIcon.Error, "Formula Error", False, True, String.Empty, "")
+            Globals.PelviriaDlg.Show("Error executing formula(DateAddDays) " + vbCrLf + vbCrLf + "Error: " + ex.Message.ToString + vbCrLf + vbCrLf + "Additional Info: " + If(ex.InnerException IsNot Nothing, ex.InnerException.ToString, String.Empty), "Formula Error", MessageBoxButtons.OK, MessageBoxIcon.Error, "Formula Error", False, True, String.Empty, "")
         End Try
     End Function
     Private Shared Function Jint_IsDate(DateValue As String) As Boolean
