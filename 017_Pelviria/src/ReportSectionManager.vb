@@ -227,6 +227,7 @@ Public Class ReportSectionManager
 
                 reportSection.SectionHeight_mm = reportSectionDB.Height
                 'apply report-specific settings to the report
+                reportSection.PageWidth_mm = PageWidth_mm
                 reportSection.ReportId = ReportId
                 'now apply setting specific to the section
                 reportSection.Data.SectionType = reportSectionDB.ReportSectionTypeId
@@ -1124,7 +1125,7 @@ HideOrShow:
                             ''''''''''''''''''''''''''''''''''''''''''''''''''''
                             'First make a Rectangle the represents the whole Designer Panel area
                             '''''''''''''''''''''''''''''''''''''''''''''''''''
-                            Dim ReportDesignerPanelScreenCoords As Point = ReportDesignerForm.pnReportDesignerContainer.PointToScreen(New Point(ReportDesignerForm.pnReportDesignerContainer.Left, ReportDesignerForm.pnReportDesignerContainer.Top))
+                            Dim ReportDesignerPanelScreenCoords As Point = ReportDesignerForm.pnReportDesignerContainer.PointToScreen(New Point(0, 0))
                             Dim ReportDesignerPanelRectangle As New Rectangle(ReportDesignerPanelScreenCoords.X, ReportDesignerPanelScreenCoords.Y, ReportDesignerForm.pnReportDesignerContainer.Width, ReportDesignerForm.pnReportDesignerContainer.Height)
                             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                             'now create a rectangle from the CONTROL position-needs to be in SCREEN coords
