@@ -218,8 +218,8 @@ Namespace Reports.Report_Editor
                     formula = formula.Replace("{" & dr.FieldName & "}", "'" & EscapeJavascriptString(CType(mergeFieldValue, String)) & "'")
                 Case IXTETOR.Paperwork.DataTypes.WholeNumber
                     ' Whole numbers, decimals and percentages are inserted unquoted. Their string
-                    ' form, taken in the current culture, must read as a JavaScript number
-                    ' literal.
+                    ' form must read as a JavaScript number literal, so decimals and percentages
+                    ' are written in the invariant culture.
                     formula = formula.Replace("{" & dr.FieldName & "}", mergeFieldValue)
                 Case IXTETOR.Paperwork.DataTypes.Date
                     If mergeFieldValue IsNot DBNull.Value Then
@@ -232,12 +232,12 @@ Namespace Reports.Report_Editor
                 Case IXTETOR.Paperwork.DataTypes.Currency
                     formula = formula.Replace("{" & dr.FieldName & "}", "'" & mergeFieldValue & "'")
                 Case IXTETOR.Paperwork.DataTypes.Decimal
-                    formula = formula.Replace("{" & dr.FieldName & "}", mergeFieldValue)
+                    formula = formula.Replace("{" & dr.FieldName & "}", Convert.ToString(mergeFieldValue, Globalization.CultureInfo.InvariantCulture))
                 Case IXTETOR.Paperwork.DataTypes.Bool
                     ' CStr(True) is "True". Lowercasing gives the JavaScript literal true.
                     formula = formula.Replace("{" & dr.FieldName & "}", CStr(mergeFieldValue).ToLower)
                 Case IXTETOR.Paperwork.DataTypes.Percentage
-                    formula = formula.Replace("{" & dr.FieldName & "}", mergeFieldValue)
+                    formula = formula.Replace("{" & dr.FieldName & "}", Convert.ToString(mergeFieldValue, Globalization.CultureInfo.InvariantCulture))
                 Case Else
                     formula = formula.Replace("{" & dr.FieldName & "}", "'" & mergeFieldValue & "'")
             End Select
@@ -283,11 +283,11 @@ Namespace Reports.Report_Editor
 
         Friend Function Jint_DateAddDays(ByVal daysValue As Int32, ByVal dateValue As String) As DateTime
             Try
-                ' CStr renders the parsed date in the current culture, and the code then reads the
-                ' date part as day/month/year split on "/". It works only where the short date has
-                ' that order and separator. For example "12/10/2021 00:00:00" gives dd=12, mm=10,
+                ' The parsed date is rendered as dd/MM/yyyy in the invariant culture, and the code
+                ' then reads the date part as day/month/year split on "/". For example
+                ' "12/10/2021 00:00:00" gives dd=12, mm=10,
                 ' yyyy=2021. The time of day is dropped before the days are added.
-                Dim drr() As String = CStr(ParseJintDate(dateValue)).Split(" "c)(0).Split("/"c)
+                Dim drr() As String = ParseJintDate(dateValue).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture).Split(" "c)(0).Split("/"c)
                 Dim dd As Integer = Int32.Parse(drr(0))
                 Dim mm As Integer = Int32.Parse(drr(1))
                 Dim yyyy As Integer = Int32.Parse(drr(2))
