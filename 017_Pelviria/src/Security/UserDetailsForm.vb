@@ -22,7 +22,7 @@ Public Class UserDetailsForm
     Private Sub UserDetailsForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         If Me.Owner IsNot Nothing Then
             Dim ownerScreen = Screen.FromControl(Me.Owner)
-            Me.Location = New Point(LogicalToDeviceUnits(CInt(ownerScreen.Bounds.Left + ((ownerScreen.Bounds.Width / 2) - (Me.Width) / 2))), LogicalToDeviceUnits(CInt(ownerScreen.Bounds.Top + ((ownerScreen.Bounds.Height / 2) - (Me.Height / 2)))))
+            Me.Location = New Point(CInt(ownerScreen.Bounds.Left + ((ownerScreen.Bounds.Width / 2) - (Me.Width) / 2)), CInt(ownerScreen.Bounds.Top + ((ownerScreen.Bounds.Height / 2) - (Me.Height / 2))))
         End If
     End Sub
 
@@ -209,7 +209,9 @@ Public Class UserDetailsForm
                                                                          Globals.gCurrentConnection.Guid)
                             End If
 
-                            If (cbAllowCloudAccess.Checked And _originalCloudAccessEmailAddress <> txtCloudEmailAddress.Text) Then
+                            If (cbAllowCloudAccess.Checked And _originalUserAllowedCloudAccess And _originalCloudAccessEmailAddress <> txtCloudEmailAddress.Text) Then
+                                CloudDiscoveryServerProxy.DeregisterUser(_originalCloudAccessEmailAddress,
+                                                                         Globals.gCurrentConnection.Guid)
                                 CloudDiscoveryServerProxy.RegisterUser(user.PelviriaCloudEmailAddress,
                                                                        Globals.gCurrentConnection.Guid)
                             End If
@@ -235,6 +237,7 @@ Public Class UserDetailsForm
                 Catch ex As Exception
                     MessageBox.Show("Could not update user information" & ControlChars.CrLf & ControlChars.CrLf & ex.Message,
                                     "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
 
                 End Try
             Else
@@ -522,7 +525,7 @@ Public Class UserDetailsForm
         Me.MaximumSize = New Size(LogicalToDeviceUnits(450), LogicalToDeviceUnits(1150))
 
         For Each header As ColumnHeader In lvPermissions.Columns
-            header.Width = LogicalToDeviceUnits(header.Width)
+            header.Width = CInt(header.Width * e.DeviceDpiNew / e.DeviceDpiOld)
         Next
 
         lblAccountHeader.Font = New Font(lblAccountHeader.Font.FontFamily, LogicalToDeviceUnits(9), FontStyle.Bold)
