@@ -33,7 +33,7 @@ Friend Class Tasks
             Dim i As Integer = 0
             For Each dte As String In DateArray
                 If dte <> "Last" Then
-                    intDateArray(i) = CInt(dte)
+                    intDateArray(i) = Integer.Parse(dte)
                     i += 1
                 End If
             Next
