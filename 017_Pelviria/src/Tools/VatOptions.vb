@@ -130,8 +130,11 @@ Public Class VatOptions
             Me.cbVATRegistered.ThreeState = True
             Me.cbVATRegistered.CheckState = CheckState.Indeterminate
             Me.lblVATRegWarning.Visible = True
-            ' Leaving here skips the HMRC button update, the read-only EU rows and _initialised.
-            ' The default-rate sync stays off for as long as the dialog is open.
+            ' Leaving here skips the rest of Load, so the HMRC button, the read-only EU rows and
+            ' _initialised are set here first.
+            UpdateHmrcButtonStatus(Not String.IsNullOrEmpty(_configModel.HmrcAuthToken))
+            MakeEuVatRowsReadOnly()
+            _initialised = True
             Exit Sub 'exception thrown - don't proceed
         End Try
 
@@ -426,9 +429,10 @@ Public Class VatOptions
                         'check for VAT change
                         If dr(PropName(Function() _taxRates(0).Rate), DataRowVersion.Current) <> dr(PropName(Function() _taxRates(0).Rate), DataRowVersion.Original) Then
                             'Prompt to change gross or margin value
-                            Dim frm As New frmVATChangeGrossOrMargin
-                            frm.dtTaxRates = _dtTaxRates
-                            frm.ShowDialog()
+                            Using frm As New frmVATChangeGrossOrMargin
+                                frm.dtTaxRates = _dtTaxRates
+                                frm.ShowDialog()
+                            End Using
                             ' One changed rate is enough. The gross/margin dialog gets the whole
                             ' table and is shown once at most.
                             Exit For
@@ -644,6 +648,9 @@ Public Class VatOptions
                 'https://stackoverflow.com/questions/16372814/how-to-remove-item-from-data-bound-combobox-in-win-forms
 
                 'databinding seems to filter the removal, so clearing it removes the filter
+                Dim selectedTaxId As Object = cbxDefaultVATRate.SelectedValue
+                Dim wasInitialised As Boolean = _initialised
+                _initialised = False
                 cbxDefaultVATRate.DataSource = Nothing
                 _formattedTaxRates.RemoveAt(iDeleteAt)
                 cbxDefaultVATRate.Items.Clear()
@@ -654,6 +661,8 @@ Public Class VatOptions
                     .ValueMember = PropName(Function() _formattedTaxRates(0).TaxId)
                     .DataSource = _formattedTaxRates
                 End With
+                cbxDefaultVATRate.SelectedValue = selectedTaxId
+                _initialised = wasInitialised
 
             End If
 
