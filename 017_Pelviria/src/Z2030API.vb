@@ -128,7 +128,7 @@ ErrorGetData:
                 Dim Data As New Z2030Data
 
                 'Get the barcode.
-                If PDX_Get_Field(Buffer) = 0 Then Exit For
+                If PDX_Get_Field(Buffer) = 0 Then GoTo ErrorPDX_Get_Field
                 Data.Barcode = Buffer.ToString
 
                 'Get the quantity.
@@ -154,6 +154,8 @@ ErrorGetData:
                     Results.Add(Data)
                 End If
             Next
+        Else
+            GoTo ErrorPDX_Get_Field
         End If
 
         ' RecordCount is returned whether or not the delete reports success.
