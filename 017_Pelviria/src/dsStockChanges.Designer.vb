@@ -461,6 +461,7 @@ Partial Public Class dsStockChanges
                             {Me.columnStockChangeId}, true))
             Me.columnStockChangeId.AutoIncrement = true
             Me.columnStockChangeId.AutoIncrementSeed = -1
+            Me.columnStockChangeId.AutoIncrementStep = -1
             Me.columnStockChangeId.AllowDBNull = false
             Me.columnStockChangeId.Unique = true
         End Sub
