@@ -88,8 +88,8 @@ Public Class frmAccounts
 
             ' Cleanup
             frm.Dispose()
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show("Failed to add Account - " & vbNewLine & vbNewLine & ex.Message, "Add Account", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Set the Mouse to available
             Me.Cursor = Cursors.Default
@@ -123,8 +123,8 @@ Public Class frmAccounts
 
             ' Cleanup
             frm.Dispose()
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show("Failed to edit Account - " & vbNewLine & vbNewLine & ex.Message, "Edit Account", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Set the Mouse to available
             Me.Cursor = Cursors.Default
@@ -180,8 +180,8 @@ Public Class frmAccounts
                 MessageBox.Show("Cannot not delete an account if it contains payment records.", "Cannot Delete Account", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
 
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show("Failed to delete Account - " & vbNewLine & vbNewLine & ex.Message, "Cannot Delete Account", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Set the Mouse to available
             Me.Cursor = Cursors.Default
@@ -214,8 +214,8 @@ Public Class frmAccounts
 
             ' Cleanup
             frm.Dispose()
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show("Failed to edit Account - " & vbNewLine & vbNewLine & ex.Message, "Edit Account", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Set the Mouse to available
             Me.Cursor = Cursors.Default
