@@ -28,7 +28,8 @@ Public Class frmAddNewItemTypeDialogue
                     NewItemTypeId = id
                     NewItemTypeName = txtAddNewItemType.Text
                 Catch ex As Exception
-                    MessageBox.Show("Error")
+                    MessageBox.Show("The product category could not be added." & System.Environment.NewLine & ex.Message, "Add New Product Category", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
                 End Try
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
