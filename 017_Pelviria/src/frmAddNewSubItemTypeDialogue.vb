@@ -26,6 +26,7 @@ Public Class frmAddNewSubItemTypeDialogue
 
         Catch ex As Exception
             MessageBox.Show("Could not add product subcategory: " & ex.Message)
+            Exit Sub
         End Try
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
