@@ -25,10 +25,10 @@ Public Class frmAddOrderComment
         ' Try to center screen. Form owner will be set by the caller.
         If Me.Owner IsNot Nothing Then
             Dim myScreen As Screen = Screen.FromControl(Me.Owner)
-            ' Before scaling, a screen at Left 1920 and 1920 wide with a 700-wide form gives 1920
+            ' For example, a screen at Left 1920 and 1920 wide with a 700-wide form gives 1920
             ' + 960 - 350 = 2530.
-            Me.Location = New Point(Me.LogicalToDeviceUnits(CInt(((myScreen.Bounds.Left + (myScreen.Bounds.Width / 2)) - (Me.Width / 2)))),
-                Me.LogicalToDeviceUnits(CInt(((myScreen.Bounds.Top + (myScreen.Bounds.Height / 2)) - (Me.Height / 2)))))
+            Me.Location = New Point(CInt(((myScreen.Bounds.Left + (myScreen.Bounds.Width / 2)) - (Me.Width / 2))),
+                CInt(((myScreen.Bounds.Top + (myScreen.Bounds.Height / 2)) - (Me.Height / 2))))
         End If
     End Sub
 
