@@ -90,7 +90,7 @@ Public Class frmAddPurchaseComment
         PopulateInternalCommentsUserAssignmentList()
 
         txtYourName.Text = My.Settings.UsernameMRU
-        txtComments.Focus()
+        Me.ActiveControl = txtComments
 
         ListView1.HeaderStyle = ColumnHeaderStyle.None
         ListView1.Columns(0).Width = ListView1.Width - 24
