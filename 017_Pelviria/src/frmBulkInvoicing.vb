@@ -4,7 +4,7 @@ Imports IXTETOR.Paperwork.Menus
 
 Public Class frmBulkInvoicing
 
-    Private _EmailRegEx As New Regex("^([\w\-\.]+)@((\[([0-9]{1,3}\.){3}[0-9]{1,3}\])|(([\w\-]+\.)+)([a-zA-Z]{2,4}))$")
+    Private _EmailRegEx As New Regex("^([\w\-\.]+)@((\[([0-9]{1,3}\.){3}[0-9]{1,3}\])|(([\w\-]+\.)+)([a-zA-Z]{2,}))$")
 
 
     Private _EnableEmailMessage As String = "Enable the following option to allow you to send invoices via email: " & vbNewLine & "'Tools > Options > General > Document Management > Enable Microsoft Outlook integration'"
@@ -331,8 +331,9 @@ Public Class frmBulkInvoicing
 
             If Not told.IsEdit Then told.BeginEdit()
 
-            ' Refreshes the row from _BulkInvoices as last loaded; no query is made here. An order
+            ' Reloads _BulkInvoices and refreshes the row from it. An order
             ' no longer in that list has its row deleted.
+            PopulateBulkInvoicing()
             Dim dto = _BulkInvoices.FirstOrDefault(Function(x) x.OrderNo = CType(dgvBulkInvoicing.SelectedRows(0).Cells("OrderNo").Value, Integer))
             If Not dto Is Nothing Then
 
@@ -706,14 +707,12 @@ Public Class frmBulkInvoicing
 
                 PelviriaDlg.Show(_ErrorList, "Error While Bulk Invoicing", MessageBoxButtons.OK, MessageBoxIcon.Error, String.Empty, False, True, String.Empty, "http://www.helpcentre.example/Help/finance_bulk_invoicing")
 
-            Else
-                If emailCount + printDMSCount + printPrinterCnt > 0 AndAlso cbAutoInvoiced.Checked AndAlso Not _ErrorListOrderNos Is Nothing Then
-                    For Each errorOrderNo As Integer In _ErrorListOrderNos
-                        IXTETOR.Orders.UpdateInvoiced(errorOrderNo, False, Nothing)
-                    Next
-                End If
+            End If
 
-
+            If emailCount + printDMSCount + printPrinterCnt > 0 AndAlso cbAutoInvoiced.Checked AndAlso Not _ErrorListOrderNos Is Nothing Then
+                For Each errorOrderNo As Integer In _ErrorListOrderNos
+                    IXTETOR.Orders.UpdateInvoiced(errorOrderNo, False, Nothing)
+                Next
             End If
 
             _AutoInvoiced = True
@@ -727,6 +726,7 @@ Public Class frmBulkInvoicing
             cbPrintPrinting.Checked = False
 
             PopulateBulkInvoicing()
+            InitColumns()
             CalculateTotals()
 
             If String.IsNullOrEmpty(_ErrorList) Then
@@ -734,6 +734,7 @@ Public Class frmBulkInvoicing
                 Me.Close()
             Else
                 _ErrorList = String.Empty
+                _ErrorListOrderNos = Nothing
             End If
 
 
