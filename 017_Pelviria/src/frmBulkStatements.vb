@@ -16,7 +16,7 @@ Public Class frmBulkStatements
 
     End Class
 
-    Private ReadOnly _EmailRegEx As New Regex("^([\w\-\.]+)@((\[([0-9]{1,3}\.){3}[0-9]{1,3}\])|(([\w\-]+\.)+)([a-zA-Z]{2,4}))$")
+    Private ReadOnly _EmailRegEx As New Regex("^([\w\-\.\+]+)@((\[([0-9]{1,3}\.){3}[0-9]{1,3}\])|(([\w\-]+\.)+)([a-zA-Z]{2,}))$")
     Private _EnableEmailMessage As String = "Enable the following option to allow you to send statements via email: " & vbCrLf & "'Tools > Options > General > Document Management > Enable Microsoft Outlook integration'"
     Private _EnableDMSMessage As String = "Enable the following option to allow you to export statements to PDF format:" & vbCrLf & "'Tools > Options > General > Document Management > Enable Document Management'"
     Private _ErrorEmailAddress As String = "Invalid Email Address, please edit the customer record and enter valid email address."
@@ -599,13 +599,17 @@ Public Class frmBulkStatements
                 e.Cancel = True
             End If
         Catch ex As System.Exception
-            MessageBox.Show("Could not load bulk statements data." & vbCrLf & vbCrLf & ex.ToString())
+            Throw
         End Try
     End Sub
 
     Private Sub bw_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         Try
             If e.Cancelled = True Then
+                Exit Sub
+            End If
+            If e.Error IsNot Nothing Then
+                MessageBox.Show("Could not load bulk statements data." & vbCrLf & vbCrLf & e.Error.ToString())
                 Exit Sub
             End If
 
