@@ -82,7 +82,7 @@ Public Class frmChangeCustomerNumber
 
         ' Entering 100 passes 99 to SetNextCustomerNumber.
         Dim x As Decimal = 0
-        Integer.TryParse(txtNewNextCustomerNumber.Text, x)
+        x = CInt(txtNewNextCustomerNumber.Text)
 
         'Take one from the value in the text as IXTETOR function will add one back on.
         IXTETOR.Config.Customers.SetNextCustomerNumber(CInt(x - 1), Nothing)
