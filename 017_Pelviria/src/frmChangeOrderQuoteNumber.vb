@@ -37,7 +37,7 @@ Public Class frmChangeOrderQuoteNumber
         If Me.CreateReason = CreateReasons.fcrExisting Then
             Me.lblExistingCustomer.Visible = True
             Me.lblFirstCustomer.Visible = False
-            Me.txtExistingNextCustomerNumber.Text = IXTETOR.Orders.MaxOrderNo(Nothing)
+            Me.txtExistingNextCustomerNumber.Text = IXTETOR.Orders.MaxOrderNo(Nothing) + 1
         ElseIf Me.CreateReason = CreateReasons.fcrFirst Then
             Me.lblExistingCustomer.Visible = False
             Me.lblFirstCustomer.Visible = True
