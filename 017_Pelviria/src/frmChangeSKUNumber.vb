@@ -27,10 +27,10 @@ Public Class frmChangeSKUNumber
             lblExistingCustomer.Visible = True
             lblFirstCustomer.Visible = False
 
-            ' Without any SKUs this falls back to 100000, which is shown as is; otherwise the
+            ' Without any SKUs this falls back to 99999, so 100000 is shown; otherwise the
             ' maximum plus one is shown, e.g. 100042 gives 100043.
-            Dim MaxCustomerRef As Integer = If(IXTETOR.Products.MaxSKU(Nothing), 100000)
-            txtExistingNextCustomerNumber.Text = IIf(MaxCustomerRef = 100000, MaxCustomerRef, MaxCustomerRef + 1)
+            Dim MaxCustomerRef As Integer = If(IXTETOR.Products.MaxSKU(Nothing), 99999)
+            txtExistingNextCustomerNumber.Text = MaxCustomerRef + 1
         ElseIf CreateReason = CreateReasons.fcrFirst Then
             lblExistingCustomer.Visible = False
             lblFirstCustomer.Visible = True
