@@ -31,8 +31,8 @@ Public Class frmCheckForUpdates
 
             ' Centre the form on the screen currently being used by the Owner
             Dim ownerScreen As Screen = Screen.FromControl(Owner)
-            Location = New Point(LogicalToDeviceUnits(CInt(ownerScreen.Bounds.Left + (ownerScreen.Bounds.Width / 2) - (Width / 2))),
-                                 LogicalToDeviceUnits(CInt(ownerScreen.Bounds.Top + (ownerScreen.Bounds.Height / 2) - (Height / 2))))
+            Location = New Point(CInt(ownerScreen.Bounds.Left + (ownerScreen.Bounds.Width / 2) - (Width / 2)),
+                                 CInt(ownerScreen.Bounds.Top + (ownerScreen.Bounds.Height / 2) - (Height / 2)))
 
         End If
 
