@@ -24,6 +24,7 @@ Public Class frmCustomerDetails
     Private _OriginalCreditLimit As Decimal = 0
     Private _OriginalPaymentTerms As Integer = 0
     Private _OriginalLoyaltyPoints As Decimal = 0
+    Private _CustomerSaved As Boolean = False
 
     ''' <summary>
     ''' Binding source for every field control; it is assigned before BindControls.
@@ -156,7 +157,7 @@ Public Class frmCustomerDetails
 
     Private Sub InitialiseEdit()
 
-        ctx = IXTETOR.RenvaTraConnector.ContextWithTracking()
+        If ctx Is Nothing Then ctx = IXTETOR.RenvaTraConnector.ContextWithTracking()
 
         Customer = IXTETOR.Customers.Customer(CustomerId, ctx)
         ' Called before the snapshot below; UpdateCustomer uses HasChanges to decide whether to
@@ -166,6 +167,8 @@ Public Class frmCustomerDetails
         ' Snapshot of the loaded values. HandleCustomerNameChange reads the old name and number
         ' from it. It is only set when editing.
         OriginalCustomer = IXTETOR.Helpers.CopyEntity(Customer, New IXTETOR.db.Customer)
+        _OriginalCreditLimit = Customer.CreditLimit.GetValueOrDefault
+        _OriginalTradeAccountStatus = Customer.TradeAccount.GetValueOrDefault
 
         ' Loyalty columns and data are loaded only for edits, matching the loyalty tab being
         ' disabled for new customers.
@@ -268,7 +271,7 @@ Public Class frmCustomerDetails
 
             ' The loyalty tab is enabled only when loyalty points are turned on and an existing
             ' customer is being edited.
-            If Not IXTETOR.Config.DiscountLoyaltyPointsEnabled Or reason = FormCreateReasons.fcrNew Then
+            If Not IXTETOR.Config.DiscountLoyaltyPointsEnabled Then
                 tpLoyalty.Enabled = False
                 tpLoyalty.ToolTipText = "Enable Loyalty Points to view this tab." & vbCrLf & vbCrLf & "Tools > Options > Products > Loyalty Points"
             Else
@@ -315,7 +318,7 @@ Public Class frmCustomerDetails
 
             ' Setting OK closes the modal dialog. For a new customer, CustomerId then holds the id
             ' returned by Add.
-            Me.DialogResult = System.Windows.Forms.DialogResult.OK
+            If _CustomerSaved Then Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -418,6 +421,7 @@ Public Class frmCustomerDetails
 
             'Save new customer details 
             CustomerId = IXTETOR.Customers.Add(Customer)
+            _CustomerSaved = True
             Exit Sub
 
         ElseIf Customer.HasChanges Or objManualLoyaltyPointsAdjust Then
@@ -460,16 +464,16 @@ Public Class frmCustomerDetails
 
             Else
 
-                ' This runs before the save dialog, so a folder can be renamed even when that
-                ' dialog is then cancelled. A False result abandons the save with nothing written.
-                If Not HandleCustomerNameChange() Then Exit Sub
-
                 'Editing an active customer
                 Dim CustomerNo As Integer = IXTETOR.Customers.CustomerNo(CustomerId)
 
                 Dim form As New frmSaveCustomerDetails
                 form.CustomerHasOrders = IXTETOR.Customers.HasOrders(CustomerId)
                 If form.ShowDialog <> DialogResult.OK Then Exit Sub
+
+                ' This runs after the save dialog, so a cancelled dialog leaves the folder as it
+                ' is. A False result abandons the save with nothing written.
+                If Not HandleCustomerNameChange() Then Exit Sub
 
                 If form.cbApplyToOtherOrdersAndQuotes.Checked Then
                     UpdateCustomerDetailsAllRecords()
@@ -531,6 +535,7 @@ Public Class frmCustomerDetails
 
         End If
 
+        _CustomerSaved = True
         Me.Close()
 
     End Sub
