@@ -606,11 +606,11 @@ Partial Public Class frmCustomers
 
                             Case "PaymentTerms"
                                 If first Then
-                                    lvi.Text = a.DelCountry
+                                    lvi.Text = a.PaymentTerms
                                     lvi.Name = col.Name
                                     DoColouring(lvi)
                                 Else
-                                    s = lvi.SubItems.Add(a.DelCountry)
+                                    s = lvi.SubItems.Add(a.PaymentTerms)
                                     s.Name = col.Name
                                     s.ForeColor = Color.Black
                                     s.Font = lvi.Font
