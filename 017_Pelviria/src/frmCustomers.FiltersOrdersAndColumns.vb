@@ -237,9 +237,10 @@ Partial Public Class frmCustomers
         frmO = New OrderForm
         frmO.FormCreateReason = Globals.FormCreateReasons.fcrNew
 
-        ' Needs a selected row whose index is a key in ListviewCache. The cached item's Tag must
-        ' be a CustomerInfo.
-        frmO.RaiseNewOrderCustomerNo = CType(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo
+        ' With no row selected the order opens without a customer, for the user to choose one.
+        ' Otherwise the selected index must be a key in ListviewCache whose item's Tag is a
+        ' CustomerInfo.
+        If ListView1.SelectedIndices.Count > 0 Then frmO.RaiseNewOrderCustomerNo = CType(ListviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo
 
         ' The order form opens as a non-modal child of the same MDI parent.
         frmO.MdiParent = Me.MdiParent
