@@ -30,6 +30,7 @@ Public Class frmDiscounts
 
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
         ' Get user entered price and pass it back to the sale control
+        If Not btnOk.Enabled OrElse Not IsNumeric(txtItemPrice.Text) Then Exit Sub
         If CDec(txtItemPrice.Text) = 0.0 Then
             ' Answering No leaves the dialog open with the price still editable.
             If MessageBox.Show("Are you sure you want to sell this item for a zero price?",
@@ -117,6 +118,7 @@ Public Class frmDiscounts
                     ' Clearing this box makes the division fail. The Catch then resets every field
                     ' to "0.0".
                     txtItemPrice.Text = Format(txtSaleTotal.Text / LineQuantity, "0.00")
+                    btnOk.Enabled = True
                     If SellPrice > 0 Then txtItemPercent.Text = Format(100 - (txtItemPrice.Text / SellPrice) * 100, "0.0")
                     If SaleTotal > 0 Then txtSalePercent.Text = Format(100 - (txtItemPrice.Text / SellPrice) * 100, "0.0")
 
