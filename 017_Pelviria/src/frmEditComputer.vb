@@ -183,7 +183,7 @@ Public Class frmEditComputer
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message)
+            Throw
         End Try
 
     End Sub
