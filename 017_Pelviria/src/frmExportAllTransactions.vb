@@ -143,7 +143,9 @@ Public Class frmExportAllTransactions
     ''' clicks by the user.
     ''' </summary>
     Private Sub DataGridView1_Sorted(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.Sorted
-        'tidy up the colours
+        're-fill the unbound breakdown cells, then tidy up the colours
+        DoNominalBreakdowns()
+        DoVATBreakdowns()
         DoColourCoding()
     End Sub
 
@@ -435,12 +437,13 @@ Public Class frmExportAllTransactions
 
     ''' <summary>
     ''' Rows without a PaymentId are kept, so transactions stay visible. Payment rows whose
-    ''' reconciled text is empty or False are removed. Unchecking cannot bring removed rows back, so
-    ''' it reloads the grid.
+    ''' reconciled text is empty or False are removed; on a transaction's own row only the payment
+    ''' cells are cleared. Unchecking cannot bring removed rows back, so it reloads the grid.
     ''' </summary>
     Private Sub btnReconciledOnly_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReconciledOnly.Click
         If btnReconciledOnly.Checked Then
             Dim rowsToRemoveArray As New ArrayList
+            Dim rowsToClearArray As New ArrayList
             For Each row As DataGridViewRow In DataGridView1.Rows
                 Dim intPaymentId As String = row.Cells("PaymentId").FormattedValue.ToString
                 If intPaymentId <> String.Empty Then
@@ -448,12 +451,23 @@ Public Class frmExportAllTransactions
                     Dim PaymentReconciledColumnValue As String = row.Cells("PaymentReconciledDataGridViewTextBoxColumn").FormattedValue.ToString
                     If PaymentReconciledColumnValue.ToUpper = "FALSE" OrElse PaymentReconciledColumnValue.ToUpper = "" Then
                         'Can't remove within the loop, so add it to an array to be handled next...
-                        rowsToRemoveArray.Add(row)
+                        If row.Cells("TypeDataGridViewTextBoxColumn").FormattedValue.ToString <> String.Empty Then
+                            rowsToClearArray.Add(row)
+                        Else
+                            rowsToRemoveArray.Add(row)
+                        End If
                     End If
                 End If
             Next
             For Each r In rowsToRemoveArray
                 DataGridView1.Rows.Remove(r)
+            Next
+            For Each r As DataGridViewRow In rowsToClearArray
+                For Each cell As DataGridViewCell In r.Cells
+                    If cell.OwningColumn.DataPropertyName.StartsWith("Payment") AndAlso cell.OwningColumn.DataPropertyName <> "PaymentTerms" Then
+                        cell.Value = DBNull.Value
+                    End If
+                Next
             Next
         Else
             Call PopulateGridView()
