@@ -10,6 +10,7 @@ Public Class frmFinanceSalesByCustomer
 
     Private _StartDate As DateTime
     Private _EndDate As DateTime
+    Private _Report As ReportDocument
 
     ''' <summary>
     ''' Set both dates before the form is shown, because Load reads them; an unset date reaches the
@@ -37,6 +38,7 @@ Public Class frmFinanceSalesByCustomer
     Private Sub frmFinanceSalesByCustomer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim oRpt As New ReportDocument
+        _Report = oRpt
 
         'Load your report object.
         Try
@@ -47,6 +49,7 @@ Public Class frmFinanceSalesByCustomer
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." _
                             & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return
         End Try
 
         Dim oDVSelect As ParameterValues = New ParameterValues
@@ -84,6 +87,14 @@ Public Class frmFinanceSalesByCustomer
 
     End Sub
 
+    Private Sub frmFinanceSalesByCustomer_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If _Report IsNot Nothing Then
+            _Report.Close()
+            _Report.Dispose()
+            _Report = Nothing
+        End If
+    End Sub
+
 
     ''' <summary>
     ''' Points every table at the configured database, overriding the logon stored in the template.
@@ -105,11 +116,11 @@ Public Class frmFinanceSalesByCustomer
                     oRptTable.ApplyLogOnInfo(oTableLogonInfo)
                 Next
 
-                'Set logon info for first sub-report, if any
+                'Set logon info for each sub-report, if any
                 If oRpt.Subreports.Count > 0 Then
-                    ' Only the first sub-report is signed in; any others keep the template's
-                    ' logon.
-                    For Each oRptTable In oRpt.Subreports(0).Database.Tables
+                    ' Every sub-report is signed in with the same logon as the main report.
+                    For Each oSubRpt As ReportDocument In oRpt.Subreports
+                    For Each oRptTable In oSubRpt.Database.Tables
                         oTableLogonInfo = oRptTable.LogOnInfo
                         With oTableLogonInfo.ConnectionInfo
                             .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -118,6 +129,7 @@ Public Class frmFinanceSalesByCustomer
                             .DatabaseName = Globals.CRYSTAL_DB_NAME
                         End With
                         oRptTable.ApplyLogOnInfo(oTableLogonInfo)
+                    Next
                     Next
                 End If
             Catch ex As Exception

@@ -48,6 +48,12 @@ namespace CrystalDecisions.CrystalReports.Engine
             Subreports = new Subreports();
         }
 
+        /// <summary>Closes the report: the layout file is let go.</summary>
+        public void Close()
+        {
+            FileName = null;
+        }
+
         /// <summary>
         /// Prints the report's text (see <see cref="TextLines"/>) on the default printer. The text is one page, so
         /// it is printed only when the range starts at page 1.
