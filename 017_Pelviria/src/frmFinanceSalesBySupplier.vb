@@ -46,6 +46,8 @@ Public Class frmFinanceSalesBySupplier
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." _
                             & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            oRpt.Dispose()
+            Exit Sub
         End Try
 
         Dim oDVSelect As ParameterValues = New ParameterValues
@@ -80,6 +82,15 @@ Public Class frmFinanceSalesBySupplier
         'Draw report
         CrystalReportViewer1.ReportSource = oRpt
 
+    End Sub
+
+    Private Sub frmFinanceSalesBySupplier_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        Dim oRpt As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        CrystalReportViewer1.ReportSource = Nothing
+        If oRpt IsNot Nothing Then
+            oRpt.Close()
+            oRpt.Dispose()
+        End If
     End Sub
 
 
