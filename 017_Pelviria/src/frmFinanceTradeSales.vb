@@ -46,6 +46,8 @@ Public Class frmFinanceTradeSales
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." _
                             & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            oRpt.Dispose()
+            Exit Sub
         End Try
 
         Dim oDVSelect As ParameterValues = New ParameterValues
@@ -92,6 +94,15 @@ Public Class frmFinanceTradeSales
         'Draw report
         CrystalReportViewer1.ReportSource = oRpt
 
+    End Sub
+
+    Private Sub frmFinanceTradeSales_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Dim oRpt As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        If oRpt IsNot Nothing Then
+            CrystalReportViewer1.ReportSource = Nothing
+            oRpt.Close()
+            oRpt.Dispose()
+        End If
     End Sub
 
 
