@@ -465,6 +465,16 @@ Public Class frmHTMLReports
                     End Select
 
 
+                Case IXTETOR.Reports.ReportTypeLookup.ProfitAndLoss
+                    Select Case FileFormat
+                        Case IXTETOR.Reports.StringFormats.HTML
+                            StringResult = IXTETOR.Reports.ProfitAndLoss.HTML(_StartDate, _EndDate, Nothing)
+
+                        Case IXTETOR.Reports.StringFormats.XML
+                            StringResult = IXTETOR.Reports.ProfitAndLoss.XML(_StartDate, _EndDate, Nothing)
+                    End Select
+
+
                 Case Else
                     Throw New Exception("Unknown Report")
 
@@ -693,7 +703,7 @@ Public Class frmHTMLReports
                 ' Set only when this form created the key, so CleanUpIEPrintSettings deletes the
                 ' key instead of restoring values.
                 _RemoveIEPrintSettings = True
-            Else
+            ElseIf Not _RestoreIEPrintSettings AndAlso Not _RemoveIEPrintSettings Then
                 'Cache original IE Print Settings Values
                 IEOriginalPrintHeader = CStr(PageSetupKey.GetValue("header"))
                 IEOriginalPrintFooter = CStr(PageSetupKey.GetValue("footer"))
@@ -709,6 +719,7 @@ Public Class frmHTMLReports
 
             'Set Footer Value
             PageSetupKey.SetValue("footer", "&d&bPage &p of &P")
+            PageSetupKey.Close()
 
         Catch ex As Exception
             ' A failure here does not stop the preview. The dialog still opens with whatever page
@@ -726,21 +737,23 @@ Public Class frmHTMLReports
             'Restore IE Print Settings to what they were before showing the Print Preview
             If _RestoreIEPrintSettings Then
                 'Go back to what it was before
-                Dim PageSetupKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup\", True)
+                Using PageSetupKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup\", True)
 
-                'Set IE Header and Footer to cached original settings
-                PageSetupKey.SetValue("header", IEOriginalPrintHeader)
-                PageSetupKey.SetValue("footer", IEOriginalPrintFooter)
+                    'Set IE Header and Footer to cached original settings
+                    If IEOriginalPrintHeader Is Nothing Then PageSetupKey.DeleteValue("header", False) Else PageSetupKey.SetValue("header", IEOriginalPrintHeader)
+                    If IEOriginalPrintFooter Is Nothing Then PageSetupKey.DeleteValue("footer", False) Else PageSetupKey.SetValue("footer", IEOriginalPrintFooter)
+                End Using
             End If
 
             ' DeleteSubKey throws if PageSetup has gained subkeys. The Catch below reports that,
             ' and the flags stay set.
             If _RemoveIEPrintSettings Then
                 'Remove changes made to registry to restore the original state
-                Dim MicrosoftInternetExplorerKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\", True)
+                Using MicrosoftInternetExplorerKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\", True)
 
-                'Delete PageSetup Key
-                MicrosoftInternetExplorerKey.DeleteSubKey("PageSetup")
+                    'Delete PageSetup Key
+                    MicrosoftInternetExplorerKey.DeleteSubKey("PageSetup")
+                End Using
 
             End If
 
