@@ -159,6 +159,7 @@ Partial Public Class frmImportProducts
 
             Dim ret As DialogResult = DialogResult.Abort
             ret = ipFrm.ShowDialog()
+            ipFrm.Dispose()
 
             ' Only Cancel returns to the preview and leaves early. Abort and OK, any other result,
             ' and an exception caught below all fall through to the done panel, so the wizard ends
