@@ -49,7 +49,7 @@ Partial Public Class frmImportProducts
             If Margin < 100 AndAlso Not ExVatPrice.HasValue Then _
                 ExVatPrice = CDec(Math.Round(CostPrice / Convert.ToDouble(100 - Margin) * 100,
                                              2, MidpointRounding.AwayFromZero).ToString("###,###,##0.00"))
-        ElseIf Not IsDBNull(Margin) AndAlso Margin.HasValue Then
+        ElseIf Not IsDBNull(Margin) AndAlso Margin.HasValue AndAlso Margin < 100 Then
             If Not ExVatPrice.HasValue Then ExVatPrice = CDec(Math.Round(CostPrice / Convert.ToDouble(100 - Margin) * 100, 2, MidpointRounding.AwayFromZero).ToString("###,###,##0.00"))
             If Not IncVatPrice.HasValue Then IncVatPrice = CDec(Math.Round((CostPrice / Convert.ToDouble(100 - Margin) * 100) * (1D + TaxRate / 100), 2, MidpointRounding.AwayFromZero).ToString("###,###,##0.00"))
         End If
