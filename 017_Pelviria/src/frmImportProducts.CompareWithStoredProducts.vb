@@ -74,6 +74,8 @@ Partial Public Class frmImportProducts
                     '' Continue
             End Select
 
+            ProductCategoryName = String.Empty
+
             If Product.SubcategoryId.HasValue Then ProductCategoryName = IXTETOR.Products.Categories.Subcategories.Name(Product.SubcategoryId)
 
             Select Case CheckImportedData(dr("Subcategory"), ProductCategoryName)
