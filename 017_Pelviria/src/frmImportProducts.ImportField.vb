@@ -118,13 +118,13 @@ Partial Public Class frmImportProducts
 
                 If String.IsNullOrEmpty(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.CostPriceSource = DefinitionSource.dsUserSet
+                    dr.RetailPriceIncVATSource = DefinitionSource.dsUserSet
                     Return $"Retail Price Inc VAT {text} is not a valid number"
                 End If
 
                 If Not IsNumeric(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.CostPriceSource = DefinitionSource.dsUserSet
+                    dr.RetailPriceIncVATSource = DefinitionSource.dsUserSet
                     Return $"Retail Price Inc VAT {text} is not a valid number"
                 End If
 
@@ -179,13 +179,13 @@ Partial Public Class frmImportProducts
 
                 If String.IsNullOrEmpty(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.CostPriceSource = DefinitionSource.dsUserSet
+                    dr.TradePriceIncVATSource = DefinitionSource.dsUserSet
                     Return $"Trade Price Inc VAT {text} is not a valid number"
                 End If
 
                 If Not IsNumeric(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.CostPriceSource = DefinitionSource.dsUserSet
+                    dr.TradePriceIncVATSource = DefinitionSource.dsUserSet
                     Return $"Trade Price Inc VAT {text} is not a valid number"
                 End If
 
@@ -233,13 +233,13 @@ Partial Public Class frmImportProducts
 
                 If String.IsNullOrEmpty(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.CostPriceSource = DefinitionSource.dsUserSet
+                    dr.RetailPriceExVATSource = DefinitionSource.dsUserSet
                     Return $"Retail Price Ex VAT {text} is not a valid number"
                 End If
 
                 If Not IsNumeric(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.CostPriceSource = DefinitionSource.dsUserSet
+                    dr.RetailPriceExVATSource = DefinitionSource.dsUserSet
                     Return $"Retail Price Ex VAT {text} is not a valid number"
                 End If
 
@@ -288,13 +288,13 @@ Partial Public Class frmImportProducts
 
                 If String.IsNullOrEmpty(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.CostPriceSource = DefinitionSource.dsUserSet
+                    dr.TradePriceExVATSource = DefinitionSource.dsUserSet
                     Return $"Trade Price Ex VAT {text} is not a valid number"
                 End If
 
                 If Not IsNumeric(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.CostPriceSource = DefinitionSource.dsUserSet
+                    dr.TradePriceExVATSource = DefinitionSource.dsUserSet
                     Return $"Trade Price Ex VAT {text} is not a valid number"
                 End If
 
@@ -350,7 +350,7 @@ Partial Public Class frmImportProducts
                     Dim StockLevel = CInt(Value)
                 Catch ex As InvalidCastException
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.StockLevelSource = CInt(DefinitionSource.dsFileImport)
+                    dr.StockLevelSource = DefinitionSource.dsUserSet
                     Return "Stock level '" + Value + "' is not a valid number"
                 End Try
 
@@ -489,7 +489,7 @@ Partial Public Class frmImportProducts
 
                 If Value.Length > 50 Then
                     dr.Manufacturer = Value.Substring(0, 50)
-                    RowValidationResult = RowValidationResults.rvrDataWarning
+                    If RowValidationResult = RowValidationResults.rvrDataOk Then RowValidationResult = RowValidationResults.rvrDataWarning
                     Msg += "Manufacturer longer than 50 chars, truncated"
                 End If
 
@@ -614,7 +614,7 @@ Partial Public Class frmImportProducts
 
                 If Not IsNumeric(Value) Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.RetailMarginSource = DefinitionSource.dsUserSet
+                    dr.TradeMarginSource = DefinitionSource.dsUserSet
                     Return $"Trade Margin {text} is not a valid number"
                 End If
 
@@ -757,7 +757,7 @@ Partial Public Class frmImportProducts
 
                 If Value < 0 Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.StockLevelSource = DefinitionSource.dsUserSet
+                    dr.MinStockLevelSource = DefinitionSource.dsUserSet
                     Return "Min Stock Level cannot be negative"
                 End If
 
@@ -797,7 +797,7 @@ Partial Public Class frmImportProducts
 
                 If Value < 0 Then
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.StockLevelSource = DefinitionSource.dsUserSet
+                    dr.ReorderAmountSource = DefinitionSource.dsUserSet
                     Return "Reorder Amount cannot be negative"
                 End If
 
