@@ -244,6 +244,7 @@ Partial Public Class frmImportProducts
                         ' Clearing the combo counts as a change only for a mapping that belongs to
                         ' saved settings.
                         If CType(sender, System.Windows.Forms.ComboBox).Text = String.Empty Then
+                            mapping.PelviriaColumnName = String.Empty
                             If mapping.ImportedColumnName = dgvMapColumns.SelectedRows.Item(0).Cells(1).Value AndAlso mapping.ProductImportSettingsId > 0 Then
                                 mappingChanged = True
                             End If
@@ -271,8 +272,8 @@ Partial Public Class frmImportProducts
                 ImportMapping.Add(newMapping)
                 mappingChanged = True
             End If
-            ' Save is enabled or disabled according to whether this one edit changed a mapping.
-            btnSave.Enabled = mappingChanged
+            ' Save is enabled when this edit changed a mapping. Earlier unsaved changes keep it enabled.
+            If mappingChanged Then btnSave.Enabled = True
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -346,9 +347,8 @@ Partial Public Class frmImportProducts
             ' This line resets Save so freshly loaded settings count as unchanged.
             btnSave.Enabled = False
         Catch ex As Exception
-            ' The error is rethrown with context instead of being shown here, so the caller
-            ' decides how to report it.
-            Throw New Exception("Could not load product import settings.", ex)
+            ' The error is shown here with context, as this runs from a UI event.
+            MessageBox.Show("Could not load product import settings." & vbNewLine & vbNewLine & ex.Message)
         End Try
     End Sub
 
