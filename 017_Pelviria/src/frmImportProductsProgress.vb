@@ -462,7 +462,7 @@ Public Class frmImportProductsProgress
             ' The relabel makes btnCancel_Click return OK from then on. It runs whether the loop
             ' finished or an exception was shown.
             btnCancel.Text = "&Close"
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            If Me.DialogResult <> Windows.Forms.DialogResult.Abort Then Me.DialogResult = Windows.Forms.DialogResult.OK
         End Try
     End Sub
 
