@@ -8,6 +8,8 @@ Public Class frmInvoiceReport
 
     Private Order As AquilaBusinessLogicV3.Order
 
+    Private _Report As CrystalDecisions.CrystalReports.Engine.ReportDocument
+
     Private _OrderNo As Integer = 0
 
     ''' <summary>
@@ -62,10 +64,13 @@ Public Class frmInvoiceReport
         Me.Text &= " - Order No. " & OrderNo
 
         Dim oRpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        _Report = oRpt
         Try
             oRpt.Load(Cfg.ReportsPath & "Invoice.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Cfg.ReportsPath & "'." & ControlChars.NewLine & ControlChars.NewLine & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Me.Close()
+            Exit Sub
         End Try
 
         ''order list no
@@ -171,6 +176,15 @@ Public Class frmInvoiceReport
             Me.Close()
         End If
 
+    End Sub
+
+    Private Sub frmInvoiceReport_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        If Not _Report Is Nothing Then
+            Me.CrystalReportViewer1.ReportSource = Nothing
+            _Report.Close()
+            _Report.Dispose()
+            _Report = Nothing
+        End If
     End Sub
 
     ''' <summary>
