@@ -20,6 +20,7 @@ Public Class frmItemsNeededForOrdersReport
 #End Region
 
     Private _NoPreview As Boolean = False
+    Private _Rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument
 
     Public Property NoPreview() As Boolean
         Get
@@ -45,7 +46,17 @@ Public Class frmItemsNeededForOrdersReport
         ' data when it renders.
         SetReportDatasource(oRpt)
         Me.CrystalReportViewer1.ReportSource = oRpt
+        _Rpt = oRpt
 
+    End Sub
+
+    Private Sub frmItemsNeededForOrdersReport_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        If Not _Rpt Is Nothing Then
+            Me.CrystalReportViewer1.ReportSource = Nothing
+            _Rpt.Close()
+            _Rpt.Dispose()
+            _Rpt = Nothing
+        End If
     End Sub
 
 
