@@ -23,12 +23,15 @@ Public Class frmJobCardReport
         Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
 
         Try
-            ' If the load fails, only a warning is shown, and the parameter steps below still run
-            ' against the document.
+            ' If the load fails, a warning is shown, the document is released and the remaining
+            ' steps are skipped.
             report.Load(Globals.Cfg.ReportsPath & "JobCard.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & _
             "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            report.Close()
+            report.Dispose()
+            Exit Sub
         End Try
 
         Dim params As New CrystalDecisions.Shared.ParameterValues()
@@ -77,6 +80,15 @@ Public Class frmJobCardReport
         ' credentials.
         SetReportDatasource(report)
         Me.CrystalReportViewer1.ReportSource = report
+    End Sub
+
+    Private Sub frmJobCardReport_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Dim report As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(Me.CrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        Me.CrystalReportViewer1.ReportSource = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
     End Sub
 
     ''' <summary>
