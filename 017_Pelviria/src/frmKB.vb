@@ -207,7 +207,8 @@ Public Class frmKB
                 TreeView1.SelectedNode.Text = Article.Title
                 ShowArticle(Article.ArticleId)
                 BuildTreeView()
-                Dim newnode As TreeNode = TreeView1.Nodes.Find(CStr(Article.ArticleId), True)(0)
+                Dim found As TreeNode() = TreeView1.Nodes.Find(CStr(Article.ArticleId), True)
+                Dim newnode As TreeNode = If(found.Length > 0, found(0), Nothing)
                 If newnode IsNot Nothing Then
                     newnode.Expand()
                     TreeView1.SelectedNode = newnode
@@ -215,7 +216,7 @@ Public Class frmKB
             End If
             frmEdit.Dispose()
         Catch ex As Exception
-
+            MessageBox.Show(ex.ToString)
         End Try
 
     End Sub
@@ -272,7 +273,7 @@ Public Class frmKB
             End If
             IXTETOR.Knowledgebase.Articles.Delete(CType(TreeView1.SelectedNode.Tag, Integer), Nothing)
             TreeView1.SelectedNode?.Remove()
-            If TreeView1.SelectedNode IsNot Nothing Then
+            If TreeView1.SelectedNode IsNot Nothing AndAlso TreeView1.SelectedNode.Level >= 1 Then
                 ShowArticle(CInt(TreeView1.SelectedNode.Tag))
             End If
         Catch ex As Exception
@@ -290,6 +291,9 @@ Public Class frmKB
     End Sub
 
     Private Sub DeleteToolStripMenuItem_Click_1(sender As Object, e As EventArgs) Handles DeleteToolStripMenuItem.Click
+        If Not IXTETOR.Users.Permissions.IsGranted(gCurrentUser.PelviriaUserId, "ALLOW_KNOWLEDGEBASE_DELETE") Then
+            Exit Sub
+        End If
         DeleteArticle()
     End Sub
 
@@ -362,7 +366,7 @@ Public Class frmKB
                 MessageBox.Show("No category selected.", "Delete Category Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
-            If TreeView1.SelectedNode.GetNodeCount(True) > 0 Then
+            If TreeView1.SelectedNode.GetNodeCount(True) > 0 OrElse IXTETOR.Knowledgebase.Articles.List(CType(TreeView1.SelectedNode.Tag, Integer), "", "", Nothing).Count > 0 Then
                 MessageBox.Show("This category has articles associated with it, please delete the articles before deleting the category.", "Delete Category Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
