@@ -157,7 +157,9 @@ Partial Public Class frmMain
 
     Private Sub SetScreenScaling()
         ' 96 DPI counts as 100%, so 144 DPI gives 1.5.
-        gScreenScaling = (Me.CreateGraphics().DpiX / 96)
+        Using g As System.Drawing.Graphics = Me.CreateGraphics()
+            gScreenScaling = (g.DpiX / 96)
+        End Using
     End Sub
 
     ''' <summary>
@@ -477,8 +479,12 @@ When you click OK the Pelviria Connection Manager will be launched to help you c
             If Not CheckVATStatusConfigured() Then Exit Sub
 
             ' if this is a till then don't need to check, other wise, skip if the user doesn't want to enter a till name
-            If Not IXTETOR.Config.EPOS.IsTill(My.Computer.Name, Nothing) AndAlso New frmEditTill().ShowDialog() = DialogResult.Cancel Then
-                Exit Sub
+            If Not IXTETOR.Config.EPOS.IsTill(My.Computer.Name, Nothing) Then
+                Using tillForm As New frmEditTill()
+                    If tillForm.ShowDialog() = DialogResult.Cancel Then
+                        Exit Sub
+                    End If
+                End Using
             End If
 
             If PosForm Is Nothing OrElse PosForm.IsDisposed Then
