@@ -282,6 +282,8 @@ Partial Public Class frmMain
                             Me.Cursor = Cursors.Hand
                         End If
                     End If
+                ElseIf _PrevListViewItemMousedOver.Font.Underline = True Then
+                    _PrevListViewItemMousedOver.Font = New Font(_PrevListViewItemMousedOver.Font, FontStyle.Regular)
                 End If
             End If
 
@@ -687,6 +689,7 @@ Partial Public Class frmMain
                 Me.Cursor = Cursors.Default
                 MessageBox.Show("Customers have been exported successfully", "Export Successful", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
+                Me.Cursor = Cursors.Default
                 MessageBox.Show("Error exporting customers" & vbCrLf & ex.Message, "Error Exporting", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
@@ -785,6 +788,7 @@ Partial Public Class frmMain
             FirstTimeUserForm.ProductSubCategoriesEntered = IXTETOR.Products.Categories.Subcategories.Count > 0
             FirstTimeUserForm.FormCreateReason = frmFirstTimeUserHelper.FormCreateReasons.fcrImportProducts
             FirstTimeUserForm.ShowDialog()
+            FirstTimeUserForm.Dispose()
             Exit Sub
         Else
 
