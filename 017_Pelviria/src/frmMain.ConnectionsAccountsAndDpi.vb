@@ -177,7 +177,9 @@ Partial Public Class frmMain
 
         ' Even-indexed rows get a light grey band. Odd rows keep the list's own background.
         If e.ItemIndex Mod 2 = 0 Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(245, 245, 245)), e.Bounds)
+            Using bandBrush As New SolidBrush(Color.FromArgb(245, 245, 245))
+                e.Graphics.FillRectangle(bandBrush, e.Bounds)
+            End Using
         End If
 
         Dim alj As ActiveJobsListItem = CType(e.Item.Tag, ActiveJobsListItem)
@@ -201,6 +203,8 @@ Partial Public Class frmMain
         ' Text starts 22 logical units in, clear of the icon drawn at 2 units.
         e.Graphics.DrawString(e.Item.Text, lvActiveJobs.Font, scb, e.Bounds.X + LogicalToDeviceUnits(22),
                               e.Bounds.Y, sf)
+        sf.Dispose()
+        If scb IsNot Nothing Then scb.Dispose()
     End Sub
 
     Private Sub lvActiveJobs_DrawColumnHeader(sender As Object, e As DrawListViewColumnHeaderEventArgs) _
@@ -549,10 +553,9 @@ Partial Public Class frmMain
         ' Redraw stays off while image lists are swapped, so the form is not repainted
         ' half-scaled. It is switched back on before PerformLayout.
         SetRedraw(Me, False)
-        ' This is the ratio between the two DPIs, not the absolute scale. 96 to 192 gives 2.0 and
-        ' picks the large image lists; 96 to 144 gives 1.5 and 192 to 96 gives 0.5, and both of
-        ' those pick the small ones.
-        Dim scalingFactor = newDpiScaling / oldDpiScaling
+        ' This is the absolute scale of the new DPI relative to 96. 192 gives 2.0 and picks the
+        ' large image lists; 144 gives 1.5 and 96 gives 1.0, and both of those pick the small ones.
+        Dim scalingFactor = newDpiScaling / 96
 
         Tracer.Log($"...Scale factor: {DpiScalingFactor}, Windows AutoScaleFactor: {AutoScaleFactor.Width}")
 
@@ -634,7 +637,7 @@ Partial Public Class frmMain
 
     Private Sub DoActiveJobsListViewDpi(scalingFactor As Double)
         If lvActiveJobs IsNot Nothing Then
-            ' The large lists are used only when DPI at least doubles in a single change.
+            ' The large lists are used only when the new DPI is at least double 96.
             If scalingFactor >= 2 Then
                 _activeJobsImageList = ilActiveJobsList32
             Else
