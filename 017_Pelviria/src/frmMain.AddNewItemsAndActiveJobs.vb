@@ -148,6 +148,7 @@ Partial Public Class frmMain
                     newFirstTimeHelper.ProductSubCategoriesEntered = (IXTETOR.Products.Categories.Subcategories.Count(Nothing) > 0)
                     newFirstTimeHelper.FormCreateReason = frmFirstTimeUserHelper.FormCreateReasons.fcrAddProducts
                     newFirstTimeHelper.ShowDialog()
+                    newFirstTimeHelper.Dispose()
 
                 Else
 
