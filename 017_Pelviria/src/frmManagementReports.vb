@@ -222,6 +222,7 @@ Public Class frmManagementReports
 			Dim endDate = New DateTime(dtEndDate.Value.Year, dtEndDate.Value.Month, daysinMonth)
 			SalesChart = IXTETOR.Reports.SalesChart(startDate.DayStart, endDate.DayEnd, Nothing)
 			Chart1.Series.Clear()
+			PointsCache.Clear()
 			Chart1.DataBindCrossTab(SalesChart, Helpers.PropName(Of String)(Function() SalesChart(0).OrderType), Helpers.PropName(Of DateTime)(Function() SalesChart(0).DateOrdered), Helpers.PropName(Of Decimal)(Function() SalesChart(0).ExTaxPrice), "")
 			DoTotalSeries()
 
