@@ -127,30 +127,30 @@ Public Class frmNewReportDialogue
             Exit Sub
         End If
 
-        ' IsNumeric accepts decimals and CInt rounds them. For example "0.4" becomes 0 and is
+        ' IsNumeric accepts decimals and the checks round them. For example "0.4" becomes 0 and is
         ' rejected, and "1.6" becomes 2.
-        If CInt(txtWidth.Text) < 1 Then
+        If Math.Round(CDbl(txtWidth.Text)) < 1 Then
             MessageBox.Show("Width must be greater than zero.")
             txtWidth.SelectAll()
             txtWidth.Focus()
             Exit Sub
         End If
 
-        If CInt(txtHeight.Text) < 1 Then
+        If Math.Round(CDbl(txtHeight.Text)) < 1 Then
             MessageBox.Show("Height must be greater than zero.")
             txtHeight.SelectAll()
             txtHeight.Focus()
             Exit Sub
         End If
 
-        If CInt(txtWidth.Text) > 9999 Then
+        If Math.Round(CDbl(txtWidth.Text)) > 9999 Then
             MessageBox.Show("Width must be less than 10000.")
             txtWidth.SelectAll()
             txtWidth.Focus()
             Exit Sub
         End If
 
-        If CInt(txtHeight.Text) > 9999 Then
+        If Math.Round(CDbl(txtHeight.Text)) > 9999 Then
             MessageBox.Show("Height must be less than 10000.")
             txtHeight.SelectAll()
             txtHeight.Focus()
