@@ -7,13 +7,16 @@ Public Class frmO3DespatchReport
         Me.Text += " - Order No. " & OrderNo
 
         Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
+        _Report = report
 
         Try
-            ' If the load fails, only a warning is shown, and the parameter steps below still run.
+            ' If the load fails, a warning is shown and the parameter steps below are skipped.
             report.Load(Globals.Cfg.ReportsPath & "O3-Despatch.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & _
             "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            ReleaseReport()
+            Return
         End Try
 
         Dim params As New CrystalDecisions.Shared.ParameterValues()
@@ -37,9 +40,25 @@ Public Class frmO3DespatchReport
             ' Prints Copies copies, uncollated, pages 1 to 99 only, then closes so no preview
             ' window stays open. Copies is not checked here.
             report.PrintToPrinter(Me.Copies, False, 1, 99)
+            ReleaseReport()
             Me.Close()
         End If
 
+    End Sub
+
+    Private _Report As CrystalDecisions.CrystalReports.Engine.ReportDocument
+
+    Private Sub ReleaseReport()
+        If _Report IsNot Nothing Then
+            Me.CrystalReportViewer1.ReportSource = Nothing
+            _Report.Close()
+            _Report.Dispose()
+            _Report = Nothing
+        End If
+    End Sub
+
+    Private Sub frmDespatchReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        ReleaseReport()
     End Sub
 
     ''' <summary>
