@@ -12,11 +12,14 @@ Public Class frmO3InvoicePrint
         Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
 
         Try
-            ' If the load fails, only a warning is shown, and the parameter steps below still run.
+            ' If the load fails, a warning is shown and the form closes without printing.
             report.Load(Globals.Cfg.ReportsPath & "O3-Invoice.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & _
             "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            report.Dispose()
+            Me.Close()
+            Return
         End Try
 
         Dim params As New CrystalDecisions.Shared.ParameterValues()
@@ -38,6 +41,9 @@ Public Class frmO3InvoicePrint
 
         ' Prints one uncollated copy, pages 1 to 99 only.
         report.PrintToPrinter(1, False, 1, 99)
+        Me.CrystalReportViewer1.ReportSource = Nothing
+        report.Close()
+        report.Dispose()
         Me.Close()
 
     End Sub
