@@ -31,6 +31,8 @@ Public Class frmO3InvoiceReport
         Try : oRD.Load(Globals.Cfg.ReportsPath & "O3-Invoice.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            oRD.Dispose()
+            Exit Sub
         End Try
 
         Dim PV As New ParameterValues
@@ -53,6 +55,12 @@ Public Class frmO3InvoiceReport
         ' with them.
         CrystalReportViewer1.ReportSource = oRD
 
+    End Sub
+
+    Private Sub frmO3InvoiceReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Dim oRD As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        CrystalReportViewer1.ReportSource = Nothing
+        If oRD IsNot Nothing Then oRD.Dispose()
     End Sub
 
     ''' <summary>
