@@ -8,6 +8,7 @@ Imports CrystalDecisions.Shared
 Public Class frmO3SanitisedQuote
 
     Private _OrderNo As Integer = 0
+    Private _Report As ReportDocument = Nothing
     Public Property OrderNo() As Integer
         Get
             Return _OrderNo
@@ -28,9 +29,11 @@ Public Class frmO3SanitisedQuote
         Text = Text & " - Order No. " & OrderNo
 
         Dim oRD As New ReportDocument
+        _Report = oRD
         Try : oRD.Load(Globals.Cfg.ReportsPath & "O3-SanitizedQuote.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return
         End Try
 
         Dim PV As New ParameterValues
@@ -63,6 +66,15 @@ Public Class frmO3SanitisedQuote
         ' with them.
         CrystalReportViewer1.ReportSource = oRD
 
+    End Sub
+
+    Private Sub frmO3SanitisedQuote_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        If _Report IsNot Nothing Then
+            CrystalReportViewer1.ReportSource = Nothing
+            _Report.Close()
+            _Report.Dispose()
+            _Report = Nothing
+        End If
     End Sub
 
     ''' <summary>
