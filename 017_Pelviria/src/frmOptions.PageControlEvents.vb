@@ -128,9 +128,11 @@ Partial Public Class frmOptions
                 ' It is the default shop sale type then
 
                 Dim defaultStyle As DataGridViewCellStyle = dgvOrderTypes.DefaultCellStyle
-                Dim newFont As New Font(defaultStyle.Font.FontFamily, defaultStyle.Font.Size, FontStyle.Bold)
+                If dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing OrElse Not dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                    Dim newFont As New Font(defaultStyle.Font.FontFamily, defaultStyle.Font.Size, FontStyle.Bold)
 
-                dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFont
+                    dgvOrderTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newFont
+                End If
 
             End If
 
@@ -571,7 +573,7 @@ Partial Public Class frmOptions
 
     Private Sub txtTillCurrencySymbol_KeyUp(sender As Object, e As KeyEventArgs) Handles txtTillCurrencySymbol.KeyUp
         txtFinanceRegionReceiptPrinterCode.Text = txtTillCurrencySymbol.Text
-        _FinanceRegionTabEdited = False
+        _FinanceRegionTabEdited = True
     End Sub
 
     ''' <summary>
@@ -675,7 +677,7 @@ Partial Public Class frmOptions
     ''' </summary>
     Private Sub OrderStatusDataGridDoFontStyle(StatusId As Integer)
 
-        Dim DescCell As DataGridViewRow = dgvOrderStatuses.Rows.Cast(Of Object).Where(Function(d) d.Cells("DescriptionDataGridViewTextBoxColumn").Value.Equals(StatusId)).Select(Function(r) r).FirstOrDefault
+        Dim DescCell As DataGridViewRow = dgvOrderStatuses.Rows.Cast(Of Object).Where(Function(d) Object.Equals(d.Cells(0).Value, StatusId)).Select(Function(r) r).FirstOrDefault
         Dim defaultStyle As DataGridViewCellStyle = dgvOrderTypes.DefaultCellStyle
         Dim newFont As Font
 
@@ -754,6 +756,11 @@ Partial Public Class frmOptions
             btnPaymentSenseRefresh.Enabled = True
             btnPaymentSenseRefresh.Enabled = True
 
+        Else
+
+            lblPaymentSenseTerminalId.Enabled = False
+            ddlPaymentSenseTerminalId.Enabled = False
+            btnPaymentSenseRefresh.Enabled = False
 
         End If
 
