@@ -14,9 +14,9 @@ Partial Public Class frmOptions
 
             ' Each loader catches its own exceptions and shows its own message, so one failing
             ' grid does not stop the others.
-            tasks.Add(Task.Run(Sub() LoadSettingsLoyaltyPoints()))
-            tasks.Add(Task.Run(Sub() LoadSettingsDefaultMargins()))
-            tasks.Add(Task.Run(Sub() LoadSettingsOrderTypes()))
+            tasks.Add(LoadSettingsLoyaltyPoints())
+            tasks.Add(LoadSettingsDefaultMargins())
+            tasks.Add(LoadSettingsOrderTypes())
 
             Await Task.WhenAll(tasks)
 
@@ -108,13 +108,14 @@ Partial Public Class frmOptions
 #Region "helpers"
 
     Private Async Sub btnAddPaymentRouting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddPaymentRouting.Click
-        Dim frm As New frmEditComputer()
+        Using frm As New frmEditComputer()
         frm.CreateReason = frmEditComputer.CreateReasons.crAdd
         ' Cancel leaves the list as it is; any other result refreshes it so the new computer
         ' appears.
         If frm.ShowDialog() = DialogResult.Cancel Then
             Return
         End If
+        End Using
 
         Await PopulateFinanceComputerListView()
 
