@@ -14,9 +14,11 @@ Partial Public Class frmOptions
         End If
 
         ' If the dialog is cancelled, the list is not reloaded.
-        If (New frmEditComputer With {.CreateReason = frmEditComputer.CreateReasons.crEdit, .ComputerId = DirectCast(lvPaymentRouting.SelectedItems(0).Tag, IXTETOR.db.Computer).ComputerId}).ShowDialog() = DialogResult.Cancel Then
-            Exit Function
-        End If
+        Using dlgEditComputer As New frmEditComputer With {.CreateReason = frmEditComputer.CreateReasons.crEdit, .ComputerId = DirectCast(lvPaymentRouting.SelectedItems(0).Tag, IXTETOR.db.Computer).ComputerId}
+            If dlgEditComputer.ShowDialog() = DialogResult.Cancel Then
+                Exit Function
+            End If
+        End Using
 
         Await PopulateFinanceComputerListView()
     End Function
@@ -37,12 +39,13 @@ Partial Public Class frmOptions
             ' The Tag must be read before the item is removed, because removing it empties
             ' SelectedItems.
             Dim objComputer As IXTETOR.db.Computer = DirectCast(lvPaymentRouting.SelectedItems(0).Tag, IXTETOR.db.Computer)
-            lvPaymentRouting.Items.RemoveAt(lvPaymentRouting.SelectedItems(0).Index)
-
             IXTETOR.Computers.Delete(objComputer, ctx)
+            lvPaymentRouting.Items.RemoveAt(lvPaymentRouting.SelectedItems(0).Index)
             Me.Computers.Remove(objComputer)
 
             Await PopulateFinanceComputerListView()
+        Catch ex As Exception
+            MessageBox.Show("Error deleting computer." & vbCrLf & vbCrLf & ex.Message)
         Finally
             ' The cursor is reset even if the delete or the reload throws.
             Me.Cursor = Cursors.Default
