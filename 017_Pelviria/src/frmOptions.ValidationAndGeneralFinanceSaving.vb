@@ -248,7 +248,7 @@ Partial Public Class frmOptions
         If txtTillCurrencySymbol.Text <> _OriginalEPOSReceiptCurrencyChar AndAlso Not String.IsNullOrEmpty(txtTillCurrencySymbol.Text) Then
             Dim charCodes() As String = txtTillCurrencySymbol.Text.Split(","c)
             For Each character As String In charCodes
-                If CInt(character) > 255 Then
+                If Not IsNumeric(character) OrElse CInt(character) > 255 Then
                     ' After the finance region tab has been edited, focus goes to that tab's
                     ' receipt printer code field instead of the EPOS field.
                     If _FinanceRegionTabEdited Then
