@@ -205,15 +205,17 @@ Partial Public Class frmOptions
     Private Sub dgPaymentTerms_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs)
         ' Bold marks term id 1, the default that the delete handler refuses to remove.
         If CInt(dgvPaymentTerms.Rows.Item(e.RowIndex).Cells("PaymentTermsIdDataGridViewTextBoxColumn").Value) = 1 Then
-            Dim myStyle As DataGridViewCellStyle = dgvPaymentTerms.DefaultCellStyle
-            Dim myFont As New Font(myStyle.Font.FontFamily, myStyle.Font.Size, FontStyle.Bold)
-            dgvPaymentTerms.Rows.Item(e.RowIndex).DefaultCellStyle.Font = myFont
+            If dgvPaymentTerms.Rows.Item(e.RowIndex).DefaultCellStyle.Font Is Nothing Then
+                Dim myStyle As DataGridViewCellStyle = dgvPaymentTerms.DefaultCellStyle
+                Dim myFont As New Font(myStyle.Font.FontFamily, myStyle.Font.Size, FontStyle.Bold)
+                dgvPaymentTerms.Rows.Item(e.RowIndex).DefaultCellStyle.Font = myFont
+            End If
         End If
     End Sub
 
     Private Sub dgPaymentTerms_UserDeletingRow(ByVal sender As Object, _
     ByVal e As DataGridViewRowCancelEventArgs)
-        Dim selectedpaymentTermsId As Integer = dgvPaymentTerms.SelectedRows(0).Cells("PaymentTermsIdDataGridViewTextBoxColumn").Value
+        Dim selectedpaymentTermsId As Integer = e.Row.Cells("PaymentTermsIdDataGridViewTextBoxColumn").Value
         ' Id 1 is the default term for new orders, so it may be renamed but never deleted.
         ' RowPostPaint shows it in bold for the same reason.
         If selectedpaymentTermsId = 1 Then
@@ -229,7 +231,7 @@ Partial Public Class frmOptions
             e.Cancel = True
         Else
             If MessageBox.Show("Are you sure you want to delete payment term '" & _
-                dgvPaymentTerms.SelectedRows(0).Cells("DescriptionDataGridViewTextBoxColumn").Value & "'?", _
+                e.Row.Cells("DescriptionDataGridViewTextBoxColumn").Value & "'?", _
                 "Confirm Delete", MessageBoxButtons.YesNo, _
                 MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
                 e.Cancel = True
