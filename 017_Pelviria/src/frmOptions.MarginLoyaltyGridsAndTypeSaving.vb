@@ -252,9 +252,11 @@ Partial Public Class frmOptions
         If CType(dgvDefaultMargins.Rows(e.RowIndex).Cells("IsSubcategory").Value, Boolean) = False Then
 
             Dim dg As DataGridViewCellStyle = dgvDefaultMargins.DefaultCellStyle
-            Dim ft As New Font(dg.Font.FontFamily, dg.Font.Size, FontStyle.Bold)
+            If dgvDefaultMargins.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing Then
+                Dim ft As New Font(dg.Font.FontFamily, dg.Font.Size, FontStyle.Bold)
 
-            dgvDefaultMargins.Rows(e.RowIndex).DefaultCellStyle.Font = ft
+                dgvDefaultMargins.Rows(e.RowIndex).DefaultCellStyle.Font = ft
+            End If
             dgvDefaultMargins.Rows(e.RowIndex).DefaultCellStyle.BackColor = Color.PeachPuff
 
         End If
@@ -392,9 +394,11 @@ Partial Public Class frmOptions
         If CBool(dgvLoyaltyPoints.Rows(e.RowIndex).Cells(2).Value) = False Then
 
             Dim dg As DataGridViewCellStyle = dgvLoyaltyPoints.DefaultCellStyle
-            Dim ft As New Font(dg.Font.FontFamily, dg.Font.Size, FontStyle.Bold)
+            If dgvLoyaltyPoints.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing Then
+                Dim ft As New Font(dg.Font.FontFamily, dg.Font.Size, FontStyle.Bold)
 
-            dgvLoyaltyPoints.Rows(e.RowIndex).DefaultCellStyle.Font = ft
+                dgvLoyaltyPoints.Rows(e.RowIndex).DefaultCellStyle.Font = ft
+            End If
             dgvLoyaltyPoints.Rows(e.RowIndex).DefaultCellStyle.BackColor = Color.PeachPuff
 
         End If
