@@ -217,7 +217,7 @@ Partial Public Class frmOrder
     ''' </summary>
     ''' <remarks>Otherwise we display the column grid titles with nothing underneath, which looks a bit unprofessional!</remarks>
     Private Sub DataGrid1_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles DataGrid1.RowsRemoved
-        If e.RowCount = 0 Then lblDragProductsHere.Visible = True
+        If DataGrid1.Rows.Count = 0 Then lblDragProductsHere.Visible = True
         ' Totals are recalculated after every removal, including toolbar deletions.
         UpdateTotals()
     End Sub
