@@ -186,7 +186,7 @@ Partial Public Class frmOrder
                     ' Row hours are end minus start, so 09:00 to 17:30 gives 8.5. An end before
                     ' its start gives a negative figure, which lowers the total.
                     r.Cells(3).Value = CDate(e).Subtract(CDate(s)).TotalHours
-                    lTotalHours += e.Subtract(CDate(s)).TotalHours
+                    lTotalHours += CDate(e).Subtract(CDate(s)).TotalHours
                 End If
             End If
         Next
