@@ -488,7 +488,7 @@ Partial Public Class frmOrder
 
                 Dim NewCustNo = IXTETOR.Customers.CustomerNo(Order.CustomerId.Value, Nothing)
 
-                ' The folder is looked up under the new customer, by the original comments with
+                ' The folder is looked up under the original customer, by the original comments with
                 ' every character except word characters, whitespace, @ and hyphen removed. For
                 ' example, "Table & chairs!" becomes "Table  chairs", with two spaces left where
                 ' the ampersand was.
@@ -503,7 +503,7 @@ Partial Public Class frmOrder
                     End If
 
                     'Has the order comments changed - 
-                    Dim NewOrderFolderPath As String = CustomerRootFolderPath(NewCustNo) & "\" & Order.OrderNo.ToString & " - " & System.Text.RegularExpressions.Regex.Replace(OriginalComments, "[^\w\s@-]", "")
+                    Dim NewOrderFolderPath As String = CustomerRootFolderPath(OldCustNo) & "\" & Order.OrderNo.ToString & " - " & System.Text.RegularExpressions.Regex.Replace(OriginalComments, "[^\w\s@-]", "")
 
                     'It has -- is there an order folder that contains the original order comments in its path
                     If Directory.Exists(NewOrderFolderPath) Then
@@ -534,9 +534,8 @@ Partial Public Class frmOrder
                                 ' uses SafeFilePath on the new comments, not the regex above.
                                 FileIO.FileSystem.RenameDirectory(NewOrderFolderPath, RenamedOrderFolder)
                                 KeepTrying = False
-                                ' A successful rename returns at once, so the customer move below
-                                ' runs only when no rename took place.
-                                Return True
+                                ' A successful rename leaves the loop, so the customer move below
+                                ' then finds the folder under its new name.
 
                             Catch ex As System.IO.IOException
 
