@@ -313,6 +313,7 @@ Partial Public Class frmOrder
                             End If
                             dr.EndEdit()
                             Note.Dispose()
+                            Exit For
                         End If
                     End If
                 Next
@@ -351,7 +352,7 @@ Partial Public Class frmOrder
 #Region "Drag and Drop"
 
     Private Sub DataGrid1_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DataGrid1.CellEnter
-        If e.ColumnIndex = 10 AndAlso e.RowIndex = DataGrid1.SelectedCells(0).RowIndex Then
+        If DataGrid1.Columns(e.ColumnIndex).Name = "Comments" AndAlso e.RowIndex = DataGrid1.SelectedCells(0).RowIndex Then
 
             Dim currentCell As DataGridViewCell = CType(DataGrid1.SelectedCells(0), DataGridViewCell)
             ' The button's left edge is the cell X plus the column width minus 21 scaled pixels.
