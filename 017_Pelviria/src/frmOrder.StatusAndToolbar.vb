@@ -242,7 +242,7 @@ Partial Public Class frmOrder
             EnterComments(Me, Nothing)
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -488,9 +488,9 @@ Partial Public Class frmOrder
             If IXTETOR.Orders.Statuses.IsActive(newOrderStatus) Then
                 SetCustomerRelationshipToActiveByCustomerId()
 
-                ' For a DateTime, Nothing means DateTime.MinValue, so an unset picker gets the
-                ' current date and time as the ordered date.
-                If dtDateOrdered.Value = Nothing Then
+                ' An order with no ordered date gets the current date and time as the ordered
+                ' date.
+                If CType(Order.DateOrdered, Date?).GetValueOrDefault() = Date.MinValue Then
                     Order.DateOrdered = Now
                 End If
 
@@ -752,7 +752,7 @@ Partial Public Class frmOrder
         Next
         If hasChangedTaxRate = False Then Exit Sub
 
-        Dim changeTxRates = MessageBox.Show("Pelviria has detected that the Tax Rate for Tax Code '" & TaxList.FirstOrDefault(Function(ti) ti.Code = taxCode).Code & "' has changed from '" & String.Format("{0:f}", taxRate) & "%' to '" & String.Format("{0:f}", dbTaxRate) & "%' for one or more of the order items has changed." & vbCrLf & vbCrLf & "Would you like to update all order items to use the newest Tax Rates?",
+        Dim changeTxRates = MessageBox.Show("Pelviria has detected that the Tax Rate for Tax Code '" & TaxList.FirstOrDefault(Function(ti) ti.TaxId = taxCode).Code & "' has changed from '" & String.Format("{0:f}", taxRate) & "%' to '" & String.Format("{0:f}", dbTaxRate) & "%' for one or more of the order items has changed." & vbCrLf & vbCrLf & "Would you like to update all order items to use the newest Tax Rates?",
                                                                 "Tax Rate Change", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         ' Yes updates every order item, not only the one that was reported.
