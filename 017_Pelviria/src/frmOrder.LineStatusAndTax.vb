@@ -272,6 +272,7 @@ Partial Public Class frmOrder
                     Select Case response
                         Case Windows.Forms.DialogResult.Cancel
                             ToControl.SelectedValue = FromControlCurrentStatus
+                            Exit Sub
 
                         Case Windows.Forms.DialogResult.Yes
                             DeallocateStockForSingleLineItem(FromControl)
@@ -491,7 +492,7 @@ Partial Public Class frmOrder
                 If Row.RowState <> DataRowState.Detached Then
                     ' Every row is rounded, not just the edited one. Nulls become 0. AwayFromZero
                     ' gives 1.5 to 2 and -2.5 to -3.
-                    Row("Quantity") = Math.Round(If(Row("Quantity"), 0), 0, MidpointRounding.AwayFromZero)
+                    Row("Quantity") = Math.Round(If(IsDBNull(Row("Quantity")), 0, Row("Quantity")), 0, MidpointRounding.AwayFromZero)
                 End If
             Catch ex As Exception
 
@@ -502,8 +503,8 @@ Partial Public Class frmOrder
 
         ' Allocation runs only for rows already saved, not for those added or deleted since load.
         If StockControlMode = StockControlModes.scmAutomatic AndAlso
-            Not (dtOrderDetails.Rows(e.RowIndex).RowState = DataRowState.Added Or
-                 dtOrderDetails.Rows(e.RowIndex).RowState = DataRowState.Deleted) Then
+            Not (CType(DataGrid1.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.RowState = DataRowState.Added Or
+                 CType(DataGrid1.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.RowState = DataRowState.Deleted) Then
 
             'Only try to allocate stock if we have set the option to auto-allocate.
             If AutoAllocate Then AllocateStockForSingleLineItem(DataGrid1.Rows(e.RowIndex))
