@@ -144,6 +144,8 @@ Partial Public Class frmOrder
                         MessageBox.Show("You have attempted to allocate too much stock, you cannot allocate more stock than you need." & vbCrLf & vbCrLf & "Click OK then press [Esc] to undo changes.", "Too Much Stock Allocated", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         e.Cancel = True
 
+                        Exit Sub
+
                     End If
 
                 End If
@@ -170,7 +172,7 @@ Partial Public Class frmOrder
 
                     Dim TotalAllocationByThisOrderAlreadyInDataGrid As Integer = ProductsViewModel.AmountOfStockAllocatedToThisOrderBySku(DataGrid1.Rows(e.RowIndex).Cells("StockCode").Value)
 
-                    If (TotalAllocationByThisOrderAlreadyInDataGrid + AllocationDifference) > CurrentFreeStock Then
+                    If AllocationDifference > 0 AndAlso (TotalAllocationByThisOrderAlreadyInDataGrid + AllocationDifference) > CurrentFreeStock Then
 
                         MessageBox.Show("You do not have this much free stock available. You will need to order more stock, or de-allocate stock from another order." & vbCrLf & vbCrLf & "Click OK then press [Esc] to undo changes.", "Not Enough Stock Available", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         e.Cancel = True
