@@ -216,7 +216,9 @@ Public Class frmOrderPayment
             End If
         ElseIf e.KeyCode = Keys.Decimal Or e.KeyCode = Keys.OemPeriod Then
             'add . to txtBox.Text and set cursor to end of txtBox.Text
-            txtCash.Text &= "."
+            If Not txtCash.Text.Contains(".") Then
+                txtCash.Text &= "."
+            End If
             txtCash.SelectionStart = txtCash.Text.Length
         ElseIf e.KeyCode >= 96 And e.KeyCode <= 105 Then
             'this is from the numerical keypad so subtract or add 
@@ -231,8 +233,8 @@ Public Class frmOrderPayment
             txtCash.SelectionStart = txtCash.Text.Length
         End If
 
-        ' CSng parses with the current culture. If the text fails to parse, such as a second
-        ' decimal point, _TotalCash keeps its last good value while the box shows the new text.
+        ' CSng parses with the current culture. A second decimal point is not added above. If the
+        ' text fails to parse, _TotalCash keeps its last good value while the box shows the new text.
         Try
             If txtCash.Text = String.Empty Then
                 _TotalCash = 0
@@ -531,9 +533,9 @@ Public Class frmOrderPayment
             Dim _Change As Decimal = 0.0
             If _TotalTender > _Total Then
 
-                ' Only cash can be overpaid. Tender above Total with no cash stops here, before
+                ' Only cash can be overpaid. Change above the cash tendered stops here, before
                 ' anything is written.
-                If _TotalCash = 0 Then
+                If _TotalTender - _Total > _TotalCash Then
                     'can't "over" pay by nothing or any other tender type
                     'apart from cash so pop a msgbox up to tell the user to amend their mistake!
                     MessageBox.Show("The customer has overpaid for their order" & vbCrLf & vbCrLf & _
