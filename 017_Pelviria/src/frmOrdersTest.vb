@@ -76,6 +76,9 @@ Public Class frmOrdersTest
             lvwColumnSorter.Order = SortOrder.Ascending
         End If
 
+        ' A virtual list holds no items of its own, so it is neither sorted nor shaded here.
+        If Me.ListView1.VirtualMode Then Exit Sub
+
         ' Perform the sort with these new sort options.
         Me.ListView1.Sort()
 
@@ -196,9 +199,8 @@ Public Class frmOrdersTest
         ' Row n asks for order n + 100091, so row 0 shows order 100091 and row 5 shows 100096. One
         ' query runs for every row the list draws.
         dr = Orders.GetSingleOrder(e.ItemIndex + 100091)
-        dr.Read()
 
-        Dim Shade As Boolean = True
+        Dim Shade As Boolean = (e.ItemIndex Mod 2 = 0)
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -213,14 +215,16 @@ Public Class frmOrdersTest
 
         Shade = Not Shade
 
-        ' Text holds the order number for Edit and double-click to parse with CInt. Tag holds the
-        ' raw value for Copy Order.
-        li.Text = CStr(dr("ORDER_NO"))
-        li.Tag = dr("ORDER_NO")
-
         Dim this_li As ListViewItem.ListViewSubItem
 
         Try
+
+            dr.Read()
+
+            ' Text holds the order number for Edit and double-click to parse with CInt. Tag holds the
+            ' raw value for Copy Order.
+            li.Text = CStr(dr("ORDER_NO"))
+            li.Tag = dr("ORDER_NO")
 
             ' A null column still gets an empty subitem so later values stay under their own
             ' headers.
