@@ -16,7 +16,7 @@ Public Class frmPOSEnterFloat
 
     Dim _AdvancedMode As Boolean = False
 
-    Private _TotalFloat As Single = 0
+    Private _TotalFloat As Decimal = 0
     Private Sub txtFloat_KeyUp(sender As Object, e As KeyEventArgs) Handles txtFloat.KeyUp
 
         Me.imgCashWarning.Visible = False
@@ -27,7 +27,7 @@ Public Class frmPOSEnterFloat
             Me.imgCashWarning.Visible = True
             _TotalFloat = 0
         Else
-            _TotalFloat = CSng(txtFloat.Text)
+            _TotalFloat = CDec(txtFloat.Text)
         End If
 
 
@@ -109,7 +109,7 @@ Public Class frmPOSEnterFloat
 
 
         Dim tillFloatAcctId = IXTETOR.Payments.Accounts.TillFloatAccountId(My.Computer.Name)
-        Me.FloatAcctId = tillFloatAcctId.Value
+        Me.FloatAcctId = If(tillFloatAcctId, IXTETOR.Config.EPOS.DefaultSourceAccountFloat)
         ' Set after DataSource and ValueMember so the value can match an account.
         ddlFloatSource.SelectedValue = FloatAcctId
 
