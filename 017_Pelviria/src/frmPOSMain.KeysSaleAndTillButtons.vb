@@ -384,6 +384,7 @@ Partial Public Class frmPOSMain
 				f3.Permission = "ALLOW_USER_OPEN_TILL"
 				f3.DescriptionOfAction = "open the till"
 				bsuccess = (f3.ShowDialog = Windows.Forms.DialogResult.OK)
+				f3.Dispose()
 			End If
 
 			If Not bsuccess Then
@@ -538,35 +539,6 @@ Partial Public Class frmPOSMain
 			Me.Cursor = Cursors.WaitCursor
 			Timer2.Enabled = False
 
-			' The order row is created on the first added item, so no order number is used up by
-			' an empty sale. When no orders exist yet, the user picks the starting number, and
-			' cancelling adds nothing.
-			If OrderNo <= 0 Then
-				'If this is the first time an item was added to the order and we have no OrderId for it yet then create one.
-				If IXTETOR.Orders.Count(Nothing) = 0 Then
-					Dim first As New frmChangeOrderQuoteNumber
-					first.CreateReason = frmChangeOrderQuoteNumber.CreateReasons.fcrFirst
-					Dim rslt As DialogResult = first.ShowDialog
-					If rslt <> Windows.Forms.DialogResult.OK Then
-						first.Dispose()
-						Exit Sub
-					Else
-						first.Dispose()
-						OrderNo = IXTETOR.Orders.Add(Globals.gCurrentUser.PelviriaUserId, Nothing)
-					End If
-				Else
-					OrderNo = IXTETOR.Orders.Add(Globals.gCurrentUser.PelviriaUserId, Nothing)
-					'This isnt the first time, we just dont have a number yet.
-				End If
-				' -999 means no customer is attached.
-				If CustNo <> -999 Then
-					IXTETOR.Orders.UpdateCustomerId(OrderNo, CustNo, Nothing)
-				End If
-
-                IXTETOR.Orders.UseDefaultPaymentTerms(OrderNo, Nothing)	'Set up initial credit terms
-
-			End If
-
 			Dim jCount As Integer = IXTETOR.Products.MatchingSKUCount(SKU, Nothing)
 			If jCount = 0 Then
                 ShowWarning("Stock code not found.")
@@ -633,6 +605,35 @@ Partial Public Class frmPOSMain
             Else
                 Allocate = False
             End If
+
+			' The order row is created on the first added item, so no order number is used up by
+			' an empty sale. When no orders exist yet, the user picks the starting number, and
+			' cancelling adds nothing.
+			If OrderNo <= 0 Then
+				'If this is the first time an item was added to the order and we have no OrderId for it yet then create one.
+				If IXTETOR.Orders.Count(Nothing) = 0 Then
+					Dim first As New frmChangeOrderQuoteNumber
+					first.CreateReason = frmChangeOrderQuoteNumber.CreateReasons.fcrFirst
+					Dim rslt As DialogResult = first.ShowDialog
+					If rslt <> Windows.Forms.DialogResult.OK Then
+						first.Dispose()
+						Exit Sub
+					Else
+						first.Dispose()
+						OrderNo = IXTETOR.Orders.Add(Globals.gCurrentUser.PelviriaUserId, Nothing)
+					End If
+				Else
+					OrderNo = IXTETOR.Orders.Add(Globals.gCurrentUser.PelviriaUserId, Nothing)
+					'This isnt the first time, we just dont have a number yet.
+				End If
+				' -999 means no customer is attached.
+				If CustNo <> -999 Then
+					IXTETOR.Orders.UpdateCustomerId(OrderNo, CustNo, Nothing)
+				End If
+
+				IXTETOR.Orders.UseDefaultPaymentTerms(OrderNo, Nothing)	'Set up initial credit terms
+
+			End If
 
             Dim odid As Integer = IXTETOR.Orders.OrderDetails.Add(CInt(SKU), OrderNo, Allocate, _TradeMode, Nothing)
 
