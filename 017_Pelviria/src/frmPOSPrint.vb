@@ -49,7 +49,7 @@ Public Class frmPOSPrint
                     postPrintctl.CanPrint = False
                 End If
 
-                If Paperwork.Report(postPrintctl.ReportId, Nothing).ReportTypeId = 3 Then invoice = 1 'this document prints an invoice
+                If postPrintctl.CanPrint AndAlso Paperwork.Report(postPrintctl.ReportId, Nothing).ReportTypeId = 3 Then invoice = 1 'this document prints an invoice
             End If
         Next
 
