@@ -72,8 +72,8 @@ Partial Public Class frmPOSZeroTill
             pnCashDiscrepancy.Visible = True
 
         Else
-            ' Collapsing hides the discrepancy panel only when expected and counted cash agree.
-            If _ExpectedCash - _TotalCash = 0 Then
+            ' Collapsing hides the discrepancy panel only when expected cash matches counted cash plus receipts.
+            If _ExpectedCash - _TotalCash - _TotalReceipt = 0 Then
                 pnCashDiscrepancy.Visible = False
             End If
             pnCashAdd.Visible = False
