@@ -297,7 +297,7 @@ Partial Public Class frmPOSZeroTill
                                     Exit For
                                 End If
                             End If
-                        ElseIf item.SubItems(0).Text.ToUpper() = "FLOAT" Then
+                        ElseIf OrderNo = -1 AndAlso item.SubItems(0).Text.ToUpper() = "FLOAT" Then
                             If item.ForeColor.ToArgb = Color.Black.ToArgb Then
                                 item.ForeColor = Color.Green
                                 Changed = True
@@ -426,7 +426,7 @@ Partial Public Class frmPOSZeroTill
                 Return PaymentInfo.OrderNo
             Else
                 'more than one show the transaction picker
-                Dim TransactionScreen As New frmPOSZeroTillTransactionPicker
+                Using TransactionScreen As New frmPOSZeroTillTransactionPicker
                 For i As Integer = 0 To PaymentInfos.Count - 1
                     Dim item As ListViewItem
                     item = TransactionScreen.lvPayments.Items.Add(CType(PaymentInfos(i), PaymentInfo).OrderNo)
@@ -444,6 +444,7 @@ Partial Public Class frmPOSZeroTill
                     'cancel
                     Return -999
                 End If
+                End Using
             End If
         Catch ex As Exception
             Throw ex
@@ -498,15 +499,14 @@ Partial Public Class frmPOSZeroTill
             Exit Sub
         End Try
 
-        ' Here the total is updated before the amount is matched, whatever AddItemToListBox
-        ' returns.
-        _TotalCash += Amount
-        txtCashTotal.Text = Format(_TotalCash, "0.00")
-        txtAddCash.Text = String.Empty
-        txtAddCash.Focus()
-        UpdateTotals()
-
-        AddItemToListBox(lvCash, Amount, Globals.PaymentMethodTypes.pmtCash)
+        ' The cash total grows only when a row was added or matched.
+        If AddItemToListBox(lvCash, Amount, Globals.PaymentMethodTypes.pmtCash) Then
+            _TotalCash += Amount
+            txtCashTotal.Text = Format(_TotalCash, "0.00")
+            txtAddCash.Text = String.Empty
+            txtAddCash.Focus()
+            UpdateTotals()
+        End If
     End Sub
 
     Private Sub AddOther()
