@@ -235,6 +235,7 @@ Public Class frmPageSizeDialogue
         Else
             e.Graphics.DrawString(Size.ToString(), Me.ddlPaperSize.Font, TextBrush, 3, e.Bounds.Top + e.Bounds.Height \ 2, stringleft)
         End If
+        stringleft.Dispose()
     End Sub
 
     Private Sub ddlPaperSize_SelectedValueChanged(sender As Object, e As EventArgs) Handles ddlPaperSize.SelectedValueChanged
