@@ -78,6 +78,7 @@ Public Class frmPaymentEdit
             Me.Text = "Edit Transaction"
 
             Payment = IXTETOR.Payments.Payment(PaymentId, Nothing)
+            If Payment Is Nothing Then Throw New Exception("Could not get transaction details.")
             Dim _reconciled As Object = If(Payment.Reconciled.HasValue, Payment.Reconciled, False)
             Dim _reconciling As Object = If(Payment.Reconciling.HasValue, Payment.Reconciling, False)
             ' Only a finished reconciliation locks the form. A transaction reconciled in an
@@ -88,7 +89,6 @@ Public Class frmPaymentEdit
             ' Reconciled and PartOfVatReturn must be set before this call, because MakeReadOnly
             ' builds the window title from them.
             If Reconciled Or PartOfVatReturn Then MakeReadOnly()
-            If Payment Is Nothing Then Throw New Exception("Could not get transaction details.")
 
             'Bind PaymentBase Data
             txtDescription.DataBindings.Add(New Binding("Text", Payment, IXTETOR.Helpers.PropName(Of String)(Function() Payment.Comments)))
