@@ -149,7 +149,7 @@ Public Class frmPelviriaDlg
     Private Function CountLines() As Integer
         Dim g As Graphics = txtText.CreateGraphics()
         Dim stringF As StringFormat = CType(StringFormat.GenericTypographic.Clone(), StringFormat)
-        Dim measure As Drawing.SizeF = New SizeF(txtText.Width, txtText.Height)
+        Dim measure As Drawing.SizeF = New SizeF(txtText.Width, Single.MaxValue)
         Dim charFit As Integer, linesFilled As Integer
         stringF.Alignment = StringAlignment.Near
         stringF.FormatFlags = StringFormatFlags.NoClip
