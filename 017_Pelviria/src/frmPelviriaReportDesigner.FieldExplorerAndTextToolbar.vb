@@ -83,14 +83,15 @@ Partial Public Class frmPelviriaReportDesigner
                         ' depth-first match. A segment that matches any existing node, even one
                         ' under a different parent, reuses that node instead of nesting under the
                         ' previous segment.
-                        path = FindTreeNodeByName(tvFieldExplorer, pathFields(x))
-                        If path Is Nothing Then
+                        Dim found = FindTreeNodeByName(tvFieldExplorer, pathFields(x))
+                        If found Is Nothing Then
                             ' Inserting at index 0 puts each newly created group above the groups
                             ' created before it.
-                            path = parent.Nodes.Insert(0, pathFields(x))
-                            path.ImageIndex = 0
-                            path.SelectedImageIndex = 0
+                            found = If(path, parent).Nodes.Insert(0, pathFields(x))
+                            found.ImageIndex = 0
+                            found.SelectedImageIndex = 0
                         End If
+                        path = found
                     End If
                 Next
             Next
@@ -482,8 +483,9 @@ Partial Public Class frmPelviriaReportDesigner
             ' the colour shown.
             For Each rci As PelviriaReportControlBase In SelectedControls
                 If TypeOf rci Is PelviriaReportControlTextBox Then
-                    Dim brush As New SolidBrush(CType(rci, PelviriaReportControlTextBox).ForeColor)
-                    e.Graphics.FillRectangle(brush, R)
+                    Using brush As New SolidBrush(CType(rci, PelviriaReportControlTextBox).ForeColor)
+                        e.Graphics.FillRectangle(brush, R)
+                    End Using
                 End If
             Next
         Catch ex As Exception
