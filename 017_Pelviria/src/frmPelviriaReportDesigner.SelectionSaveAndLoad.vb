@@ -108,11 +108,13 @@ Partial Public Class frmPelviriaReportDesigner
           If TypeOf node.Tag Is PelviriaReportSection Then
             For Each n As TreeNode In node.Nodes
               If TypeOf n.Tag Is PelviriaReportControlBase Then
-                If CType(n.Tag, PelviriaReportControlBase) Is SelectedControls Then
+                If CType(n.Tag, PelviriaReportControlBase) Is e Then
                   ' The flag is set before SelectedNode changes, so it is already set when the
                   ' tree view raises its selection events.
                   _ReportExplorerProgramSelect = True
                   tvReportExplorer.SelectedNode = n
+                  ' Reselecting the selected node raises no event, so the flag is cleared here too.
+                  _ReportExplorerProgramSelect = False
                 End If
               End If
             Next
@@ -199,6 +201,9 @@ Partial Public Class frmPelviriaReportDesigner
         sf.FormatFlags = StringFormatFlags.DirectionVertical
         e.Graphics.TextRenderingHint = TextRenderingHint.ClearTypeGridFit
         e.Graphics.DrawString(text, font, text_brush, x, y, sf)
+        sf.Dispose()
+        text_brush.Dispose()
+        font.Dispose()
       End If
     Catch ex As Exception
       MessageBox.Show(ex.ToString)
@@ -312,10 +317,10 @@ Partial Public Class frmPelviriaReportDesigner
               Dim pb As PelviriaReportControlPictureBox = x
               ' An image fails if its right edge passes the section width plus both side margins.
               Dim tooWide As Boolean = x.Left + x.Width > sectionWidth + LeftMargin + RightMargin
-              ' The height limit is the page height in screen units less the top and bottom
-              ' margins. For example, PageHeight_mm 297, DPM 4 and margins of 10 and 10 give 297 *
-              ' 4 - 10 - 10 = 1168.
-              Dim tooLong As Boolean = x.Top + x.Height > PageHeight_mm * DPM - TopMargin - BottomMargin
+              ' The height limit is the page height less the top and bottom margins, in screen
+              ' units. For example, PageHeight_mm 297, DPM 4 and margins of 10 and 10 give (297 -
+              ' 10 - 10) * 4 = 1108.
+              Dim tooLong As Boolean = x.Top + x.Height > (PageHeight_mm - TopMargin - BottomMargin) * DPM
               If tooWide Then
                 MessageBox.Show("The image named '" & pb.ControlName & "' in section '" & o.Title & "' is too wide for the page. " & vbCrLf & vbCrLf & "You need to resize the image and make it smaller than the width of the page before saving.", "Cannot Save", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
@@ -468,7 +473,7 @@ Partial Public Class frmPelviriaReportDesigner
       End Try
 
       ' A Nothing printer name becomes an empty string, which Save treats as no default printer.
-      PrinterName = If([oR].DefaultPrinterName, String.Empty)
+      If String.IsNullOrEmpty(PrinterName) Then PrinterName = If([oR].DefaultPrinterName, String.Empty)
 
       ddlPrinter.Text = PrinterName
 
