@@ -108,6 +108,7 @@ Partial Public Class frmPelviriaReportDesigner
             UsersWithPermission = frm.UserList
             HasChanges = True
         End If
+        frm.Dispose()
     End Sub
 
         ''' <summary>The description the print permission of a paperwork is listed under.</summary>
