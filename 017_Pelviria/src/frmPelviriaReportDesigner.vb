@@ -205,6 +205,7 @@ Partial Public Class frmPelviriaReportDesigner
         ' 3.78, and that factor becomes ConvertWorldToScreen.
         DPM = CSng(formGraphics.DpiX / 25.4)
         DPI = CInt(formGraphics.DpiX)
+        formGraphics.Dispose()
         ConvertWorldToScreen = DPM
 
         PopulateReportBrowserTreeview()
@@ -280,8 +281,10 @@ Partial Public Class frmPelviriaReportDesigner
                     Exit Sub
                 End If
 
-                If PromptResult = Windows.Forms.DialogResult.Yes Then
-                    Save()
+                ' A failed save keeps the form open, unless this is a logout, which cannot be
+                ' stopped here.
+                If PromptResult = Windows.Forms.DialogResult.Yes AndAlso Not Save() Then
+                    e.Cancel = Not _IsLogout
                 End If
 
 
