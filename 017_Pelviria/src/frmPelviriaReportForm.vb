@@ -37,7 +37,7 @@ Public Class frmPelviriaReportForm
         Me.PrintQty = PrintQty
 
         If PromptForQty = True Then
-            Dim dlg As New frmPrintQtyPrompt()
+            Using dlg As New frmPrintQtyPrompt()
             dlg.nudCopies.Value = Me.PrintQty
             Dim Result As DialogResult = dlg.ShowDialog()
             If Result <> DialogResult.Cancel Then
@@ -46,6 +46,7 @@ Public Class frmPelviriaReportForm
             Else
                 Throw New UserCancelledPrintQtyDlgException()
             End If
+            End Using
         End If
 
         Me.PrimaryKeys = PrimaryKeys
@@ -248,10 +249,15 @@ Public Class frmPelviriaReportForm
         dlg.lblMain.Text = String.Format(dlg.lblMain.Text, FriendlyReportTypeName.ToLower)
         dlg.Show(Me)
 
-        Me.AutoSaveReportToPDF()
-
-        dlg.Close()
-        dlg.Dispose()
+        Try
+            Me.AutoSaveReportToPDF()
+        Catch ex As Exception
+            MessageBox.Show("Could not save document - " & ex.Message, "Save Error", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Return
+        Finally
+            dlg.Close()
+            dlg.Dispose()
+        End Try
 
         MessageBox.Show(FriendlyReportTypeName & " saved OK.", "Document Saved", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
@@ -369,11 +375,11 @@ Public Class frmPelviriaReportForm
                     _FileName &= "\" & IXTETOR.Paperwork.Description(ReportId) & " " & OrderNo & ".pdf"
             End Select
 
-            _AutoSaveFileName = _FileName
-
             If System.IO.File.Exists(_FileName) Then
                 _FileName = DMSForm.GetFilenameCopy(_FileName)
             End If
+
+            _AutoSaveFileName = _FileName
 
             SaveReportAs(_FileName)
         End If
@@ -760,6 +766,7 @@ Public Class frmPelviriaReportForm
     ''' </summary>
     Private Sub btnNavBack_Click(sender As System.Object, e As System.EventArgs) Handles btnNavBack.Click
         CurrentPage -= 1
+        tsslCurrentPage.Text = "Current Page: " & CurrentPage
         txtPageNum.Text = CStr(CurrentPage)
 
         If (CurrentPage = 1) Then
@@ -844,7 +851,7 @@ Public Class frmPelviriaReportForm
 
     ''' <summary>
     ''' The settings object comes from PrintDialog1, so the printer name and copies set here are
-    ''' what the dialog shows. Any exception is swallowed, and the button is re-enabled even after a
+    ''' what the dialog shows. Any exception is reported in a message box, and the button is re-enabled even after a
     ''' cancel.
     ''' </summary>
     Sub Print()
@@ -864,7 +871,7 @@ Public Class frmPelviriaReportForm
             PrintDocument1.PrinterSettings = PrinterSettings
             PrintDocument1.Print()
         Catch ex As Exception
-            'Do nuffing.
+            MessageBox.Show("Could not print document - " & ex.Message, "Print Error", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Finally
             btnPrint.Enabled = True
         End Try
@@ -915,6 +922,7 @@ Public Class frmPelviriaReportForm
             ' Only the horizontal DPI is used. Example: 96 DPI gives 96 / 25.4 ≈ 3.78 dots per
             ' millimetre.
             ScreenDotsPerMillimeter = RectGraphics.DpiX / 25.4 'Assume DpiX = DpiY
+            RectGraphics.Dispose()
 
             ' The report is built here, so Report is Nothing for any code or paint that runs
             ' before Load.
