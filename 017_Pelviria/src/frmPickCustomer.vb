@@ -16,7 +16,7 @@ Public Class frmPickCustomer
     End Property
     ''' <summary>
     ''' Set after the details dialog is cancelled. FormClosing then refuses exactly one close and
-    ''' clears the flag.
+    ''' clears the flag; accepting a customer or clicking Cancel clears it first.
     ''' </summary>
     Private _CancelClose As Boolean = False
 
@@ -163,7 +163,11 @@ Public Class frmPickCustomer
 
     Private Sub ListView1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListView1.KeyUp
         If e.KeyCode = Keys.Enter Then
-            AcceptCustomer()
+            If Not _IsDisableEnterKey Then
+                AcceptCustomer()
+            Else
+                _IsDisableEnterKey = False
+            End If
         End If
         If e.KeyCode = Keys.Escape Then
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
@@ -181,6 +185,7 @@ Public Class frmPickCustomer
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        _CancelClose = False
         Me.Close()
     End Sub
 
@@ -298,6 +303,7 @@ Public Class frmPickCustomer
     Private Sub AcceptCustomer()
         Try
             Me._IsDisableEnterKey = False
+            Me._CancelClose = False
             If ListView1.SelectedIndices.Count = 0 Then
                 MessageBox.Show("No customer selected.", "Select Customer", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Me._IsDisableEnterKey = True
