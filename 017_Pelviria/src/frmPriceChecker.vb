@@ -134,6 +134,7 @@ Public Class frmPriceChecker
         Me.TextBox1.Text = Me.TextBox1.Text & vbCrLf & "Got connection - grovelling file..."
 
         Reader = New StreamReader(ThisResponse.GetResponseStream)
+        Try
 
         ReadItems = 0
         PriceList = New ArrayList
@@ -146,8 +147,10 @@ Public Class frmPriceChecker
             ThisLine = Reader.ReadLine
         End While
 
-        Reader.Close()
-        ThisResponse.Close()
+        Finally
+            Reader.Close()
+            ThisResponse.Close()
+        End Try
 
         Me.TextBox1.Text = Me.TextBox1.Text & vbCrLf & "File grovelled - returning to base."
 
@@ -166,6 +169,8 @@ Public Class frmPriceChecker
             Dim ItemsKnown As Integer
 
             Me.Cursor = Cursors.WaitCursor
+
+            Me.btnCheckC2K.Enabled = False
 
             ThisPriceChecker = New PriceChecker
             ThisPriceChecker.GetPriceCheckDataset(8, Me.DsPriceChecker1)
@@ -196,7 +201,7 @@ Public Class frmPriceChecker
                     t = New System.Threading.Thread(AddressOf ts.ThreadProc)
 
                     t.Start()
-                    ThreadCount = ThreadCount + 1
+                    Threading.Interlocked.Increment(ThreadCount)
 
                 Catch ex As Exception
                     Throw ex
@@ -216,6 +221,7 @@ Public Class frmPriceChecker
         Catch ex As Exception
             MessageBox.Show("Could not do price check." & vbCrLf & ex.Message)
         Finally
+            Me.btnCheckC2K.Enabled = True
             Cursor = Cursors.Default
         End Try
 
@@ -295,6 +301,7 @@ Public Class frmPriceChecker
                 Request = WebRequest.Create(Cfg.StockPriceCheckerURL2 & SKU)
                 ThisResponse = Request.GetResponse
                 Reader = New StreamReader(ThisResponse.GetResponseStream)
+                Try
 
                 ThisPage = String.Empty
 
@@ -328,10 +335,11 @@ Public Class frmPriceChecker
                     End Select
                 End While
 
-                Reader.Close()
-                ThisResponse.Close()
-
                 Return C2KPrice
+                Finally
+                    Reader.Close()
+                    ThisResponse.Close()
+                End Try
             Catch ex As Exception
                 Throw ex
             End Try
@@ -345,7 +353,7 @@ Public Class frmPriceChecker
     Public Sub ResultCallback(ByVal Msg As String)
         SetText(vbCrLf & Msg)
         ' This runs on the worker thread after Invoke has returned.
-        ThreadCount -= 1
+        Threading.Interlocked.Decrement(ThreadCount)
     End Sub
 
     Private Sub SetText(ByVal text As String)
