@@ -83,6 +83,7 @@ Public Class frmPrintStockLabel
 
             If WordWidth > TextArea.Width Then
                 ' Caught in btnPrint_Click and shown to the user.
+                StockDescriptionFont.Dispose()
                 Throw New Exception("A word in the product description ('" & ShortMessage(counter) & "') is wider than the text area" & vbCrLf & vbCrLf & "Either abbreviate the word, or separate words with spaces.")
             End If
 
