@@ -38,7 +38,14 @@ Partial Public Class frmProblemJobsReport
             rpt.Load(Cfg.ReportsPath & "ProblemJobs.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            rpt.Dispose()
+            Return
         End Try
+
+        AddHandler Me.FormClosed, Sub()
+                                      rpt.Close()
+                                      rpt.Dispose()
+                                  End Sub
 
         SetReportDatasource(rpt)
 
