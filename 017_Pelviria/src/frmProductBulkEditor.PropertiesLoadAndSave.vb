@@ -452,6 +452,15 @@ Partial Public Class frmProductBulkEditor
                 End If
             End If
 
+            If btnLoyaltyPoints.ImageIndex <> 0 AndAlso Not String.IsNullOrEmpty(txtLoyaltyPoints.Text) Then
+                Dim testPoints As Integer = 0
+                If Not Integer.TryParse(txtLoyaltyPoints.Text, testPoints) Then
+                    ErrorProvider1.SetError(txtLoyaltyPoints, "Loyalty Points is not a valid whole number")
+                    MessageBox.Show("Loyalty Points is not a valid whole number", "Loyalty Points", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                    Exit Sub
+                End If
+            End If
+
             ' One context serves every product in this edit and is passed to each Products.Update
             ' call.
             Dim trackingContext As db.PelviriaEntities = ContextWithTracking(Nothing)
@@ -511,14 +520,14 @@ Partial Public Class frmProductBulkEditor
 
                 ' Shipping Weight
                 If btnShippingWeight.ImageIndex <> 0 Then
-                    Dim toInt As Integer = 0
+                    Dim toDbl As Double = 0
                     Try
-                        ' Text Convert.ToInt32 cannot parse falls back to 0 and is still written.
-                        ' For example, an empty box or "2.5" both store 0.
-                        toInt = Convert.ToInt32(txtShippingWeight.Text)
+                        ' Text CDbl cannot convert falls back to 0 and is still written.
+                        ' For example, an empty box stores 0.
+                        toDbl = CDbl(txtShippingWeight.Text)
                     Catch
                     End Try
-                    product.Weight = toInt
+                    product.Weight = toDbl
                 End If
 
                 ' Publish
@@ -561,8 +570,9 @@ Partial Public Class frmProductBulkEditor
                     Dim toInt As Integer = 0
                     Try
                         ' An unparsable stock level would store 0, but the check at the top of the
-                        ' handler only lets convertible text reach here when the mark is 1.
-                        toInt = Convert.ToInt32(txtStockLevel.Text)
+                        ' handler only lets convertible text reach here when the mark is 1. The zero
+                        ' mark empties the box, which stores 0.
+                        toInt = CInt(txtStockLevel.Text)
                     Catch
                     End Try
                     product.StockLevel = toInt
@@ -589,7 +599,7 @@ Partial Public Class frmProductBulkEditor
                     Dim toInt As Integer = 0
                     Try
                         ' An empty Low Stock Level passes validation and is written as 0.
-                        toInt = Convert.ToInt32(txtReorderLevel.Text)
+                        toInt = CInt(txtReorderLevel.Text)
                     Catch
                     End Try
                     product.MinStockLevel = toInt
@@ -600,7 +610,7 @@ Partial Public Class frmProductBulkEditor
                     Dim toInt As Integer = 0
                     Try
                         ' An empty Amount to Re-order passes validation and is written as 0.
-                        toInt = Convert.ToInt32(txtReorderAmount.Text)
+                        toInt = CInt(txtReorderAmount.Text)
                     Catch
                     End Try
                     product.ReorderQty = toInt
@@ -625,7 +635,7 @@ Partial Public Class frmProductBulkEditor
                 If btnLoyaltyPoints.ImageIndex <> 0 Then
                     Dim toInt As Integer = 0
                     Try
-                        ' Loyalty points have no check above, so any unparsable text is written as
+                        ' Only an empty box reaches here unparsable, and it is written as
                         ' 0.
                         toInt = Convert.ToInt32(txtLoyaltyPoints.Text)
                     Catch
