@@ -499,8 +499,8 @@ Partial Public Class frmProductBulkEditor
             ddlManufacturer.DataSource = Manufacturers
             ddlManufacturer.ValueMember = PropName(Function() Manufacturers(0).ManufacturerId)
             ddlManufacturer.DisplayMember = PropName(Function() Manufacturers(0).Name)
+            ddlManufacturer.SelectedIndex = 0
         End If
-        ddlManufacturer.SelectedIndex = 0
     End Sub
 
     Private Sub PopulateLocationsDropDownList()
@@ -536,8 +536,8 @@ Partial Public Class frmProductBulkEditor
             ddlSupplier.DataSource = Suppliers
             ddlSupplier.ValueMember = PropName(Function() Suppliers(0).SupplierId)
             ddlSupplier.DisplayMember = PropName(Function() Suppliers(0).Name)
+            ddlSupplier.SelectedIndex = 0
         End If
-        ddlSupplier.SelectedIndex = 0
     End Sub
 
 #End Region
