@@ -45,7 +45,7 @@ Partial Public Class frmProductBulkEditor
         End If
 
         ' Default to '(Select Category)' for new products..
-        ddlCategory.SelectedIndex = 0
+        If ddlCategory.Items.Count > 0 Then ddlCategory.SelectedIndex = 0
 
     End Sub
 
@@ -81,7 +81,7 @@ Partial Public Class frmProductBulkEditor
         End If
 
         ' Index 0 is the blank placeholder whenever the list was loaded.
-        ddlVatRates.SelectedIndex = 0
+        If ddlVatRates.Items.Count > 0 Then ddlVatRates.SelectedIndex = 0
 
     End Sub
 
@@ -439,11 +439,12 @@ Partial Public Class frmProductBulkEditor
             If DLGResult <> Windows.Forms.DialogResult.OK Then
                 ' On cancel the supplier list is not repopulated and the selection is left as it
                 ' was.
+                frmSupplier.Dispose()
                 Return
 
             End If
 
-            ' The dialog is only disposed on the OK path, after its SupplierNo has been read.
+            ' On the OK path the dialog is disposed after its SupplierNo has been read.
             NewSupplierNo = frmSupplier.SupplierNo
             frmSupplier.Dispose()
 
@@ -463,6 +464,7 @@ Partial Public Class frmProductBulkEditor
 
             ' Were we successful in editing the supplier?
             If DLGResult <> Windows.Forms.DialogResult.OK Then
+                frmSupplier.Dispose()
                 Return
 
             End If
