@@ -660,7 +660,8 @@ Public Class frmProductSalesReportWindow
                 ExportFile.Close()
                 MessageBox.Show("Export to CSV Completed", "Export Complete", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End If
-        Catch
+        Catch ex As Exception
+            MessageBox.Show("Could not export to CSV." & vbNewLine & vbNewLine & ex.Message, "Export Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Finally
             Me.Cursor = Cursors.Default
         End Try
