@@ -142,6 +142,7 @@ Partial Public Class frmPurchase
                                     SKUPicker.SearchTerm = e.FormattedValue
                                     If SKUPicker.ShowDialog() = DialogResult.OK Then
                                         If SKUPicker.SKU = 0 Then
+                                            SKUPicker.Dispose()
                                             e.Cancel = True
                                             Exit Sub
                                         Else
@@ -388,6 +389,7 @@ Partial Public Class frmPurchase
                 maxWidth = newWidth
             End If
         Next
+        g.Dispose()
         senderComboBox.DropDownWidth = maxWidth
     End Sub
 
