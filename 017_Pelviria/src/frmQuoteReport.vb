@@ -61,6 +61,9 @@ Partial Public Class frmQuoteReport
             rpt.Load(Cfg.ReportsPath & "Quote.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            rpt.Close()
+            rpt.Dispose()
+            Exit Sub
         End Try
 
         Dim pvs As New ParameterValues()
@@ -170,6 +173,15 @@ Partial Public Class frmQuoteReport
         ' Assigned last so the viewer receives the report with parameters and logon already
         ' applied.
         CrystalReportViewer1.ReportSource = rpt
+    End Sub
+
+    Private Sub frmQuoteReport_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Dim doc As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        CrystalReportViewer1.ReportSource = Nothing
+        If doc IsNot Nothing Then
+            doc.Close()
+            doc.Dispose()
+        End If
     End Sub
 
     ''' <summary>
