@@ -32,7 +32,7 @@ Public Class frmReceiptPrinter
     Private Const PHYSICALOFFSETY As Integer = 113
 
     'Win32 API Function Declarations
-    Private Declare Function GetDeviceCaps Lib "gdi32" (ByVal hdc As IntPtr, ByVal nIndex As Long) As Long
+    Private Declare Function GetDeviceCaps Lib "gdi32" (ByVal hdc As IntPtr, ByVal nIndex As Integer) As Integer
 
 
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
@@ -85,12 +85,16 @@ Public Class frmReceiptPrinter
             End Try
         End If
         ' Courier New is fixed width, so columns lined up with spaces in ReceiptText stay aligned.
-        g.DrawString(Me.ReceiptText, _
-                     New Font("Courier New", 8), _
-                     Brushes.Black, 0, CSng(logoheight * 1.8))
+        Using receiptFont As New Font("Courier New", 8)
+            g.DrawString(Me.ReceiptText, _
+                         receiptFont, _
+                         Brushes.Black, 0, CSng(logoheight * 1.8))
+        End Using
         e.Graphics.DrawImage(bmp, e.MarginBounds.Left, e.MarginBounds.Top)
 
         g.Dispose()
+        bmp.Dispose()
+        If img IsNot Nothing Then img.Dispose()
 
     End Sub
 
@@ -117,6 +121,7 @@ Public Class frmReceiptPrinter
 
         If Not printerSettings.IsValid Then
             MessageBox.Show("Error retrieving settings for printer " & IXTETOR.Config.EPOS.ReceiptPrinterName & ".", "Printer Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Not PrintPreview Then Me.Close()
             Return
         End If
 
@@ -227,6 +232,7 @@ Public Class frmReceiptPrinter
         pcp.PhysHeight = CInt(GetDeviceCaps(PrinterHdc, PHYSICALHEIGHT))
         Temp = Temp & vbCrLf & "Total space (Vertical): " & pcp.PhysHeight & " pixels = " & pcp.PhysHeight / pcp.dpiY & " inches"
 
+        pcp.MarginTop = CInt(GetDeviceCaps(PrinterHdc, PHYSICALOFFSETY))
         pcp.MarginBottom = pcp.PhysHeight - pcp.PrintAreaVert - pcp.MarginTop
         Temp = Temp & vbCrLf & "Unprintable space on bottom: " & pcp.MarginBottom & " pixels = " & pcp.MarginBottom / pcp.dpiY & " inches"
 
