@@ -33,8 +33,15 @@ Partial Public Class frmRecordOfSales
              & ControlChars.NewLine & ControlChars.NewLine & _
              "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ' If loading fails, the form still opens with an empty viewer.
+            oRpt.Dispose()
             Return
         End Try
+
+        AddHandler Me.FormClosed, Sub(s As Object, a As System.Windows.Forms.FormClosedEventArgs)
+                                      CrystalReportViewer1.ReportSource = Nothing
+                                      oRpt.Close()
+                                      oRpt.Dispose()
+                                  End Sub
 
         ' Setup crystal report parameters
         Dim values As New ParameterValues
