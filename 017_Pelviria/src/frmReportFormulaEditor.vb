@@ -177,7 +177,7 @@ Public Class frmReportFormulaEditor
 
             Next
 
-            pwMergeFields = IXTETOR.Paperwork.MergeFields.List(ReportType, Nothing)
+            pwMergeFields = New List(Of ReportMergeField)
 
             For Each dr As IXTETOR.db.ReportMergeField In pwMergeFields
 
@@ -265,6 +265,7 @@ Public Class frmReportFormulaEditor
             Dim MergeField As New IXTETOR.Paperwork.MergeFields.PaperworkMergeField
 
             dr = CType(e.Item.tag, ReportMergeField)
+            If dr Is Nothing Then Exit Sub
 
             ' Dragging puts the field name in braces, for example "{Order.Total}", as plain text
             ' and offers only a copy.
