@@ -13,6 +13,7 @@ Public Class frmSanitisedInvoice
     ''' not checked.
     ''' </summary>
     Public Property OrderNo() As Integer = 0
+    Private m_oRpt As ReportDocument
     Private Sub frmSanitisedInvoice_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If OrderNo = 0 Then
@@ -23,6 +24,7 @@ Public Class frmSanitisedInvoice
         End If
 
         Dim oRpt As New ReportDocument
+        m_oRpt = oRpt
 
         'attempt to load the report
         Try
@@ -153,6 +155,14 @@ Public Class frmSanitisedInvoice
         'Set the report source on the viewer
         CrystalReportViewer1.ReportSource = oRpt
 
+    End Sub
+    Private Sub frmSanitisedInvoice_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        If m_oRpt IsNot Nothing Then
+            CrystalReportViewer1.ReportSource = Nothing
+            m_oRpt.Close()
+            m_oRpt.Dispose()
+            m_oRpt = Nothing
+        End If
     End Sub
     ''' <summary>
     ''' Errors are shown and not rethrown, so Load still passes the report to the viewer.
