@@ -73,6 +73,8 @@ Public Class frmSanitizedQuoteReport
                 oRpt.Load("..\Reports\SanitizedQuote.rpt")
             Catch ex2 As Exception
                 MessageBox.Show(ex2.Message)
+                oRpt.Dispose()
+                Return
             End Try
         End Try
 
@@ -170,6 +172,15 @@ Public Class frmSanitizedQuoteReport
         ' viewer.
         Me.SetReportDatasource(oRpt)
         Me.CrystalReportViewer1.ReportSource = oRpt
+    End Sub
+
+    Private Sub frmSanitizedQuoteReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Dim oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(Me.CrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        If oRpt IsNot Nothing Then
+            Me.CrystalReportViewer1.ReportSource = Nothing
+            oRpt.Close()
+            oRpt.Dispose()
+        End If
     End Sub
 
     ''' <summary>
