@@ -39,7 +39,10 @@ Public Class frmSaveReportDialogue
     End Sub
 
     Private Sub ListBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.DoubleClick
-        ' This runs the same checks as Save. It does not copy the selected name into txtName.
+        ' This copies the selected name into txtName, then runs the same checks as Save.
+        If Me.ListBox1.SelectedItem IsNot Nothing Then
+            Me.txtName.Text = CType(Me.ListBox1.SelectedItem, ListBoxReportItem).ReportDescription
+        End If
         btnOK_Click(Me, Nothing)
     End Sub
 
