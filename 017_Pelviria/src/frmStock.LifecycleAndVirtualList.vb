@@ -178,7 +178,7 @@ Partial Public Class frmStock
                 _SelectedItem = 0
             End If
         Catch ex As Exception
-            If Debugger.IsAttached Then MessageBox.Show(ex.ToString)
+            If Debugger.IsAttached Then MessageBox.Show(ex.ToString) Else MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -250,7 +250,7 @@ Partial Public Class frmStock
                 Else
                     lvitem.SubItems.Add("").Name = col.Name
                 End If
-                FirstVisibleColumn = Not FirstVisibleColumn
+                FirstVisibleColumn = False
             End If
         Next
 
