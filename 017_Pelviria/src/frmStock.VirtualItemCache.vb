@@ -120,8 +120,8 @@ Partial Public Class frmStock
                 ' column for the assembly icon.
                 If _assembliesEnabled Then
                     firstSet = False
-                    lvi.ToolTipText = "Product is an assembly of other products..."
                     If item.AssemblyIdDefaultVersion IsNot Nothing Then
+                        lvi.ToolTipText = "Product is an assembly of other products..."
                         ' Only rows with a default assembly version get the assembly icon.
                         lvi.ImageIndex = 1
                     End If
