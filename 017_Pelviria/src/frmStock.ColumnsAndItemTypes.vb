@@ -237,9 +237,9 @@ Partial Public Class frmStock
         Try
 
             ' CheckOnClick has already flipped Checked before Click fires, so an unchecked sender
-            ' means the user is hiding a column. The count includes the BomIcon column when
-            ' assemblies are enabled.
-            If ListView1.Columns.Count = 1 AndAlso (Not CType(sender, ToolStripMenuItem).Checked) Then
+            ' means the user is hiding a column. The BomIcon column, present when assemblies are
+            ' enabled, is left out of the count.
+            If ListView1.Columns.Count - If(ListView1.Columns.ContainsKey("BomIcon"), 1, 0) = 1 AndAlso (Not CType(sender, ToolStripMenuItem).Checked) Then
                 MessageBox.Show("There must be at least one column in the products window.", "Cannot Hide Column", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ' Setting Checked back undoes the toggle so the menu matches the columns still
                 ' shown.
