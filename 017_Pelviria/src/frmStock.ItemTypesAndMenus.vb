@@ -315,8 +315,16 @@ Partial Public Class frmStock
             Form.FormCreateReason = frmProductBulkEditor.BulkEditFormCreateReasons.befcrEditProducts
 
             Form.ShowDialog()
+            Form.Dispose()
         Else
-            ShowProductEditForm(CType(ListviewCache(ListView1.SelectedIndices(0)).Tag, ProductInfo).StockId, FormCreateReasons.fcrEdit, False, 0, 0, Me, False, False)
+            Dim LvItem As ListViewItem = Nothing
+            If ListviewCache Is Nothing OrElse Not ListviewCache.TryGetValue(ListView1.SelectedIndices(0), LvItem) Then
+                ListView1_CacheVirtualItems(Me, New CacheVirtualItemsEventArgs(ListView1.SelectedIndices(0), ListView1.SelectedIndices(0)))
+                If Not ListviewCache.TryGetValue(ListView1.SelectedIndices(0), LvItem) Then
+                    LvItem = GetDummyListViewItem(ListView1.SelectedIndices(0))
+                End If
+            End If
+            ShowProductEditForm(CType(LvItem.Tag, ProductInfo).StockId, FormCreateReasons.fcrEdit, False, 0, 0, Me, False, False)
         End If
 
     End Sub
@@ -572,7 +580,9 @@ Partial Public Class frmStock
                     Dim category As PublishRecord = PublishedList(DirectCast(ListviewCache(SelectedItem).Tag, ProductInfo).Subcategory)
                     ' Subtracting -1 adds one, so publishing raises the subcategory's
                     ' PublishedCount by one and unpublishing lowers it by one.
-                    category.PublishedCount -= IIf(direction <> 0, -1, 1)
+                    If DirectCast(ListviewCache(SelectedItem).Tag, ProductInfo).Published <> (direction <> 0) Then
+                        category.PublishedCount -= IIf(direction <> 0, -1, 1)
+                    End If
                     PublishProduct(DirectCast(ListviewCache(SelectedItem).Tag, ProductInfo).StockId, (If(direction <> 0, True, False)))
                     If ListviewCache(SelectedItem).SubItems.ContainsKey("IsPublished") Then
                         ListviewCache(SelectedItem).SubItems("IsPublished").Text = CStr(IIf(direction <> 0, "Yes", "No"))
@@ -680,6 +690,8 @@ Partial Public Class frmStock
                     End If
 
                 End If
+            Else
+                e.Effect = DragDropEffects.None
             End If
             Return
 
