@@ -568,9 +568,11 @@ Partial Public Class frmStock
                 e.Node.Nodes.Clear()
 
                 Dim categorycol As List(Of ProductSubcategory) = IXTETOR.Products.Categories.Subcategories.List(e.Node.Tag)
-                For Each category As ProductSubcategory In categorycol
-                    e.Node.Nodes.Add(category.Description).Tag = category.SubCategoryId
-                Next
+                If categorycol IsNot Nothing Then
+                    For Each category As ProductSubcategory In categorycol
+                        e.Node.Nodes.Add(category.Description).Tag = category.SubCategoryId
+                    Next
+                End If
 
             End If
 
