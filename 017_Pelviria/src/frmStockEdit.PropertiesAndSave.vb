@@ -65,13 +65,15 @@ Partial Public Class frmStockEdit
             If ProductInfo.Image IsNot Nothing Then
                 ' GDI+ needs the source stream to stay open for the Bitmap's lifetime, so the
                 ' stream must not be closed before Save.
-                Dim ms As New MemoryStream(ProductInfo.Image)
-                Dim bmp As New Bitmap(ms)
+                Using ms As New MemoryStream(ProductInfo.Image)
+                Using bmp As New Bitmap(ms)
                 ' The extension comes from the image's own format so the file matches its bytes.
                 ' The IMG tag below builds the same path, so both must change together. The file
                 ' is named by SKU and is overwritten on each call.
                 bmp.Save(tempFolder & "Pelviria\" & SKU & Globals.GetExtensionfromFileFormat(bmp.RawFormat))
                 strTemplate = strTemplate.Replace("<!--IMAGE-->", "<CENTER><IMG SRC=""" & tempFolder & "Pelviria\" & SKU & Globals.GetExtensionfromFileFormat(bmp.RawFormat) & """ width=""100%"" /></CENTER>")
+                End Using
+                End Using
             Else
                 My.Resources.camera2_forbidden_128.Save(tempFolder & "Pelviria\NoImage.png")
                 strTemplate = strTemplate.Replace("<!--IMAGE-->", "<BR/><BR/><CENTER><IMG SRC=""" & tempFolder & "Pelviria\\NoImage.png"" /></CENTER>")
@@ -274,7 +276,7 @@ Partial Public Class frmStockEdit
 
                         'Should we prompt the user to update this PO only?
                         If TypeOf Creator Is OrderForm Or TypeOf Creator Is PurchaseForm Then
-                            Dim PriceChangeMessage As New frmProductPriceChangePrompt
+                            Using PriceChangeMessage As New frmProductPriceChangePrompt
                             PriceChangeMessage.ShowDialog()
                             ' When the user keeps the price for this order only, the product
                             ' record is given back its original cost and margins. The new prices
@@ -291,6 +293,7 @@ Partial Public Class frmStockEdit
                                 Product.RetailMargin = txtRetailMargin.Text
                                 Product.TradeMargin = txtTradeMargin.Text
                             End If
+                            End Using
                         Else
                             Product.CostPrice = txtCostPrice.Text
                             Product.RetailMargin = txtRetailMargin.Text
@@ -309,7 +312,7 @@ Partial Public Class frmStockEdit
                     Product.Discontinued = cbxDiscontinued.Checked
                     Product.Published = chkPublish.Checked
                     Product.Allocatable = chkEnableStockControl.Checked
-                    Product.MinStockLevel = txtReorderLevel.Text
+                    Product.MinStockLevel = If(txtReorderLevel.Text = String.Empty, 0, CInt(txtReorderLevel.Text))
                     Product.SubcategoryId = ddlSubcategory.SelectedValue
                     Product.LastStockCheckDate = Now
                     Product.SupplierStockCode = IXTETOR.Helpers.RemoveLineEndings(txtSupplierStockNo.Text)
