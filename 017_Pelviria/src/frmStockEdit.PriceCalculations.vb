@@ -254,6 +254,7 @@ Partial Public Class frmStockEdit
             _TradeMargin = (_TradePrice - _CostPrice) / _TradePrice * 100
             txtTradeMargin.Text = _TradeMargin
         Catch ex As Exception
+            _TradeMargin = 0.0
             txtTradeMargin.Text = 0
         End Try
 
