@@ -423,12 +423,18 @@ Partial Public Class frmStockEdit
                 _RemoveIEPrintSettings = True
             Else
                 ' The original values are kept for cleanup to write back.
-                IEOriginalPrintHeader = regKey.GetValue("header")
-                IEOriginalPrintFooter = regKey.GetValue("footer")
+                If _RestoreIEPrintSettings = False Then
+                    IEOriginalPrintHeader = regKey.GetValue("header")
+                    IEOriginalPrintFooter = regKey.GetValue("footer")
+                End If
                 _RestoreIEPrintSettings = True
             End If
-            regKey.SetValue("header", "")
-            regKey.SetValue("footer", "")
+            Try
+                regKey.SetValue("header", "")
+                regKey.SetValue("footer", "")
+            Finally
+                regKey.Close()
+            End Try
             WebBrowser1.ShowPrintPreviewDialog()
         Catch e2 As Exception
             MessageBox.Show("Could not print info." & vbCrLf & vbCrLf & e2.ToString())
@@ -442,13 +448,21 @@ Partial Public Class frmStockEdit
             If _RestoreIEPrintSettings = True Then
                 Dim regKey As Microsoft.Win32.RegistryKey
                 regKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup\", True)
-                regKey.SetValue("header", IEOriginalPrintHeader)
-                regKey.SetValue("footer", IEOriginalPrintFooter)
+                Try
+                    regKey.SetValue("header", IEOriginalPrintHeader)
+                    regKey.SetValue("footer", IEOriginalPrintFooter)
+                Finally
+                    If regKey IsNot Nothing Then regKey.Close()
+                End Try
             End If
             If _RemoveIEPrintSettings = True Then
                 Dim regKey As Microsoft.Win32.RegistryKey
                 regKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\", True)
-                regKey.DeleteSubKey("PageSetup")
+                Try
+                    regKey.DeleteSubKey("PageSetup")
+                Finally
+                    If regKey IsNot Nothing Then regKey.Close()
+                End Try
             End If
             ' The flags are reset only after both steps succeed. If anything throws, they stay set
             ' and a later call tries again.
