@@ -129,7 +129,7 @@ Partial Public Class frmStockEdit
             cbxDiscontinueWhenDepleted.Checked = Product.DiscontinueWhenDepleted.Value
         End If
 
-        cbxDiscontinued.Checked = Product.Discontinued.Value
+        cbxDiscontinued.Checked = Product.Discontinued.GetValueOrDefault()
 
         If Product.Published.HasValue Then
             chkPublish.Checked = Product.Published.Value
