@@ -55,7 +55,7 @@ Partial Public Class frmStockEdit
             'add new location
             If Not String.IsNullOrEmpty(ddlLocation.Text.Trim) Then
                 '--does the location already exist in the dropdown values
-                If ddlLocation.FindStringExact(ddlLocation.Text) <= 0 Then
+                If ddlLocation.FindStringExact(ddlLocation.Text) < 0 Then
 
                     'check permissions
                     If IXTETOR.Users.Permissions.IsGranted(Globals.gCurrentUser.PelviriaUserId, "ALLOW_EDIT_PRODUCT_LOCATIONS") Then
