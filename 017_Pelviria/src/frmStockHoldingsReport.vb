@@ -11,9 +11,16 @@ Public Class frmStockHoldingsReport
             ' The message names only the folder, so a missing Holding.rpt in an existing folder
             ' reads the same as a wrong folder.
             System.Windows.Forms.MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
+            oRpt.Close()
+            oRpt.Dispose()
+            Exit Sub
         End Try
         Me.SetReportDatasource(oRpt)
         Me.CrystalReportViewer1.ReportSource = oRpt
+        AddHandler Me.FormClosed, Sub(s As Object, a As System.Windows.Forms.FormClosedEventArgs)
+                                      oRpt.Close()
+                                      oRpt.Dispose()
+                                  End Sub
         Exit Sub
     End Sub
 
