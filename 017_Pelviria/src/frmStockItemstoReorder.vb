@@ -5,16 +5,23 @@ Public Class frmStockItemstoReorder
     ''' </summary>
     Private Sub frmInvoiceReport_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim oRpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        AddHandler Me.FormClosed, Sub(s As Object, a As System.Windows.Forms.FormClosedEventArgs) CloseReport(oRpt)
         Try
             oRpt.Load(Globals.Cfg.ReportsPath & "ItemsToReorder.rpt")
         Catch ex As System.Exception
             ' The message names only the folder, so a missing ItemsToReorder.rpt in an existing
             ' folder reads the same as a wrong folder.
             System.Windows.Forms.MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
+            Exit Sub
         End Try
         Me.SetReportDatasource(oRpt)
         Me.CrystalReportViewer1.ReportSource = oRpt
         Exit Sub
+    End Sub
+
+    Private Sub CloseReport(ByVal rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        rpt.Close()
+        rpt.Dispose()
     End Sub
 
     ''' <summary>
