@@ -4,6 +4,8 @@ Imports System.Windows.Forms
 
 Public Class frmStockReport
 
+  Private m_oRpt As ReportDocument
+
   ''' <summary>
   ''' Loads StockReport.rpt, points its tables at the shop's database, then hands it to the viewer.
   ''' ReportsPath is joined straight to the file name, so it must end with a path separator.
@@ -18,13 +20,24 @@ Public Class frmStockReport
                              "Report Error", _
                              MessageBoxButtons.OK, _
                              MessageBoxIcon.Exclamation)
+      oRpt.Dispose()
+      Return
     End Try
 
     ' Logon details are applied before the report reaches the viewer, so it connects to the
     ' configured database when it renders.
     SetReportDatasource(oRpt)
     Me.CrystalReportViewer1.ReportSource = oRpt
+    m_oRpt = oRpt
 
+  End Sub
+
+  Private Sub frmStockReport_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+    If m_oRpt IsNot Nothing Then
+      m_oRpt.Close()
+      m_oRpt.Dispose()
+      m_oRpt = Nothing
+    End If
   End Sub
 
   'use this for passing database connection login info at run time.  Convenient if your db connections change from design and run time.
