@@ -266,7 +266,7 @@ Public Class frmSuppliers
         For Each lvi In ListView1.Items
             ' Colours are reassigned after sorting because stripes set in load order would no
             ' longer alternate.
-            If oddRow Then lvi.BackColor = Color.White Else lvi.BackColor = Color.MistyRose
+            If oddRow Then lvi.BackColor = Color.MistyRose Else lvi.BackColor = Color.White
             oddRow = Not oddRow
         Next
     End Sub
@@ -590,6 +590,7 @@ Public Class frmSuppliers
     Private Sub tsbShowInfoPane_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbShowInfoPane.Click
         ' The setting is saved on each click, not only when the form closes.
         SplitContainer1.Panel2Collapsed = Not tsbShowInfoPane.Checked
+        pnBottom.Visible = tsbShowInfoPane.Checked
         My.Settings.SupplierInfoPaneVisible = tsbShowInfoPane.Checked
     End Sub
 
