@@ -667,7 +667,7 @@ Public Class frmTakePaymentForOrder : Inherits Classes.DpiAwareForm
                             LoyaltyPointsEarned = AmountOrderTotalChanged * PointsPerPoundValue
                         Else
                             '2) total was reduced, so we will need to remove some of the loyalty points
-                            LoyaltyPointsEarned = (AmountOrderTotalChanged * PointsPerPoundValue) * -1
+                            LoyaltyPointsEarned = AmountOrderTotalChanged * PointsPerPoundValue
                         End If
                     End If
                 End If
@@ -873,9 +873,8 @@ Public Class frmTakePaymentForOrder : Inherits Classes.DpiAwareForm
             ' The quick-pay button for this method is disabled while its box has text.
             btnCash.Enabled = False
             If IsNumeric(txtCash.Text) Then
-                ' Goes through Single before rounding, so only about seven significant digits
-                ' survive. 12345.67 keeps its pence; larger amounts may not.
-                _TotalCash = Math.Round(CSng(txtCash.Text), 2, MidpointRounding.AwayFromZero)
+                ' Goes through Decimal before rounding, so the pence are kept.
+                _TotalCash = Math.Round(CDec(txtCash.Text), 2, MidpointRounding.AwayFromZero)
             Else
                 imgCashWarning.Visible = True
                 _TotalCash = Nothing
@@ -899,8 +898,8 @@ Public Class frmTakePaymentForOrder : Inherits Classes.DpiAwareForm
         Else
             btnCard.Enabled = False
             If IsNumeric(txtCard.Text) Then
-                ' Same Single conversion and seven-digit limit as the cash box.
-                _TotalCard = Math.Round(CSng(txtCard.Text), 2, MidpointRounding.AwayFromZero)
+                ' Same Decimal conversion as the cash box.
+                _TotalCard = Math.Round(CDec(txtCard.Text), 2, MidpointRounding.AwayFromZero)
             Else
                 imgCardWarning.Visible = True
                 _TotalCard = Nothing
@@ -924,8 +923,8 @@ Public Class frmTakePaymentForOrder : Inherits Classes.DpiAwareForm
         Else
             btnCheque.Enabled = False
             If IsNumeric(txtCheque.Text) Then
-                ' Same Single conversion and seven-digit limit as the cash box.
-                _TotalCheque = Math.Round(CSng(txtCheque.Text), 2, MidpointRounding.AwayFromZero)
+                ' Same Decimal conversion as the cash box.
+                _TotalCheque = Math.Round(CDec(txtCheque.Text), 2, MidpointRounding.AwayFromZero)
             Else
                 imgChequeWarning.Visible = True
                 _TotalCheque = Nothing
@@ -949,8 +948,8 @@ Public Class frmTakePaymentForOrder : Inherits Classes.DpiAwareForm
         Else
             btnOther.Enabled = False
             If IsNumeric(txtOther.Text) Then
-                ' Same Single conversion and seven-digit limit as the cash box.
-                _TotalOther = Math.Round(CSng(txtOther.Text), 2, MidpointRounding.AwayFromZero)
+                ' Same Decimal conversion as the cash box.
+                _TotalOther = Math.Round(CDec(txtOther.Text), 2, MidpointRounding.AwayFromZero)
             Else
                 imgOtherWarning.Visible = True
                 _TotalOther = Nothing
@@ -976,7 +975,7 @@ Public Class frmTakePaymentForOrder : Inherits Classes.DpiAwareForm
             If IsNumeric(txtLoyaltyPoints.Text) Then
                 ' This is a money amount, not a number of points. SpendLoyaltyPoints converts it
                 ' with MoneyValueToPoints.
-                _TotalLoyaltyPoints = Math.Round(CSng(txtLoyaltyPoints.Text), 2, MidpointRounding.AwayFromZero)
+                _TotalLoyaltyPoints = Math.Round(CDec(txtLoyaltyPoints.Text), 2, MidpointRounding.AwayFromZero)
             Else
                 imgLoyaltyPointsWarning.Visible = True
                 _TotalLoyaltyPoints = Nothing
