@@ -203,7 +203,6 @@ Public Class frmTasks
                     End If
                 Next
             End If
-            Me.lvTasks.EndUpdate()
             'Colour rows
             RowColouring()
         Catch ex As Exception
@@ -211,6 +210,7 @@ Public Class frmTasks
             ' restores the cursor.
             MessageBox.Show("Could not build list of tasks - " & ex.Message)
         Finally
+            Me.lvTasks.EndUpdate()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
@@ -415,8 +415,12 @@ Public Class frmTasks
     Private Sub tscbType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscbType.SelectedIndexChanged
         ' _TaskType stays Nothing until an entry from the list is picked. A valid pick reloads the
         ' list filtered by that type id.
-        If (Me.tscbType.SelectedText.Trim IsNot Nothing Or Not Me.tscbType.SelectedText.Trim Is String.Empty) AndAlso Me.tscbType.Items.Contains(Me.tscbType.SelectedItem) Then
+        If TaskSchedulerMode <> TaskSchedulerModes.tsmUnknown Then Exit Sub
+        If Me.tscbType.Items.Contains(Me.tscbType.SelectedItem) AndAlso CType(Me.tscbType.SelectedItem, TaskTypesLookup).TaskTypeId <> 0 Then
             _TaskType = CType(Me.tscbType.SelectedItem, TaskTypesLookup).TaskTypeId
+            PopulateListView()
+        ElseIf _TaskType.HasValue Then
+            _TaskType = Nothing
             PopulateListView()
         Else
             _TaskType = Nothing
