@@ -104,7 +104,9 @@ Public Class frmTest
             End If
 
         ElseIf e.KeyCode = Keys.Decimal Or e.KeyCode = Keys.OemPeriod Then
-            txtCash.Text = txtCash.Text.ToString + "."
+            If Not txtCash.Text.Contains(".") Then
+                txtCash.Text = txtCash.Text.ToString + "."
+            End If
             txtCash.SelectionStart = txtCash.Text.Length
             'Numpad Keys
         ElseIf e.KeyCode >= 96 And e.KeyCode <= 105 Then
@@ -117,11 +119,13 @@ Public Class frmTest
             txtCash.SelectionStart = txtCash.Text.Length
         Else
             'numeric 0 - 9
+            txtCash.Text = CDec(txtCash.Text) * 10
+            txtCash.Text = txtCash.Text.Substring(0, txtCash.Text.Length - 1)
             txtCash.Text = txtCash.Text.ToString + Microsoft.VisualBasic.ChrW(e.KeyCode)
             txtCash.SelectionStart = txtCash.Text.Length
         End If
 
-        txtCash.Text = String.Format("{0:#,##0.00;;0.00}", txtCash.Text)
+        txtCash.Text = String.Format("{0:#,##0.00;;0.00}", CDec(txtCash.Text))
 
         Try
             If txtCash.Text = String.Empty Then
