@@ -124,7 +124,10 @@ This change will apply to both the 'to' and 'from' account of the transfer.",
                             .OurRef = PaymentTransfer.PaymentTransfersId,
                             .Reconciled = drFrom.Reconciled,
                             .ReconciliationId = drFrom.ReconciliationId,
-                            .Reconciling = drFrom.Reconciling
+                            .Reconciling = drFrom.Reconciling,
+                            .Comments = txtDescription.Text,
+                            .UserId = drFrom.UserId,
+                            .PaymentTypeId = drFrom.PaymentTypeId
                         }
                         ' The amount, date, method and reference are the same on both sides, so
                         ' the two payments always stay in step.
@@ -138,7 +141,10 @@ This change will apply to both the 'to' and 'from' account of the transfer.",
                             .OurRef = PaymentTransfer.PaymentTransfersId,
                             .Reconciled = drTo.Reconciled,
                             .ReconciliationId = drTo.ReconciliationId,
-                            .Reconciling = drTo.Reconciling
+                            .Reconciling = drTo.Reconciling,
+                            .Comments = txtDescription.Text,
+                            .UserId = drTo.UserId,
+                            .PaymentTypeId = drTo.PaymentTypeId
                         }
 
                         Payments.Update(pFrom, Nothing)
