@@ -22,6 +22,8 @@ Public Class frmUploadWebDatabase
 
     Private FileSize As Integer
 
+    Private Uploading As Boolean
+
     ''' <summary>
     ''' Handles Indy work events during the transfer. AWorkCount is the number of bytes sent so far.
     ''' The upload runs on the UI thread, so DoEvents is what repaints the bar.
@@ -54,6 +56,7 @@ Public Class frmUploadWebDatabase
             End If
 
             Button1.Enabled = False
+            Me.Uploading = True
             Me.Cursor = Cursors.WaitCursor
 
             Dim Fi As New IO.FileInfo(Globals.Cfg.WebInfoDatabasePath)
@@ -71,6 +74,7 @@ Public Class frmUploadWebDatabase
                 Me.ftp.Connect()
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
+                Exit Sub
             End Try
             Me.ftp.Passive = Globals.Cfg.FtpUsePasvMode
             Me.ftp.ChangeDir(Globals.Cfg.FtpDataDirectory)
@@ -102,7 +106,6 @@ Public Class frmUploadWebDatabase
                 MessageBox.Show("Could not delete temp db file" & vbNewLine & vbNewLine & ex.Message)
             End Try
 
-            Button1.Enabled = True
             Label1.Text = "Upload completed Ok"
 
         Catch ex As Exception
@@ -111,8 +114,14 @@ Public Class frmUploadWebDatabase
             ' This also runs when the user answers No, because Exit Sub inside a Try still passes
             ' through Finally.
             ftp.Disconnect()
+            Me.Uploading = False
+            Button1.Enabled = True
             Me.Cursor = Cursors.Default
         End Try
+    End Sub
+
+    Private Sub frmWebDataUpdater_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        If Me.Uploading Then e.Cancel = True
     End Sub
 
     Private Sub frmWebDataUpdater_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
