@@ -181,6 +181,10 @@ Public Class frmUserDetails
 
                         With _User
                             .Email = txtEmail.Text
+                            If Not String.Equals(.UserName, txtUsername.Text.TrimStart.TrimEnd(), StringComparison.OrdinalIgnoreCase) AndAlso UsernameAlreadyExists(txtUsername.Text.TrimStart.TrimEnd()) Then
+                                MessageBox.Show("The username you have selected already exists, please select a different username.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Exit Sub
+                            End If
                             .UserName = txtUsername.Text.TrimStart.TrimEnd()
                             .ReceiveAllInternalNotes = cbReceiveAllEmail.Checked
 
@@ -197,11 +201,12 @@ Public Class frmUserDetails
                                     ' If user is registered and they are newly allowed access, then make sure that their information is added to the cloud discovery database...
                                     If cbAllowCloudAccess.Checked And Not _OriginalUserAllowedCloudAccess Then RegisterUser(.PelviriaCloudEmailAddress, gCurrentConnection.GUID)
                                     ' If user is registered and they are newly restricted from access, then make sure that their information is removed from the cloud discovery database...
-                                    If Not cbAllowCloudAccess.Checked And _OriginalUserAllowedCloudAccess Then DeregisterUser(.PelviriaCloudEmailAddress, gCurrentConnection.GUID)
+                                    If Not cbAllowCloudAccess.Checked And _OriginalUserAllowedCloudAccess Then DeregisterUser(_OriginalCloudAccessEmailAddress, gCurrentConnection.GUID)
 
-                                    ' If the users email address has changed, then register the new address...
+                                    ' If the users email address has changed, then register the new address and remove the previous one...
                                     If cbAllowCloudAccess.Checked And Not _OriginalCloudAccessEmailAddress = txtCloudEmailAddress.Text Then
                                         RegisterUser(.PelviriaCloudEmailAddress, gCurrentConnection.GUID)
+                                        If _OriginalUserAllowedCloudAccess Then DeregisterUser(_OriginalCloudAccessEmailAddress, gCurrentConnection.GUID)
                                     End If
 
                                 Catch ex As Exception
@@ -230,6 +235,7 @@ Public Class frmUserDetails
                     Catch ex As Exception
 
                         MessageBox.Show("Could not update user information" & vbCrLf & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Exit Sub
 
                     End Try
 
