@@ -28,7 +28,8 @@ Public Class frmVATChangeGrossOrMargin
                 ' Only rates whose current value differs from the original are processed, so the
                 ' caller must pass the table before AcceptChanges is called, or nothing counts as
                 ' changed.
-                If row.Item(PropName(Of Double)(Function() TaxRates(0).Rate), DataRowVersion.Current) <> _
+                If row.RowState = DataRowState.Modified AndAlso _
+                row.Item(PropName(Of Double)(Function() TaxRates(0).Rate), DataRowVersion.Current) <> _
                 row.Item(PropName(Of Double)(Function() TaxRates(0).Rate), DataRowVersion.Original) _
                 Then
                     Dim taxId As Integer = row.Item("TaxId"), originalRate As Decimal = row.Item("Rate", DataRowVersion.Original),
