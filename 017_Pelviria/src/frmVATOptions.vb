@@ -64,11 +64,12 @@ Public Class frmVATOptions
         Try
             _VATRegOriginal = IXTETOR.Config.Finance.IsVATRegistered
         Catch ex As Exception
-            ' Without a stored status the box shows Indeterminate, and the early return leaves
-            ' _Initialised False.
+            ' Without a stored status the box shows Indeterminate, and _Initialised is still set
+            ' before the early return.
             Me.cbVATRegistered.ThreeState = True
             Me.cbVATRegistered.CheckState = CheckState.Indeterminate
             Me.lblVATRegWarning.Visible = True
+            _Initialised = True
             Return
         End Try
         If _VATRegOriginal Then
@@ -206,7 +207,8 @@ Public Class frmVATOptions
 
             Else
 
-                Select Case MessageBox.Show("Would you like to save your changes?", "Save Changes", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
+                ' Cancel's own question has already been answered Yes when it calls this.
+                Select Case If(sender Is btnCancel, DialogResult.Yes, MessageBox.Show("Would you like to save your changes?", "Save Changes", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question))
                     Case DialogResult.Yes
                         ' Same order as above: the gross or margin prompt needs the Original rates
                         ' that CommitBindingData clears.
@@ -245,6 +247,7 @@ Public Class frmVATOptions
                             Dim f As frmVATChangeGrossOrMargin = New frmVATChangeGrossOrMargin()
                             f.dtTaxRates = dtTaxRates
                             f.ShowDialog()
+                            f.Dispose()
                             ' The dialog receives the whole table, so it is shown once however
                             ' many rates changed.
                             Exit For
@@ -285,7 +288,8 @@ Public Class frmVATOptions
             ' Ask user if he wants to save the data
             Select Case MessageBox.Show("Would you like to save your changes?", "Save Changes", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                 Case Windows.Forms.DialogResult.Yes
-                    CommitBindingData()
+                    btnOK_Click(sender, e)
+                    Return
                 Case Windows.Forms.DialogResult.Cancel
                     Return
                 Case Else
@@ -497,12 +501,14 @@ Public Class frmVATOptions
         If Index <> -1 Then
             ' List(Of T) raises no change notifications, so the combo is unbound and rebound to
             ' make the removed rate disappear from its list.
+            Dim SelectedTaxId As Object = cbxDefaultVATRate.SelectedValue
             cbxDefaultVATRate.DataSource = Nothing
             FormattedTaxRates.RemoveAt(Index)
             cbxDefaultVATRate.Items.Clear()
             cbxDefaultVATRate.DisplayMember = PropName(Function() FormattedTaxRates(0).FormattedDescription)
             cbxDefaultVATRate.ValueMember = PropName(Function() FormattedTaxRates(0).TaxId)
             cbxDefaultVATRate.DataSource = FormattedTaxRates
+            cbxDefaultVATRate.SelectedValue = SelectedTaxId
         End If
 
     End Sub
