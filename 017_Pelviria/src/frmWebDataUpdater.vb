@@ -49,10 +49,11 @@ Public Class frmWebDataUpdater
             ' Runs synchronously on the UI thread. Progress only shows because UpdateStatus calls
             ' DoEvents.
             wdb.RebuildWebDatabase()
-            btnStart.Enabled = True
 
         Catch ex As Exception
             MessageBox.Show("Failed to rebuild local web database" & vbNewLine & vbNewLine & ex.Message)
+        Finally
+            btnStart.Enabled = True
         End Try
     End Sub
 
