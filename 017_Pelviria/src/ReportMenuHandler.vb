@@ -126,7 +126,7 @@ Public Class ReportMenuHandler
                             Case IXTETOR.Paperwork.DataTypes.Text
                                 prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", JsQuote(fv))
                             Case IXTETOR.Paperwork.DataTypes.Number
-                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", fv)
+                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", Convert.ToString(fv, Globalization.CultureInfo.InvariantCulture))
                             Case IXTETOR.Paperwork.DataTypes.MultilineText
                                 ' A null multiline value becomes the empty literal '' rather than
                                 ' being concatenated as DBNull.
@@ -138,7 +138,7 @@ Public Class ReportMenuHandler
                             Case IXTETOR.Paperwork.DataTypes.LookupCode
                                 prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", JsQuote(fv))
                             Case IXTETOR.Paperwork.DataTypes.Currency
-                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", fv)
+                                prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", Convert.ToString(fv, Globalization.CultureInfo.InvariantCulture))
                             Case IXTETOR.Paperwork.DataTypes.CheckBox
                                 prePrintFormula = prePrintFormula.Replace("{" & mf.FieldName & "}", If(fv Is Nothing OrElse fv Is DBNull.Value, "false", CStr(fv).ToLower))
                             Case IXTETOR.Paperwork.DataTypes.Formula
