@@ -72,23 +72,23 @@ Public Class frmPageSizeDialogue
             Exit Sub
         End If
 
-        ' CInt rounds before the check, so "0.4" becomes 0 and is rejected, while "1.5" becomes 2.
-        If CInt(Me.txtWidth.Text) < 1 Then
+        ' The checks round first, so "0.4" becomes 0 and is rejected, while "1.5" becomes 2.
+        If Math.Round(CDbl(Me.txtWidth.Text)) < 1 Then
             MessageBox.Show("Width must be greater than zero.")
             Exit Sub
         End If
 
-        If CInt(Me.txtHeight.Text) < 1 Then
+        If Math.Round(CDbl(Me.txtHeight.Text)) < 1 Then
             MessageBox.Show("Height must be greater than zero.")
             Exit Sub
         End If
 
-        If CInt(Me.txtWidth.Text) > 9999 Then
+        If Math.Round(CDbl(Me.txtWidth.Text)) > 9999 Then
             MessageBox.Show("Width must be less than 10000.")
             Exit Sub
         End If
 
-        If CInt(Me.txtHeight.Text) > 9999 Then
+        If Math.Round(CDbl(Me.txtHeight.Text)) > 9999 Then
             MessageBox.Show("Height must be less than 10000.")
             Exit Sub
         End If
