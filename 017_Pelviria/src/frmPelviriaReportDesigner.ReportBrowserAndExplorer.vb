@@ -18,7 +18,7 @@ Partial Public Class frmPelviriaReportDesigner
 				If msgctrl = Windows.Forms.DialogResult.Cancel Then
 					Exit Sub
 				ElseIf msgctrl = Windows.Forms.DialogResult.Yes Then
-					Me.Save()
+					If Not Me.Save() Then Exit Sub
 				End If
 			End If
 
