@@ -34,12 +34,14 @@ Public Class frmItemsNeededForOrdersReport
     Private Sub frmItemsNeededForOrdersReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim oRpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
-        ' A load failure is only reported here, not rethrown, so the steps below still run and the
-        ' form still opens.
+        ' A load failure is only reported here, not rethrown, so the form still opens with an empty
+        ' viewer.
         Try
             oRpt.Load(Cfg.ReportsPath & "ItemsToOrder.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Cfg.ReportsPath & "'." & ControlChars.NewLine & ControlChars.NewLine & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            oRpt.Dispose()
+            Return
         End Try
 
         ' Logon details are applied before the document is given to the viewer, which fetches the
