@@ -37,6 +37,8 @@ Public Class frmWorkshopCopyReport
                              "Report Error", _
                              MessageBoxButtons.OK, _
                              MessageBoxIcon.Exclamation)
+      oRpt.Dispose()
+      Return
     End Try
 
 
@@ -61,6 +63,15 @@ Public Class frmWorkshopCopyReport
     SetReportDatasource(oRpt)
     Me.CrystalReportViewer1.ReportSource = oRpt
 
+  End Sub
+
+  Private Sub frmWorkshopCopyReport_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Dim oRpt As ReportDocument = TryCast(Me.CrystalReportViewer1.ReportSource, ReportDocument)
+    Me.CrystalReportViewer1.ReportSource = Nothing
+    If oRpt IsNot Nothing Then
+      oRpt.Close()
+      oRpt.Dispose()
+    End If
   End Sub
 
   'use this for passing database connection login info at run time.  Convenient if your db connections change from design and run time.
