@@ -34,6 +34,9 @@ Public Class frmWorkshopViewer
                              "Report Error", _
                              MessageBoxButtons.OK, _
                              MessageBoxIcon.Exclamation)
+      oRpt.Dispose()
+      Me.Close()
+      Return
     End Try
 
 
@@ -58,6 +61,9 @@ Public Class frmWorkshopViewer
 
     ' Prints one copy, uncollated, of pages 1 to 99. Pages after 99 are not printed.
     oRpt.PrintToPrinter(1, False, 1, 99)
+    Me.CrystalReportViewer1.ReportSource = Nothing
+    oRpt.Close()
+    oRpt.Dispose()
     ' Closing from Load ends the form as soon as the print call returns.
     Me.Close()
   End Sub
