@@ -1222,7 +1222,7 @@ Public Class frmCashbook
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show("Could not save cashbook to CSV file." + vbCrLf + vbCrLf + ex.Message, "Export Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.Cursor = Cursors.Default
         End Try
