@@ -126,11 +126,11 @@ Public Class frmFinanceTradeSales
                     oRptTable.ApplyLogOnInfo(oTableLogonInfo)
                 Next
 
-                'Set logon info for first sub-report, if any
+                'Set logon info for each sub-report, if any
                 If oRpt.Subreports.Count > 0 Then
-                    ' Only the first sub-report is signed in; any others keep the template's
-                    ' logon.
-                    For Each oRptTable In oRpt.Subreports(0).Database.Tables
+                    ' Every sub-report is signed in with the same logon as the main report.
+                    For Each oSubRpt As ReportDocument In oRpt.Subreports
+                    For Each oRptTable In oSubRpt.Database.Tables
                         oTableLogonInfo = oRptTable.LogOnInfo
                         With oTableLogonInfo.ConnectionInfo
                             .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -139,6 +139,7 @@ Public Class frmFinanceTradeSales
                             .DatabaseName = Globals.CRYSTAL_DB_NAME
                         End With
                         oRptTable.ApplyLogOnInfo(oTableLogonInfo)
+                    Next
                     Next
                 End If
             Catch ex As Exception
