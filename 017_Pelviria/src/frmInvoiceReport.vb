@@ -188,8 +188,8 @@ Public Class frmInvoiceReport
     End Sub
 
     ''' <summary>
-    ''' Same as in the items report form. It re-points the main report's tables and those of the
-    ''' first subreport only, and shows any error without rethrowing.
+    ''' Same as in the items report form. It re-points the main report's tables and those of every
+    ''' subreport, and shows any error without rethrowing.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
         Try
@@ -218,7 +218,8 @@ Public Class frmInvoiceReport
 
             If oRpt.Subreports.Count > 0 Then
                 'Loop through all the tables in the report
-                For Each oCRTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oCRTable In oSubRpt.Database.Tables
                     With oCRTable
                         'Get the logon info of this table
                         oCRDBInfo = .LogOnInfo
@@ -235,6 +236,7 @@ Public Class frmInvoiceReport
 
                     End With
 
+                Next
                 Next
             End If
 
