@@ -63,7 +63,7 @@ Public Class frmItemsNeededForOrdersReport
 
 
     ''' <summary>
-    ''' Points every table in the main report, and in the first subreport only, at the Globals
+    ''' Points every table in the main report, and in every subreport, at the Globals
     ''' server and database. Errors are shown in a message box and not rethrown.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
@@ -93,7 +93,8 @@ Public Class frmItemsNeededForOrdersReport
 
             If oRpt.Subreports.Count > 0 Then
                 'Loop through all the tables in the report
-                For Each oCRTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oCRTable In oSubRpt.Database.Tables
                     With oCRTable
                         'Get the logon info of this table
                         oCRDBInfo = .LogOnInfo
@@ -110,6 +111,7 @@ Public Class frmItemsNeededForOrdersReport
 
                     End With
 
+                Next
                 Next
             End If
 
