@@ -92,7 +92,7 @@ Public Class frmJobCardReport
     End Sub
 
     ''' <summary>
-    ''' Points every table of the main report, and of the first subreport only, at the configured
+    ''' Points every table of the main report, and of every subreport, at the configured
     ''' server and database. Any exception shows its message and leaves the remaining tables
     ''' unchanged.
     ''' </summary>
@@ -115,7 +115,8 @@ Public Class frmJobCardReport
             Next
 
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oTable In oSubRpt.Database.Tables
                     oTableLogonInfo = oTable.LogOnInfo
                     oConInfo = oTableLogonInfo.ConnectionInfo
                     With oConInfo
@@ -125,6 +126,7 @@ Public Class frmJobCardReport
                         .DatabaseName = CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogonInfo)
+                Next
                 Next
             End If
 
