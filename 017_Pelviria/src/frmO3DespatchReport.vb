@@ -62,7 +62,7 @@ Public Class frmO3DespatchReport
     End Sub
 
     ''' <summary>
-    ''' Points every table of the main report, and of the first subreport only, at the configured
+    ''' Points every table of the main report, and of every subreport, at the configured
     ''' server and database. Any exception shows its message and leaves later tables unchanged.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
@@ -84,7 +84,8 @@ Public Class frmO3DespatchReport
             Next
 
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oTable In oSubRpt.Database.Tables
                     oTableLogonInfo = oTable.LogOnInfo
                     oConInfo = oTableLogonInfo.ConnectionInfo
                     With oConInfo
@@ -94,6 +95,7 @@ Public Class frmO3DespatchReport
                         .DatabaseName = CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogonInfo)
+                Next
                 Next
             End If
 
