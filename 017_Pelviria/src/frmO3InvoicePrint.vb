@@ -50,7 +50,7 @@ Public Class frmO3InvoicePrint
 
 
     ''' <summary>
-    ''' Points every table of the main report, and of the first subreport only, at the configured
+    ''' Points every table of the main report, and of every subreport, at the configured
     ''' server and database. Any exception shows its message and leaves later tables unchanged.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
@@ -72,7 +72,8 @@ Public Class frmO3InvoicePrint
             Next
 
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oTable In oSubRpt.Database.Tables
                     oTableLogonInfo = oTable.LogOnInfo
                     oConInfo = oTableLogonInfo.ConnectionInfo
                     With oConInfo
@@ -82,6 +83,7 @@ Public Class frmO3InvoicePrint
                         .DatabaseName = CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogonInfo)
+                Next
                 Next
             End If
 
