@@ -101,7 +101,8 @@ Public Class frmO3SanitisedQuote
                 oTable.ApplyLogOnInfo(oTableLogOnInfo)
             Next
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable As Table In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each oTable As Table In oSubRpt.Database.Tables
                     Dim oTableLogOnInfo As TableLogOnInfo = oTable.LogOnInfo
                     With oTableLogOnInfo.ConnectionInfo
                     .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -110,6 +111,7 @@ Public Class frmO3SanitisedQuote
                     .DatabaseName = Globals.CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogOnInfo)
+                Next
                 Next
             End If
         Catch ex As Exception
