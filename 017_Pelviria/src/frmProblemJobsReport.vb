@@ -72,9 +72,10 @@ Partial Public Class frmProblemJobsReport
                 table.ApplyLogOnInfo(ti)
             Next
 
-            ' Only the first subreport gets the logon.
+            ' Every subreport gets the logon too.
             If oRpt.Subreports.Count > 0 Then
-                For Each table As CrystalDecisions.CrystalReports.Engine.Table In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each table As CrystalDecisions.CrystalReports.Engine.Table In oSubRpt.Database.Tables
                     Dim ti As TableLogOnInfo = table.LogOnInfo
 
                     With ti.ConnectionInfo
@@ -85,6 +86,7 @@ Partial Public Class frmProblemJobsReport
                     End With
 
                     table.ApplyLogOnInfo(ti)
+                Next
                 Next
             End If
         Catch ex As Exception
