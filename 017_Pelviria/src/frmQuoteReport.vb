@@ -202,9 +202,10 @@ Partial Public Class frmQuoteReport
                 table.ApplyLogOnInfo(ti)
             Next
 
-            ' Only the first subreport's tables get the logon.
+            ' Every subreport's tables get the logon too.
             If oRpt.Subreports.Count > 0 Then
-                For Each table As CrystalDecisions.CrystalReports.Engine.Table In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each table As CrystalDecisions.CrystalReports.Engine.Table In oSubRpt.Database.Tables
                     Dim ti As TableLogOnInfo = table.LogOnInfo
 
                     With ti.ConnectionInfo
@@ -215,6 +216,7 @@ Partial Public Class frmQuoteReport
                     End With
 
                     table.ApplyLogOnInfo(ti)
+                Next
                 Next
             End If
         Catch ex As Exception
