@@ -115,8 +115,9 @@ Partial Public Class frmRecordOfSales
             '  log-on info...
             ' -----------------------------------------------
             If oRpt.Subreports.Count > 0 Then
-                ' Only the first subreport's tables get log-on info here.
-                For Each oTable As CrystalDecisions.CrystalReports.Engine.Table In oRpt.Subreports(0).Database.Tables
+                ' Every subreport's tables get log-on info here.
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each oTable As CrystalDecisions.CrystalReports.Engine.Table In oSubRpt.Database.Tables
 
 
                     Dim logoninfo As TableLogOnInfo = oTable.LogOnInfo
@@ -130,6 +131,7 @@ Partial Public Class frmRecordOfSales
                     ci = Nothing
 
                     oTable.ApplyLogOnInfo(logoninfo)
+                Next
                 Next
             End If
 
