@@ -198,8 +198,9 @@ Public Class frmSanitisedInvoice
             '  log-on info...
             ' -----------------------------------------------
             If oRpt.Subreports.Count > 0 Then
-                ' Only the first subreport's tables get log-on info.
-                For Each oTable As CrystalDecisions.CrystalReports.Engine.Table In oRpt.Subreports(0).Database.Tables
+                ' Every subreport's tables get log-on info.
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each oTable As CrystalDecisions.CrystalReports.Engine.Table In oSubRpt.Database.Tables
 
                     Dim logoninfo As TableLogOnInfo = oTable.LogOnInfo
 
@@ -212,6 +213,7 @@ Public Class frmSanitisedInvoice
                     ci = Nothing
 
                     oTable.ApplyLogOnInfo(logoninfo)
+                Next
                 Next
             End If
 
