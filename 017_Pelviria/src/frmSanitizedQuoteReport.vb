@@ -184,9 +184,8 @@ Public Class frmSanitizedQuoteReport
     End Sub
 
     ''' <summary>
-    ''' Points every table of the main report, and of the first subreport only, at the shop
-    ''' database. Tables of any further subreport keep their stored logon. Errors are shown in a
-    ''' message box and not rethrown.
+    ''' Points every table of the main report, and of every subreport, at the shop
+    ''' database. Errors are shown in a message box and not rethrown.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
         Try
@@ -203,7 +202,8 @@ Public Class frmSanitizedQuoteReport
                 rdtTable.ApplyLogOnInfo(Info)
             Next rdtTable
             If oRpt.Subreports.Count > 0 Then
-                For Each rdtTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each rdtTable In oSubRpt.Database.Tables
                     Dim Info As CrystalDecisions.Shared.TableLogOnInfo
                     Info = rdtTable.LogOnInfo
                     With Info.ConnectionInfo
@@ -214,6 +214,7 @@ Public Class frmSanitizedQuoteReport
                     End With
                     rdtTable.ApplyLogOnInfo(Info)
                 Next rdtTable
+                Next
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
