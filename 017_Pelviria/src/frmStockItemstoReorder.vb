@@ -25,9 +25,8 @@ Public Class frmStockItemstoReorder
     End Sub
 
     ''' <summary>
-    ''' Applies the shop database logon to every table of the main report, and of the first
-    ''' subreport only. Tables of any further subreport keep their stored logon. Errors are shown
-    ''' and not rethrown.
+    ''' Applies the shop database logon to every table of the main report, and of every
+    ''' subreport. Errors are shown and not rethrown.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
         Try
@@ -44,7 +43,8 @@ Public Class frmStockItemstoReorder
                 rdtTable.ApplyLogOnInfo(Info)
             Next rdtTable
             If oRpt.Subreports.Count > 0 Then
-                For Each rdtTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each rdtTable In oSubRpt.Database.Tables
                     Dim Info As CrystalDecisions.Shared.TableLogOnInfo
                     Info = rdtTable.LogOnInfo
                     With Info.ConnectionInfo
@@ -55,6 +55,7 @@ Public Class frmStockItemstoReorder
                     End With
                     rdtTable.ApplyLogOnInfo(Info)
                 Next rdtTable
+                Next
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
