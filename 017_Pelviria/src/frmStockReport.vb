@@ -43,7 +43,7 @@ Public Class frmStockReport
   'use this for passing database connection login info at run time.  Convenient if your db connections change from design and run time.
   Private Sub SetReportDatasource(ByVal oRpt As ReportDocument)
     ' Every table of the main report gets the same server, login and database, and so does every
-    ' table of the first subreport if there is one. Any error is shown in a message box and is not
+    ' table of each subreport. Any error is shown in a message box and is not
     ' rethrown.
     Try
       Dim oTable As Table
@@ -60,7 +60,8 @@ Public Class frmStockReport
       Next
 
       If oRpt.Subreports.Count > 0 Then
-        For Each oTable In oRpt.Subreports(0).Database.Tables
+        For Each oSubRpt As ReportDocument In oRpt.Subreports
+        For Each oTable In oSubRpt.Database.Tables
           oLogOnInfo = oTable.LogOnInfo
           With oLogOnInfo.ConnectionInfo
             .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -69,6 +70,7 @@ Public Class frmStockReport
             .DatabaseName = Globals.CRYSTAL_DB_NAME
           End With
           oTable.ApplyLogOnInfo(oLogOnInfo)
+        Next
         Next
       End If
     Catch ex As Exception
