@@ -91,7 +91,8 @@ Public Class frmWorkshopCopyReport
       Next
 
       If oRpt.Subreports.Count > 0 Then
-        For Each oTable In oRpt.Subreports(0).Database.Tables
+        For Each oSubRpt As ReportDocument In oRpt.Subreports
+        For Each oTable In oSubRpt.Database.Tables
           oLogOnInfo = oTable.LogOnInfo
           With oLogOnInfo.ConnectionInfo
             .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -100,6 +101,7 @@ Public Class frmWorkshopCopyReport
             .DatabaseName = Globals.CRYSTAL_DB_NAME
           End With
           oTable.ApplyLogOnInfo(oLogOnInfo)
+        Next
         Next
       End If
     Catch ex As Exception
