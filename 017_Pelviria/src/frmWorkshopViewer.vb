@@ -85,7 +85,8 @@ Public Class frmWorkshopViewer
       Next
 
       If oRpt.Subreports.Count > 0 Then
-        For Each oTable In oRpt.Subreports(0).Database.Tables
+        For Each oSubRpt As ReportDocument In oRpt.Subreports
+        For Each oTable In oSubRpt.Database.Tables
           oLogOnInfo = oTable.LogOnInfo
           With oLogOnInfo.ConnectionInfo
             .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -94,6 +95,7 @@ Public Class frmWorkshopViewer
             .DatabaseName = Globals.CRYSTAL_DB_NAME
           End With
           oTable.ApplyLogOnInfo(oLogOnInfo)
+        Next
         Next
       End If
     Catch ex As Exception
