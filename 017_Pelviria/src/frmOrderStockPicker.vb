@@ -70,8 +70,8 @@ Public Class frmOrderStockPicker
     Private Sub frmOrderStockPicker_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         If Owner IsNot Nothing Then
             Dim ownerScreen As Screen = Screen.FromControl(Owner)
-            Location = New Point(LogicalToDeviceUnits(CInt(ownerScreen.Bounds.Left + ownerScreen.Bounds.Width / 2 - Width / 2)),
-                                 LogicalToDeviceUnits(CInt(ownerScreen.Bounds.Top + ownerScreen.Bounds.Height / 2 - Height / 2)))
+            Location = New Point(CInt(ownerScreen.Bounds.Left + ownerScreen.Bounds.Width / 2 - Width / 2),
+                                 CInt(ownerScreen.Bounds.Top + ownerScreen.Bounds.Height / 2 - Height / 2))
         End If
 
         SetListViewHeight(lvStock, 22)
