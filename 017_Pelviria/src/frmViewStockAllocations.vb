@@ -45,7 +45,7 @@ Public Class frmViewStockAllocations
 #End Region
 
     Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
-        If DataGridView1.Columns(e.ColumnIndex).Name = "OrderNo" Or DataGridView1.Columns(e.ColumnIndex).Name = "Comments" Then
+        If e.RowIndex >= 0 AndAlso (DataGridView1.Columns(e.ColumnIndex).Name = "OrderNo" Or DataGridView1.Columns(e.ColumnIndex).Name = "Comments") Then
             ' The order number is always read from column 0, whichever link column was clicked.
             Dim OrderNo As Integer = DataGridView1.Rows(e.RowIndex).Cells(0).Value
             For Each frm As Form In gMainForm.OwnedForms
