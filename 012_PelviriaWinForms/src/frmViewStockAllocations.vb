@@ -47,7 +47,7 @@ Public Class frmViewStockAllocations
     End Sub
 
     Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
-        If DataGridView1.Columns(e.ColumnIndex) Is OrderNo Or DataGridView1.Columns(e.ColumnIndex) Is Comments Then
+        If e.RowIndex >= 0 AndAlso (DataGridView1.Columns(e.ColumnIndex) Is OrderNo Or DataGridView1.Columns(e.ColumnIndex) Is Comments) Then
             ' The order number is always read from column 0, whichever link column was clicked.
             Dim orderNumber As Integer = DataGridView1.Rows(e.RowIndex).Cells(0).Value
             _messageBus.PostNotification("ViewLaunchOrderDetailsMessage", orderNumber)
