@@ -322,7 +322,7 @@ Public Class frmOrders
                         StatusBar1.Panels(1).Text = "Total Net: " & Format(dNet, "0.00")
                     End If
                 End If
-                If ListView1.Columns(intColIndex).Text = "VAT" Then
+                If ListView1.Columns(intColIndex).Text = _taxName Then
                     If ListView1.Columns(intColIndex).Index > -1 Then
                         If results > 0 Then
                             dTax = IXTETOR.Orders.VirtualListViewDataTax(SearchString, StatusId, Invoiced, Paid, Year)
