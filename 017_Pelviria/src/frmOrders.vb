@@ -489,10 +489,11 @@ Public Class frmOrders
             ' number.
             IXTETOR.Orders.Copy(CInt(ListviewCache(selectedIndex).Tag), gCurrentUser.PelviriaUserId)
 
-            ' Recounts rows so the new copy appears. Exceptions are not caught here and go to the
-            ' calling handler.
+            ' Recounts rows so the new copy appears.
             ResetListView()
 
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
             Me.Cursor = Cursors.Default
         End Try
