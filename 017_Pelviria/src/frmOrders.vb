@@ -1271,8 +1271,8 @@ Public Class frmOrders
                                             If data.DueDate2.HasValue Then
                                                 itm.Text = CStr(String.Format("{0:d}", data.DueDate2))
                                                 With data.DueDate2.Value
-                                                    If .DayOfYear = Now.DayOfYear Then itm.ForeColor = Color.Green
-                                                    If .DayOfYear < Now.DayOfYear Then itm.ForeColor = Color.Red
+                                                    If .DayOfYear = Now.DayOfYear And .Year = Now.Year Then itm.ForeColor = Color.Green
+                                                    If .DayOfYear < Now.DayOfYear And .Year = Now.Year Then itm.ForeColor = Color.Red
                                                 End With
                                                 If data.OrderStatus IsNot Nothing AndAlso (data.OrderStatus = "Complete" Or data.OrderStatus = "On Hold" Or data.OrderStatus = "Quote Completed" Or data.OrderStatus = "Cancelled") Then
                                                     itm.ForeColor = Color.Black
@@ -1305,8 +1305,8 @@ Public Class frmOrders
                                         ElseIf data.DueDate2.HasValue Then
                                             tmpsub = itm.SubItems.Add(CStr(String.Format("{0:d}", data.DueDate2)))
                                             With data.DueDate2.Value
-                                                If .DayOfYear = Now.DayOfYear Then tmpsub.ForeColor = Color.Green
-                                                If .DayOfYear < Now.DayOfYear Then tmpsub.ForeColor = Color.Red
+                                                If .DayOfYear = Now.DayOfYear And .Year = Now.Year Then tmpsub.ForeColor = Color.Green
+                                                If .DayOfYear < Now.DayOfYear And .Year = Now.Year Then tmpsub.ForeColor = Color.Red
                                                 If data.OrderStatus IsNot Nothing AndAlso (data.OrderStatus = "Complete" Or data.OrderStatus = "On Hold" Or data.OrderStatus = "Quote Completed" Or data.OrderStatus = "Cancelled") Then tmpsub.ForeColor = Color.Black
                                             End With
                                         Else
