@@ -1653,7 +1653,7 @@ Public Class frmOrders
                     tmpsub = itm.SubItems.Add("")
                     tmpsub.Name = col.Name
                 End If
-                blnFirstRun = Not blnFirstRun
+                blnFirstRun = False
             End If
         Next col
 
