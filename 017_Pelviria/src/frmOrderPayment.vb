@@ -289,7 +289,9 @@ Public Class frmOrderPayment
             End If
         ElseIf e.KeyCode = Keys.Decimal Or e.KeyCode = Keys.OemPeriod Then
             'add . to txtBox.Text and set cursor to end of txtBox.Text
-            txtCard.Text &= "."
+            If Not txtCard.Text.Contains(".") Then
+                txtCard.Text &= "."
+            End If
             txtCard.SelectionStart = txtCard.Text.Length
         ElseIf e.KeyCode >= 96 And e.KeyCode <= 105 Then
             'this is from the numerical keypad so subtract or add 
@@ -357,7 +359,9 @@ Public Class frmOrderPayment
             End If
         ElseIf e.KeyCode = Keys.Decimal Or e.KeyCode = Keys.OemPeriod Then
             'add . to txtBox.Text and set cursor to end of txtBox.Text
-            txtCheque.Text &= "."
+            If Not txtCheque.Text.Contains(".") Then
+                txtCheque.Text &= "."
+            End If
             txtCheque.SelectionStart = txtCheque.Text.Length
         ElseIf e.KeyCode >= 96 And e.KeyCode <= 105 Then
             'this is from the numerical keypad so subtract or add 
@@ -425,7 +429,9 @@ Public Class frmOrderPayment
             End If
         ElseIf e.KeyCode = Keys.Decimal Or e.KeyCode = Keys.OemPeriod Then
             'add . to txtBox.Text and set cursor to end of txtBox.Text
-            txtOther.Text &= "."
+            If Not txtOther.Text.Contains(".") Then
+                txtOther.Text &= "."
+            End If
             txtOther.SelectionStart = txtOther.Text.Length
         ElseIf e.KeyCode >= 96 And e.KeyCode <= 105 Then
             'this is from the numerical keypad so subtract or add 
