@@ -86,7 +86,7 @@ Partial Public Class PurchaseForm
                     Dim newFolderPath = $"{Helpers.SafeFilePath(_purchase.Comments)}"
 
                     ' rename the old order folder
-                    Dim oldOrderFolder = $"{SupplierRootFolderPath(_purchase.SupplierId.Value)}\{_purchase.PurchaseId.ToString} - {Regex.Replace(originalComments, "[^\w\s@-]", "")}"
+                    Dim oldOrderFolder = $"{SupplierRootFolderPath(If(originalSupplierId <> -999, originalSupplierId, _purchase.SupplierId.Value))}\{_purchase.PurchaseId.ToString} - {Regex.Replace(originalComments, "[^\w\s@-]", "")}"
                     If Directory.Exists(oldOrderFolder) Then
 
                         ' ask if they want to rename the folder to match the new comments
@@ -119,9 +119,8 @@ Partial Public Class PurchaseForm
 
                                 ' rename was successful
                                 retry = False
-                                ' Returning here ends the method, so the supplier move check
-                                ' further down does not run in this call.
-                                Return True
+                                ' A successful rename leaves the loop, so the supplier move check
+                                ' further down then finds the folder under its new name.
 
                             Catch ex As IOException
 
