@@ -323,7 +323,7 @@ Partial Public Class frmPurchase
                ' The old folder name is rebuilt from the saved comments with every character other
                ' than letters, digits, underscore, whitespace, "@" and "-" removed, e.g. "Order #5
                ' (urgent)" becomes "Order 5 urgent".
-               Dim OldFolderPath As String = SupplierRootFolderPath(Purchase.SupplierId) & "\" & Purchase.PurchaseId.ToString & " - " & System.Text.RegularExpressions.Regex.Replace(OriginalComments, "[^\w\s@-]", "")
+               Dim OldFolderPath As String = SupplierRootFolderPath(If(OriginMySupplierID <> -999, OriginMySupplierID, Purchase.SupplierId)) & "\" & Purchase.PurchaseId.ToString & " - " & System.Text.RegularExpressions.Regex.Replace(OriginalComments, "[^\w\s@-]", "")
                If IO.Directory.Exists(OldFolderPath) Then
 
                   If MessageBox.Show("The purchase comments have been changed and there is a folder for this order that has the purchase comments as part of its path." & vbCrLf & vbCrLf & "Would you like to rename the folder to match the new comments?" & vbCrLf & vbCrLf & "If you choose Yes (recommended) the folder will be renamed and still accessible from Pelviria." & vbCrLf & vbCrLf & "If you choose No the folder will retain the old name and will no longer be accessible from Pelviria.", "Purchase Folder Name change", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
@@ -331,8 +331,9 @@ Partial Public Class frmPurchase
                   End If
                   Dim NewFolderPath As String = Purchase.PurchaseId & " - " & NewPurchaseComments
                   Dim RetryFolderRename As Boolean = True
-                  ' This loop only ends through Return: an IOException offers Retry or Cancel, and
-                  ' any other exception falls to the outer Catch and stops the save.
+                  ' This loop ends when the rename works, leaving the supplier move below to find the
+                  ' folder under its new name. An IOException offers Retry or Cancel, and any other
+                  ' exception falls to the outer Catch and stops the save.
                   While RetryFolderRename
                      Try
                         ' RenameDirectory takes a bare new name, not a path, so NewFolderPath
@@ -340,7 +341,6 @@ Partial Public Class frmPurchase
                         ' "Spring stock" gives "42 - Spring stock" in the same supplier folder.
                         FileIO.FileSystem.RenameDirectory(OldFolderPath, NewFolderPath)
                         RetryFolderRename = False
-                        Return True
                      Catch ex As IO.IOException
                         If MessageBox.Show("Could not rename purchase folder. This can happen if someone has files within the folder open in another application." & vbCrLf & vbCrLf & "Close any open files and retry.", "Cannot Rename Folder", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Cancel Then
                            Return False
