@@ -305,7 +305,7 @@ Partial Public Class frmOrder
             'If the order is being added yet so is the detail, then we cannot set it to delivered yet
             'because we don't really have an order ID to use for the allocations status change.
             'Once the detail and order is added, then the allocations to stock can be changed.
-            If dtOrderDetails.Rows(FromControl.Index).RowState = DataRowState.Added Then
+            If CType(FromControl.DataBoundItem, DataRowView).Row.RowState = DataRowState.Added Then
                 'To prevent crashing
                 'Allocations cannot be made.
                 MessageBox.Show("You cannot change the status of a newly added product to 'Delivered'" +
