@@ -75,9 +75,7 @@ Partial Public Class frmOrder
 
             If e.FormattedValue <> DataGrid1.Rows(e.RowIndex).Cells("Allocated").Value Then
 
-                ' This reads dtOrderDetails by the grid row index, so it relies on grid rows and
-                ' table rows staying in the same order, one to one.
-                If dtOrderDetails.Rows(e.RowIndex).RowState = DataRowState.Added Or dtOrderDetails.Rows(e.RowIndex).RowState = DataRowState.Deleted Then
+                If CType(DataGrid1.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.RowState = DataRowState.Added Or CType(DataGrid1.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.RowState = DataRowState.Deleted Then
 
                     MessageBox.Show("You cannot change an allocation until you apply changes to this order." & vbCrLf & vbCrLf & "Click OK then press [Esc] to undo the allocation change, then click the Apply button before changing the allocation.", "Cannot Change Allocation", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     e.Cancel = True
@@ -231,8 +229,7 @@ Partial Public Class frmOrder
         End If
 
         ' Rows still in the Added state were never saved, so they have no allocation to remove.
-        ' This also reads dtOrderDetails by the grid row index.
-        If dtOrderDetails.Rows(e.Row.Index).RowState <> DataRowState.Added Then
+        If CType(e.Row.DataBoundItem, DataRowView).Row.RowState <> DataRowState.Added Then
 
             ' If element was not added to database, we do not need to remove the (nonexistent) allocation or element.
 
@@ -635,7 +632,7 @@ Partial Public Class frmOrder
     Private Function OrderContainsAddedRows() As Boolean
         Dim DataRow As DataRow
         For Each Row As DataGridViewRow In DataGrid1.Rows
-            DataRow = dtOrderDetails.Rows(Row.Index)
+            DataRow = CType(Row.DataBoundItem, DataRowView).Row
             If DataRow.RowState = DataRowState.Added Then Return True
         Next
     End Function
