@@ -151,7 +151,7 @@ Partial Public Class frmOrder
             'We are editing a combobox so we can safely do this cast.
 
             'If the column is the 'Tax' add the eventhandler for quantity change.
-            If DataGrid1.Columns(DataGrid1.CurrentCell.ColumnIndex).HeaderText = "VAT" Then
+            If DataGrid1.Columns(DataGrid1.CurrentCell.ColumnIndex).Name = "TaxId" Then
 
                 If dgvTaxCombo Is Nothing Then dgvTaxCombo = e.Control
 
