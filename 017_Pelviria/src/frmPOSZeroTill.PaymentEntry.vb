@@ -521,12 +521,13 @@ Partial Public Class frmPOSZeroTill
             Exit Sub
         End Try
 
-        _TotalOther += Amount
-        txtOtherTotal.Text = Format(_TotalOther, "0.00")
-        txtAddOther.Text = String.Empty
-        txtAddOther.Focus()
-        UpdateTotals()
-        AddItemToListBox(lvOther, Amount, Globals.PaymentMethodTypes.pmtOther)
+        If AddItemToListBox(lvOther, Amount, Globals.PaymentMethodTypes.pmtOther) Then
+            _TotalOther += Amount
+            txtOtherTotal.Text = Format(_TotalOther, "0.00")
+            txtAddOther.Text = String.Empty
+            txtAddOther.Focus()
+            UpdateTotals()
+        End If
     End Sub
 
 
@@ -561,12 +562,13 @@ Partial Public Class frmPOSZeroTill
         Catch ex As Exception
             Exit Sub
         End Try
-        _TotalCheque += Amount
-        txtChequeTotal.Text = Format(_TotalCheque, "0.00")
-        txtAddCheque.Text = String.Empty
-        txtAddCheque.Focus()
-        UpdateTotals()
-        AddItemToListBox(lvCheques, Amount, Globals.PaymentMethodTypes.pmtCheque)
+        If AddItemToListBox(lvCheques, Amount, Globals.PaymentMethodTypes.pmtCheque) Then
+            _TotalCheque += Amount
+            txtChequeTotal.Text = Format(_TotalCheque, "0.00")
+            txtAddCheque.Text = String.Empty
+            txtAddCheque.Focus()
+            UpdateTotals()
+        End If
     End Sub
 
     Private Sub btnAddCheque_Click(sender As Object, e As EventArgs) Handles btnAddCheque.Click
