@@ -222,6 +222,7 @@ Partial Public Class MainPOSForm
                 f3.Permission = "ALLOW_USER_OPEN_TILL"
                 f3.DescriptionOfAction = "open the till"
                 bsuccess = (f3.ShowDialog = Windows.Forms.DialogResult.OK)
+                f3.Dispose()
             End If
 
             If Not bsuccess Then
