@@ -48,6 +48,7 @@ Public Class DiscountsForm
     ''' </summary>
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
 
+        If Not btnOk.Enabled OrElse Not IsNumeric(txtItemPrice.Text) Then Exit Sub
         'A SELECTED LINE ITEM AT A ZERO PRICE MUST BE CONFIRMED
         If CDec(txtItemPrice.Text) = 0 And LineItemSelected = True Then
             If MessageBox.Show("Are you sure you want to sell this item for a zero price?", "Confirm Zero Price", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then Exit Sub
@@ -148,6 +149,7 @@ Public Class DiscountsForm
                 ' Rounded to two places, so the unit price times quantity may not equal the typed
                 ' total. For example, 10.00 / 3 gives 3.33.
                 txtItemPrice.Text = Format(CDbl(txtSaleTotal.Text) / LineQuantity, "0.00")
+                btnOk.Enabled = True
                 If (Convert.ToDouble(SellPrice) > 0) Then txtItemPercent.Text = Format(100 - ((CDbl(txtItemPrice.Text) / Convert.ToDouble(SellPrice)) * 100), "0.0")
                 If (Convert.ToDouble(SaleTotal) > 0) Then txtSalePercent.Text = Format(100 - ((CDbl(txtItemPrice.Text) / Convert.ToDouble(SellPrice)) * 100), "0.0")
             Else
