@@ -350,12 +350,12 @@ Public Class VatOptions
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
 
         ' Validation runs even when nothing changed, so an invalid registration number stops the
-        ' dialog closing.
-        If Not Validate() Then Exit Sub
+        ' dialog closing. Saving from Cancel skips it.
+        If sender IsNot btnCancel AndAlso Not Validate() Then Exit Sub
 
         If DataChanged() Then
             ' Codes are compared after trimming. The new-row placeholder has a Nothing value and
-            ' is skipped. This check runs only on OK, not when saving from Cancel.
+            ' is skipped. This check also runs when saving from Cancel.
             For Each r As DataGridViewRow In Me.DataGridView1.Rows
                 If Not r.Cells(0).Value Is Nothing Then
                     For Each _r As DataGridViewRow In Me.DataGridView1.Rows
@@ -395,9 +395,10 @@ Public Class VatOptions
                 End If
             Else
                 'Maybe they want to save?
-                Dim intAnswer = MessageBox.Show("Would you like to save your changes?",
+                ' Cancel's own question has already been answered Yes when it calls this.
+                Dim intAnswer = If(sender Is btnCancel, DialogResult.Yes, MessageBox.Show("Would you like to save your changes?",
                 "Save Changes", MessageBoxButtons.YesNoCancel,
-                MessageBoxIcon.Question)
+                MessageBoxIcon.Question))
                 ' Yes saves and closes, No closes without saving, and Cancel keeps the dialog
                 ' open.
                 If intAnswer = DialogResult.Yes Then
@@ -448,14 +449,14 @@ Public Class VatOptions
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
 
-        ' Saving from here skips Validate, the duplicate-code check, the registration-change
-        ' dialog and the gross/margin prompt, all of which OK runs.
+        ' Saving from here goes through OK's path, so the duplicate-code check, the
+        ' registration-change dialog and the gross/margin prompt apply; only Validate is skipped.
         If DataChanged() Then
             Dim intAnswer = MessageBox.Show("Would you like to save your changes?", "Save Changes",
                                             MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
             If intAnswer = DialogResult.Yes Then
-                CommitBindingData()
-                'no need to cancel - simply don't update
+                btnOK_Click(sender, e)
+                Exit Sub
             End If
             If intAnswer = DialogResult.Cancel Then Exit Sub
         End If
