@@ -593,12 +593,17 @@ Partial Public Class OptionsForm
     End Sub
 
     Private Sub txtFinancePaymentSenseHostAddress_TextChanged(sender As Object, e As EventArgs) Handles txtFinancePaymentSenseHostAddress.TextChanged
-        ' Enables the terminal controls once host, key and the enable checkbox are all set.
+        ' Enables the terminal controls when host, key and the enable checkbox are all set, and
+        ' disables them otherwise.
         If Not String.IsNullOrEmpty(txtFinancePaymentSenseHostAddress.Text) And Not String.IsNullOrEmpty(txtFinancePaymentSenseAPIKey.Text) And cbFinanceEnablePaymentSense.Checked Then
             lblPaymentSenseTerminalId.Enabled = True
             ddlPaymentSenseTerminalId.Enabled = True
             btnPaymentSenseRefresh.Enabled = True
             btnPaymentSenseRefresh.Enabled = True
+        Else
+            lblPaymentSenseTerminalId.Enabled = False
+            ddlPaymentSenseTerminalId.Enabled = False
+            btnPaymentSenseRefresh.Enabled = False
         End If
     End Sub
 
