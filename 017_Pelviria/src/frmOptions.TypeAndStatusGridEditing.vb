@@ -48,7 +48,7 @@ Partial Public Class frmOptions
 
     Private Sub dgvCustomerTypes_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvCustomerTypes.UserDeletingRow
         Dim id As Integer
-        id = CInt(dgvCustomerTypes.SelectedRows(0).Cells("CustomerTypeId").Value)
+        id = CInt(e.Row.Cells("CustomerTypeId").Value)
         ' The checks run in this order: default first, then the reference count lookup, then
         ' confirmation. So the user is asked to confirm only when the delete would be allowed.
         If id = ddlDefaultCustomerType.SelectedValue Then
@@ -58,7 +58,7 @@ Partial Public Class frmOptions
             MessageBox.Show("You cannot delete a Customer Type if it is being referenced by a customer record.", "Delete Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
 
-        ElseIf MessageBox.Show("Are you sure you want to delete Customer Type '" & dgvCustomerTypes.SelectedRows(0).Cells("CustomerType").Value & "'?", "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
+        ElseIf MessageBox.Show("Are you sure you want to delete Customer Type '" & e.Row.Cells("CustomerType").Value & "'?", "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
             e.Cancel = True
         End If
     End Sub
@@ -193,7 +193,7 @@ Partial Public Class frmOptions
     Private Sub dgvOrderStatuses_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvOrderStatuses.UserDeletingRow
 
         Dim id As Integer
-        id = CInt(dgvOrderStatuses.SelectedRows(0).Cells(0).Value)
+        id = CInt(e.Row.Cells(0).Value)
         ' Default and system statuses are refused before the order reference count is looked up.
         If (id = ddlDefaultOrderStatus.SelectedValue) Or IsSystemOrderStatus(id) Then
             MessageBox.Show("You cannot delete 'default' or 'system' order statuses." & vbCrLf & vbCrLf,
@@ -204,7 +204,7 @@ Partial Public Class frmOptions
         ElseIf IXTETOR.Orders.Statuses.ReferenceCount(id, Nothing) > 0 Then
             MessageBox.Show("You cannot delete an order status if it is being referenced by an order.", "Delete Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
-        ElseIf MessageBox.Show("Are you sure you want to delete Order Status '" & dgvOrderStatuses.SelectedRows(0).Cells(1).Value & "'?", "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
+        ElseIf MessageBox.Show("Are you sure you want to delete Order Status '" & e.Row.Cells(1).Value & "'?", "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
             e.Cancel = True
 
         End If
@@ -433,7 +433,7 @@ Partial Public Class frmOptions
 
     Private Sub dgvPurchaseTypes_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvPurchaseTypes.UserDeletingRow
         Dim id As Integer
-        id = CInt(dgvPurchaseTypes.SelectedRows(0).Cells("PurchaseTypeId").Value)
+        id = CInt(e.Row.Cells("PurchaseTypeId").Value)
 
         ' Deleting the purchase type selected as default is refused before the reference count is
         ' checked.
@@ -445,7 +445,7 @@ Partial Public Class frmOptions
             MessageBox.Show("You cannot delete a purchase type if it is being referenced by a purchase.", "Delete Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
 
-        ElseIf MessageBox.Show("Are you sure you want to delete Purchase Type '" & dgvPurchaseTypes.SelectedRows(0).Cells("Description").Value & "'?", "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
+        ElseIf MessageBox.Show("Are you sure you want to delete Purchase Type '" & e.Row.Cells("Description").Value & "'?", "Confirm Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
             e.Cancel = True
         End If
     End Sub
