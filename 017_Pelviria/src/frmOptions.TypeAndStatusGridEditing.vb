@@ -32,14 +32,18 @@ Partial Public Class frmOptions
             ' default moves away from it.
             If CInt(dgvCustomerTypes.Rows(e.RowIndex).Cells(Globals.PropName(Function() CustomerTypes(0).CustomerTypeId)).Value) = ddlDefaultCustomerType.SelectedValue Then
                 With dgvCustomerTypes.DefaultCellStyle
-                    Dim newDataGridViewCellStyleFont = New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                    dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newDataGridViewCellStyleFont
+                    If dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing OrElse Not dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                        Dim newDataGridViewCellStyleFont = New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                        dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newDataGridViewCellStyleFont
+                    End If
                 End With
             Else
                 'reset to default
                 With dgvCustomerTypes.DefaultCellStyle
-                    Dim newDataGridViewCellStyleFont = New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
-                    dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newDataGridViewCellStyleFont
+                    If dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font IsNot Nothing AndAlso dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                        Dim newDataGridViewCellStyleFont = New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
+                        dgvCustomerTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newDataGridViewCellStyleFont
+                    End If
                 End With
             End If
         End If
@@ -161,15 +165,19 @@ Partial Public Class frmOptions
             ' so they cannot be renamed in the grid.
             If id = ddlDefaultOrderStatus.SelectedValue Then
                 With dgvOrderTypes.DefaultCellStyle
-                    Dim newDataGridViewCellStyleFont As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                    dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newDataGridViewCellStyleFont
+                    If dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font Is Nothing OrElse Not dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font.Bold Then
+                        Dim newDataGridViewCellStyleFont As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                        dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newDataGridViewCellStyleFont
+                    End If
                     dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = True
                 End With
 
             ElseIf IsSystemOrderStatus(id) Then
                 With dgvOrderTypes.DefaultCellStyle
-                    Dim newDataGridViewCellStyleFont As New Font(.Font.FontFamily, .Font.Size, FontStyle.Italic)
-                    dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newDataGridViewCellStyleFont
+                    If dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font Is Nothing OrElse Not dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font.Italic Then
+                        Dim newDataGridViewCellStyleFont As New Font(.Font.FontFamily, .Font.Size, FontStyle.Italic)
+                        dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = newDataGridViewCellStyleFont
+                    End If
                     dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = True
                 End With
             End If
@@ -418,14 +426,18 @@ Partial Public Class frmOptions
         ' AndAlso ensures the id is compared with the default only when the id is not DBNull.
         If Not IXTETOR.Helpers.IsDBNull(dgvPurchaseTypes.Rows(e.RowIndex).Cells("PurchaseTypeId").Value) AndAlso dgvPurchaseTypes.Rows(e.RowIndex).Cells("PurchaseTypeId").Value = ddlPurchasesDefaultPurchaseTypeID.SelectedValue Then
             With dgvOrderTypes.DefaultCellStyle
-                Dim newDataGridViewCellStyleFont As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
-                dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newDataGridViewCellStyleFont
+                If dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font Is Nothing OrElse Not dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                    Dim newDataGridViewCellStyleFont As New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold)
+                    dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newDataGridViewCellStyleFont
+                End If
             End With
         Else
             'reset to default
             With dgvOrderTypes.DefaultCellStyle
-                Dim newDataGridViewCellStyleFont As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
-                dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newDataGridViewCellStyleFont
+                If dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font IsNot Nothing AndAlso dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font.Bold Then
+                    Dim newDataGridViewCellStyleFont As New Font(.Font.FontFamily, .Font.Size, FontStyle.Regular)
+                    dgvPurchaseTypes.Rows(e.RowIndex).DefaultCellStyle.Font = newDataGridViewCellStyleFont
+                End If
             End With
         End If
 
