@@ -525,6 +525,7 @@ Partial Public Class frmStockEdit
             _RetailMargin = (_RetailPrice - _CostPrice) / _RetailPrice * 100
             txtRetailMargin.Text = _RetailMargin
         Catch ex As Exception
+            _RetailMargin = 0.0
             txtRetailMargin.Text = 0
         End Try
 
