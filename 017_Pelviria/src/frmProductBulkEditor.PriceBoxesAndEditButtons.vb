@@ -386,10 +386,9 @@ Partial Public Class frmProductBulkEditor
             ' Leaving the box or pressing Enter with empty or whitespace text does nothing.
             If String.IsNullOrEmpty(ddlLocation.Text.Trim) Then Return
 
-            ' FindStringExact returns -1 when there is no match, and it ignores case. A match at
-            ' index 0 is treated the same as no match. The lookup uses the untrimmed text, while
-            ' the trimmed text is what gets added.
-            If ddlLocation.FindStringExact(ddlLocation.Text) <= 0 Then
+            ' FindStringExact returns -1 when there is no match, and it ignores case. The lookup
+            ' uses the untrimmed text, while the trimmed text is what gets added.
+            If ddlLocation.FindStringExact(ddlLocation.Text) < 0 Then
 
                 ' Permission is checked before the user is asked, so a user without it never sees
                 ' the add prompt.
