@@ -1398,9 +1398,11 @@ Public Class frmPurchases
             End If
 
         Catch ex As Exception
-            ' Errors are shown only when a debugger is attached and are otherwise dropped.
+            ' With a debugger attached the full error is shown, otherwise its message.
             If Diagnostics.Debugger.IsAttached Then
                 MessageBox.Show(ex.ToString())
+            Else
+                MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Finally
             Me.Cursor = Cursors.Default
