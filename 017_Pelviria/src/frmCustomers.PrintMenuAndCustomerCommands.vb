@@ -334,7 +334,7 @@ Partial Public Class frmCustomers
 				Else
 					newItem.SubItems.Add("").Name = col.Name
 				End If
-				isFirst = Not isFirst
+				isFirst = False
 			End If
 		Next
 		ListviewCache.Add(EndIndex, newItem)
