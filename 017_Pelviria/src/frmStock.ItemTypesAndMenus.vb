@@ -210,6 +210,7 @@ Partial Public Class frmStock
                 newAddDialogue.ProductSubCategoriesEntered = (Products.Categories.Subcategories.Count(Nothing) > 0)
                 newAddDialogue.FormCreateReason = frmFirstTimeUserHelper.FormCreateReasons.fcrAddProducts
                 newAddDialogue.ShowDialog()
+                newAddDialogue.Dispose()
                 Exit Sub
             End If
             ' The first product needs a starting SKU number. Cancelling that dialog cancels the
