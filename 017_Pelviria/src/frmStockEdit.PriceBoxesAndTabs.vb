@@ -172,6 +172,7 @@ Partial Public Class frmStockEdit
         ' view must therefore also be modal here, or the user could not reach it.
         If Me.Modal = True Then
             View.ShowDialog()
+            View.Dispose()
         Else
             View.MdiParent = frmMain
             View.Show()
