@@ -619,9 +619,9 @@ Partial Public Class CustomersMainForm
 
         newOrderForm.FormCreateReason = FormCreateReasons.fcrNew
 
-        ' Needs a selected row. The customer comes from the cached item's Tag at the first
-        ' selected index.
-        newOrderForm.RaiseNewOrderCustomerNo = CType(_listviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo
+        ' With no row selected the order opens without a customer, for the user to choose one.
+        ' Otherwise the customer comes from the cached item's Tag at the first selected index.
+        If ListView1.SelectedIndices.Count > 0 Then newOrderForm.RaiseNewOrderCustomerNo = CType(_listviewCache(ListView1.SelectedIndices(0)).Tag, CustomerInfo).CustomerNo
 
         ' The order window opens as a child of the same MDI parent as this form.
         newOrderForm.MdiParent = Me.MdiParent
