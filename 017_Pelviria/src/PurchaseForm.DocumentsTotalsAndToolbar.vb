@@ -734,6 +734,7 @@ Partial Public Class PurchaseForm
             ' shrinks below its current width.
             If maxWidth < tempWidth Then maxWidth = tempWidth
         Next
+        g.Dispose()
         senderComboBox.DropDownWidth = maxWidth
     End Sub
 
