@@ -158,6 +158,7 @@ Public Class AccountsForm
             Exit Sub
          End Try
       Catch ex As Exception
+         MessageBox.Show(IXTETOR.Exceptions.ToString(ex))
       Finally
          Cursor = Cursors.Default
       End Try
