@@ -680,7 +680,7 @@ Public Class BulkStatementsForm
         e.Cancel = True
       End If
     Catch ex As Exception
-      MessageBox.Show("Could not load bulk statements data." & vbCrLf & vbCrLf & ex.ToString)
+      Throw
     End Try
   End Sub
 
@@ -690,6 +690,10 @@ Public Class BulkStatementsForm
       ' Returning here still runs the Finally block, which hides the wait panel and removes this
       ' worker from ThreadList.
       If e.Cancelled = True Then Return
+      If e.Error IsNot Nothing Then
+        MessageBox.Show("Could not load bulk statements data." & vbCrLf & vbCrLf & e.Error.ToString)
+        Return
+      End If
       InitColumns()
       CalculateTotals()
       pnWaitForData.Visible = False
