@@ -751,7 +751,7 @@ Partial Public Class frmImportProducts
                     Dim MinStockLevel = CInt(Value)
                 Catch ex As InvalidCastException
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.MinStockLevelSource = DefinitionSource.dsFileImport
+                    dr.MinStockLevelSource = DefinitionSource.dsUserSet
                     Return "Min Stock Level '" + Value + "' is not a valid number"
                 End Try
 
@@ -791,7 +791,7 @@ Partial Public Class frmImportProducts
                     Dim ReorderAmount = CInt(Value)
                 Catch ex As InvalidCastException
                     RowValidationResult = RowValidationResults.rvrDataError
-                    dr.ReorderAmountSource = CInt(DefinitionSource.dsFileImport)
+                    dr.ReorderAmountSource = DefinitionSource.dsUserSet
                     Return "Reorder Amount '" + Value + "' is not a valid number"
                 End Try
 
