@@ -204,9 +204,9 @@ Public Class frmUserDetails
                                     If Not cbAllowCloudAccess.Checked And _OriginalUserAllowedCloudAccess Then DeregisterUser(_OriginalCloudAccessEmailAddress, gCurrentConnection.GUID)
 
                                     ' If the users email address has changed, then register the new address and remove the previous one...
-                                    If cbAllowCloudAccess.Checked And Not _OriginalCloudAccessEmailAddress = txtCloudEmailAddress.Text Then
+                                    If cbAllowCloudAccess.Checked And _OriginalUserAllowedCloudAccess And Not _OriginalCloudAccessEmailAddress = txtCloudEmailAddress.Text Then
                                         RegisterUser(.PelviriaCloudEmailAddress, gCurrentConnection.GUID)
-                                        If _OriginalUserAllowedCloudAccess Then DeregisterUser(_OriginalCloudAccessEmailAddress, gCurrentConnection.GUID)
+                                        DeregisterUser(_OriginalCloudAccessEmailAddress, gCurrentConnection.GUID)
                                     End If
 
                                 Catch ex As Exception
