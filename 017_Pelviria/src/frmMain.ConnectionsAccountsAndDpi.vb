@@ -219,6 +219,8 @@ Partial Public Class frmMain
         sf.Alignment = StringAlignment.Near
         e.Graphics.DrawString(e.Header.Text, lvActiveJobs.Font, Brushes.White, e.Bounds.X + LogicalToDeviceUnits(2),
                               e.Bounds.Y + LogicalToDeviceUnits(2), sf)
+        sf.Dispose()
+        scb.Dispose()
     End Sub
 
     Private Sub lvActiveJobs_Resize(ByVal sender As Object, e As EventArgs) Handles lvActiveJobs.Resize
