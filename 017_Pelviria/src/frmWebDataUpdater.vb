@@ -57,6 +57,10 @@ Public Class frmWebDataUpdater
         End Try
     End Sub
 
+    Private Sub frmWebDataUpdater_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        If Not btnStart.Enabled Then e.Cancel = True
+    End Sub
+
     Private Sub frmWebDataUpdater_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         wdb.Dispose()
     End Sub
