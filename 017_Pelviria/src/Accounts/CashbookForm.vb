@@ -1678,7 +1678,7 @@ SkipFormatting:
         Dim scalingFactor As Single = CSng(newDpiScaling / oldDpiScaling)
         Tracer.Log($"   scalingFactor:{scalingFactor}")
 
-        DoOrdersListViewDpi(scalingFactor)
+        DoOrdersListViewDpi(scalingFactor, newDpiScaling / 96)
         DoTotalsDpi(scalingFactor)
 
         ddlType.DropDownWidth *= scalingFactor
@@ -1747,11 +1747,11 @@ SkipFormatting:
     End Sub
     Private Sub DoTotalsDpi(scalingFactor As Double)
     End Sub
-    Private Sub DoOrdersListViewDpi(scalingFactor As Double)
+    Private Sub DoOrdersListViewDpi(scalingFactor As Double, newScale As Double)
 
-        ' ImageList32 is used once the factor reaches 2, as from 96 to 192 DPI. Going from 144 to
-        ' 96 gives about 0.67 and ImageList16.
-        If scalingFactor >= 2 Then
+        ' ImageList32 is used once the new DPI is at least double 96, as at 192 DPI. At 144 or 96
+        ' DPI the scale is 1.5 or 1.0 and ImageList16 is used.
+        If newScale >= 2 Then
             _scaledImageList = ImageList32
         Else
             _scaledImageList = ImageList16
