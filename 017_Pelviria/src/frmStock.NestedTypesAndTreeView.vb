@@ -16,11 +16,11 @@ Partial Public Class frmStock
     Implements IMessageBusSubscriber
 
     'Dpi Handlers
-    Private Sub DoProductsListViewDpi(scalingFactor As Double)
+    Private Sub DoProductsListViewDpi(scalingFactor As Double, newScale As Double)
 
-        ' A factor of 2 or more uses the larger icon set. Anything below 2, such as 1.5, keeps the
-        ' smaller set.
-        If scalingFactor >= 2 Then
+        ' A new DPI of at least double 96 uses the larger icon set. Anything below, such as 144
+        ' DPI (1.5), keeps the smaller set.
+        If newScale >= 2 Then
             _bomImageList = BomIconImageList44
         Else
             _bomImageList = BomIconImageList22
@@ -40,8 +40,8 @@ Partial Public Class frmStock
         Next
     End Sub
 
-    Private Sub DoTreeViewDpi(scalingFactor As Double)
-        If scalingFactor >= 2 Then
+    Private Sub DoTreeViewDpi(newScale As Double)
+        If newScale >= 2 Then
             tvItemTypes.ImageList = TreeViewImages32
         Else
             tvItemTypes.ImageList = TreeViewImages16

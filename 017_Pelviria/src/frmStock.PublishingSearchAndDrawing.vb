@@ -743,8 +743,8 @@ Partial Public Class frmStock
         ' This is floating-point division, so a change from 96 to 144 DPI gives a factor of 1.5.
         Dim scalingFactor As Single = newDpiScaling / oldDpiScaling
 
-        DoTreeViewDpi(scalingFactor)
-        DoProductsListViewDpi(scalingFactor)
+        DoTreeViewDpi(newDpiScaling / 96)
+        DoProductsListViewDpi(scalingFactor, newDpiScaling / 96)
         DoInfoPanelViewDpi(scalingFactor)
 
         SetRedraw(Me.ListView1, True)
