@@ -46,6 +46,8 @@ Public Class frmFinanceSalesBySupplier
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." _
                             & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            oRpt.Dispose()
+            Exit Sub
         End Try
 
         Dim oDVSelect As ParameterValues = New ParameterValues
@@ -82,6 +84,15 @@ Public Class frmFinanceSalesBySupplier
 
     End Sub
 
+    Private Sub frmFinanceSalesBySupplier_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        Dim oRpt As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        CrystalReportViewer1.ReportSource = Nothing
+        If oRpt IsNot Nothing Then
+            oRpt.Close()
+            oRpt.Dispose()
+        End If
+    End Sub
+
 
     ''' <summary>
     ''' Points every table at the configured database, overriding the logon stored in the template.
@@ -103,11 +114,11 @@ Public Class frmFinanceSalesBySupplier
                     oRptTable.ApplyLogOnInfo(oTableLogonInfo)
                 Next
 
-                'Set logon info for first sub-report, if any
+                'Set logon info for each sub-report, if any
                 If oRpt.Subreports.Count > 0 Then
-                    ' Only the first sub-report is signed in; any others keep the template's
-                    ' logon.
-                    For Each oRptTable In oRpt.Subreports(0).Database.Tables
+                    ' Every sub-report is signed in with the same logon as the main report.
+                    For Each oSubRpt As ReportDocument In oRpt.Subreports
+                    For Each oRptTable In oSubRpt.Database.Tables
                         oTableLogonInfo = oRptTable.LogOnInfo
                         With oTableLogonInfo.ConnectionInfo
                             .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -116,6 +127,7 @@ Public Class frmFinanceSalesBySupplier
                             .DatabaseName = Globals.CRYSTAL_DB_NAME
                         End With
                         oRptTable.ApplyLogOnInfo(oTableLogonInfo)
+                    Next
                     Next
                 End If
             Catch ex As Exception

@@ -8,6 +8,8 @@ Public Class frmInvoiceReport
 
     Private Order As AquilaBusinessLogicV3.Order
 
+    Private _Report As CrystalDecisions.CrystalReports.Engine.ReportDocument
+
     Private _OrderNo As Integer = 0
 
     ''' <summary>
@@ -62,10 +64,13 @@ Public Class frmInvoiceReport
         Me.Text &= " - Order No. " & OrderNo
 
         Dim oRpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        _Report = oRpt
         Try
             oRpt.Load(Cfg.ReportsPath & "Invoice.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Cfg.ReportsPath & "'." & ControlChars.NewLine & ControlChars.NewLine & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Me.Close()
+            Exit Sub
         End Try
 
         ''order list no
@@ -173,9 +178,18 @@ Public Class frmInvoiceReport
 
     End Sub
 
+    Private Sub frmInvoiceReport_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        If Not _Report Is Nothing Then
+            Me.CrystalReportViewer1.ReportSource = Nothing
+            _Report.Close()
+            _Report.Dispose()
+            _Report = Nothing
+        End If
+    End Sub
+
     ''' <summary>
-    ''' Same as in the items report form. It re-points the main report's tables and those of the
-    ''' first subreport only, and shows any error without rethrowing.
+    ''' Same as in the items report form. It re-points the main report's tables and those of every
+    ''' subreport, and shows any error without rethrowing.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
         Try
@@ -204,7 +218,8 @@ Public Class frmInvoiceReport
 
             If oRpt.Subreports.Count > 0 Then
                 'Loop through all the tables in the report
-                For Each oCRTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oCRTable In oSubRpt.Database.Tables
                     With oCRTable
                         'Get the logon info of this table
                         oCRDBInfo = .LogOnInfo
@@ -221,6 +236,7 @@ Public Class frmInvoiceReport
 
                     End With
 
+                Next
                 Next
             End If
 

@@ -20,6 +20,7 @@ Public Class frmItemsNeededForOrdersReport
 #End Region
 
     Private _NoPreview As Boolean = False
+    Private _Rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument
 
     Public Property NoPreview() As Boolean
         Get
@@ -33,24 +34,36 @@ Public Class frmItemsNeededForOrdersReport
     Private Sub frmItemsNeededForOrdersReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim oRpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
-        ' A load failure is only reported here, not rethrown, so the steps below still run and the
-        ' form still opens.
+        ' A load failure is only reported here, not rethrown, so the form still opens with an empty
+        ' viewer.
         Try
             oRpt.Load(Cfg.ReportsPath & "ItemsToOrder.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Cfg.ReportsPath & "'." & ControlChars.NewLine & ControlChars.NewLine & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            oRpt.Dispose()
+            Return
         End Try
 
         ' Logon details are applied before the document is given to the viewer, which fetches the
         ' data when it renders.
         SetReportDatasource(oRpt)
         Me.CrystalReportViewer1.ReportSource = oRpt
+        _Rpt = oRpt
 
+    End Sub
+
+    Private Sub frmItemsNeededForOrdersReport_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        If Not _Rpt Is Nothing Then
+            Me.CrystalReportViewer1.ReportSource = Nothing
+            _Rpt.Close()
+            _Rpt.Dispose()
+            _Rpt = Nothing
+        End If
     End Sub
 
 
     ''' <summary>
-    ''' Points every table in the main report, and in the first subreport only, at the Globals
+    ''' Points every table in the main report, and in every subreport, at the Globals
     ''' server and database. Errors are shown in a message box and not rethrown.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
@@ -80,7 +93,8 @@ Public Class frmItemsNeededForOrdersReport
 
             If oRpt.Subreports.Count > 0 Then
                 'Loop through all the tables in the report
-                For Each oCRTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oCRTable In oSubRpt.Database.Tables
                     With oCRTable
                         'Get the logon info of this table
                         oCRDBInfo = .LogOnInfo
@@ -97,6 +111,7 @@ Public Class frmItemsNeededForOrdersReport
 
                     End With
 
+                Next
                 Next
             End If
 

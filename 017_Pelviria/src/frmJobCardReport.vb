@@ -23,12 +23,15 @@ Public Class frmJobCardReport
         Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
 
         Try
-            ' If the load fails, only a warning is shown, and the parameter steps below still run
-            ' against the document.
+            ' If the load fails, a warning is shown, the document is released and the remaining
+            ' steps are skipped.
             report.Load(Globals.Cfg.ReportsPath & "JobCard.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & _
             "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            report.Close()
+            report.Dispose()
+            Exit Sub
         End Try
 
         Dim params As New CrystalDecisions.Shared.ParameterValues()
@@ -79,8 +82,17 @@ Public Class frmJobCardReport
         Me.CrystalReportViewer1.ReportSource = report
     End Sub
 
+    Private Sub frmJobCardReport_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Dim report As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(Me.CrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        Me.CrystalReportViewer1.ReportSource = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
+    End Sub
+
     ''' <summary>
-    ''' Points every table of the main report, and of the first subreport only, at the configured
+    ''' Points every table of the main report, and of every subreport, at the configured
     ''' server and database. Any exception shows its message and leaves the remaining tables
     ''' unchanged.
     ''' </summary>
@@ -103,7 +115,8 @@ Public Class frmJobCardReport
             Next
 
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oTable In oSubRpt.Database.Tables
                     oTableLogonInfo = oTable.LogOnInfo
                     oConInfo = oTableLogonInfo.ConnectionInfo
                     With oConInfo
@@ -113,6 +126,7 @@ Public Class frmJobCardReport
                         .DatabaseName = CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogonInfo)
+                Next
                 Next
             End If
 

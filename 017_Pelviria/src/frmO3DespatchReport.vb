@@ -7,13 +7,16 @@ Public Class frmO3DespatchReport
         Me.Text += " - Order No. " & OrderNo
 
         Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
+        _Report = report
 
         Try
-            ' If the load fails, only a warning is shown, and the parameter steps below still run.
+            ' If the load fails, a warning is shown and the parameter steps below are skipped.
             report.Load(Globals.Cfg.ReportsPath & "O3-Despatch.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & _
             "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            ReleaseReport()
+            Return
         End Try
 
         Dim params As New CrystalDecisions.Shared.ParameterValues()
@@ -37,13 +40,29 @@ Public Class frmO3DespatchReport
             ' Prints Copies copies, uncollated, pages 1 to 99 only, then closes so no preview
             ' window stays open. Copies is not checked here.
             report.PrintToPrinter(Me.Copies, False, 1, 99)
+            ReleaseReport()
             Me.Close()
         End If
 
     End Sub
 
+    Private _Report As CrystalDecisions.CrystalReports.Engine.ReportDocument
+
+    Private Sub ReleaseReport()
+        If _Report IsNot Nothing Then
+            Me.CrystalReportViewer1.ReportSource = Nothing
+            _Report.Close()
+            _Report.Dispose()
+            _Report = Nothing
+        End If
+    End Sub
+
+    Private Sub frmDespatchReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        ReleaseReport()
+    End Sub
+
     ''' <summary>
-    ''' Points every table of the main report, and of the first subreport only, at the configured
+    ''' Points every table of the main report, and of every subreport, at the configured
     ''' server and database. Any exception shows its message and leaves later tables unchanged.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
@@ -65,7 +84,8 @@ Public Class frmO3DespatchReport
             Next
 
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oTable In oSubRpt.Database.Tables
                     oTableLogonInfo = oTable.LogOnInfo
                     oConInfo = oTableLogonInfo.ConnectionInfo
                     With oConInfo
@@ -75,6 +95,7 @@ Public Class frmO3DespatchReport
                         .DatabaseName = CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogonInfo)
+                Next
                 Next
             End If
 

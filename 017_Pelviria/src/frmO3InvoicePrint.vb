@@ -12,11 +12,14 @@ Public Class frmO3InvoicePrint
         Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
 
         Try
-            ' If the load fails, only a warning is shown, and the parameter steps below still run.
+            ' If the load fails, a warning is shown and the form closes without printing.
             report.Load(Globals.Cfg.ReportsPath & "O3-Invoice.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & _
             "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            report.Dispose()
+            Me.Close()
+            Return
         End Try
 
         Dim params As New CrystalDecisions.Shared.ParameterValues()
@@ -38,13 +41,16 @@ Public Class frmO3InvoicePrint
 
         ' Prints one uncollated copy, pages 1 to 99 only.
         report.PrintToPrinter(1, False, 1, 99)
+        Me.CrystalReportViewer1.ReportSource = Nothing
+        report.Close()
+        report.Dispose()
         Me.Close()
 
     End Sub
 
 
     ''' <summary>
-    ''' Points every table of the main report, and of the first subreport only, at the configured
+    ''' Points every table of the main report, and of every subreport, at the configured
     ''' server and database. Any exception shows its message and leaves later tables unchanged.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
@@ -66,7 +72,8 @@ Public Class frmO3InvoicePrint
             Next
 
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each oTable In oSubRpt.Database.Tables
                     oTableLogonInfo = oTable.LogOnInfo
                     oConInfo = oTableLogonInfo.ConnectionInfo
                     With oConInfo
@@ -76,6 +83,7 @@ Public Class frmO3InvoicePrint
                         .DatabaseName = CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogonInfo)
+                Next
                 Next
             End If
 

@@ -31,6 +31,8 @@ Public Class frmO3InvoiceReport
         Try : oRD.Load(Globals.Cfg.ReportsPath & "O3-Invoice.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            oRD.Dispose()
+            Exit Sub
         End Try
 
         Dim PV As New ParameterValues
@@ -53,6 +55,12 @@ Public Class frmO3InvoiceReport
         ' with them.
         CrystalReportViewer1.ReportSource = oRD
 
+    End Sub
+
+    Private Sub frmO3InvoiceReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Dim oRD As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        CrystalReportViewer1.ReportSource = Nothing
+        If oRD IsNot Nothing Then oRD.Dispose()
     End Sub
 
     ''' <summary>
@@ -79,7 +87,8 @@ Public Class frmO3InvoiceReport
                 oTable.ApplyLogOnInfo(oTableLogOnInfo)
             Next
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable As Table In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each oTable As Table In oSubRpt.Database.Tables
                     Dim oTableLogOnInfo As TableLogOnInfo = oTable.LogOnInfo
                     With oTableLogOnInfo.ConnectionInfo
                     .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -88,6 +97,7 @@ Public Class frmO3InvoiceReport
                     .DatabaseName = Globals.CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogOnInfo)
+                Next
                 Next
             End If
         Catch ex As Exception

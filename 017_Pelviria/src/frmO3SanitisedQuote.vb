@@ -8,6 +8,7 @@ Imports CrystalDecisions.Shared
 Public Class frmO3SanitisedQuote
 
     Private _OrderNo As Integer = 0
+    Private _Report As ReportDocument = Nothing
     Public Property OrderNo() As Integer
         Get
             Return _OrderNo
@@ -28,9 +29,11 @@ Public Class frmO3SanitisedQuote
         Text = Text & " - Order No. " & OrderNo
 
         Dim oRD As New ReportDocument
+        _Report = oRD
         Try : oRD.Load(Globals.Cfg.ReportsPath & "O3-SanitizedQuote.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Globals.Cfg.ReportsPath & "'." & vbCrLf & vbCrLf & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return
         End Try
 
         Dim PV As New ParameterValues
@@ -65,6 +68,15 @@ Public Class frmO3SanitisedQuote
 
     End Sub
 
+    Private Sub frmO3SanitisedQuote_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        If _Report IsNot Nothing Then
+            CrystalReportViewer1.ReportSource = Nothing
+            _Report.Close()
+            _Report.Dispose()
+            _Report = Nothing
+        End If
+    End Sub
+
     ''' <summary>
     ''' Points every table at the same server, database and login from Globals. Errors are shown in
     ''' a message box and swallowed, so the caller carries on either way.
@@ -89,7 +101,8 @@ Public Class frmO3SanitisedQuote
                 oTable.ApplyLogOnInfo(oTableLogOnInfo)
             Next
             If oRpt.Subreports.Count > 0 Then
-                For Each oTable As Table In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each oTable As Table In oSubRpt.Database.Tables
                     Dim oTableLogOnInfo As TableLogOnInfo = oTable.LogOnInfo
                     With oTableLogOnInfo.ConnectionInfo
                     .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -98,6 +111,7 @@ Public Class frmO3SanitisedQuote
                     .DatabaseName = Globals.CRYSTAL_DB_NAME
                     End With
                     oTable.ApplyLogOnInfo(oTableLogOnInfo)
+                Next
                 Next
             End If
         Catch ex As Exception

@@ -151,7 +151,7 @@ Partial Public Class frmOrder
             'We are editing a combobox so we can safely do this cast.
 
             'If the column is the 'Tax' add the eventhandler for quantity change.
-            If DataGrid1.Columns(DataGrid1.CurrentCell.ColumnIndex).HeaderText = "VAT" Then
+            If DataGrid1.Columns(DataGrid1.CurrentCell.ColumnIndex).Name = "TaxId" Then
 
                 If dgvTaxCombo Is Nothing Then dgvTaxCombo = e.Control
 
@@ -272,6 +272,7 @@ Partial Public Class frmOrder
                     Select Case response
                         Case Windows.Forms.DialogResult.Cancel
                             ToControl.SelectedValue = FromControlCurrentStatus
+                            Exit Sub
 
                         Case Windows.Forms.DialogResult.Yes
                             DeallocateStockForSingleLineItem(FromControl)
@@ -304,7 +305,7 @@ Partial Public Class frmOrder
             'If the order is being added yet so is the detail, then we cannot set it to delivered yet
             'because we don't really have an order ID to use for the allocations status change.
             'Once the detail and order is added, then the allocations to stock can be changed.
-            If dtOrderDetails.Rows(FromControl.Index).RowState = DataRowState.Added Then
+            If CType(FromControl.DataBoundItem, DataRowView).Row.RowState = DataRowState.Added Then
                 'To prevent crashing
                 'Allocations cannot be made.
                 MessageBox.Show("You cannot change the status of a newly added product to 'Delivered'" +
@@ -491,7 +492,7 @@ Partial Public Class frmOrder
                 If Row.RowState <> DataRowState.Detached Then
                     ' Every row is rounded, not just the edited one. Nulls become 0. AwayFromZero
                     ' gives 1.5 to 2 and -2.5 to -3.
-                    Row("Quantity") = Math.Round(If(Row("Quantity"), 0), 0, MidpointRounding.AwayFromZero)
+                    Row("Quantity") = Math.Round(If(IsDBNull(Row("Quantity")), 0, Row("Quantity")), 0, MidpointRounding.AwayFromZero)
                 End If
             Catch ex As Exception
 
@@ -502,8 +503,8 @@ Partial Public Class frmOrder
 
         ' Allocation runs only for rows already saved, not for those added or deleted since load.
         If StockControlMode = StockControlModes.scmAutomatic AndAlso
-            Not (dtOrderDetails.Rows(e.RowIndex).RowState = DataRowState.Added Or
-                 dtOrderDetails.Rows(e.RowIndex).RowState = DataRowState.Deleted) Then
+            Not (CType(DataGrid1.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.RowState = DataRowState.Added Or
+                 CType(DataGrid1.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.RowState = DataRowState.Deleted) Then
 
             'Only try to allocate stock if we have set the option to auto-allocate.
             If AutoAllocate Then AllocateStockForSingleLineItem(DataGrid1.Rows(e.RowIndex))

@@ -322,7 +322,7 @@ Public Class frmOrders
                         StatusBar1.Panels(1).Text = "Total Net: " & Format(dNet, "0.00")
                     End If
                 End If
-                If ListView1.Columns(intColIndex).Text = "VAT" Then
+                If ListView1.Columns(intColIndex).Text = _taxName Then
                     If ListView1.Columns(intColIndex).Index > -1 Then
                         If results > 0 Then
                             dTax = IXTETOR.Orders.VirtualListViewDataTax(SearchString, StatusId, Invoiced, Paid, Year)
@@ -489,10 +489,11 @@ Public Class frmOrders
             ' number.
             IXTETOR.Orders.Copy(CInt(ListviewCache(selectedIndex).Tag), gCurrentUser.PelviriaUserId)
 
-            ' Recounts rows so the new copy appears. Exceptions are not caught here and go to the
-            ' calling handler.
+            ' Recounts rows so the new copy appears.
             ResetListView()
 
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -1270,8 +1271,8 @@ Public Class frmOrders
                                             If data.DueDate2.HasValue Then
                                                 itm.Text = CStr(String.Format("{0:d}", data.DueDate2))
                                                 With data.DueDate2.Value
-                                                    If .DayOfYear = Now.DayOfYear Then itm.ForeColor = Color.Green
-                                                    If .DayOfYear < Now.DayOfYear Then itm.ForeColor = Color.Red
+                                                    If .DayOfYear = Now.DayOfYear And .Year = Now.Year Then itm.ForeColor = Color.Green
+                                                    If .DayOfYear < Now.DayOfYear And .Year = Now.Year Then itm.ForeColor = Color.Red
                                                 End With
                                                 If data.OrderStatus IsNot Nothing AndAlso (data.OrderStatus = "Complete" Or data.OrderStatus = "On Hold" Or data.OrderStatus = "Quote Completed" Or data.OrderStatus = "Cancelled") Then
                                                     itm.ForeColor = Color.Black
@@ -1304,8 +1305,8 @@ Public Class frmOrders
                                         ElseIf data.DueDate2.HasValue Then
                                             tmpsub = itm.SubItems.Add(CStr(String.Format("{0:d}", data.DueDate2)))
                                             With data.DueDate2.Value
-                                                If .DayOfYear = Now.DayOfYear Then tmpsub.ForeColor = Color.Green
-                                                If .DayOfYear < Now.DayOfYear Then tmpsub.ForeColor = Color.Red
+                                                If .DayOfYear = Now.DayOfYear And .Year = Now.Year Then tmpsub.ForeColor = Color.Green
+                                                If .DayOfYear < Now.DayOfYear And .Year = Now.Year Then tmpsub.ForeColor = Color.Red
                                                 If data.OrderStatus IsNot Nothing AndAlso (data.OrderStatus = "Complete" Or data.OrderStatus = "On Hold" Or data.OrderStatus = "Quote Completed" Or data.OrderStatus = "Cancelled") Then tmpsub.ForeColor = Color.Black
                                             End With
                                         Else
@@ -1652,7 +1653,7 @@ Public Class frmOrders
                     tmpsub = itm.SubItems.Add("")
                     tmpsub.Name = col.Name
                 End If
-                blnFirstRun = Not blnFirstRun
+                blnFirstRun = False
             End If
         Next col
 

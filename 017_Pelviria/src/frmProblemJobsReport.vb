@@ -38,7 +38,14 @@ Partial Public Class frmProblemJobsReport
             rpt.Load(Cfg.ReportsPath & "ProblemJobs.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            rpt.Dispose()
+            Return
         End Try
+
+        AddHandler Me.FormClosed, Sub()
+                                      rpt.Close()
+                                      rpt.Dispose()
+                                  End Sub
 
         SetReportDatasource(rpt)
 
@@ -65,9 +72,10 @@ Partial Public Class frmProblemJobsReport
                 table.ApplyLogOnInfo(ti)
             Next
 
-            ' Only the first subreport gets the logon.
+            ' Every subreport gets the logon too.
             If oRpt.Subreports.Count > 0 Then
-                For Each table As CrystalDecisions.CrystalReports.Engine.Table In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each table As CrystalDecisions.CrystalReports.Engine.Table In oSubRpt.Database.Tables
                     Dim ti As TableLogOnInfo = table.LogOnInfo
 
                     With ti.ConnectionInfo
@@ -78,6 +86,7 @@ Partial Public Class frmProblemJobsReport
                     End With
 
                     table.ApplyLogOnInfo(ti)
+                Next
                 Next
             End If
         Catch ex As Exception

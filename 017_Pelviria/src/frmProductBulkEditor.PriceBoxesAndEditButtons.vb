@@ -45,7 +45,7 @@ Partial Public Class frmProductBulkEditor
         End If
 
         ' Default to '(Select Category)' for new products..
-        ddlCategory.SelectedIndex = 0
+        If ddlCategory.Items.Count > 0 Then ddlCategory.SelectedIndex = 0
 
     End Sub
 
@@ -81,7 +81,7 @@ Partial Public Class frmProductBulkEditor
         End If
 
         ' Index 0 is the blank placeholder whenever the list was loaded.
-        ddlVatRates.SelectedIndex = 0
+        If ddlVatRates.Items.Count > 0 Then ddlVatRates.SelectedIndex = 0
 
     End Sub
 
@@ -386,10 +386,9 @@ Partial Public Class frmProductBulkEditor
             ' Leaving the box or pressing Enter with empty or whitespace text does nothing.
             If String.IsNullOrEmpty(ddlLocation.Text.Trim) Then Return
 
-            ' FindStringExact returns -1 when there is no match, and it ignores case. A match at
-            ' index 0 is treated the same as no match. The lookup uses the untrimmed text, while
-            ' the trimmed text is what gets added.
-            If ddlLocation.FindStringExact(ddlLocation.Text) <= 0 Then
+            ' FindStringExact returns -1 when there is no match, and it ignores case. The lookup
+            ' uses the untrimmed text, while the trimmed text is what gets added.
+            If ddlLocation.FindStringExact(ddlLocation.Text) < 0 Then
 
                 ' Permission is checked before the user is asked, so a user without it never sees
                 ' the add prompt.
@@ -439,11 +438,12 @@ Partial Public Class frmProductBulkEditor
             If DLGResult <> Windows.Forms.DialogResult.OK Then
                 ' On cancel the supplier list is not repopulated and the selection is left as it
                 ' was.
+                frmSupplier.Dispose()
                 Return
 
             End If
 
-            ' The dialog is only disposed on the OK path, after its SupplierNo has been read.
+            ' On the OK path the dialog is disposed after its SupplierNo has been read.
             NewSupplierNo = frmSupplier.SupplierNo
             frmSupplier.Dispose()
 
@@ -463,6 +463,7 @@ Partial Public Class frmProductBulkEditor
 
             ' Were we successful in editing the supplier?
             If DLGResult <> Windows.Forms.DialogResult.OK Then
+                frmSupplier.Dispose()
                 Return
 
             End If

@@ -61,6 +61,9 @@ Partial Public Class frmQuoteReport
             rpt.Load(Cfg.ReportsPath & "Quote.rpt")
         Catch ex As Exception
             MessageBox.Show("Could not load report from '" & Cfg.ReportsPath & "'." & vbNewLine & vbNewLine & "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            rpt.Close()
+            rpt.Dispose()
+            Exit Sub
         End Try
 
         Dim pvs As New ParameterValues()
@@ -172,6 +175,15 @@ Partial Public Class frmQuoteReport
         CrystalReportViewer1.ReportSource = rpt
     End Sub
 
+    Private Sub frmQuoteReport_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Dim doc As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
+        CrystalReportViewer1.ReportSource = Nothing
+        If doc IsNot Nothing Then
+            doc.Close()
+            doc.Dispose()
+        End If
+    End Sub
+
     ''' <summary>
     ''' Same logon routine as the problem jobs form; errors are shown as a message, not rethrown.
     ''' </summary>
@@ -190,9 +202,10 @@ Partial Public Class frmQuoteReport
                 table.ApplyLogOnInfo(ti)
             Next
 
-            ' Only the first subreport's tables get the logon.
+            ' Every subreport's tables get the logon too.
             If oRpt.Subreports.Count > 0 Then
-                For Each table As CrystalDecisions.CrystalReports.Engine.Table In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each table As CrystalDecisions.CrystalReports.Engine.Table In oSubRpt.Database.Tables
                     Dim ti As TableLogOnInfo = table.LogOnInfo
 
                     With ti.ConnectionInfo
@@ -203,6 +216,7 @@ Partial Public Class frmQuoteReport
                     End With
 
                     table.ApplyLogOnInfo(ti)
+                Next
                 Next
             End If
         Catch ex As Exception

@@ -33,8 +33,15 @@ Partial Public Class frmRecordOfSales
              & ControlChars.NewLine & ControlChars.NewLine & _
              "Error: " & ex.Message, "Report Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ' If loading fails, the form still opens with an empty viewer.
+            oRpt.Dispose()
             Return
         End Try
+
+        AddHandler Me.FormClosed, Sub(s As Object, a As System.Windows.Forms.FormClosedEventArgs)
+                                      CrystalReportViewer1.ReportSource = Nothing
+                                      oRpt.Close()
+                                      oRpt.Dispose()
+                                  End Sub
 
         ' Setup crystal report parameters
         Dim values As New ParameterValues
@@ -108,8 +115,9 @@ Partial Public Class frmRecordOfSales
             '  log-on info...
             ' -----------------------------------------------
             If oRpt.Subreports.Count > 0 Then
-                ' Only the first subreport's tables get log-on info here.
-                For Each oTable As CrystalDecisions.CrystalReports.Engine.Table In oRpt.Subreports(0).Database.Tables
+                ' Every subreport's tables get log-on info here.
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each oTable As CrystalDecisions.CrystalReports.Engine.Table In oSubRpt.Database.Tables
 
 
                     Dim logoninfo As TableLogOnInfo = oTable.LogOnInfo
@@ -123,6 +131,7 @@ Partial Public Class frmRecordOfSales
                     ci = Nothing
 
                     oTable.ApplyLogOnInfo(logoninfo)
+                Next
                 Next
             End If
 

@@ -13,6 +13,7 @@ Public Class frmSanitisedInvoice
     ''' not checked.
     ''' </summary>
     Public Property OrderNo() As Integer = 0
+    Private m_oRpt As ReportDocument
     Private Sub frmSanitisedInvoice_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If OrderNo = 0 Then
@@ -23,6 +24,7 @@ Public Class frmSanitisedInvoice
         End If
 
         Dim oRpt As New ReportDocument
+        m_oRpt = oRpt
 
         'attempt to load the report
         Try
@@ -154,6 +156,14 @@ Public Class frmSanitisedInvoice
         CrystalReportViewer1.ReportSource = oRpt
 
     End Sub
+    Private Sub frmSanitisedInvoice_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        If m_oRpt IsNot Nothing Then
+            CrystalReportViewer1.ReportSource = Nothing
+            m_oRpt.Close()
+            m_oRpt.Dispose()
+            m_oRpt = Nothing
+        End If
+    End Sub
     ''' <summary>
     ''' Errors are shown and not rethrown, so Load still passes the report to the viewer.
     ''' </summary>
@@ -188,8 +198,9 @@ Public Class frmSanitisedInvoice
             '  log-on info...
             ' -----------------------------------------------
             If oRpt.Subreports.Count > 0 Then
-                ' Only the first subreport's tables get log-on info.
-                For Each oTable As CrystalDecisions.CrystalReports.Engine.Table In oRpt.Subreports(0).Database.Tables
+                ' Every subreport's tables get log-on info.
+                For Each oSubRpt As ReportDocument In oRpt.Subreports
+                For Each oTable As CrystalDecisions.CrystalReports.Engine.Table In oSubRpt.Database.Tables
 
                     Dim logoninfo As TableLogOnInfo = oTable.LogOnInfo
 
@@ -202,6 +213,7 @@ Public Class frmSanitisedInvoice
                     ci = Nothing
 
                     oTable.ApplyLogOnInfo(logoninfo)
+                Next
                 Next
             End If
 

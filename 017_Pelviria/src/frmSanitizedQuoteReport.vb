@@ -73,6 +73,8 @@ Public Class frmSanitizedQuoteReport
                 oRpt.Load("..\Reports\SanitizedQuote.rpt")
             Catch ex2 As Exception
                 MessageBox.Show(ex2.Message)
+                oRpt.Dispose()
+                Return
             End Try
         End Try
 
@@ -172,10 +174,18 @@ Public Class frmSanitizedQuoteReport
         Me.CrystalReportViewer1.ReportSource = oRpt
     End Sub
 
+    Private Sub frmSanitizedQuoteReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Dim oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(Me.CrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        If oRpt IsNot Nothing Then
+            Me.CrystalReportViewer1.ReportSource = Nothing
+            oRpt.Close()
+            oRpt.Dispose()
+        End If
+    End Sub
+
     ''' <summary>
-    ''' Points every table of the main report, and of the first subreport only, at the shop
-    ''' database. Tables of any further subreport keep their stored logon. Errors are shown in a
-    ''' message box and not rethrown.
+    ''' Points every table of the main report, and of every subreport, at the shop
+    ''' database. Errors are shown in a message box and not rethrown.
     ''' </summary>
     Private Sub SetReportDatasource(ByVal oRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
         Try
@@ -192,7 +202,8 @@ Public Class frmSanitizedQuoteReport
                 rdtTable.ApplyLogOnInfo(Info)
             Next rdtTable
             If oRpt.Subreports.Count > 0 Then
-                For Each rdtTable In oRpt.Subreports(0).Database.Tables
+                For Each oSubRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument In oRpt.Subreports
+                For Each rdtTable In oSubRpt.Database.Tables
                     Dim Info As CrystalDecisions.Shared.TableLogOnInfo
                     Info = rdtTable.LogOnInfo
                     With Info.ConnectionInfo
@@ -203,6 +214,7 @@ Public Class frmSanitizedQuoteReport
                     End With
                     rdtTable.ApplyLogOnInfo(Info)
                 Next rdtTable
+                Next
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)

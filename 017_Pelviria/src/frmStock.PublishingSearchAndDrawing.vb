@@ -568,9 +568,11 @@ Partial Public Class frmStock
                 e.Node.Nodes.Clear()
 
                 Dim categorycol As List(Of ProductSubcategory) = IXTETOR.Products.Categories.Subcategories.List(e.Node.Tag)
-                For Each category As ProductSubcategory In categorycol
-                    e.Node.Nodes.Add(category.Description).Tag = category.SubCategoryId
-                Next
+                If categorycol IsNot Nothing Then
+                    For Each category As ProductSubcategory In categorycol
+                        e.Node.Nodes.Add(category.Description).Tag = category.SubCategoryId
+                    Next
+                End If
 
             End If
 
@@ -741,8 +743,8 @@ Partial Public Class frmStock
         ' This is floating-point division, so a change from 96 to 144 DPI gives a factor of 1.5.
         Dim scalingFactor As Single = newDpiScaling / oldDpiScaling
 
-        DoTreeViewDpi(scalingFactor)
-        DoProductsListViewDpi(scalingFactor)
+        DoTreeViewDpi(newDpiScaling / 96)
+        DoProductsListViewDpi(scalingFactor, newDpiScaling / 96)
         DoInfoPanelViewDpi(scalingFactor)
 
         SetRedraw(Me.ListView1, True)

@@ -254,6 +254,7 @@ Partial Public Class frmStockEdit
             _TradeMargin = (_TradePrice - _CostPrice) / _TradePrice * 100
             txtTradeMargin.Text = _TradeMargin
         Catch ex As Exception
+            _TradeMargin = 0.0
             txtTradeMargin.Text = 0
         End Try
 
@@ -524,6 +525,7 @@ Partial Public Class frmStockEdit
             _RetailMargin = (_RetailPrice - _CostPrice) / _RetailPrice * 100
             txtRetailMargin.Text = _RetailMargin
         Catch ex As Exception
+            _RetailMargin = 0.0
             txtRetailMargin.Text = 0
         End Try
 

@@ -49,11 +49,16 @@ Public Class frmWebDataUpdater
             ' Runs synchronously on the UI thread. Progress only shows because UpdateStatus calls
             ' DoEvents.
             wdb.RebuildWebDatabase()
-            btnStart.Enabled = True
 
         Catch ex As Exception
             MessageBox.Show("Failed to rebuild local web database" & vbNewLine & vbNewLine & ex.Message)
+        Finally
+            btnStart.Enabled = True
         End Try
+    End Sub
+
+    Private Sub frmWebDataUpdater_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        If Not btnStart.Enabled Then e.Cancel = True
     End Sub
 
     Private Sub frmWebDataUpdater_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed

@@ -37,6 +37,8 @@ Public Class frmWorkshopCopyReport
                              "Report Error", _
                              MessageBoxButtons.OK, _
                              MessageBoxIcon.Exclamation)
+      oRpt.Dispose()
+      Return
     End Try
 
 
@@ -63,6 +65,15 @@ Public Class frmWorkshopCopyReport
 
   End Sub
 
+  Private Sub frmWorkshopCopyReport_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Dim oRpt As ReportDocument = TryCast(Me.CrystalReportViewer1.ReportSource, ReportDocument)
+    Me.CrystalReportViewer1.ReportSource = Nothing
+    If oRpt IsNot Nothing Then
+      oRpt.Close()
+      oRpt.Dispose()
+    End If
+  End Sub
+
   'use this for passing database connection login info at run time.  Convenient if your db connections change from design and run time.
   Private Sub SetReportDatasource(ByVal oRpt As ReportDocument)
     Try
@@ -80,7 +91,8 @@ Public Class frmWorkshopCopyReport
       Next
 
       If oRpt.Subreports.Count > 0 Then
-        For Each oTable In oRpt.Subreports(0).Database.Tables
+        For Each oSubRpt As ReportDocument In oRpt.Subreports
+        For Each oTable In oSubRpt.Database.Tables
           oLogOnInfo = oTable.LogOnInfo
           With oLogOnInfo.ConnectionInfo
             .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -89,6 +101,7 @@ Public Class frmWorkshopCopyReport
             .DatabaseName = Globals.CRYSTAL_DB_NAME
           End With
           oTable.ApplyLogOnInfo(oLogOnInfo)
+        Next
         Next
       End If
     Catch ex As Exception

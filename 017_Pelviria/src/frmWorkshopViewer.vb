@@ -34,6 +34,9 @@ Public Class frmWorkshopViewer
                              "Report Error", _
                              MessageBoxButtons.OK, _
                              MessageBoxIcon.Exclamation)
+      oRpt.Dispose()
+      Me.Close()
+      Return
     End Try
 
 
@@ -58,6 +61,9 @@ Public Class frmWorkshopViewer
 
     ' Prints one copy, uncollated, of pages 1 to 99. Pages after 99 are not printed.
     oRpt.PrintToPrinter(1, False, 1, 99)
+    Me.CrystalReportViewer1.ReportSource = Nothing
+    oRpt.Close()
+    oRpt.Dispose()
     ' Closing from Load ends the form as soon as the print call returns.
     Me.Close()
   End Sub
@@ -79,7 +85,8 @@ Public Class frmWorkshopViewer
       Next
 
       If oRpt.Subreports.Count > 0 Then
-        For Each oTable In oRpt.Subreports(0).Database.Tables
+        For Each oSubRpt As ReportDocument In oRpt.Subreports
+        For Each oTable In oSubRpt.Database.Tables
           oLogOnInfo = oTable.LogOnInfo
           With oLogOnInfo.ConnectionInfo
             .ServerName = Globals.CRYSTAL_DB_SERVER
@@ -88,6 +95,7 @@ Public Class frmWorkshopViewer
             .DatabaseName = Globals.CRYSTAL_DB_NAME
           End With
           oTable.ApplyLogOnInfo(oLogOnInfo)
+        Next
         Next
       End If
     Catch ex As Exception

@@ -130,8 +130,11 @@ Public Class VatOptions
             Me.cbVATRegistered.ThreeState = True
             Me.cbVATRegistered.CheckState = CheckState.Indeterminate
             Me.lblVATRegWarning.Visible = True
-            ' Leaving here skips the HMRC button update, the read-only EU rows and _initialised.
-            ' The default-rate sync stays off for as long as the dialog is open.
+            ' Leaving here skips the rest of Load, so the HMRC button, the read-only EU rows and
+            ' _initialised are set here first.
+            UpdateHmrcButtonStatus(Not String.IsNullOrEmpty(_configModel.HmrcAuthToken))
+            MakeEuVatRowsReadOnly()
+            _initialised = True
             Exit Sub 'exception thrown - don't proceed
         End Try
 
@@ -347,12 +350,12 @@ Public Class VatOptions
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
 
         ' Validation runs even when nothing changed, so an invalid registration number stops the
-        ' dialog closing.
-        If Not Validate() Then Exit Sub
+        ' dialog closing. Saving from Cancel skips it.
+        If sender IsNot btnCancel AndAlso Not Validate() Then Exit Sub
 
         If DataChanged() Then
             ' Codes are compared after trimming. The new-row placeholder has a Nothing value and
-            ' is skipped. This check runs only on OK, not when saving from Cancel.
+            ' is skipped. This check also runs when saving from Cancel.
             For Each r As DataGridViewRow In Me.DataGridView1.Rows
                 If Not r.Cells(0).Value Is Nothing Then
                     For Each _r As DataGridViewRow In Me.DataGridView1.Rows
@@ -392,9 +395,10 @@ Public Class VatOptions
                 End If
             Else
                 'Maybe they want to save?
-                Dim intAnswer = MessageBox.Show("Would you like to save your changes?",
+                ' Cancel's own question has already been answered Yes when it calls this.
+                Dim intAnswer = If(sender Is btnCancel, DialogResult.Yes, MessageBox.Show("Would you like to save your changes?",
                 "Save Changes", MessageBoxButtons.YesNoCancel,
-                MessageBoxIcon.Question)
+                MessageBoxIcon.Question))
                 ' Yes saves and closes, No closes without saving, and Cancel keeps the dialog
                 ' open.
                 If intAnswer = DialogResult.Yes Then
@@ -426,9 +430,10 @@ Public Class VatOptions
                         'check for VAT change
                         If dr(PropName(Function() _taxRates(0).Rate), DataRowVersion.Current) <> dr(PropName(Function() _taxRates(0).Rate), DataRowVersion.Original) Then
                             'Prompt to change gross or margin value
-                            Dim frm As New frmVATChangeGrossOrMargin
-                            frm.dtTaxRates = _dtTaxRates
-                            frm.ShowDialog()
+                            Using frm As New frmVATChangeGrossOrMargin
+                                frm.dtTaxRates = _dtTaxRates
+                                frm.ShowDialog()
+                            End Using
                             ' One changed rate is enough. The gross/margin dialog gets the whole
                             ' table and is shown once at most.
                             Exit For
@@ -444,14 +449,14 @@ Public Class VatOptions
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
 
-        ' Saving from here skips Validate, the duplicate-code check, the registration-change
-        ' dialog and the gross/margin prompt, all of which OK runs.
+        ' Saving from here goes through OK's path, so the duplicate-code check, the
+        ' registration-change dialog and the gross/margin prompt apply; only Validate is skipped.
         If DataChanged() Then
             Dim intAnswer = MessageBox.Show("Would you like to save your changes?", "Save Changes",
                                             MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
             If intAnswer = DialogResult.Yes Then
-                CommitBindingData()
-                'no need to cancel - simply don't update
+                btnOK_Click(sender, e)
+                Exit Sub
             End If
             If intAnswer = DialogResult.Cancel Then Exit Sub
         End If
@@ -644,6 +649,9 @@ Public Class VatOptions
                 'https://stackoverflow.com/questions/16372814/how-to-remove-item-from-data-bound-combobox-in-win-forms
 
                 'databinding seems to filter the removal, so clearing it removes the filter
+                Dim selectedTaxId As Object = cbxDefaultVATRate.SelectedValue
+                Dim wasInitialised As Boolean = _initialised
+                _initialised = False
                 cbxDefaultVATRate.DataSource = Nothing
                 _formattedTaxRates.RemoveAt(iDeleteAt)
                 cbxDefaultVATRate.Items.Clear()
@@ -654,6 +662,8 @@ Public Class VatOptions
                     .ValueMember = PropName(Function() _formattedTaxRates(0).TaxId)
                     .DataSource = _formattedTaxRates
                 End With
+                cbxDefaultVATRate.SelectedValue = selectedTaxId
+                _initialised = wasInitialised
 
             End If
 
