@@ -88,6 +88,26 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             btnPurge.IsEnabled = IXTETOR.ECommerce.Queues.QueueItems.Count(QueueId) > 0;
         }
 
+        /// <summary>
+        /// Sets the auto refresh interval from the interval box's content once the typed text is in, in
+        /// whole seconds; a zero interval is ignored, and the timer restarts only when auto refresh is
+        /// on. The manager window's interval box uses it too.
+        /// </summary>
+        internal static void SetAutoRefreshInterval(DispatcherTimer timer, TextBox box, string typed, bool autoRefresh)
+        {
+            string text = box.Text.Remove(box.SelectionStart, box.SelectionLength).Insert(box.SelectionStart, typed);
+            int seconds;
+            if (int.TryParse(text, out seconds) && seconds > 0)
+            {
+                timer.Stop();
+                timer.Interval = new TimeSpan(0, 0, seconds);
+                if (autoRefresh)
+                {
+                    timer.Start();
+                }
+            }
+        }
+
         private void NumberValidationTextBox(object sender, TextCompositionEventArgs e)
         {
             // The text is only one typed character, so this accepts a single digit; the pattern is
@@ -98,20 +118,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             {
                 if (!string.IsNullOrEmpty(e.Text))
                 {
-                    TextBox box = (TextBox)sender;
-                    string text = box.Text.Remove(box.SelectionStart, box.SelectionLength).Insert(box.SelectionStart, e.Text);
-                    int seconds;
-                    // Whole seconds from the box's resulting content; a zero interval is ignored,
-                    // and the timer restarts only when auto refresh is checked.
-                    if (int.TryParse(text, out seconds) && seconds > 0)
-                    {
-                        AutoRefreshTimer.Stop();
-                        AutoRefreshTimer.Interval = new TimeSpan(0, 0, seconds);
-                        if (cbAutoRefresh.IsChecked.GetValueOrDefault())
-                        {
-                            AutoRefreshTimer.Start();
-                        }
-                    }
+                    SetAutoRefreshInterval(AutoRefreshTimer, (TextBox)sender, e.Text, cbAutoRefresh.IsChecked.GetValueOrDefault());
                 }
             }
             else

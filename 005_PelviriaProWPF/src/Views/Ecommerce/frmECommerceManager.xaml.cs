@@ -186,20 +186,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             {
                 if (!string.IsNullOrEmpty(e.Text))
                 {
-                    TextBox box = (TextBox)sender;
-                    string text = box.Text.Remove(box.SelectionStart, box.SelectionLength).Insert(box.SelectionStart, e.Text);
-                    int seconds;
-                    // A zero interval is ignored, and the timer restarts only when auto refresh is
-                    // checked.
-                    if (int.TryParse(text, out seconds) && seconds > 0)
-                    {
-                        AutoRefreshTimer.Stop();
-                        AutoRefreshTimer.Interval = new TimeSpan(0, 0, seconds);
-                        if (cbAutoRefresh.IsChecked.GetValueOrDefault())
-                        {
-                            AutoRefreshTimer.Start();
-                        }
-                    }
+                    frmECommerceChannelViewer.SetAutoRefreshInterval(AutoRefreshTimer, (TextBox)sender, e.Text, cbAutoRefresh.IsChecked.GetValueOrDefault());
                 }
             }
             else
