@@ -15,8 +15,8 @@ Public Class frmWebInfoEditor
             IO.Directory.CreateDirectory(IO.Path.GetTempPath() & "Pelviria\")
 
             If NewProductInfo.Image IsNot Nothing Then
-                Dim ms As New System.IO.MemoryStream(NewProductInfo.Image)
-                Dim img As New System.Drawing.Bitmap(ms)
+                Using ms As New System.IO.MemoryStream(NewProductInfo.Image)
+                Using img As New System.Drawing.Bitmap(ms)
                 ' The preview page loads the picture from a temp file named after the SKU, because
                 ' the HTML can only reference the image by path.
                 img.Save(imagePath & "Pelviria\" & SKU & Globals.GetExtensionfromFileFormat(img.RawFormat))
@@ -26,6 +26,8 @@ Public Class frmWebInfoEditor
                 ' The size shown is that of the saved temp file. For example, 51200 bytes displays
                 ' as 50 KB.
                 lblMainImage.Text = "Image Preview (" & Math.Round(f.Length / 1024, 2) & " KB)"
+                End Using
+                End Using
             Else
                 My.Resources.camera2_forbidden_128.Save(imagePath & "Pelviria\NoImage.png")
                 sReceipt = sReceipt.Replace("<!--IMAGE-->", "<BR/><BR/><CENTER><IMG SRC=""" & imagePath & "Pelviria\\NoImage.png"" /></CENTER>")
@@ -106,16 +108,20 @@ Public Class frmWebInfoEditor
 
             End If
 
-            Dim g As Graphics = Graphics.FromImage(newImage)
-            Dim br As Brush = New SolidBrush(ColorTranslator.FromWin32(IXTETOR.Config.Products.InfoImageResizeBGColour))
+            Using g As Graphics = Graphics.FromImage(newImage)
+            Using br As Brush = New SolidBrush(ColorTranslator.FromWin32(IXTETOR.Config.Products.InfoImageResizeBGColour))
             g.FillRectangle(br, 0, 0, newImage.Width, newImage.Height)
             ' The picture is centred on the padded square. For example, 800x600 with padding 20
             ' gives an 820x820 canvas, and the picture is drawn at (10, 110).
             g.DrawImage(b, CInt((newImage.Width - b.Width) / 2), CInt((newImage.Height - b.Height) / 2), b.Width, b.Height)
+            End Using
+            End Using
             Dim SquareSize As Integer = IXTETOR.Config.Products.InfoImageResizeSquareSize
             ' After padding, the square is scaled to the configured size, so the final width and
             ' height equal InfoImageResizeSquareSize whatever the source was.
-            Return ResizeImage(newImage, SquareSize, SquareSize)
+            Dim squared As Bitmap = ResizeImage(newImage, SquareSize, SquareSize)
+            newImage.Dispose()
+            Return squared
         Catch ex As Exception
             MessageBox.Show("Could not square up image." & vbCrLf & vbCrLf & ex.Message, "Square Image Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
@@ -183,11 +189,9 @@ Public Class frmWebInfoEditor
                 Return
             End If
 
-            ' The previous picture is released before a new one is assigned.
-            If Not (pbMainImage.Image Is Nothing) Then pbMainImage.Image.Dispose()
-
 
             Dim b As New Bitmap(OpenFileDialog1.FileName)
+            Try
             Dim n As Bitmap = Nothing
             'Resize image to requested size.
             If IXTETOR.Config.Products.InfoImageResize Then
@@ -208,6 +212,7 @@ Public Class frmWebInfoEditor
                 ' without this, transparent areas would not come out as a white background.
                 g.FillRectangle(System.Drawing.Brushes.White, 0, 0, n.Width, n.Height)
                 g.DrawImage(n, 0, 0, n.Width, n.Height)
+                g.Dispose()
 
                 Dim myEncoderParameters As New System.Drawing.Imaging.EncoderParameters(1)
                 ' The quality value is passed as a Long because the JPEG quality parameter is
@@ -216,12 +221,16 @@ Public Class frmWebInfoEditor
                 Dim myImageCodecInfo As System.Drawing.Imaging.ImageCodecInfo
                 myImageCodecInfo = Me.GetEncoderInfo("image/jpeg")
                 bmp2.Save(r, myImageCodecInfo, myEncoderParameters)
+                bmp2.Dispose()
             Else
                 n.Save(r, b.RawFormat)
             End If
 
-            NewProductInfo.Image = r.GetBuffer
-            pbMainImage.Image = System.Drawing.Image.FromStream(r)
+            NewProductInfo.Image = r.ToArray
+            ' The previous picture is released once the new one is assigned.
+            Dim oldImage As System.Drawing.Image = pbMainImage.Image
+            pbMainImage.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(NewProductInfo.Image))
+            If Not (oldImage Is Nothing) Then oldImage.Dispose()
 
             r.Close()
             b.Dispose()
@@ -230,6 +239,9 @@ Public Class frmWebInfoEditor
             n = Nothing
             GC.Collect()
             UpdatePreview()
+            Finally
+                If b IsNot Nothing Then b.Dispose()
+            End Try
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -238,10 +250,7 @@ Public Class frmWebInfoEditor
 
         Try
             If NewProductInfo.Image IsNot Nothing Then
-                Dim ms As New System.IO.MemoryStream()
-                ms.Write(NewProductInfo.Image, 0, NewProductInfo.Image.Length)
-                pbMainImage.Image = System.Drawing.Image.FromStream(ms)
-                ms.Close()
+                pbMainImage.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(NewProductInfo.Image))
             End If
         Catch ex As Exception
             MessageBox.Show("Could not update preview image." & vbCrLf & vbCrLf & ex.Message, "Preview Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
