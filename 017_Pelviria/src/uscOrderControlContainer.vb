@@ -12,6 +12,7 @@ Public Class uscOrderControlContainer
     Public Const HDN_TRACKA = -308
     Public Const HDN_TRACKW = -328
     Public Const HDN_ITEMCHANGING As Integer = -320
+    Public Const HDN_ITEMCHANGED As Integer = HDN_FIRST - 21
     Public Const WM_NOTIFY As Integer = &H4E
     Public Structure NMHDR
         Public hwndFrom As IntPtr
@@ -29,14 +30,14 @@ Public Class uscOrderControlContainer
         End If
     End Sub
     ''' <summary>
-    ''' Column widths are pushed to every row while the header changes; this notification is
+    ''' Column widths are pushed to every row once a header item has changed; this notification is
     ''' consumed here and never reaches the base handler. Exceptions are logged and swallowed.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As Message)
         Try
             If m.Msg = WM_NOTIFY Then
                 Dim hdn As NMHDR = m.GetLParam(GetType(NMHDR))
-                If hdn.code = HDN_ITEMCHANGING Then
+                If hdn.code = HDN_ITEMCHANGED Then
                     For Each c As Control In Controls
                         If TypeOf c Is uscOrderRow Then
                             With CType(c, uscOrderRow)
