@@ -78,11 +78,15 @@ Public Class uscReportMenuSetting
     End Sub
 
     Public Sub Save()
+        Dim previous As IXTETOR.db.ReportsMenu = Nothing
+        Dim deleted As Boolean = False
         Try
 
             ' Save replaces rather than updates. The existing entry is always deleted and re-added
             ' only when Enable is ticked, so unticking it removes the report from the menu.
+            previous = Menus.Menu(ReportId, MenuId, Nothing)
             Menus.Delete(ReportId, MenuId, Nothing)
+            deleted = True
 
             If cbEnabled.Checked Then
 
@@ -103,6 +107,14 @@ Public Class uscReportMenuSetting
 
         Catch ex As Exception
             ' Errors are only shown, so the caller cannot tell that Save failed.
+            ' The entry that was deleted is put back so the menu keeps its previous state.
+            If deleted AndAlso previous IsNot Nothing Then
+                Try
+                    Menus.Add(previous, Nothing)
+                Catch restoreEx As Exception
+                    MessageBox.Show(restoreEx.ToString)
+                End Try
+            End If
             MessageBox.Show(ex.ToString)
         End Try
     End Sub
