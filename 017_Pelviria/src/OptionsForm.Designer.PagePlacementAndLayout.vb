@@ -1,12 +1,13 @@
 Partial Public Class OptionsForm
     Inherits Classes.DpiAwareForm
 
-    ' The designer's parts 2 and 3 are missing from this form: part 2 puts the controls in their
-    ' tabs and panels, part 3 lays them out. Both follow the older options form (frmOptions), which
-    ' holds the same controls, save where its places run into part 1's; controls it lacks keep the
-    ' settings part 1 gives them, or stand clear of their page's others where part 1 gives none. Where
-    ' the older form places nothing (Credit Control, the Orders Advanced page's controls, Assemblies)
-    ' the pages stand where part 1 makes them, and the image resize fields in the panel the code enables.
+    ' InitializeComponentPart2 puts the controls in their tabs and panels and InitializeComponentPart3
+    ' lays them out; this form's designer code for both is missing, so both follow the older options
+    ' form (frmOptions), which holds the same controls, save where its places run into
+    ' InitializeComponent's; controls it lacks keep the settings InitializeComponent gives them, or stand
+    ' clear of their page's others where it gives none. Where the older form places nothing (Credit
+    ' Control, the Orders Advanced page's controls, Assemblies) the pages stand where InitializeComponent
+    ' makes them, and the image resize fields in the panel the code enables.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponentPart2()
         Me.tcMain.Controls.Add(Me.tpCustomers)

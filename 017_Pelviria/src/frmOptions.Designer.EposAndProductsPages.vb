@@ -1,9 +1,9 @@
 Partial Class frmOptions
     Inherits System.Windows.Forms.Form
 
-    ' The designer's part 3 is missing from this form: it placed the EPOS and Products pages' own tab controls, their
-    ' pages and the controls no other part places. Here they stand in the pages in a plain column, as the pages' code
-    ' names them (SelectTab finds a page by its Name).
+    ' This form's designer code for InitializeComponentPart3 is missing: it placed the EPOS and Products pages' own tab
+    ' controls, their pages and the controls no other InitializeComponent method places. Here they stand in the pages in
+    ' a plain column, as the pages' code names them (SelectTab finds a page by its Name).
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponentPart3()
         Me.tpEPOS.Controls.Add(Me.tcEPOSOptions)
