@@ -149,7 +149,7 @@ Partial Public Class OrderForm
     ''' runs.
     ''' </summary>
     Private Sub HandleOrderDetailStatusChange(ByRef fromControl As DataGridViewRow, ByRef toControl As DataGridViewComboBoxEditingControl)
-        ' Status ids for Returned and Delivered. UserCanDeleteRow also treats 5 as delivered.
+        ' Status ids for Returned and Delivered. UserCanDeleteRow also checks for Delivered.
         Dim returned As Integer = OrderDetailStatuses.Returned, delivered As Integer = OrderDetailStatuses.Delivered
         Dim fromId As Integer, toId As Integer
         fromId = CType(fromControl.Cells("StatusId").Value, Integer)
@@ -367,7 +367,7 @@ Partial Public Class OrderForm
 
         ' A delivered line has already reduced stock, so it must leave Delivered (which adds stock
         ' back) before it can be deleted.
-        If CType(row.Cells("StatusId"), DataGridViewComboBoxCell).Value = 5 Then
+        If CType(row.Cells("StatusId"), DataGridViewComboBoxCell).Value = OrderDetailStatuses.Delivered Then
             MessageBox.Show("You cannot delete a product if it has been delivered." + ControlChars.NewLine + ControlChars.NewLine + "If you need to delete products from this order, change their status to a status other than delivered.", "Cannot Delete Product", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End If

@@ -557,7 +557,7 @@ Partial Public Class frmMain
         SetRedraw(Me, False)
         ' This is the absolute scale of the new DPI relative to 96. 192 gives 2.0 and picks the
         ' large image lists; 144 gives 1.5 and 96 gives 1.0, and both of those pick the small ones.
-        Dim scalingFactor = newDpiScaling / 96
+        Dim scalingFactor = newDpiScaling / DesignTimeDpi
 
         Tracer.Log($"...Scale factor: {DpiScalingFactor}, Windows AutoScaleFactor: {AutoScaleFactor.Width}")
 
@@ -621,7 +621,7 @@ Partial Public Class frmMain
     Private Sub frmMain_DpiChanged(sender As Object, e As DpiChangedEventArgs) Handles Me.DpiChanged
         ' A DPI change while the layout is still initialising on a 96 DPI startup monitor is
         ' ignored. Every other change rescales from the old DPI to the new one.
-        If _initialisingLayout AndAlso StartupMonitorDpi = 96 Then
+        If _initialisingLayout AndAlso StartupMonitorDpi = DesignTimeDpi Then
             ' All is well
         Else
             DoDpiScaling(e.DeviceDpiOld, e.DeviceDpiNew)

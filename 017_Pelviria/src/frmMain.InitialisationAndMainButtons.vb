@@ -158,7 +158,7 @@ Partial Public Class frmMain
     Private Sub SetScreenScaling()
         ' 96 DPI counts as 100%, so 144 DPI gives 1.5.
         Using g As System.Drawing.Graphics = Me.CreateGraphics()
-            gScreenScaling = (g.DpiX / 96)
+            gScreenScaling = (g.DpiX / DesignTimeDpi)
         End Using
     End Sub
 
