@@ -717,7 +717,7 @@ Partial Public Class OptionsForm
 
 
         'Stop any attmempt to delete a purchasetype if it is in use by any purchase(s)
-        If IXTETOR.Purchases.Types.ReferenceCount(CInt(PurchaseTypeId), Nothing) > 0 Then
+        If IXTETOR.Purchases.Types.ReferenceCount(PurchaseTypeId, Nothing) > 0 Then
 
             ' A type still used by a purchase cannot go, or those purchases would point at a
             ' missing type.

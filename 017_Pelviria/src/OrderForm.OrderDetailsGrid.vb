@@ -153,7 +153,7 @@ Partial Public Class OrderForm
         Dim returned As Integer = OrderDetailStatuses.Returned, delivered As Integer = OrderDetailStatuses.Delivered
         Dim fromId As Integer, toId As Integer
         fromId = CType(fromControl.Cells("StatusId").Value, Integer)
-        toId = CType(CType(toControl.SelectedItem, OrderDetails.StatusData).StatusId, Integer)
+        toId = CType(toControl.SelectedItem, OrderDetails.StatusData).StatusId
 
         ' Returned to Delivered is refused outright. Without this, the stock taken back in on
         ' return would be removed again in one step.

@@ -607,15 +607,15 @@ Partial Public Class frmMain
 
         ' The status bar and every main button get a regular-style copy of the menu font, so they
         ' match the menu's size after scaling.
-        StatusBar1.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
-        btnKB.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
-        btnAccounts.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
-        btnCustomers.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
-        btnOrders.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
-        btnPOS.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
-        btnStock.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
-        btnPurchases.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
-        btnSuppliers.Font = New Font(FileToolStripMenuItem.Font.FontFamily, CSng(FileToolStripMenuItem.Font.Size), FontStyle.Regular)
+        StatusBar1.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
+        btnKB.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
+        btnAccounts.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
+        btnCustomers.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
+        btnOrders.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
+        btnPOS.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
+        btnStock.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
+        btnPurchases.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
+        btnSuppliers.Font = New Font(FileToolStripMenuItem.Font.FontFamily, FileToolStripMenuItem.Font.Size, FontStyle.Regular)
     End Sub
 
     Private Sub frmMain_DpiChanged(sender As Object, e As DpiChangedEventArgs) Handles Me.DpiChanged

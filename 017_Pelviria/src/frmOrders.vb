@@ -1109,7 +1109,7 @@ Public Class frmOrders
                             Case "DateRaised"
                                 If blnFirstRun Then
                                     If data.DatePlaced.HasValue Then
-                                        itm.Text = CStr(String.Format("{0:d}", data.DatePlaced))
+                                        itm.Text = String.Format("{0:d}", data.DatePlaced)
                                     Else
                                         itm.Text = ""
                                     End If
@@ -1117,7 +1117,7 @@ Public Class frmOrders
                                     DoColouring(itm)
                                 Else
                                     If data.DatePlaced.HasValue Then
-                                        tmpsub = itm.SubItems.Add(CStr(String.Format("{0:d}", data.DatePlaced)))
+                                        tmpsub = itm.SubItems.Add(String.Format("{0:d}", data.DatePlaced))
                                     Else
                                         tmpsub = New ListViewItem.ListViewSubItem()
                                         itm.SubItems.Add(tmpsub)
@@ -1132,7 +1132,7 @@ Public Class frmOrders
                             Case "DateOrdered"
                                 If blnFirstRun Then
                                     If data.DateOrdered.HasValue Then
-                                        itm.Text = CStr(String.Format("{0:d}", data.DateOrdered))
+                                        itm.Text = String.Format("{0:d}", data.DateOrdered)
                                     Else
                                         itm.Text = ""
                                     End If
@@ -1140,7 +1140,7 @@ Public Class frmOrders
                                     DoColouring(itm)
                                 Else
                                     If data.DateOrdered.HasValue Then
-                                        tmpsub = itm.SubItems.Add(CStr(String.Format("{0:d}", data.DateOrdered)))
+                                        tmpsub = itm.SubItems.Add(String.Format("{0:d}", data.DateOrdered))
                                     Else
                                         tmpsub = New ListViewItem.ListViewSubItem()
                                         itm.SubItems.Add(tmpsub)
@@ -1252,7 +1252,7 @@ Public Class frmOrders
                                     ' quote-completed and cancelled orders are set back to black.
                                     If data.Scheduled Then
                                         If data.DueDate.HasValue Then
-                                            itm.Text = CStr(String.Format("{0:d}", data.DueDate))
+                                            itm.Text = String.Format("{0:d}", data.DueDate)
                                             With data.DueDate.Value
                                                 ' Both checks also require the current calendar
                                                 ' year, so a date from an earlier year keeps the
@@ -1269,7 +1269,7 @@ Public Class frmOrders
                                             End With
                                         Else
                                             If data.DueDate2.HasValue Then
-                                                itm.Text = CStr(String.Format("{0:d}", data.DueDate2))
+                                                itm.Text = String.Format("{0:d}", data.DueDate2)
                                                 With data.DueDate2.Value
                                                     If .DayOfYear = Now.DayOfYear And .Year = Now.Year Then itm.ForeColor = Color.Green
                                                     If .DayOfYear < Now.DayOfYear And .Year = Now.Year Then itm.ForeColor = Color.Red
@@ -1293,7 +1293,7 @@ Public Class frmOrders
                                         tmpsub.BackColor = itm.BackColor
                                     Else
                                         If data.DueDate.HasValue Then
-                                            tmpsub = itm.SubItems.Add(CStr(String.Format("{0:d}", data.DueDate)))
+                                            tmpsub = itm.SubItems.Add(String.Format("{0:d}", data.DueDate))
                                             With data.DueDate.Value
                                                 If .DayOfYear = Now.DayOfYear And .Year = Now.Year Then tmpsub.ForeColor = Color.Green
                                                 If .DayOfYear < Now.DayOfYear And .Year = Now.Year Then tmpsub.ForeColor = Color.Red
@@ -1303,7 +1303,7 @@ Public Class frmOrders
                                             End With
 
                                         ElseIf data.DueDate2.HasValue Then
-                                            tmpsub = itm.SubItems.Add(CStr(String.Format("{0:d}", data.DueDate2)))
+                                            tmpsub = itm.SubItems.Add(String.Format("{0:d}", data.DueDate2))
                                             With data.DueDate2.Value
                                                 If .DayOfYear = Now.DayOfYear And .Year = Now.Year Then tmpsub.ForeColor = Color.Green
                                                 If .DayOfYear < Now.DayOfYear And .Year = Now.Year Then tmpsub.ForeColor = Color.Red
@@ -1413,7 +1413,7 @@ Public Class frmOrders
                             Case "DateInvoiced"
                                 If blnFirstRun Then
                                     If data.DateInvoiced.HasValue Then
-                                        itm.Text = CStr(String.Format("{0:d}", data.DateInvoiced))
+                                        itm.Text = String.Format("{0:d}", data.DateInvoiced)
                                     Else
                                         itm.Text = ""
                                     End If
@@ -1421,7 +1421,7 @@ Public Class frmOrders
                                     DoColouring(itm)
                                 Else
                                     If data.DateInvoiced.HasValue Then
-                                        tmpsub = itm.SubItems.Add(CStr(String.Format("{0:d}", data.DateInvoiced)))
+                                        tmpsub = itm.SubItems.Add(String.Format("{0:d}", data.DateInvoiced))
                                     Else
                                         tmpsub = New ListViewItem.ListViewSubItem()
                                         itm.SubItems.Add(tmpsub)
@@ -1436,7 +1436,7 @@ Public Class frmOrders
                             Case "DatePaid"
                                 If blnFirstRun Then
                                     If data.DatePaid.HasValue Then
-                                        itm.Text = CStr(String.Format("{0:d}", data.DatePaid))
+                                        itm.Text = String.Format("{0:d}", data.DatePaid)
                                     Else
                                         itm.Text = ""
                                     End If
@@ -1444,7 +1444,7 @@ Public Class frmOrders
                                     DoColouring(itm)
                                 Else
                                     If data.DatePaid.HasValue Then
-                                        tmpsub = itm.SubItems.Add(CStr(String.Format("{0:d}", data.DatePaid)))
+                                        tmpsub = itm.SubItems.Add(String.Format("{0:d}", data.DatePaid))
                                     Else
                                         tmpsub = New ListViewItem.ListViewSubItem()
                                         itm.SubItems.Add(tmpsub)
@@ -1473,7 +1473,7 @@ Public Class frmOrders
                             Case "DueTime"
                                 If blnFirstRun Then
                                     If data.DueTime.HasValue Then
-                                        itm.Text = CStr(String.Format("{0:t}", data.DueTime))
+                                        itm.Text = String.Format("{0:t}", data.DueTime)
                                     Else
                                         itm.Text = ""
                                     End If
@@ -1481,7 +1481,7 @@ Public Class frmOrders
                                     DoColouring(itm)
                                 Else
                                     If data.DueTime.HasValue Then
-                                        tmpsub = itm.SubItems.Add(CStr(String.Format("{0:t}", data.DueTime)))
+                                        tmpsub = itm.SubItems.Add(String.Format("{0:t}", data.DueTime))
                                     Else
                                         tmpsub = New ListViewItem.ListViewSubItem()
                                         itm.SubItems.Add(tmpsub)
