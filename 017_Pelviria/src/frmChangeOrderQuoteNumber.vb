@@ -27,7 +27,7 @@ Public Class frmChangeOrderQuoteNumber
 
 #Region "Methods"
 
-    Private Sub frmChangeCustomerNumber_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmChangeOrderQuoteNumber_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
         If Me.CreateReason = CreateReasons.fcrUnknown Then

@@ -17,7 +17,7 @@ Public Class frmChangeSKUNumber
         End Set
     End Property
 
-    Private Sub frmChangeCustomerNumber_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub frmChangeSKUNumber_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' CreateReason must be set before the form is shown.
         If CreateReason = CreateReasons.fcrUnknown Then
             Throw New Exception("CreateReason property must be specified when creating this form.")
@@ -29,8 +29,8 @@ Public Class frmChangeSKUNumber
 
             ' Without any SKUs this falls back to 99999, so 100000 is shown; otherwise the
             ' maximum plus one is shown, e.g. 100042 gives 100043.
-            Dim MaxCustomerRef As Integer = If(IXTETOR.Products.MaxSKU(Nothing), 99999)
-            txtExistingNextCustomerNumber.Text = MaxCustomerRef + 1
+            Dim HighestSku As Integer = If(IXTETOR.Products.MaxSKU(Nothing), 99999)
+            txtExistingNextCustomerNumber.Text = HighestSku + 1
         ElseIf CreateReason = CreateReasons.fcrFirst Then
             lblExistingCustomer.Visible = False
             lblFirstCustomer.Visible = True
@@ -67,10 +67,10 @@ Public Class frmChangeSKUNumber
                 ' one.
                 If CInt(txtNewNextCustomerNumber.Text) < CInt(txtExistingNextCustomerNumber.Text) Then
                     ' With no SKUs the floor is 0, so any positive number passes.
-                    Dim MaxCustomerRef As Integer = If(IXTETOR.Products.MaxSKU(Nothing), 0)
+                    Dim HighestSku As Integer = If(IXTETOR.Products.MaxSKU(Nothing), 0)
 
-                    If CInt(txtNewNextCustomerNumber.Text) <= MaxCustomerRef Then
-                        MessageBox.Show("The new SKU number must be greater than any existing SKU numbers." & vbNewLine & vbNewLine & "The lowest possible SKU you can choose is " & (MaxCustomerRef + 1), "Invalid Number", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    If CInt(txtNewNextCustomerNumber.Text) <= HighestSku Then
+                        MessageBox.Show("The new SKU number must be greater than any existing SKU numbers." & vbNewLine & vbNewLine & "The lowest possible SKU you can choose is " & (HighestSku + 1), "Invalid Number", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     End If
                 End If
