@@ -62,7 +62,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
             foreach (DataRow dr in ProductsDataTable.Rows)
                 if (dr.RowState != DataRowState.Deleted)
                     if ((int)dr["StatusId"] != (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered
-                        && (int)dr["StatusId"] != 7)
+                        && (int)dr["StatusId"] != (int)Pelviria.Shared.Orders.OrderDetailStatus.Returned)
                     {
                         // The original status is recorded before it is overwritten, so a back-out
                         // can restore it.
@@ -159,7 +159,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
                 {
                     case (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered:
                         break; //These are ok
-                    case 7:
+                    case (int)Pelviria.Shared.Orders.OrderDetailStatus.Returned:
                         break; //These are ok
                     default: return false;
                 }

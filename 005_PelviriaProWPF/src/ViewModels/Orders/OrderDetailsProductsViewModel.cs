@@ -80,9 +80,9 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
             // Set the product status to Delivered:
             foreach(DataRow ProductRow in ProductsDataTable.Rows)
             {
-                if (ProductRow.RowState != DataRowState.Deleted && (int)ProductRow["StatusId"] != 5 && (int)ProductRow["StatusId"] != 7)
+                if (ProductRow.RowState != DataRowState.Deleted && (int)ProductRow["StatusId"] != (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered && (int)ProductRow["StatusId"] != (int)Pelviria.Shared.Orders.OrderDetailStatus.Returned)
                 {
-                    ProductRow["StatusId"] = 5; // Delivered
+                    ProductRow["StatusId"] = (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered;
 
                     IXTETOR.Products.UpdateStockLevel((int)ProductRow["StockCode"], (int)ProductRow["Quantity"] * -1, AddToExistingStockLevel: true);                    
                     UpdateAllocation(GetDataGridViewRowByDataTableRow(ProductRow));
@@ -287,7 +287,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
             {
                 DataGridViewComboBoxEditingControl comboboxStatus = (DataGridViewComboBoxEditingControl)ProductsDataGridView.EditingControl;
 
-                int statusNumber_Delivered = 5;
+                int statusNumber_Delivered = (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered;
 
                 int status = 0;
                
@@ -303,7 +303,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders
             }
             else
             {
-                return (int)Row.Cells["StatusId"].Value == 5;
+                return (int)Row.Cells["StatusId"].Value == (int)Pelviria.Shared.Orders.OrderDetailStatus.Delivered;
             }
         }
 

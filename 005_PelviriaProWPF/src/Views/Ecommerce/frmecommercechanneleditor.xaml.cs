@@ -438,7 +438,7 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
 
             gbPrivateKey.IsEnabled = true;
 
-            if(channelType?.Value == 2 || channelType?.Value == (int)SubscriptionTypes.EbayConnector)
+            if(channelType?.Value == (int)SubscriptionTypes.WooCommercePlugin || channelType?.Value == (int)SubscriptionTypes.EbayConnector)
             {
                 foreach(ECommerceChannelEditorViewModel.PelviriaEntityItem item in ViewModel.PelviriaEntityItems)
                 {
