@@ -370,7 +370,7 @@ namespace Pelviria.Pro.WPF.Classes.Finance
 
         /// <summary>
         /// Undoes both entries of a reconciliation. The interest order is set to cancelled, the
-        /// fees purchase is set back to WaitingOrders, and both links on the reconciliation are
+        /// fees purchase is set back to InProgress, and both links on the reconciliation are
         /// cleared. The reconciliation is saved before the payments are deleted, so it never points
         /// at a deleted payment.
         /// </summary>
