@@ -12,14 +12,14 @@ namespace AxXStandard
 	/// </summary>
 	public class AxXHTMLEditor : Control, ISupportInitialize
 	{
-		private readonly XHTMLEditorSurface ocx;
+		private readonly XHTMLEditorSurface surface;
 		private readonly AxXHTMLEditorEventMulticaster eventMulticaster;
 
 		public AxXHTMLEditor()
 		{
 			eventMulticaster = new AxXHTMLEditorEventMulticaster(this);
-			ocx = new XHTMLEditorSurface { Dock = DockStyle.Fill, EventSink = eventMulticaster };
-			Controls.Add(ocx);
+			surface = new XHTMLEditorSurface { Dock = DockStyle.Fill, EventSink = eventMulticaster };
+			Controls.Add(surface);
 		}
 
 		/// <summary>The saved state of the ActiveX control; the surface has none to restore, so it is only kept.</summary>
@@ -29,15 +29,15 @@ namespace AxXStandard
 		/// <summary>The XHTML markup being edited.</summary>
 		public string Value
 		{
-			get => ocx.Value;
-			set => ocx.Value = value;
+			get => surface.Value;
+			set => surface.Value = value;
 		}
 
 		/// <summary>Path of the styles file.</summary>
 		public string Styles
 		{
-			get => ocx.Styles;
-			set => ocx.Styles = value;
+			get => surface.Styles;
+			set => surface.Styles = value;
 		}
 
 		public void BeginInit() { }
