@@ -34,7 +34,7 @@ namespace RenvaTra
                     o.OrderNo,
                     o.DateInvoiced,
                     PaymentDays = (int?)o.PaymentTerm.PaymentDays ?? 0,
-                    Payments = db.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == SalePaymentType).Select(p => new { p.MoneyIn, p.MoneyOut })
+                    Payments = db.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Sale).Select(p => new { p.MoneyIn, p.MoneyOut })
                 }).ToList();
             return orders.Select(o => new OwedOrder
             {
@@ -91,7 +91,7 @@ namespace RenvaTra
             using (var db = new PelviriaEntities())
             {
                 var orderNos = UnpaidOrders(db, CustomerNo).Select(o => (int?)o.OrderNo).ToList();
-                var payments = db.Payments.Where(p => orderNos.Contains(p.OurRef) && p.PaymentTypeId == SalePaymentType).Select(p => new
+                var payments = db.Payments.Where(p => orderNos.Contains(p.OurRef) && p.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Sale).Select(p => new
                 {
                     p.PaymentId, p.Reconciled, p.PaymentDate, p.OurRef, p.Comments, Account = p.PaymentAccount.Description,
                     p.MoneyIn, p.MoneyOut, p.TransactionRef, PaymentMethod = p.PaymentMethod.Description, p.UserId,

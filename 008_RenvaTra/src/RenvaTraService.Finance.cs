@@ -15,8 +15,6 @@ namespace RenvaTra
     /// </summary>
     public partial class RenvaTraService
     {
-        private const int SalePaymentType = 1, PurchasePaymentType = 2, TransferPaymentType = 3;
-
         // ---- payments ----
 
         /// <summary>The account's opening balance plus all money in less all money out, as text.</summary>
@@ -58,7 +56,7 @@ namespace RenvaTra
             if (computer == null)
                 return null;
             DateTime? since = computer.TillLastCashedUpDate;
-            var payments = CurrentDataSource.Payments.Where(p => p.PaymentAccountId == computer.TillDestinationAccountId && p.PaymentTypeId != TransferPaymentType && (since == null || p.PaymentDate > since))
+            var payments = CurrentDataSource.Payments.Where(p => p.PaymentAccountId == computer.TillDestinationAccountId && p.PaymentTypeId != (int)IXTETOR.Payments.PaymentType.Transfer && (since == null || p.PaymentDate > since))
                 .Select(p => new { p.PaymentMethod.PaymentMethodTypeId, p.MoneyIn, p.MoneyOut }).ToList();
             var takings = payments.GroupBy(p => p.PaymentMethodTypeId ?? 0).Select(g => new PaymentsView.Accounts.TillTakingsSummary
             {
@@ -100,8 +98,8 @@ namespace RenvaTra
                 p.ReconciledDate, PaymentType = p.PaymentType.Description, p.Reconciling, p.ReconciliationId, p.VatReturnId
             }).ToList();
 
-            var orderNos = rows.Where(r => r.PaymentTypeId == SalePaymentType && r.OurRef != null).Select(r => r.OurRef.Value).Distinct().ToList();
-            var purchaseIds = rows.Where(r => r.PaymentTypeId == PurchasePaymentType && r.OurRef != null).Select(r => r.OurRef.Value).Distinct().ToList();
+            var orderNos = rows.Where(r => r.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Sale && r.OurRef != null).Select(r => r.OurRef.Value).Distinct().ToList();
+            var purchaseIds = rows.Where(r => r.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Purchase && r.OurRef != null).Select(r => r.OurRef.Value).Distinct().ToList();
             var orders = CurrentDataSource.Orders.Where(o => orderNos.Contains(o.OrderNo)).Select(o => new { o.OrderNo, Type = o.OrderType.Description, o.DateInvoiced }).ToList()
                 .Select(o => new { o.OrderNo, o.Type, o.DateInvoiced, Totals = OrderTotaliser(CurrentDataSource, o.OrderNo) }).ToDictionary(o => o.OrderNo);
             var purchases = CurrentDataSource.Purchases.Where(o => purchaseIds.Contains(o.PurchaseId)).Select(o => new { o.PurchaseId, Type = o.PurchaseType.Description, o.DateInvoiced, o.Tax, Lines = o.PurchaseDetails.Select(d => new { d.Qty, d.PriceEach, d.VatRate }) }).ToList()
@@ -116,11 +114,11 @@ namespace RenvaTra
                 string type = r.PaymentType;
                 DateTime? invoiced = null;
                 decimal tax = 0, paid = (r.MoneyIn ?? 0) - (r.MoneyOut ?? 0);
-                if (r.OurRef != null && r.PaymentTypeId == SalePaymentType && orders.TryGetValue(r.OurRef.Value, out var order)) { type = order.Type; invoiced = order.DateInvoiced; tax = PaymentTax(order.Totals.TaxTotal(), order.Totals.GrossTotal(), paid); }
-                if (r.OurRef != null && r.PaymentTypeId == PurchasePaymentType && purchases.TryGetValue(r.OurRef.Value, out var purchase)) { type = purchase.Type; invoiced = purchase.DateInvoiced; tax = PaymentTax(purchase.Tax, purchase.Net + purchase.Tax, -paid); }
+                if (r.OurRef != null && r.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Sale && orders.TryGetValue(r.OurRef.Value, out var order)) { type = order.Type; invoiced = order.DateInvoiced; tax = PaymentTax(order.Totals.TaxTotal(), order.Totals.GrossTotal(), paid); }
+                if (r.OurRef != null && r.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Purchase && purchases.TryGetValue(r.OurRef.Value, out var purchase)) { type = purchase.Type; invoiced = purchase.DateInvoiced; tax = PaymentTax(purchase.Tax, purchase.Net + purchase.Tax, -paid); }
                 if (filterByType && !string.Equals(type, typeFilter, StringComparison.OrdinalIgnoreCase))
                     continue;
-                if (search.Length > 0 && !(section == TransferPaymentType && int.TryParse(search, out int transferId) ? r.OurRef == transferId
+                if (search.Length > 0 && !(section == (int)IXTETOR.Payments.PaymentType.Transfer && int.TryParse(search, out int transferId) ? r.OurRef == transferId
                                            : Matches(r.OurRef?.ToString(), search) || Matches(r.Comments, search) || Matches(r.TransactionRef, search)))
                     continue;
                 list.Add(new PaymentsView.PaymentsListView
@@ -143,9 +141,9 @@ namespace RenvaTra
         {
             switch ((section ?? string.Empty).Trim().ToUpperInvariant())
             {
-                case "SALES": return SalePaymentType;
-                case "PURCHASES": return PurchasePaymentType;
-                case "TRANSFERS": return TransferPaymentType;
+                case "SALES": return (int)IXTETOR.Payments.PaymentType.Sale;
+                case "PURCHASES": return (int)IXTETOR.Payments.PaymentType.Purchase;
+                case "TRANSFERS": return (int)IXTETOR.Payments.PaymentType.Transfer;
                 default: return null;
             }
         }

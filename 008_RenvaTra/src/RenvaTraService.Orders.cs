@@ -258,7 +258,7 @@ namespace RenvaTra
                     .Select(o => new
                     {
                         o.OrderNo, o.Comments, o.DateOrdered, o.Customer.Title, o.Customer.Company, o.Customer.FirstName, o.Customer.Surname, o.Customer.Email,
-                        Paid = db.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == SalePaymentType).Sum(p => (decimal?)((p.MoneyIn ?? 0) - (p.MoneyOut ?? 0)))
+                        Paid = db.Payments.Where(p => p.OurRef == o.OrderNo && p.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Sale).Sum(p => (decimal?)((p.MoneyIn ?? 0) - (p.MoneyOut ?? 0)))
                     }).ToList();
                 var plans = new HashSet<int>(db.Database.SqlQuery<int>("SELECT OrderOrPurchaseNo FROM PaymentPlans"));
                 var list = orders.Select(o =>

@@ -24,7 +24,7 @@ namespace RenvaTra
         {
             var lines = CurrentDataSource.OrderDetails.Where(d => d.OrderNo != null && orderNos.Contains(d.OrderNo.Value))
                 .Select(d => new { OrderNo = d.OrderNo.Value, d.Qty, d.UnitPrice, d.TaxRate, Weight = d.Product.Weight }).ToList();
-            var payments = CurrentDataSource.Payments.Where(p => p.OurRef != null && orderNos.Contains(p.OurRef.Value) && p.PaymentTypeId == SalePaymentType)
+            var payments = CurrentDataSource.Payments.Where(p => p.OurRef != null && orderNos.Contains(p.OurRef.Value) && p.PaymentTypeId == (int)IXTETOR.Payments.PaymentType.Sale)
                 .Select(p => new { OrderNo = p.OurRef.Value, p.MoneyIn, p.MoneyOut }).ToList();
             return orderNos.ToDictionary(n => n, n => new OrderFigures
             {
