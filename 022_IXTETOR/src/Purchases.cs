@@ -90,7 +90,7 @@ namespace IXTETOR
         /// <summary>
         /// Adds new purchase.
         /// </summary>
-        /// <param name="Purchase">Purchaseology.</param>
+        /// <param name="Purchase">Purchase.</param>
         public static int Add(Purchase Purchase, PelviriaEntities ctx = null)
         {
             try
@@ -1022,7 +1022,7 @@ namespace IXTETOR
             /// <summary>
             /// Adds new purchase detail.
             /// </summary>
-            /// <param name="PurchaseDetail">PurchaseDetailology.</param>
+            /// <param name="PurchaseDetail">PurchaseDetail.</param>
             public static int Add(PurchaseDetail PurchaseDetail, PelviriaEntities ctx = null)
             {
                 try
@@ -1770,7 +1770,7 @@ namespace IXTETOR
             /// <summary>
             /// Adds new purchase type.
             /// </summary>
-            /// <param name="PurchaseType">PurchaseTypeology.</param>
+            /// <param name="PurchaseType">PurchaseType.</param>
             public static int Add(PurchaseType PurchaseType, PelviriaEntities ctx = null)
             {
                 try
