@@ -278,8 +278,8 @@ namespace IXTETOR
         /// </summary>
         public static bool IsEqual<T>(this T obj1, T obj2)
         {
-            PropertyInfo[] infoPropertiesOban = typeof(T).GetProperties();
-            foreach (PropertyInfo property in infoPropertiesOban)
+            PropertyInfo[] properties = typeof(T).GetProperties();
+            foreach (PropertyInfo property in properties)
             {
                 var val1 = typeof(T).GetProperty(property.Name).GetValue(obj1, null);
                 var val2 = typeof(T).GetProperty(property.Name).GetValue(obj2, null);
