@@ -293,9 +293,9 @@ namespace RenvaTra.ReportEngine
             if (!y.Elements("Payment").Any()) return 0.0m;
 
             return (from p in y.Elements("Payment")
-                    let recdip = p.Element("MoneyIn").IsEmpty ? 0.0m : (decimal?)p.Element("MoneyIn")
-                    let itmdip = p.Element("MoneyOut").IsEmpty ? 0.0m : (decimal?)p.Element("MoneyOut")
-                    select (recdip ?? 0.0m) + (itmdip * -1 ?? 0.0m)).Sum();
+                    let moneyIn = p.Element("MoneyIn").IsEmpty ? 0.0m : (decimal?)p.Element("MoneyIn")
+                    let moneyOut = p.Element("MoneyOut").IsEmpty ? 0.0m : (decimal?)p.Element("MoneyOut")
+                    select (moneyIn ?? 0.0m) + (moneyOut * -1 ?? 0.0m)).Sum();
         }
 
         /// <summary>
