@@ -19,7 +19,7 @@ namespace AquilaCSharpControls
         [DefaultValue(null)]
         public new object Value
         {
-            get { return _isNull ? null : (object)base.Value; }
+            get { return _isNull ? null : base.Value; }
             set
             {
                 if (value == null || value is DBNull)

@@ -261,7 +261,7 @@ namespace Telerik.Windows.Controls
         }
 
         public override object GetNewValueFromEditor(FrameworkElement editor) =>
-            editor is TextBox box ? box.Text : (object)((CheckBox)editor).IsChecked;
+            editor is TextBox box ? box.Text : ((CheckBox)editor).IsChecked;
 
         public override void UpdateSourceFromEditor(FrameworkElement editor) =>
             (editor is TextBox ? editor.GetBindingExpression(TextBox.TextProperty)

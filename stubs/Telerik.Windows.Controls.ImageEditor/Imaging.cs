@@ -206,7 +206,7 @@ namespace Telerik.Windows.Media.Imaging.ImageEditorCommands
             if (dialog.ShowDialog() != true)
                 return;
             FormatProviders.ImageFormatProviderBase provider = dialog.FileName.EndsWith(".png", StringComparison.OrdinalIgnoreCase)
-                ? new FormatProviders.PngFormatProvider() : (FormatProviders.ImageFormatProviderBase)new FormatProviders.JpegFormatProvider();
+                ? new FormatProviders.PngFormatProvider() : new FormatProviders.JpegFormatProvider();
             using (var stream = dialog.OpenFile())
                 provider.Export(ImageEditor.Image, stream);
         }

@@ -63,7 +63,7 @@ namespace Telerik.Windows.Controls
             var size = new Size(ActualWidth, ActualHeight);
             var pen = StrokeThickness > 0 && BorderBrush != null ? new Pen(BorderBrush, StrokeThickness) : null;
             Geometry shape = CalloutType == CalloutType.Ellipse
-                ? (Geometry)new EllipseGeometry(new Rect(size))
+                ? new EllipseGeometry(new Rect(size))
                 : new RectangleGeometry(new Rect(size),
                     CalloutType == CalloutType.RoundedRectangle ? CornerRadius : 0,
                     CalloutType == CalloutType.RoundedRectangle ? CornerRadius : 0);

@@ -125,7 +125,7 @@ namespace Telerik.Windows.Data
         public override object Calculate(IEnumerable values)
         {
             var numbers = Numbers(values);
-            return numbers.Count == 0 ? (object)null : numbers.Average();
+            return numbers.Count == 0 ? null : numbers.Average();
         }
     }
 
@@ -134,7 +134,7 @@ namespace Telerik.Windows.Data
         public override object Calculate(IEnumerable values)
         {
             var numbers = Numbers(values);
-            return numbers.Count == 0 ? (object)null : numbers.Min();
+            return numbers.Count == 0 ? null : numbers.Min();
         }
     }
 
@@ -143,7 +143,7 @@ namespace Telerik.Windows.Data
         public override object Calculate(IEnumerable values)
         {
             var numbers = Numbers(values);
-            return numbers.Count == 0 ? (object)null : numbers.Max();
+            return numbers.Count == 0 ? null : numbers.Max();
         }
     }
 

@@ -428,8 +428,8 @@ namespace Telerik.Windows.Documents.FormatProviders.Html
                 if (italic) tags.Add("em");
                 if (span.Underline && span.HyperlinkInfo == null) tags.Add("u");
             }
-            var css = Css(span.FontFamily, span.FontSize == Unit.PointToDip(11) && ExportSettings.SpanExportMode == SpanExportMode.DefaultBehavior ? (double?)null : span.FontSize,
-                span.ForeColor, ExportSettings.ExportFontStylesAsTags ? null : (bool?)bold, ExportSettings.ExportFontStylesAsTags ? null : (bool?)italic,
+            var css = Css(span.FontFamily, span.FontSize == Unit.PointToDip(11) && ExportSettings.SpanExportMode == SpanExportMode.DefaultBehavior ? null : span.FontSize,
+                span.ForeColor, ExportSettings.ExportFontStylesAsTags ? null : bold, ExportSettings.ExportFontStylesAsTags ? null : italic,
                 !ExportSettings.ExportFontStylesAsTags && span.Underline && span.HyperlinkInfo == null, null);
             if (span.HyperlinkInfo != null)
                 html.Append("<a href=\"").Append(WebUtility.HtmlEncode(span.HyperlinkInfo.NavigateUri)).Append('"')

@@ -420,7 +420,7 @@ namespace Telerik.Windows.Controls
                             FontStyle = run.FontStyle,
                             FontFamily = run.FontFamily,
                             Underline = link != null || run.TextDecorations?.Count > 0,
-                            ForeColor = (run.Foreground as SolidColorBrush)?.Color is Color colour && colour != Colors.Black ? colour : (Color?)null,
+                            ForeColor = (run.Foreground as SolidColorBrush)?.Color is Color colour && colour != Colors.Black ? colour : null,
                             HyperlinkInfo = link
                         };
                         break;
