@@ -25,7 +25,7 @@ Public Class PaperworkDesignerTests
             ' The control docked Top last in the collection is the topmost.
             Dim sections = manager.Controls.OfType(Of PelviriaReportSection)().Reverse().ToList()
             Assert.Equal({"Document Header", "Page Header", "Details", "Document Footer", "Page Footer"}, sections.Select(Function(s) s.Title))
-            Assert.Equal(Paperwork.ReportSectionTypes.PageFooter, CType(sections.Last().Data.SectionType, Paperwork.ReportSectionTypes))
+            Assert.Equal(Paperwork.ReportSectionTypes.PageFooter, sections.Last().Data.SectionType)
         End Using
     End Sub
 
