@@ -7,7 +7,7 @@ using Xunit;
 namespace Pelviria.Tests
 {
     /// <summary>
-    /// The rules the server's jobs rest on where they were mended, needing no database: a payment's share of the tax
+    /// The rules the server's jobs rest on that need no database: a payment's share of the tax
     /// in the cash book and the cached subscription date written alike whatever the server's culture.
     /// </summary>
     public class ServerJobsRulesTests
