@@ -1,4 +1,4 @@
-// The maker's AquilaBusinessLogicV3 library (AquilaBusinessLogicV3.Config), not in the first commit; written from its
+// The maker's AquilaBusinessLogicV3 library (AquilaBusinessLogicV3.Config), not in this repository; written from its
 // callers. The program's settings: the database connection comes from the program's config file, every other
 // setting is a row of the database's Config table (Mnemonic, Value), read when asked for.
 using System;

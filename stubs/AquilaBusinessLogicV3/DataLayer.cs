@@ -1,4 +1,4 @@
-// The maker's AquilaBusinessLogicV3 library, not in the first commit; written from its callers. The base of its data
+// The maker's AquilaBusinessLogicV3 library, not in this repository; written from its callers. The base of its data
 // classes (Order, Orders, Stock, ...): one open connection to the shop database per object, closed by Dispose.
 using System;
 using System.Data;

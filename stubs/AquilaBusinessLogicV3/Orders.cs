@@ -1,4 +1,4 @@
-// The maker's AquilaBusinessLogicV3 library (AquilaBusinessLogicV3.Order, Orders, Finance), not in the first commit;
+// The maker's AquilaBusinessLogicV3 library (AquilaBusinessLogicV3.Order, Orders, Finance), not in this repository;
 // written from its callers: orders (ORDERS), their lines (ORDER_ELEMENTS) and payments (ORDER_PAYMENTS) in the shop
 // database, with the stock they take from ITEMS.
 using System;

@@ -1,5 +1,5 @@
 // The maker's AquilaBusinessLogicV3 library (AquilaBusinessLogicV3.Stock, Manufacturers, Tax, PriceChecker), not in
-// the first commit; written from its callers: products (ITEMS), their makers (MANUFACTURERS) and VAT rates (Tax) in
+// this repository; written from its callers: products (ITEMS), their makers (MANUFACTURERS) and VAT rates (Tax) in
 // the shop database.
 using System;
 using System.Data;

@@ -1,4 +1,4 @@
-// The maker's AquilaBusinessLogicV3 library, not in the first commit; written from its callers. Its typed DataSets:
+// The maker's AquilaBusinessLogicV3 library, not in this repository; written from its callers. Its typed DataSets:
 // plain DataSets holding the tables, columns and row properties their callers read. dsOrder and dsOrderElements are
 // the report forms' data sources, whose callers set only the DataSet's own properties.
 using System;

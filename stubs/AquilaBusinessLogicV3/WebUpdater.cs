@@ -1,4 +1,4 @@
-// The maker's AquilaBusinessLogicV3 library (AquilaBusinessLogicV3.WebUpdater), not in the first commit; written from
+// The maker's AquilaBusinessLogicV3 library (AquilaBusinessLogicV3.WebUpdater), not in this repository; written from
 // its callers: it rebuilds the local web-shop database (the Access file at the WebInfoDatabasePath setting, later sent
 // up as Stock.mdb) from the products that have web info, and sends the products' web pictures to the web server by
 // FTP (FTP settings), each only when the server's copy differs. Both report their progress through events.

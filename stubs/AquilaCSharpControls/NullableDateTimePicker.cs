@@ -1,4 +1,4 @@
-// The maker's AquilaCSharpControls library (AquilaCSharpControls.NullableDateTimePicker), not in the first commit;
+// The maker's AquilaCSharpControls library (AquilaCSharpControls.NullableDateTimePicker), not in this repository;
 // written from its callers. A DateTimePicker that can hold no date: Value is an Object that takes a date, Nothing or
 // DBNull (reads back Nothing when empty); an empty picker shows NullValue. Delete empties it, picking a date from the
 // calendar fills it, and with SetNowDateOnFocus an empty picker takes the current date when it gets the focus.

@@ -1,4 +1,4 @@
-// The maker's AquilaControls library (AquilaControls.PelviriaHelpButton), not in the first commit; written from its
+// The maker's AquilaControls library (AquilaControls.PelviriaHelpButton), not in this repository; written from its
 // callers: a small picture that opens its help page in the browser when clicked.
 using System;
 using System.Diagnostics;

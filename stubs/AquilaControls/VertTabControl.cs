@@ -1,4 +1,4 @@
-// The maker's AquilaControls library (AquilaControls.VertTabControl), not in the first commit; written from its callers.
+// The maker's AquilaControls library (AquilaControls.VertTabControl), not in this repository; written from its callers.
 // A TabControl whose tabs stand in a column down its left side, each drawn plainly with its caption
 // laid out by TabTextAlignment; HotTrack colours the caption under the pointer with HotTrackColor.
 using System.ComponentModel;
