@@ -36,13 +36,13 @@ namespace Pelviria.Hmrc
                 throw new HmrcException(httpErrorCode, hmrcJsonErrors);
             }
 
-            if (jsonErrorResponse.TryParseJson<HmrcJsonErrors>(out var hmrcJsonErrors2))
+            if (jsonErrorResponse.TryParseJson<HmrcJsonErrors>(out var hmrcJsonErrorList))
             {
                 Trace.TraceError($"HmrcApiErrorHandler.HandleError() - HmrcJsonErrors httpErrorCode:{httpErrorCode}");
 
                 if (httpErrorCode == HttpStatusCode.BadRequest)
-                    throw new HmrcBadRequestException(httpErrorCode, hmrcJsonErrors2);
-                throw new HmrcException(httpErrorCode, hmrcJsonErrors2);
+                    throw new HmrcBadRequestException(httpErrorCode, hmrcJsonErrorList);
+                throw new HmrcException(httpErrorCode, hmrcJsonErrorList);
             }
 
             if (jsonErrorResponse.TryParseJson<OAuth2Error>(out var oAuth2Error))
