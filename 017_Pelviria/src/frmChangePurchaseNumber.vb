@@ -16,7 +16,7 @@ Public Class frmChangePurchaseNumber
     End Property
 
 
-    Private Sub frmChangeCustomerNumber_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmChangePurchaseNumber_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' CreateReason must be set before the form is shown, or Load throws.
         If CreateReason = CreateReasons.fcrUnknown Then
             Throw New Exception("CreateReason property must be specified when creating this form.")
