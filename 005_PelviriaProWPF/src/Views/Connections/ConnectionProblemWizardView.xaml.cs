@@ -52,9 +52,6 @@ namespace Pelviria.Pro.WPF.Views.Connections
         {
             if (rbRestore.IsChecked.GetValueOrDefault())
             {
-                // The restore is confirmed here with the checkbox values at that moment, and again
-                // from the authorise page with the final choices.
-                RenvaTraConfirmRestore();
                 TabControl1.SelectedItem = thAuthorise;
             }
 
