@@ -61,9 +61,6 @@ namespace Pelviria.Pro.WPF
             // exclusive.
             if (rbRestore.IsChecked == true)
             {
-                // Restore is confirmed here while still leaving Home, before the Authorise boxes
-                // have been seen, and it is confirmed again on Authorise Next.
-                RenvaTraConfirmRestore();
                 TabControl1.SelectedItem = thAuthorise;
             }
             if (rbCopy.IsChecked == true)
