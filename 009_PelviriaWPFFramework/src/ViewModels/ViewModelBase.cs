@@ -503,11 +503,10 @@ namespace Pelviria.WPF.Framework.ViewModels
 
                 viewModel.CancelCommandExecuted = false;
 
-                // A vetoed close still disposes this view model even though the window stays open.
+                // A vetoed close keeps the window open, so its view model is not disposed.
                 if (!viewModel.CanClose)
                 {
                     e.Cancel = true;
-                    viewModel.Dispose();
                     return;
                 }
 
