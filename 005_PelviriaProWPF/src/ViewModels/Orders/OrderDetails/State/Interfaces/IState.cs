@@ -5,7 +5,7 @@ using System.Windows.Input;
 namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.State.Interfaces
 {
     /// <summary>
-    /// One quantity bucket of a line. QtyDelta holds the most recent change, so listeners can act
+    /// One quantity bucket of a line. QtyDelta holds the change in Qty since it was last reset, so listeners can act
     /// on it instead of on the total.
     /// </summary>
     public interface IState : INotifyPropertyChanged
