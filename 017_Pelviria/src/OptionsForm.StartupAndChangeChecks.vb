@@ -176,10 +176,9 @@ Partial Public Class OptionsForm
     End Function
 
     Private Function HasSMTPDataChanged() As Boolean
-        ' The port is an Integer compared with text, so the text is converted to a number. "0025"
-        ' therefore matches 25, and text that is not numeric fails the conversion instead of
-        ' reading as changed.
-        If _OriginalSMTPServer <> txtSMTPServer.Text Or _OriginalSMTPPort <> txtSMTPPort.Text Or _OriginalSMTPSTARTTLS <> cbSMTPSTARTTLS.Checked Or _OriginalSMTPUsername <> txtSMTPUsername.Text Or _OriginalSMTPPassword <> txtSMTPPassword.Text Or _OriginalSMTPSender <> txtSMTPSender.Text Or _OriginalSMTPAuthentication <> cbSMTPAuthentication.Checked Then Return True
+        ' The port is compared as text, as it was shown on load, so a blank or non-numeric port
+        ' reads as changed. "0025" therefore differs from 25.
+        If _OriginalSMTPServer <> txtSMTPServer.Text Or CStr(_OriginalSMTPPort) <> txtSMTPPort.Text Or _OriginalSMTPSTARTTLS <> cbSMTPSTARTTLS.Checked Or _OriginalSMTPUsername <> txtSMTPUsername.Text Or _OriginalSMTPPassword <> txtSMTPPassword.Text Or _OriginalSMTPSender <> txtSMTPSender.Text Or _OriginalSMTPAuthentication <> cbSMTPAuthentication.Checked Then Return True
 
         Return False
     End Function
@@ -211,8 +210,9 @@ Partial Public Class OptionsForm
         ' state, so a named BackColor such as Color.White differs from the unnamed colour
         ' FromWin32 returns, even when the ARGB values match. The size and quality fields are
         ' Integers compared with text, so that text is converted to a number. The loyalty point
-        ' fields are compared here as well as in their own table check.
-        If _OriginalProductInfoResize <> cbProductInfoResizeImages.Checked Or ColorTranslator.FromWin32(_OriginalProductInfoResizeBGColour) <> pnProductInfoBGColour.BackColor Or _OriginalProductInfoResizeMakeSquare <> rbProductInfoResizeSquare.Checked Or _OriginalProductInfoHtmlUseInlineStyles <> cbProductInfoUseInlineHtmlStyles.Checked Or _OriginalProductInfoResizeHeight <> rbResizeHeight.Checked Or _OriginalProductInfoResizeHeightSize <> txtProductInfoHeight.Text Or _OriginalProductInfoResizeWidth <> rbResizeWidth.Checked Or _OriginalProductInfoResizeWidthSize <> txtProductInfoWidth.Text Or _OriginalProductInfoResizeSquareSize <> txtProductInfoSquareSize.Text Or _OriginalProductInfoResizeJPGCompression <> txtProductInfoJPGQuality.Text Or _OriginalDiscountPointsEnabled <> cbLoyaltyPointsEnabled.Checked Or _OriginalDiscountPointsPerPoundValue <> txtLoyaltyPointsEarnValue.Text Or _OriginalDiscountPointsExpiryDays <> txtLoyaltyPointsExpiryDays.Text Or _OriginalDiscountPointsEarnValue <> txtLoyaltyPointsRedeemValue.Text Or _OriginalProductsAssembliesEnabled <> cbAssembliesEnabled.Checked Or _OriginalProductsAssembliesVersionsUseSameSellPrice <> cbAssembliesAllVersionsUseSameSellPrice.Checked Or _OriginalProductsAdvancedDoNotChangeSellPrice <> cbProductsCostPriceAffectsSellPrice.Checked Or _OriginalProductsAssembliesAutoCalcCostPrice <> cbAssembliesUseCalculatedCostPrice.Checked Then Return True
+        ' values are compared as text, as they were shown on load, since no validation checks them
+        ' first. The loyalty point fields are compared here as well as in their own table check.
+        If _OriginalProductInfoResize <> cbProductInfoResizeImages.Checked Or ColorTranslator.FromWin32(_OriginalProductInfoResizeBGColour) <> pnProductInfoBGColour.BackColor Or _OriginalProductInfoResizeMakeSquare <> rbProductInfoResizeSquare.Checked Or _OriginalProductInfoHtmlUseInlineStyles <> cbProductInfoUseInlineHtmlStyles.Checked Or _OriginalProductInfoResizeHeight <> rbResizeHeight.Checked Or _OriginalProductInfoResizeHeightSize <> txtProductInfoHeight.Text Or _OriginalProductInfoResizeWidth <> rbResizeWidth.Checked Or _OriginalProductInfoResizeWidthSize <> txtProductInfoWidth.Text Or _OriginalProductInfoResizeSquareSize <> txtProductInfoSquareSize.Text Or _OriginalProductInfoResizeJPGCompression <> txtProductInfoJPGQuality.Text Or _OriginalDiscountPointsEnabled <> cbLoyaltyPointsEnabled.Checked Or CStr(_OriginalDiscountPointsPerPoundValue) <> txtLoyaltyPointsEarnValue.Text Or _OriginalDiscountPointsExpiryDays <> txtLoyaltyPointsExpiryDays.Text Or CStr(_OriginalDiscountPointsEarnValue) <> txtLoyaltyPointsRedeemValue.Text Or _OriginalProductsAssembliesEnabled <> cbAssembliesEnabled.Checked Or _OriginalProductsAssembliesVersionsUseSameSellPrice <> cbAssembliesAllVersionsUseSameSellPrice.Checked Or _OriginalProductsAdvancedDoNotChangeSellPrice <> cbProductsCostPriceAffectsSellPrice.Checked Or _OriginalProductsAssembliesAutoCalcCostPrice <> cbAssembliesUseCalculatedCostPrice.Checked Then Return True
         Return False
     End Function
 

@@ -41,4 +41,16 @@ Public Class OptionsFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClearedSmtpPortReadsAsChanged()
+        ' Made as above; a cleared port box is a change to report, not an invalid cast.
+        Dim made = CType(FormatterServices.GetUninitializedObject(GetType(OptionsForm)), OptionsForm)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(made, Nothing)
+        GetType(OptionsForm).GetMethod("InitializeComponent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(made, Nothing)
+        Using options As OptionsForm = made
+            options.Controls.Find("txtSMTPPort", True).Single().Text = ""
+            Assert.True(CBool(GetType(OptionsForm).GetMethod("HasSMTPDataChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(options, Nothing)))
+        End Using
+    End Sub
+
 End Class
