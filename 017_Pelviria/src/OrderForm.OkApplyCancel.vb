@@ -86,8 +86,8 @@ Partial Public Class OrderForm
 
     ''' <summary>
     ''' The buttons are disabled to block a second click while the save is awaited. If document
-    ''' handling returns False, nothing is saved and the form stays open. The caller's Finally turns
-    ''' the buttons back on.
+    ''' handling returns False, nothing is saved and the form stays open; if the save reports
+    ''' failure, the form also stays open. The caller's Finally turns the buttons back on.
     ''' </summary>
     Private Async Function CloseWindow() As Task
         btnOk.Enabled = False
@@ -98,7 +98,7 @@ Partial Public Class OrderForm
         'so we would like to move the associated files to the client folder where necessary
         'if there aren't any changes then it shouldn't do anything, but you must place this before setting HasChanges = false
         If (HandleDocumentManagementChanges()) Then
-            Await SaveResults(DataSaveReason.Ok)
+            If Not Await SaveResults(DataSaveReason.Ok) Then Exit Function
             ' Clearing this flag stops the Closing handler from asking the save question a second
             ' time.
             _questionCloseAction = False
@@ -224,7 +224,7 @@ Partial Public Class OrderForm
                                 ' fails, nothing is saved and the form stays open.
                                 If ValidateForm() Then
                                     'close the window after saving changes if the order is in edit mode (existing order)
-                                    Await SaveResults(DataSaveReason.Close)
+                                    If Not Await SaveResults(DataSaveReason.Close) Then Exit Sub
                                     _questionCloseAction = False
                                     Close()
                                 End If
