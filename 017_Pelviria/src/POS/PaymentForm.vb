@@ -25,8 +25,9 @@ Public Class PaymentForm
     Public Property OriginalOrderTotal As Decimal
     ''' <summary>
     ''' Checkout sets this once validation passes, and every later Checkout call returns at that
-    ''' check. Only Checkout sets it here, including on runs that return early afterwards, such as
-    ''' an overpayment, a failed card or a refused deposit.
+    ''' check. Only Checkout sets it here, and clears it again on runs that return early afterwards,
+    ''' such as an overpayment, a failed card or a refused deposit, so the sale can be retried. A
+    ''' failed loyalty discount, which comes after the card is charged, leaves it set.
     ''' </summary>
     Public Property AlreadyCheckedOutDebouncer As Boolean = False
 
@@ -504,16 +505,19 @@ Public Class PaymentForm
                 If change > _totalCash Then
                     MessageBox.Show("The customer has overpaid for their order" & vbCrLf & vbCrLf & "Please amend the transaction", "Overpayment", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
+                    AlreadyCheckedOutDebouncer = False
                     Return
                 End If
             End If
 
             If Not LoyaltyPointsCoverAmount() Then
+                AlreadyCheckedOutDebouncer = False
                 Return
             End If
 
             If Not (String.IsNullOrEmpty(txtCard.Text)) Then
                 If Not Await ProcessCardPayment() Then
+                    AlreadyCheckedOutDebouncer = False
                     Return
                 End If
             End If
@@ -540,15 +544,18 @@ Public Class PaymentForm
                 MessageBox.Show("The total tendered by the customer is less than the total amount of the sale." & vbCrLf & vbCrLf & "Is this a deposit for an order?",
                                 "Is this a deposit?",
                                 MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+                AlreadyCheckedOutDebouncer = False
                 Return
             End If
 
             If Not LoyaltyPointsCoverAmount() Then
+                AlreadyCheckedOutDebouncer = False
                 Return
             End If
 
             If Not (String.IsNullOrEmpty(txtCard.Text)) Then
                 If Not Await ProcessCardPayment() Then
+                    AlreadyCheckedOutDebouncer = False
                     Return
                 End If
             End If
