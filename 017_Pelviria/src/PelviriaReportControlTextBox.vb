@@ -70,7 +70,8 @@ Public Class PelviriaReportControlTextBox
 
     Private Sub PelviriaDesignerTextBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
         If ShiftKeyPressed() Then Exit Sub
-        If ControlSelected Then Exit Sub
+        ' The element loses focus to its own editor while selected; the editor losing focus ends the edit.
+        If ControlSelected AndAlso sender IsNot TextBox Then Exit Sub
         If Not ReportElementType = ReportElementTypes.retMergefield Then
             ' Commits the edit and hides the editor again; merge fields skip this.
             Text = TextBox.Text
