@@ -48,7 +48,7 @@ Public Class DiscountsForm
     ''' </summary>
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
 
-        If Not btnOk.Enabled OrElse Not IsNumeric(txtItemPrice.Text) Then Exit Sub
+        If Not btnOk.Enabled OrElse Not IsNumeric(txtItemPrice.Text) OrElse Not IsNumeric(txtOrderFixedDiscount.Text) OrElse Not IsNumeric(txtOrderPercentageDiscount.Text) Then Exit Sub
         'A SELECTED LINE ITEM AT A ZERO PRICE MUST BE CONFIRMED
         If CDec(txtItemPrice.Text) = 0 And LineItemSelected = True Then
             If MessageBox.Show("Are you sure you want to sell this item for a zero price?", "Confirm Zero Price", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then Exit Sub
