@@ -72,7 +72,7 @@ Public Class frmChangeCustomerNumber
         ' Existing customers are looked up only when lowering the number; in first-customer mode
         ' the shown value is 1, so this lookup never runs.
         If CInt(txtNewNextCustomerNumber.Text) < CInt(txtExistingNextCustomerNumber.Text) Then
-            _ExistingCustomerNumber = IXTETOR.Config.Customers.GetNextCustomerNumber(Nothing)
+            _ExistingCustomerNumber = IXTETOR.Customers.MaxNo(Nothing)
             If CInt(txtNewNextCustomerNumber.Text) <= _ExistingCustomerNumber Then
                 MessageBox.Show("The new customer number must be greater than any existing customer numbers." & vbCrLf & vbCrLf & "The lowest possible customer number you can choose is " & CStr(_ExistingCustomerNumber + 1), "Invalid Number", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
