@@ -22,7 +22,7 @@ Public Class frmChangeCustomerNumber
         If CreateReason = CreateReasons.fcrExisting Then
             lblExistingCustomer.Visible = True
             lblFirstCustomer.Visible = False
-            txtExistingNextCustomerNumber.Text = CStr(IXTETOR.Config.Customers.GetNextCustomerNumber(Nothing))
+            txtExistingNextCustomerNumber.Text = CStr(IXTETOR.Config.Customers.GetNextCustomerNumber(Nothing) + 1)
             ' Returning here keeps the first-customer labels and the default of 1 from being
             ' applied.
             Return
