@@ -231,9 +231,8 @@ Public Class frmImportCustomers
         Dim ErrorString As String = String.Empty
         BindControls()
 
-        ' Row 0 is the header, so data starts at 1. The upper bound leaves out the last split
-        ' element, which is empty when the file ends with a newline.
-        For CustomerCount As Int32 = 1 To num_rows - 1
+        ' Row 0 is the header, so data starts at 1 and runs to the last line of the file.
+        For CustomerCount As Int32 = 1 To num_rows
             ' We need to create a new object here, as otherwise ALL products end up in the same SINGLE object upon add.
             Dim customer As IXTETOR.db.Customer = Nothing
 
@@ -769,13 +768,14 @@ Public Class frmImportCustomers
             ' On .NET Framework 4.5.2, String.Split has no overload that takes a String. The
             ' newline string is therefore narrowed to its first character, the carriage return. In
             ' a CRLF file, every line after the first keeps a leading line feed, and the Trim
-            ' below strips it.
-            strfile = sr.ReadToEnd().Split(System.Environment.NewLine)
+            ' below strips it. Trailing newlines are trimmed first, so the last element is the
+            ' last line of text.
+            strfile = sr.ReadToEnd().TrimEnd(ControlChars.Cr, ControlChars.Lf).Split(System.Environment.NewLine)
             sr.Close()
 
             ' num_rows is the highest line index, one less than the line count. Example: a header
-            ' plus 3 data lines ending in a newline split into 5 elements, giving num_rows 4, with
-            ' element 4 empty.
+            ' plus 3 data lines, with or without a final newline, split into 4 elements, giving
+            ' num_rows 3.
             num_rows = UBound(strfile) ' count of rows in the file, starting at 0
 
 
