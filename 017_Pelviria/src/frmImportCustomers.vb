@@ -354,7 +354,7 @@ Public Class frmImportCustomers
     Private Function ImportField(FieldName As String, Value As String, dr As IXTETOR.db.Customer) As String
         ' Nulls
         If Value Is Nothing Then
-            dr.GetType.GetProperty(FieldName).SetValue(dr, DBNull.Value, Nothing)
+            dr.GetType.GetProperty(FieldName).SetValue(dr, Nothing, Nothing)
             Return String.Empty
         End If
 
