@@ -359,7 +359,7 @@ Partial Public Class frmImportProducts
 
                 Dim previousMapping As IXTETOR.db.ProductImportMapping = Nothing
                 If SavedImportMapping IsNot Nothing Then
-                    previousMapping = SavedImportMapping.FirstOrDefault(Function(x) x.PelviriaColumnName = GetMappingName(intCol))
+                    previousMapping = SavedImportMapping.FirstOrDefault(Function(x) x.ImportedColumnName = strarray(0, intCol))
                 End If
 
                 ' With no saved match, the ids stay at their defaults and no Pelviria column is
