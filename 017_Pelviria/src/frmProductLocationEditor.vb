@@ -190,7 +190,7 @@ Public Class frmProductLocationEditor
     Private Sub frmProductLocationEditor_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         ' Setting SelectedIndex to 0 on an empty list would throw.
         If Me.lbLocations.Items.Count = 0 Then Exit Sub
-        Me.lbLocations.SelectedIndex = 0
+        If Me.lbLocations.SelectedIndex = -1 Then Me.lbLocations.SelectedIndex = 0
         Me.lbLocations.Focus()
 
     End Sub
