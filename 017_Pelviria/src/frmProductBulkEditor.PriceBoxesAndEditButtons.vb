@@ -764,7 +764,7 @@ Partial Public Class frmProductBulkEditor
 
                 ' ----------RETAIL Price middle column----------
                 If sender Is btnRetailPrice Then
-                    txtRetailMargin.Text = "0"
+                    txtRetailPrice.Text = "0"
                     ' Retail price has been changed
                     PushUpdateFromRetailPrice()
                     SetButtonImage(btnRetailMargin, ButtonImageStates.bisEdit)
