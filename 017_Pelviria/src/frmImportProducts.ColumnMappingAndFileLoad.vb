@@ -234,6 +234,8 @@ Partial Public Class frmImportProducts
 
 
             strData = objReader.ReadToEnd
+            ' The preview leaves out the last split element, so the last row needs a line break after it.
+            If Not strData.EndsWith(System.Environment.NewLine) Then strData &= System.Environment.NewLine
             ' Split receives only the first character of the separator, a carriage return. Each
             ' later row therefore starts with a line feed, which the Trim below removes along with
             ' any surrounding spaces.
