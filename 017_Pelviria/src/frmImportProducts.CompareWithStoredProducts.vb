@@ -271,10 +271,10 @@ Partial Public Class frmImportProducts
 
             Select Case CheckImportedData(dr("ConditionNotes"), ProductConditionNotes)
                 Case DataCompareResults.dcrPelviriaButNoImported
-                    dr.ConditionDescription = ProductConditionNotes
+                    dr.ConditionNotes = ProductConditionNotes
                     dr.ConditionNotesSource = ValueSources.vsPelviria
                 Case DataCompareResults.dcrImportedAndeasify
-                    If Not dr.ConditionDescription.ToUpper = ProductConditionNotes.ToUpper Then
+                    If Not dr.ConditionNotes.ToUpper = ProductConditionNotes.ToUpper Then
                         ErrorList &= "Imported condition notes different to condition notes stored in Pelviria."
                         RowValidationResult = RowValidationResults.rvrDataWarning
                     End If
