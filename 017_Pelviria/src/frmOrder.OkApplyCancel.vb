@@ -37,7 +37,7 @@ Partial Public Class frmOrder
 
                             'First Save results for any changes we have made
                             'Then close the window saving any changes.
-                            Await SaveResults(DataSaveReasons.dsrOk)
+                            If Not Await SaveResults(DataSaveReasons.dsrOk) Then Exit Sub
                             ' Clearing the flag stops the Closing handler from asking to save a
                             ' second time.
                             _QuestionCloseAction = False
@@ -212,7 +212,7 @@ Partial Public Class frmOrder
 
                                 'First Save results for any changes we have made
                                 'Then close the window saving any changes.
-                                Await SaveResults(DataSaveReasons.dsrClose)
+                                If Not Await SaveResults(DataSaveReasons.dsrClose) Then Exit Sub
                                 _QuestionCloseAction = False
                                 Me.Close()
 
