@@ -399,15 +399,15 @@ Partial Public Class frmOrder
             ' caller never writes over the other user's changes.
             If _LastModified <> IXTETOR.Orders.LastModified(OrderNo, Nothing) Then
                 Dim dummy As DialogResult = MessageBox.Show("The order you are editing has changed since you opened it, most likely by another user." &
-                                                            vbNewLine & vbNewLine & "You can click Yes to Save to a new order." & vbNewLine &
+                                                            vbNewLine & vbNewLine & "You can click Yes to copy the stored order, without your changes, to a new order." & vbNewLine &
                                                             "Click No to close the order without saving. " & vbNewLine & "Or Click Cancel to carry on editing this order.", "Concurrency Violation", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Error)
 
                 ' Yes copies the stored order to a new number and closes the form without asking
-                ' again. No closes without saving.
+                ' again, so the edits on screen are not saved. No closes without saving.
                 If dummy = DialogResult.Yes Then
                     'We will copy the order to a new number
                     Dim NewOrderNo As Integer = IXTETOR.Orders.Copy(OrderNo, gCurrentUser.PelviriaUserId, Nothing)
-                    MessageBox.Show("The order has been saved as Order Number '" & NewOrderNo & "' and is accessible through the orders section.", "Order Saved!", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("The stored order has been copied to Order Number '" & NewOrderNo & "' and is accessible through the orders section. Your changes were not saved.", "Order Copied", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     _QuestionCloseAction = False
                     Me.Close()
                     Return False
