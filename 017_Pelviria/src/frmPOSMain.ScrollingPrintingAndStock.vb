@@ -268,9 +268,9 @@ Partial Public Class frmPOSMain
                     IXTETOR.Products.UpdateStockLevel(CInt(ListView1.SelectedItems(0).Text), CInt(Qty * -1), True, Nothing)
                 End If
 
-                IXTETOR.Orders.OrderDetails.UpdateQuantity(OrderDetailsId, Qty, False, True, Nothing)
-
             End If
+
+            IXTETOR.Orders.OrderDetails.UpdateQuantity(OrderDetailsId, Qty, False, True, Nothing)
 
         Else
             If IXTETOR.Config.Products.StockControlMode <> IXTETOR.Config.Products.StockControlModes.scmManual Then
