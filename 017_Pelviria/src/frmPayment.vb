@@ -108,6 +108,12 @@ Public Class frmPayment
 
     Private _TxRef As String = String.Empty
 
+    ''' <summary>
+    ''' Checkout sets this once its checks pass, so a second Checkout while the first awaits the
+    ''' card terminal returns at once. It is cleared on the early returns before the card is charged.
+    ''' </summary>
+    Private _AlreadyCheckedOut As Boolean = False
+
     Private _OriginalOrderTotal As Decimal
 
     ''' <summary>
@@ -756,6 +762,9 @@ Public Class frmPayment
             Exit Function 'Check NO empty boxes
         End If
 
+        If _AlreadyCheckedOut Then Exit Function
+        _AlreadyCheckedOut = True
+
         Dim totalTendered = _TotalCash + _TotalCard + _TotalCheque + _TotalOther + _TotalAccount + _TotalLoyaltyPoints
 
         ' Equal or greater means a full payment; less leads to the deposit branch.
@@ -770,6 +779,7 @@ Public Class frmPayment
                         If MessageBox.Show("This transaction will take the customer over their credit limit." & vbNewLine & vbNewLine &
                                     "Are you sure you want to complete this sale?",
                                     "Credit Limit Exceeded", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+                            _AlreadyCheckedOut = False
                             Exit Function
                         End If
                     End If
@@ -789,6 +799,7 @@ Public Class frmPayment
                         MessageBox.Show("This customer doesn't have enough loyalty points to cover this transaction." & vbNewLine & vbNewLine &
                                         "Cannot complete this sale",
                                         "Loyalty Points Exceeded", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        _AlreadyCheckedOut = False
                         Exit Function
                     End If
 
@@ -799,6 +810,7 @@ Public Class frmPayment
                         MessageBox.Show("The customer has overpaid for their order" & vbNewLine & vbNewLine &
                                         "Please amend the transaction",
                                         "Overpayment", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        _AlreadyCheckedOut = False
                         Exit Function
                     End If
 
@@ -821,6 +833,7 @@ Public Class frmPayment
                     MessageBox.Show("The customer has overpaid for their order" & vbNewLine & vbNewLine &
                                             "Please amend the transaction",
                                             "Overpayment", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    _AlreadyCheckedOut = False
                     Exit Function
                 End If
             End If
@@ -833,6 +846,7 @@ Public Class frmPayment
                     Globals.CardPaymentTracer.TraceEvent(TraceEventType.Information, 0, "frmPayment.Checkout() - ProcessCardPayment returned false, payment not taken.")
                     ' Keeps the dialog open so the staff member can try again or change tender.
                     Me.DialogResult = DialogResult.None
+                    _AlreadyCheckedOut = False
                     Exit Function
                 End If
             End If
@@ -938,6 +952,7 @@ Public Class frmPayment
                         If MessageBox.Show("This transaction will take the customer over their credit limit." & vbNewLine & vbNewLine &
                                     "Are you sure you want to complete this sale?",
                                     "Credit Limit Exceeded", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+                            _AlreadyCheckedOut = False
                             Exit Function
                         End If
                     End If
@@ -948,6 +963,7 @@ Public Class frmPayment
             If MessageBox.Show("The total tendered by the customer is less than the total amount of the sale." & vbNewLine & vbNewLine &
                                "Is this a deposit for an order?",
                                          "Is this a deposit?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+                _AlreadyCheckedOut = False
                 Exit Function
             End If
 
@@ -962,6 +978,7 @@ Public Class frmPayment
                         MessageBox.Show("This customer doesn't have enough loyalty points to cover this transaction." & vbNewLine & vbNewLine &
                                         "Cannot complete this sale",
                                         "Loyalty Points Exceeded", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        _AlreadyCheckedOut = False
                         Exit Function
                     End If
 
@@ -970,6 +987,7 @@ Public Class frmPayment
                         MessageBox.Show("The customer has overpaid for their order" & vbNewLine & vbNewLine &
                                         "Please amend the transaction",
                                         "Overpayment", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        _AlreadyCheckedOut = False
                         Exit Function
                     End If
 
@@ -984,6 +1002,7 @@ Public Class frmPayment
                 If createTransaction = False Then
                     Globals.CardPaymentTracer.TraceEvent(TraceEventType.Information, 0, "frmPayment.Checkout() - ProcessCardPayment returned false, payment not taken.")
                     Me.DialogResult = DialogResult.None
+                    _AlreadyCheckedOut = False
                     Exit Function
                 End If
             End If
