@@ -45,7 +45,7 @@ namespace IXTETOR.DAL
                     Ctx.Customers
                     .Where(c => c.CustomerNo == customerNo && c.Active == true)
                         .FirstOrDefault()
-                        .CustomerId;
+                        ?.CustomerId ?? 0;
             }
             //C# exceptions are cryptic - translate them to human readable format for the GUI
             catch (Exception ex)
@@ -93,7 +93,7 @@ namespace IXTETOR.DAL
             {
                 var customer = GetActiveCustomerByCustomerNo(customerNo);
 
-                return FormatCustomerName(customer.Company, customer.FirstName, customer.Surname);
+                return FormatCustomerName(customer?.Company, customer?.FirstName, customer?.Surname);
             }
             //C# exceptions are cryptic - translate them to human readable format for the GUI
             catch (Exception ex)
@@ -108,7 +108,7 @@ namespace IXTETOR.DAL
             {
                 var customer = GetCustomer(GetActiveCustomerIdByCustomerNo(customerNo));
 
-                return customer.CreditLimit > 0;
+                return customer?.CreditLimit > 0;
             }
             //C# exceptions are cryptic - translate them to human readable format for the GUI
             catch (Exception ex)
@@ -123,7 +123,7 @@ namespace IXTETOR.DAL
             {
                 var customer = GetCustomer(GetActiveCustomerIdByCustomerNo(customerNo));
 
-                return customer.OnStop == true;
+                return customer?.OnStop == true;
             }
             //C# exceptions are cryptic - translate them to human readable format for the GUI
             catch (Exception ex)
