@@ -22,10 +22,10 @@ namespace Pelviria.ClientSetup
             {
                 // Perform install with command line
                 var cmdLineInstaller = new Classes.CommandLine.CmdLineInstaller(new Classes.ClientPathBuilder(new Classes.InstallerRegistry()));
-                await cmdLineInstaller.DoInstall();
+                var installed = await cmdLineInstaller.DoInstall();
 
-                // Exits with code 1 once the unattended install finishes, whatever its outcome.
-                Shutdown(1);
+                // Exits with code 0 once the unattended install succeeds, 1 when it fails.
+                Shutdown(installed ? 0 : 1);
             }
             else
             {

@@ -27,9 +27,9 @@ namespace Pelviria.ClientSetup.Classes.CommandLine
         }
 
         /// <summary>
-        /// Failures are logged, not thrown, as there is no window to show them in.
+        /// Failures are logged, not thrown, as there is no window to show them in; the result tells whether the install succeeded.
         /// </summary>
-        public async Task DoInstall()
+        public async Task<bool> DoInstall()
         {
             try
             {
@@ -37,10 +37,12 @@ namespace Pelviria.ClientSetup.Classes.CommandLine
                 var installer = new ClientInstaller(InstallPath, Log.WriteLine, false, false);
                 await installer.Install();
                 Log.WriteLine("CmdLineInstaller.DoInstall() - Finished.");
+                return true;
             }
             catch (Exception ex)
             {
                 Log.WriteLine("ERROR installing Pelviria Pro Client: " + Exceptions.ToString(ex));
+                return false;
             }
         }
     }
