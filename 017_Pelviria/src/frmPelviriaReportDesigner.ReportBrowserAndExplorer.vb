@@ -414,10 +414,11 @@ Partial Public Class frmPelviriaReportDesigner
 			' rebuild without any database delete.
 			Me.ClearDownReport()
 			Me.PopulateReportBrowserTreeview()
-			Me._NodeRemoving = False
 
 		Catch ex As Exception
 			MessageBox.Show(ex.ToString)
+		Finally
+			Me._NodeRemoving = False
 		End Try
 	End Sub
 
