@@ -279,7 +279,7 @@ Public Class frmDocumentBrowser
         HandlePasteEvent(sender, e)
     End Sub
 
-    Private Sub HandlePasteEvent(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub HandlePasteEvent(sender As Object, e As KeyEventArgs)
         If e.Control AndAlso e.KeyCode = Keys.V Then
             DoPaste()
         End If
