@@ -323,6 +323,8 @@ Public Class SectionEditorForm
                 _parentSectionManager.DeleteSection(sd.SectionId)
             ElseIf sd.IsInserted Then
                 _parentSectionManager.AddSection(sd.SectionType, sd.Visible, sd.HideIfBlank, sd.SortOrder)
+                ' AddSection takes no formula; the section it has just added is the last in the list.
+                _parentSectionManager.OffScreenSectionList.OfType(Of PelviriaReportSection)().Last().Data.HideFormula = sd.HideFormula
             Else
                 _parentSectionManager.UpdateSectionData(sd)
             End If
