@@ -10,7 +10,8 @@ namespace Pelviria.Tests
     /// <summary>
     /// The rules behind the server's customer, order and product operations, through 022's own calls to the server the
     /// ServerHost fixture starts: redeeming loyalty points, an order's tax per rate after its discount, taking back
-    /// allocations, margins kept on a tax change and an assembly containing itself.
+    /// allocations, margins kept on a tax change, an assembly containing itself and a customer number with no active
+    /// customer.
     /// </summary>
     [Collection("Server")]
     public class ServiceOperationsRulesTests : ServerClientTests
@@ -106,6 +107,18 @@ namespace Pelviria.Tests
             Assert.True(products.ProductContainsItself(skus[0], skus[2]));
             Assert.True(products.ProductContainsItself(skus[3], skus[3]));
             Assert.False(products.ProductContainsItself(skus[0], skus[3]));
+        }
+
+        [Fact]
+        public void CustomerNumberWithNoActiveCustomerReadsAsNoCustomer()
+        {
+            int customerNo = X.Customers.CustomerNo(X.Customers.Add(new Db.Customer { Surname = "Gone " + Run, Active = false, CreditLimit = 100m, OnStop = true }));
+            var customers = new X.DAL.CustomersDynamic();
+
+            Assert.Equal(0, customers.GetActiveCustomerIdByCustomerNo(customerNo));
+            Assert.False(customers.HasCreditAccount(customerNo));
+            Assert.False(customers.IsOnStop(customerNo));
+            Assert.Equal("", customers.GetCustomerNameFormatted(customerNo));
         }
     }
 }

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports IXTETOR.db
 Imports Pelviria
@@ -16,9 +17,7 @@ Public Class ReportDesignerBrowserTests
             Dim browser = CType(designer.Controls.Find("tvReportBrowser", True).Single(), TreeView)
             ' The tree raises its selection events once it has a window.
             browser.Handle.ToString()
-            Dim Nested As Func(Of Control, IEnumerable(Of Control)) = Nothing
-            Nested = Function(parent) parent.Controls.Cast(Of Control)().SelectMany(Function(child) Nested(child).Concat({child}))
-            Dim deleteButton = Nested(designer).OfType(Of ToolStrip)().SelectMany(Function(strip) strip.Items.Find("tbBrowserDeleteReport", True)).Single()
+            Dim deleteButton = CType(GetType(frmPelviriaReportDesigner).GetProperty("tbBrowserDeleteReport", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(designer), ToolStripButton)
             ' A saved report is selected; no server is reached here, so its delete throws.
             Dim node = browser.Nodes(3).Nodes.Add("Job sheet")
             browser.SelectedNode = node
