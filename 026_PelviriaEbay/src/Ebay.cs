@@ -694,11 +694,10 @@ namespace Pelviria.Ebay
             {
                 // Everything below runs only once per process. The download, description suffixes,
                 // regrouping and placeholder insertion all happen on the first call, and later
-                // calls reuse the result.
+                // calls reuse the result. A failed download leaves the cache unset, so the next call
+                // downloads again.
                 if (null == ShippingCache)
                 {
-                    ShippingCache = new List<ShippingServiceDetailsType>();
-
                     // Create our response object.
                     GeteBayDetailsCall api = new GeteBayDetailsCall(ApiContext);
 
@@ -707,6 +706,7 @@ namespace Pelviria.Ebay
                     col1.Add(DetailNameCodeType.ShippingLocationDetails);
                     col1.Add(DetailNameCodeType.ShippingServiceDetails);
                     api.GeteBayDetails(col1);
+                    ShippingCache = new List<ShippingServiceDetailsType>();
 
                     foreach (ShippingServiceDetailsType stype in api.ApiResponse.ShippingServiceDetails)
                     {
@@ -832,8 +832,6 @@ namespace Pelviria.Ebay
             {
                 if (null == ShippingCache)
                 {
-                    ShippingCache = new List<ShippingServiceDetailsType>();
-
                     // Create our response object.
                     GeteBayDetailsCall api = new GeteBayDetailsCall(ApiContext);
 
@@ -842,6 +840,7 @@ namespace Pelviria.Ebay
                     col1.Add(DetailNameCodeType.ShippingLocationDetails);
                     col1.Add(DetailNameCodeType.ShippingServiceDetails);
                     api.GeteBayDetails(col1);
+                    ShippingCache = new List<ShippingServiceDetailsType>();
 
                     foreach (ShippingServiceDetailsType stype in api.ApiResponse.ShippingServiceDetails)
                     {

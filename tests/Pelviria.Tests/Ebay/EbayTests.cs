@@ -152,7 +152,10 @@ namespace Pelviria.Tests.Ebay
                        Service(2, "Post", "ECONOMY", "<ShippingTimeMax>5</ShippingTimeMax><ShippingTimeMin>2</ShippingTimeMin>") +
                        Service(3, "Old", "STANDARD", "invalid") +
                        Service(4, "Abroad", "NONE", "<InternationalService>true</InternationalService>"))))
+            using (var down = new FakeTradingApi((call, req) => call != "GeteBayDetails" ? FakeTradingApi.Success() : FakeTradingApi.Failure("10007", "Down")))
             {
+                // A failed first download is tried again by the next call.
+                Assert.Equal("Down", Record.Exception(() => Connect(down).GetShippingMethodsDomestic())?.Message);
                 var ebay = Connect(api);
                 var domestic = ebay.GetShippingMethodsDomestic();
 
