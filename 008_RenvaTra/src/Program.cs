@@ -153,8 +153,8 @@ namespace RenvaTra
                     serviceMetadata = new ServiceMetadataBehavior();
                     serviceMetadata.HttpGetEnabled = false;
                     serviceMetadata.HttpsGetEnabled = false;
+                    host.Description.Behaviors.Add(serviceMetadata);
                 }
-                host.Description.Behaviors.Add(serviceMetadata);
                 // Basic credentials sent by clients are checked by Security.UserAuthentication
                 // instead of by Windows accounts.
                 host.Credentials.UserNameAuthentication.UserNamePasswordValidationMode = UserNamePasswordValidationMode.Custom;
