@@ -37,6 +37,7 @@ namespace Pelviria.Pro.WPF.ViewModels.Orders.OrderDetails.StockControl.Actions
                             - (TestOrderDetail.StateQtyCollection.QtyOnOrder?.Qty ?? 0)
                             - (TestOrderDetail.StateQtyCollection.QtyAssembling?.Qty ?? 0)
                             - (TestOrderDetail.StateQtyCollection.QtyWaitingForParts?.Qty ?? 0)
+                            - (TestOrderDetail.StateQtyCollection.QtyWaitingToGo?.Qty ?? 0)
                             - (TestOrderDetail.StateQtyCollection.QtyDelivered?.Qty ?? 0)
                             - (TestOrderDetail.StateQtyCollection.QtyReturned?.Qty ?? 0);
 
