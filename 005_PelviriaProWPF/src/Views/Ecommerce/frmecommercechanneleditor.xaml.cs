@@ -498,7 +498,10 @@ namespace Pelviria.Pro.WPF.Views.Ecommerce
             var channelType = (ECommerceChannelEditorViewModel.ComboBoxPairs)ddlChannelType.SelectedItem;
 
             cbAutoRetry.IsEnabled = true;
-            ViewModel.EcommerceQueue.AutoRetryEnabled = true;
+            if (CreateReason == FormCreateReasons.New)
+            {
+                ViewModel.EcommerceQueue.AutoRetryEnabled = true;
+            }
 
             if (channelType?.Value == (int)SubscriptionTypes.EbayConnector)
             {
