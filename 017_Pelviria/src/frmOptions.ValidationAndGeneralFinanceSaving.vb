@@ -77,16 +77,16 @@ Partial Public Class frmOptions
            Not System.Drawing.ColorTranslator.FromWin32(_OriginalProductInfoResizeBGColour) = pnProductInfoBGColour.BackColor Or
            _OriginalProductInfoResizeMakeSquare <> rbProductInfoResizeSquare.Checked Or
            _OriginalProductInfoResizeHeight <> rbResizeHeight.Checked Or
-           _OriginalProductInfoResizeHeightSize <> txtProductInfoHeight.Text Or
+           CStr(_OriginalProductInfoResizeHeightSize) <> txtProductInfoHeight.Text Or
            _OriginalProductInfoResizeWidth <> rbResizeWidth.Checked Or
-           _OriginalProductInfoResizeWidthSize <> txtProductInfoWidth.Text Or
-           _OriginalProductInfoResizeSquareSize <> txtProductInfoSquareSize.Text Or
+           CStr(_OriginalProductInfoResizeWidthSize) <> txtProductInfoWidth.Text Or
+           CStr(_OriginalProductInfoResizeSquareSize) <> txtProductInfoSquareSize.Text Or
            _OriginalProductInfoResizeSaveJPG <> cbProductInfosaveJPG.Checked Or
-           _OriginalProductInfoResizeJPGCompression <> txtProductInfoJPGQuality.Text Or
+           CStr(_OriginalProductInfoResizeJPGCompression) <> txtProductInfoJPGQuality.Text Or
            _OriginalDiscountPointsEnabled <> cbLoyaltyPointsEnabled.Checked Or
-           _OriginalDiscountPointsPerPoundValue <> txtLoyaltyPointsEarnValue.Text Or
-           _OriginalDiscountPointsExpiryDays <> txtLoyaltyPointsExpiryDays.Text Or
-           _OriginalDiscountPointsEarnValue <> txtLoyaltyPointsRedeemValue.Text Then
+           CStr(_OriginalDiscountPointsPerPoundValue) <> txtLoyaltyPointsEarnValue.Text Or
+           CStr(_OriginalDiscountPointsExpiryDays) <> txtLoyaltyPointsExpiryDays.Text Or
+           CStr(_OriginalDiscountPointsEarnValue) <> txtLoyaltyPointsRedeemValue.Text Then
             Return True
         Else
             Return False

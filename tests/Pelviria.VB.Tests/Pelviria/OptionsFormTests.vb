@@ -53,4 +53,17 @@ Public Class OptionsFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClearedImageHeightReadsAsChanged()
+        ' Made as above. Cancel checks for changes before any validation, so a cleared image height box is a change
+        ' to report, not an invalid cast.
+        Dim made = CType(FormatterServices.GetUninitializedObject(GetType(OptionsForm)), OptionsForm)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(made, Nothing)
+        GetType(OptionsForm).GetMethod("InitializeComponent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(made, Nothing)
+        Using options As OptionsForm = made
+            options.Controls.Find("txtProductInfoHeight", True).Single().Text = ""
+            Assert.True(CBool(GetType(OptionsForm).GetMethod("HasProductDataChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(options, Nothing)))
+        End Using
+    End Sub
+
 End Class
