@@ -74,11 +74,9 @@ Partial Public Class frmOptions
             tasks.Add(LoadSettingsProducts())
             tasks.Add(LoadsettingsPaymentTerms())
             tasks.Add(LoadsettingsPurchasing())
+            ' This also loads the order types, default margins and loyalty points, once each.
             tasks.Add(LoadsettingsOrders())
             tasks.Add(LoadSettingsOrderStatuses())
-            tasks.Add(LoadSettingsOrderTypes())
-            tasks.Add(LoadSettingsDefaultMargins())
-            tasks.Add(LoadSettingsLoyaltyPoints())
             tasks.Add(LoadSettingsCustomersAsync())
             tasks.Add(LoadSettingsFinance())
             tasks.Add(LoadSettingsDocumentManagement())
