@@ -230,7 +230,7 @@ Partial Public Class OrderForm
                 Exit Sub
             End If
 
-            If _stockControlMode = StockControlModes.scmAutomatic AndAlso _productsStockLevelsViewModel.IsProductAllocatable(fromControl.Index) Then
+            If _stockControlMode = StockControlModes.scmAutomatic AndAlso _productsStockLevelsViewModel.ProductRequiresAllocation(_dtOrderDetails.Rows(fromControl.Index)) Then
                 MessageBox.Show("You cannot set this product to delivered until all required products have been allocated.", "Cannot Deliver Product", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 toControl.SelectedValue = fromId
                 Exit Sub
