@@ -517,7 +517,7 @@ Partial Public Class frmOrder
         ' The existing discount is removed before the new amount is passed on, so the order never
         ' carries two discounts.
         IXTETOR.Discount.DeleteHiddenLoyaltyPointsProducts(_OrderNo)
-        IXTETOR.Discount.LoyaltyPoints.Add(_CustomerNo, frmDED.DiscountAmount)
+        IXTETOR.Discount.LoyaltyPoints.ApplyLoyaltyDiscountToOrder(_OrderNo, frmDED.DiscountAmount)
         ' Lines are reloaded from the database, which replaces any unsaved grid edits. The form is
         ' then re-initialised with _Initialised False so handlers such as ddlPaymentTerms restore
         ' saved values.
