@@ -196,6 +196,7 @@ Partial Public Class OrderForm
             End If
 
             _order.DbOrder.Invoiced = cbInvoiced.Checked
+            UpdateTitleText()
 
             If cbInvoiced.Checked Then
                 ' The invoice date is stamped only on confirming and cleared when unmarking.

@@ -235,6 +235,7 @@ Partial Public Class frmOrder
             End If
 
             Order.Invoiced = cbInvoiced.Checked
+            UpdateTitleText()
 
             If cbInvoiced.Checked Then
                 ' The invoiced date is stamped when marking and cleared when unmarking.
