@@ -289,13 +289,16 @@ Partial Public Class OrderForm
                                         MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 
                             ' Closing is an Async Sub, so WinForms reads e.Cancel when the handler
-                            ' reaches the Await in the Yes branch. The form therefore closes
-                            ' before SaveResults finishes, and any change to e.Cancel must be made
-                            ' before that Await.
+                            ' reaches the Await in the Yes branch. That close is therefore cancelled
+                            ' before the Await, and the form is closed again only once SaveResults
+                            ' reports success; a failed save leaves it open with the changes.
                             If result = DialogResult.Yes Then
                                 'save changes and form can close as data is correct
-                                Await SaveResults(DataSaveReason.Close)
-                                _questionCloseAction = False
+                                e.Cancel = True
+                                If Await SaveResults(DataSaveReason.Close) Then
+                                    _questionCloseAction = False
+                                    Close()
+                                End If
                             ElseIf result = DialogResult.No Then
                                 'form can close as user has chosen not to save changes
                             End If
