@@ -256,7 +256,8 @@ Partial Public Class frmOrder
         Try
 
             ' Every path sets e.Cancel before the Await below. Once the handler reaches an Await
-            ' it returns to the caller, and any later change to Cancel is ignored.
+            ' it returns to the caller, and any later change to Cancel is ignored. A failed save
+            ' returns before SaveResults awaits anything, so its Cancel still counts.
             If _QuestionCloseAction Then
 
                 e.Cancel = False
@@ -272,7 +273,10 @@ Partial Public Class frmOrder
 
                             'First Save results for any changes we have made
                             'Then close the window saving any changes.
-                            Await SaveResults(DataSaveReasons.dsrClose)
+                            If Not Await SaveResults(DataSaveReasons.dsrClose) Then
+                                e.Cancel = True
+                                Exit Sub
+                            End If
                             _QuestionCloseAction = False
 
                         End If
