@@ -108,6 +108,8 @@ Public Class frmDocumentBrowser
                 Dim pDroppedFiles As FileDropTarget.DroppedFile = DroppedFilesArrayList(intFiles)
                 Dim blnToBeMoved As Boolean = pDroppedFiles.ToBeMoved
                 Dim DroppedFilename As String = Path.GetFileName(pDroppedFiles.Filename)
+                ' A file with no clash is copied under its own name, whatever an earlier clash chose.
+                Dim FileChoice As frmFileCopyConflictChooser.FileConflictChoices = frmFileCopyConflictChooser.FileConflictChoices.fccUnknown
                 If System.IO.File.Exists(RootFolderPath() & "\" & Path.GetFileName(pDroppedFiles.Filename)) Then
                     If RefreshFileCopyChoice Then
                         Dim intNo As Integer = 0
@@ -130,10 +132,11 @@ Public Class frmDocumentBrowser
                         RefreshFileCopyChoice = Not frmChoice.DoForAllConflicts
                         FileConflictChoice = frmChoice.FileConflictChoice
                     End If
+                    FileChoice = FileConflictChoice
                 End If
                 intCount += 1
-                If FileConflictChoice <> frmFileCopyConflictChooser.FileConflictChoices.fccCancel Then
-                    If FileConflictChoice = frmFileCopyConflictChooser.FileConflictChoices.fccRename Then
+                If FileChoice <> frmFileCopyConflictChooser.FileConflictChoices.fccCancel Then
+                    If FileChoice = frmFileCopyConflictChooser.FileConflictChoices.fccRename Then
                         ' Tries name(1) to name(255) before the extension and takes the first one
                         ' that is free. For example, "quote.pdf" becomes "quote(2).pdf" when
                         ' "quote(1).pdf" already exists. If all 255 are taken the name is left as
