@@ -11,12 +11,7 @@ Public Class OptionsFormTests
 
     <Fact>
     Public Sub OptionsFormPlacesEveryPageAndGrid()
-        ' OptionsForm's constructor handles the DpiChanged event, which Mono lacks: the form is made with Form's own
-        ' constructor and laid out by the designer's InitializeComponent, as its constructor does.
-        Dim made = CType(FormatterServices.GetUninitializedObject(GetType(OptionsForm)), OptionsForm)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(made, Nothing)
-        GetType(OptionsForm).GetMethod("InitializeComponent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(made, Nothing)
-        Using options As OptionsForm = made
+        Using options As OptionsForm = MadeOptionsForm()
             Dim Find = Function(name As String) options.Controls.Find(name, True).Single()
             Dim tcMain = CType(Find("tcMain"), TabControl)
 
@@ -41,29 +36,27 @@ Public Class OptionsFormTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub ClearedSmtpPortReadsAsChanged()
-        ' Made as above; a cleared port box is a change to report, not an invalid cast.
-        Dim made = CType(FormatterServices.GetUninitializedObject(GetType(OptionsForm)), OptionsForm)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(made, Nothing)
-        GetType(OptionsForm).GetMethod("InitializeComponent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(made, Nothing)
-        Using options As OptionsForm = made
-            options.Controls.Find("txtSMTPPort", True).Single().Text = ""
-            Assert.True(CBool(GetType(OptionsForm).GetMethod("HasSMTPDataChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(options, Nothing)))
+    <Theory>
+    <InlineData("txtSMTPPort", "HasSMTPDataChanged")>
+    <InlineData("txtProductInfoHeight", "HasProductDataChanged")>
+    Public Sub ClearedNumberBoxReadsAsChanged(box As String, check As String)
+        ' Cancel checks for changes before any validation, so a cleared number box is a change to report, not an
+        ' invalid cast.
+        Using options As OptionsForm = MadeOptionsForm()
+            options.Controls.Find(box, True).Single().Text = ""
+            Assert.True(CBool(GetType(OptionsForm).GetMethod(check, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(options, Nothing)))
         End Using
     End Sub
 
-    <Fact>
-    Public Sub ClearedImageHeightReadsAsChanged()
-        ' Made as above. Cancel checks for changes before any validation, so a cleared image height box is a change
-        ' to report, not an invalid cast.
+    ''' <summary>
+    ''' OptionsForm's constructor handles the DpiChanged event, which Mono lacks: the form is made with Form's own
+    ''' constructor and laid out by the designer's InitializeComponent, as its constructor does.
+    ''' </summary>
+    Private Shared Function MadeOptionsForm() As OptionsForm
         Dim made = CType(FormatterServices.GetUninitializedObject(GetType(OptionsForm)), OptionsForm)
         GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(made, Nothing)
         GetType(OptionsForm).GetMethod("InitializeComponent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(made, Nothing)
-        Using options As OptionsForm = made
-            options.Controls.Find("txtProductInfoHeight", True).Single().Text = ""
-            Assert.True(CBool(GetType(OptionsForm).GetMethod("HasProductDataChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(options, Nothing)))
-        End Using
-    End Sub
+        Return made
+    End Function
 
 End Class
