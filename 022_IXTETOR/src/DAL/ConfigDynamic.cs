@@ -496,14 +496,16 @@ namespace IXTETOR.DAL
         /// <summary>
         /// Writes one value and saves at once. A bool is stored as lowercase "true"/"false". An
         /// int, string or decimal is stored through ToString. Null or DBNull becomes an empty
-        /// string, which reads back as null or 0. Any other type throws. Only an existing row is
-        /// updated.
+        /// string, which reads back as null or 0. Any other type throws. A key with no row yet gets
+        /// a new row.
         /// </summary>
         private void SetConfigValue(string Mnemonic, object Value)
         {
             EnableChangeTracking();
 
             var c = Ctx.Config.Where(x => x.Mnemonic == Mnemonic).FirstOrDefault();
+            if (c == null)
+                Ctx.AddToConfig(c = new db.Config { Mnemonic = Mnemonic });
 
             if ((Value is bool))
                 c.Value = (bool)Value ? "true" : "false";

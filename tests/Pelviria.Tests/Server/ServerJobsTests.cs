@@ -323,6 +323,12 @@ namespace Pelviria.Tests
             tax.CompleteVatReturn(vatReturn.VatReturnId);
             var generated = Ctx().VatReturns.Where(r => r.VatReturnId == vatReturn.VatReturnId).Single();
             Assert.Equal((20m, 10m, 10m, true), (generated.VatDueSales, generated.VatReclaimedCurrentPeriod, generated.NetVatDue, generated.IsComplete == true));
+            // The VAT options save the VAT number on a database that has no row for it yet.
+            foreach (var row in ctx.Config.Where(c => c.Mnemonic == "FINANCE_HMRC_VAT_REG_NO").ToList())
+                ctx.DeleteObject(row);
+            ctx.SaveChanges();
+            new X.DAL.ConfigDynamic().VatRegNo = "GB" + Run;
+            Assert.Equal("GB" + Run, new X.DAL.ConfigDynamic().VatRegNo);
 
             var sales = X.Export.Sales.List(null, new DateTime(2001, 1, 1), new DateTime(2001, 1, 31), X.Export.Sales.DateType.DateInvoiced, false);
             Assert.Equal("100.00", sales.Single(x => x.OrderNo == orderNo.ToString()).Net);
