@@ -123,7 +123,7 @@ namespace IXTETOR
                 if (ctx == null)
                     ctx = RenvaTraConnector.ContextWithTracking();
 
-                return ctx.TaxRates.Where(x => x.Code == Code).Select(x => new { x.Rate }).AsEnumerable().Select(x => x.Rate).Take(1).Sum();
+                return ctx.TaxRates.Where(x => x.Code == Code).Select(x => new { x.Rate }).AsEnumerable().Select(x => (double?)x.Rate).FirstOrDefault();
             }
             catch (Exception x) { throw IXTETOR.Exceptions.TranslatedException(x); }
         }
@@ -135,7 +135,7 @@ namespace IXTETOR
                 if (ctx == null)
                     ctx = RenvaTraConnector.ContextWithTracking();
 
-                return ctx.TaxRates.Where(x => x.Code == Code).Select(x => new { x.TaxId }).AsEnumerable().Select(x => x.TaxId).Take(1).Sum();
+                return ctx.TaxRates.Where(x => x.Code == Code).Select(x => new { x.TaxId }).AsEnumerable().Select(x => (int?)x.TaxId).FirstOrDefault();
             }
             catch (Exception x) { throw IXTETOR.Exceptions.TranslatedException(x); }
         }

@@ -323,6 +323,10 @@ namespace Pelviria.Tests
             tax.CompleteVatReturn(vatReturn.VatReturnId);
             var generated = Ctx().VatReturns.Where(r => r.VatReturnId == vatReturn.VatReturnId).Single();
             Assert.Equal((20m, 10m, 10m, true), (generated.VatDueSales, generated.VatReclaimedCurrentPeriod, generated.NetVatDue, generated.IsComplete == true));
+            // A tax code that isn't there has no rate or id, where the zero rate has 0 and its id.
+            Assert.Equal(new double?[] { 0.0, null }, new[] { X.Tax.RateBy("Z"), X.Tax.RateBy("?" + Run) });
+            Assert.Equal(new int?[] { 2, null }, new[] { X.Tax.TaxIdBy("Z"), X.Tax.TaxIdBy("?" + Run) });
+
             // The VAT options save the VAT number on a database that has no row for it yet.
             foreach (var row in ctx.Config.Where(c => c.Mnemonic == "FINANCE_HMRC_VAT_REG_NO").ToList())
                 ctx.DeleteObject(row);
