@@ -84,13 +84,13 @@ namespace Pelviria.PaymentSense
         public string CustomerReceiptText { get; set; }
         public string CardDeclinedReason { get; set; }
         /// <summary>
-        /// Set only by DoSignatureVerification. It is true only when the merchant rejected the
-        /// signature and the reversal completed.
+        /// Cleared as each transaction's wait starts and set by DoSignatureVerification. It is true
+        /// only when the merchant rejected the signature and the reversal completed.
         /// </summary>
         private bool SignatureRejected { get; set; }
         /// <summary>
-        /// Once true, ProcessRefund skips its own merchant copy because one was printed for
-        /// signing. ProcessPayment does not read this flag.
+        /// Cleared as each transaction's wait starts. Once true, ProcessRefund skips its own
+        /// merchant copy because one was printed for signing. ProcessPayment does not read it.
         /// </summary>
         private bool SignatureReceiptPrinted { get; set; }
         /// <summary>
@@ -408,6 +408,9 @@ namespace Pelviria.PaymentSense
         private async Task<bool> WaitForTransactionFinishedOrSignature()
         {
             CardPaymentTracer.TraceInformation("Pelviria.PaymentSense.Terminal.WaitForTransactionFinishedOrSignature()");
+            // An earlier transaction's signature check must not carry over to this one.
+            this.SignatureReceiptPrinted = false;
+            this.SignatureRejected = false;
 
             TimeSpan maxDuration = TimeSpan.FromSeconds(MAX_TRANSACTION_DURATION_SECONDS);
             Stopwatch sw = Stopwatch.StartNew();
