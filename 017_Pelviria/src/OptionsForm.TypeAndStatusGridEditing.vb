@@ -160,15 +160,15 @@ Partial Public Class OptionsForm
 #Region " OrderStatuses Custom Code "
 
     ''' <summary>
-    ''' Returns True for an ID held in OrderStatuses; such statuses are shown in italics, made
-    ''' read-only and cannot be deleted.
+    ''' Returns True for an ID held in OrderStatuses with its System flag set; such statuses are
+    ''' shown in italics, made read-only and cannot be deleted.
     ''' </summary>
     Private Function IsSystemOrderStatus(StatusId As Integer) As Boolean
 
         ' With no entries loaded, every status counts as system, so none can be edited or deleted.
         If OrderStatuses.Count = 0 Then Return True
 
-        Return OrderStatuses.Where(Function(o) o.OrderStatusId = StatusId).Select(Function(o) o).Any
+        Return OrderStatuses.Where(Function(o) o.OrderStatusId = StatusId AndAlso o.System).Select(Function(o) o).Any
     End Function
 
     ''' <summary>

@@ -68,8 +68,8 @@ Partial Public Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' This is True when the id appears in OrderStatuses. Those statuses are italic, read-only and
-    ''' cannot be deleted.
+    ''' This is True when the id appears in OrderStatuses with its System flag set. Those statuses are
+    ''' italic, read-only and cannot be deleted.
     ''' </summary>
     Private Function IsSystemOrderStatus(StatusId As Integer) As Boolean
         ' With no statuses loaded, every id counts as a system status. This makes every row
@@ -77,7 +77,7 @@ Partial Public Class frmOptions
         If OrderStatuses.Count = 0 Then
             Return True
         Else
-            Return OrderStatuses.Where(Function(o) o.OrderStatusId = StatusId).Select(Function(o) o).Any
+            Return OrderStatuses.Where(Function(o) o.OrderStatusId = StatusId AndAlso o.System).Select(Function(o) o).Any
         End If
     End Function
 
@@ -180,6 +180,10 @@ Partial Public Class frmOptions
                     End If
                     dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = True
                 End With
+            Else
+                ' Any other row returns to the inherited font and can be edited again.
+                dgvOrderStatuses.Rows(e.RowIndex).Cells(1).Style.Font = Nothing
+                dgvOrderStatuses.Rows(e.RowIndex).ReadOnly = False
             End If
         End If
     End Sub

@@ -48,6 +48,22 @@ Public Class OptionsFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FormerDefaultOrderStatusCanBeEditedAgain()
+        ' A stored status of the user's own (not System) that was the default and read-only is editable once the
+        ' default has moved away from it and the row is painted again.
+        Using options As OptionsForm = MadeOptionsForm(), canvas As New Drawing.Bitmap(1, 1), g = Drawing.Graphics.FromImage(canvas)
+            GetType(OptionsForm).GetField("OrderStatuses", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(options,
+                New List(Of IXTETOR.db.OrderStatus) From {New IXTETOR.db.OrderStatus With {.OrderStatusId = 2, .Description = "Mine"}})
+            Dim grid = CType(options.Controls.Find("dgvOrderStatuses", True).Single(), DataGridView)
+            grid.Rows.Add(2, "Mine")
+            grid.Rows(0).ReadOnly = True
+            GetType(OptionsForm).GetMethod("dgvOrderStatuses_RowPostPaint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(options,
+                {grid, New DataGridViewRowPostPaintEventArgs(grid, g, Drawing.Rectangle.Empty, Drawing.Rectangle.Empty, 0, DataGridViewElementStates.None, "", grid.DefaultCellStyle, False, False)})
+            Assert.False(grid.Rows(0).ReadOnly)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' OptionsForm's constructor handles the DpiChanged event, which Mono lacks: the form is made with Form's own
     ''' constructor and laid out by the designer's InitializeComponent, as its constructor does.
