@@ -249,7 +249,7 @@ Partial Public Class frmOptions
   End Sub
 
   ''' <summary>
-  ''' Same prompt as OK, but no IsValidData check runs first.
+  ''' Same prompt as OK; IsValidData runs only after the user chooses to save.
   ''' </summary>
   Private Async Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
 
@@ -262,6 +262,7 @@ Partial Public Class frmOptions
                            MessageBoxIcon.Question)
 
         If user_choice = DialogResult.Yes Then
+          If Not IsValidData() Then Exit Sub
           Try
             Await CommitBindingData()
           Catch ex As Exception
