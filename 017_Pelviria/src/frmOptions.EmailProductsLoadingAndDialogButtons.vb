@@ -149,8 +149,8 @@ Partial Public Class frmOptions
   End Function
 
   ''' <summary>
-  ''' The groups are committed concurrently, so each Commit method runs off the UI thread alongside
-  ''' the others.
+  ''' The page groups are committed concurrently, each off the UI thread alongside the others; the
+  ''' grid and type commits after them run one at a time on the UI thread.
   ''' </summary>
   Private Async Function CommitBindingData() As Task
 
@@ -161,14 +161,14 @@ Partial Public Class frmOptions
       Cursor = Cursors.WaitCursor
 
       Await Task.WhenAll(New List(Of Task) From {
-        Task.Run(AddressOf CommitPurchasingData),
-        Task.Run(AddressOf CommitOrdersData),
-        Task.Run(AddressOf CommitOrderTypesData),
-        Task.Run(AddressOf CommitOrderStatusData),
-        Task.Run(AddressOf CommitDefaultMarginData),
-        Task.Run(AddressOf CommitLoyaltyPointsData),
-        Task.Run(AddressOf CommitCustomerTypesData),
-        Task.Run(AddressOf CommitGeneralData)
+        Task.Run(AddressOf CommitDocumentManagementData),
+        Task.Run(AddressOf CommitSMTPData),
+        Task.Run(AddressOf CommitProducts),
+        Task.Run(AddressOf CommitCustomerData),
+        Task.Run(AddressOf CommitPaymentTermsData),
+        Task.Run(AddressOf CommitEPOSData),
+        Task.Run(AddressOf CommitEPOSReceipt),
+        Task.Run(AddressOf CommitFinanceData)
       })
 
       CommitPurchasingData()
