@@ -111,12 +111,15 @@ Public Class frmDiscounts
     End Sub
     Private Sub txtSaleTotal_TextChanged(sender As Object, e As EventArgs) Handles txtSaleTotal.TextChanged
         If Me.ActiveControl Is txtSaleTotal Then
+            ' A box emptied to type a new total changes no other box, and OK waits for the new total.
+            If String.IsNullOrEmpty(txtSaleTotal.Text) Then
+                btnOk.Enabled = False
+                Exit Sub
+            End If
             ' Do validation first
             Try
                 If IsNumeric(txtSaleTotal.Text) Or String.IsNullOrEmpty(txtSaleTotal.Text) Then
                     Dim discountAmount As Decimal = SaleTotal - IIf(String.IsNullOrEmpty(txtSaleTotal.Text), 0, txtSaleTotal.Text)
-                    ' Clearing this box makes the division fail. The Catch then resets every field
-                    ' to "0.0".
                     txtItemPrice.Text = Format(txtSaleTotal.Text / LineQuantity, "0.00")
                     btnOk.Enabled = True
                     If SellPrice > 0 Then txtItemPercent.Text = Format(100 - (txtItemPrice.Text / SellPrice) * 100, "0.0")

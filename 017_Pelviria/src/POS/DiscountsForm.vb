@@ -141,10 +141,12 @@ Public Class DiscountsForm
         ' IGNORE SINGLE CLICKS ON CONTROL TO GIVE IT THE FOCUS.
         If Me.ActiveControl IsNot txtSaleTotal Then Exit Sub
 
-        ' EXIT IF USER IS EMPTYING TEXTBOX TO ENTER A NEW VALUE.
+        ' EXIT IF USER IS EMPTYING TEXTBOX TO ENTER A NEW VALUE. OK WAITS FOR THE NEW VALUE.
+        If String.IsNullOrEmpty(txtSaleTotal.Text) Then
+            btnOk.Enabled = False
+            Exit Sub
+        End If
         Try
-            ' An empty box passes this test, then CDbl throws, so the catch block resets all four
-            ' boxes to 0.0.
             If (IsNumeric(txtSaleTotal.Text) Or String.IsNullOrEmpty(txtSaleTotal.Text)) Then
                 ' Rounded to two places, so the unit price times quantity may not equal the typed
                 ' total. For example, 10.00 / 3 gives 3.33.
