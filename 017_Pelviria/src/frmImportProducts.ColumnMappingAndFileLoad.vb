@@ -238,7 +238,7 @@ Partial Public Class frmImportProducts
             If Not strData.EndsWith(System.Environment.NewLine) Then strData &= System.Environment.NewLine
             ' Split receives only the first character of the separator, a carriage return. Each
             ' later row therefore starts with a line feed, which the Trim below removes along with
-            ' any surrounding spaces.
+            ' any surrounding spaces. It keeps tabs, which delimit an empty first or last field.
             RowArr = strData.Split(System.Environment.NewLine)
             objReader.Close()
             ' UBound gives the last index, not a count. A header with 5 columns gives num_cols =
@@ -253,9 +253,9 @@ Partial Public Class frmImportProducts
             ReDim strarray(num_rows + 1, num_cols + 1)
 
             For intRow = 0 To num_rows
-                RowArr(intRow) = RowArr(intRow).Trim()
+                RowArr(intRow) = RowArr(intRow).Trim(ControlChars.Cr, ControlChars.Lf, " "c)
                 ' A skipped blank row leaves its row in strarray unset.
-                If RowArr(intRow) = String.Empty Then
+                If RowArr(intRow).Trim() = String.Empty Then
                     Continue For 'end of file sometimes contains an extra line break
                 End If
                 Dim blnContainsTab As Boolean = False
