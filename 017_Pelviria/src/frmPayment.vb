@@ -1026,7 +1026,7 @@ Public Class frmPayment
                         frm.Dispose()
                         Exit Function
                     End If
-                    If frm.PrintTillReceipt Then PrintReceipt(True)
+                    If frm.PrintTillReceipt Then PrintReceipt(ReceiptType.rcptDeposit, False)
                     If frm.PrintVATReceipt Then PrintVATReceipt()
                     frm.Dispose()
                 Else
