@@ -28,8 +28,8 @@ Public Class frmTransfer
     Private OriginalTo As PaymentsListView = Nothing
     Private PaymentTransfer As PaymentTransfer = Nothing
     ''' <summary>
-    ''' The same tracking context that loads PaymentTransfer is passed to Transfers.Update when
-    ''' saving.
+    ''' The same tracking context that loads PaymentTransfer, or adds it for a new transfer, is
+    ''' passed to Transfers.Update when saving.
     ''' </summary>
     Private ContextPaymentTransfer As PelviriaEntities = Nothing
     Private PaymentAccountsFrom As List(Of PaymentAccount) = Nothing
@@ -154,8 +154,20 @@ This change will apply to both the 'to' and 'from' account of the transfer.",
                 Case FormCreateReasons.fcrNew
                     ' When creating a new transfer, we need to get the new transfer data model from the db
                     ' (as it needs its generated id) and use it to populate the two payments
-                    ' that add together to make up the transfer
-                    Dim pTransfer = Transfers.Add(txtDescription.Text, dtTransferDate.Value, Nothing)
+                    ' that add together to make up the transfer.
+                    ' An OK pressed again after a failed save reuses the transfer that the first
+                    ' press added, with the current description and date, and first deletes any
+                    ' payment that press saved, so one transfer keeps one pair of payments.
+                    If PaymentTransfer.PaymentTransfersId = 0 Then
+                        ContextPaymentTransfer = RenvaTraConnector.ContextWithTracking(Nothing)
+                        PaymentTransfer = Transfers.Add(txtDescription.Text, dtTransferDate.Value, ContextPaymentTransfer)
+                    Else
+                        PaymentTransfer.Description = txtDescription.Text
+                        PaymentTransfer.TransferDate = dtTransferDate.Value
+                        Transfers.Update(PaymentTransfer, ContextPaymentTransfer)
+                        Payments.Delete(PaymentTransfer.PaymentTransfersId, 3, Nothing)
+                    End If
+                    Dim pTransfer = PaymentTransfer
 
                     ' OurRef on both payments carries the new transfer id, which links the pair to
                     ' the PaymentTransfer row.
